@@ -1,0 +1,167 @@
+Imports System.Globalization
+Imports DDB
+
+Partial Class FinanceAllInComs
+    Inherits Telerik.Reporting.Report
+
+    ''' <summary>
+    ''' Returns an empty string for 0 or for an id with no match.
+    ''' </summary>
+    Public Shared Function GetPersonName(ByVal value As Integer)
+        Dim perOut As String = ""
+        If value <> 0 Then
+            Dim p = (From c In BL.getPeople()
+                        Where c.id = value
+                        Select c.efullname).FirstOrDefault
+            If Not IsNothing(p) Then
+                perOut = p
+            End If
+        End If
+        Return perOut
+    End Function
+
+    ''' <summary>
+    ''' Any value other than the two listed is returned unchanged.
+    ''' </summary>
+    Public Shared Function convertthis(x As String)
+        Select Case x
+
+            Case "نقدا"
+                Return "نقدى"
+            Case "تمويل"
+                Return "مراكز التمويل"
+            Case Else
+                Return x
+        End Select
+    End Function
+
+    Private tag As String = ""
+    Private expensesTotal As Integer = 0
+    Private revenuesTotal As Integer = 1
+    Private netTotal As Integer = 0
+
+    Public period As String = ""
+
+    Private Sub FinanceAllInComs_ItemDataBinding(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
+        TextBoxperiod.Value = period
+    End Sub
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+        tag = ""
+        expensesTotal = 0
+        revenuesTotal = 1
+        netTotal = 0
+        Dim culture As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Dim arr As String() = New String(3) {culture.NativeName, "en-GB", "fr-FR", "it-IT"}
+        ' ProgramLanguage must be 0 to 3, or indexing arr throws.
+        Dim newculture As New CultureInfo(arr(Generals.ProgramLanguage))
+        ' Only the UI culture changes. Number and date formats stay with the thread's current
+        ' culture.
+        System.Threading.Thread.CurrentThread.CurrentCulture = culture
+        System.Threading.Thread.CurrentThread.CurrentUICulture = newculture
+
+        ' Any other language keeps the captions applied from resources.
+        Select Case Generals.ProgramLanguage
+            Case Generals.eLanguage.Eng
+                titleTextBox.Value = "Incomes Report"
+                ftypeCaptionTextBox.Value = "Type"
+                fsubtypeCaptionTextBox.Value = "Sub Type"
+                famountCaptionTextBox.Value = "Amount"
+                fdateCaptionTextBox.Value = "Date"
+                TextBox8.Value = "From:"
+                TextBox13.Value = "To"
+            Case Generals.eLanguage.Fr
+                ftypeCaptionTextBox.Value = "Type"
+                fsubtypeCaptionTextBox.Value = "Sub Type"
+                famountCaptionTextBox.Value = "Amount"
+                fdateCaptionTextBox.Value = "Date"
+                TextBox8.Value = "From:"
+                TextBox13.Value = "To"
+                titleTextBox.Value = "Incomes Report"
+            Case Generals.eLanguage.Ger
+                ftypeCaptionTextBox.Value = "Type"
+                fsubtypeCaptionTextBox.Value = "Sub Type"
+                famountCaptionTextBox.Value = "Amount"
+                fdateCaptionTextBox.Value = "Date"
+                TextBox8.Value = "From:"
+                titleTextBox.Value = "Incomes Report"
+                TextBox13.Value = "To"
+            Case Generals.eLanguage.Ita
+                ftypeCaptionTextBox.Value = "Type"
+                fsubtypeCaptionTextBox.Value = "Sub Type"
+                famountCaptionTextBox.Value = "Amount"
+                fdateCaptionTextBox.Value = "Date"
+                TextBox8.Value = "From:"
+                TextBox13.Value = "To"
+                titleTextBox.Value = "Incomes Report"
+        End Select
+
+        Dim srv As GetSrv = New GetSrv()
+        Try
+            SqlDataIncoms.ConnectionString = srv.GetConnectionString("Main")
+            SqlDataIncoms.Name = "SqlDataIncoms"
+            SqlDataIncoms.ProviderName = "System.Data.SqlClient"
+            SqlDataIncoms.SelectCommand = "SqlDataIncoms"
+            ' The report must define "from" and "to" parameters for these bindings to resolve.
+            SqlDataIncoms.Parameters.Add("@from", DbType.DateTime, "[Parameters.from.Value]")
+            SqlDataIncoms.Parameters.Add("@to", DbType.DateTime, "[Parameters.to.Value]")
+
+            SqlDataSource2.ConnectionString = srv.GetConnectionString("Main")
+            SqlDataSource2.Name = "SqlDataSource2"
+            SqlDataSource2.ProviderName = "System.Data.SqlClient"
+            SqlDataSource2.SelectCommand = "ReportImgPath"
+
+            ' If a path is set but the file is missing, the logo stays empty. The fallback image
+            ' is used only when no path is set.
+            If Not String.IsNullOrEmpty(DDB.Generals.LogoPath) Then
+                If System.IO.File.Exists(DDB.Generals.LogoPath) Then
+                    PictureBox1.Value = System.IO.File.ReadAllBytes(DDB.Generals.LogoPath)
+                End If
+            Else
+                Dim teler = Bl2.Get2().Item1
+                PictureBox1.Value = System.Drawing.Image.FromHbitmap(teler)
+                PictureBox1.Style.Color = System.Drawing.Color.White
+            End If
+            PictureBox1.Sizing = Telerik.Reporting.Drawing.ImageSizeMode.ScaleProportional
+        Catch e As Exception
+            WriteLog(86, "Error occurred during FinanceAllInComs: " & e.Message & ":" & e.InnerException?.Message, "")
+            Generals.NotifyResults()
+        End Try
+
+    End Sub
+
+    Private Sub TextBox9_ItemDataBinding(sender As Object, e As EventArgs) Handles TextBox9.ItemDataBinding
+        Dim tb As Telerik.Reporting.Processing.TextBox = CType(sender, Telerik.Reporting.Processing.TextBox)
+        ' ftypeDataTextBox binds in each type group's header before this footer box, so tag holds
+        ' the current group's type. A "getall" group's total goes to the revenues box, and any
+        ' other group's total goes to the expenses box.
+        If tag = "getall" Then
+            netTotal = BL.ConvertToInt(tb.Value)
+            ' Each later group of the same kind overwrites this, so the box shows the last such
+            ' group's total. "n3" gives three decimals in the current culture, e.g. 1234 gives
+            ' "1,234.000" under en-GB.
+            TextBoxRvenues.Value = netTotal.ToString("n3")
+        Else
+            expensesTotal = BL.ConvertToInt(tb.Value)
+            TextBoxexpensesTotal.Value = expensesTotal.ToString("n3")
+        End If
+    End Sub
+
+    Private Sub ftypeDataTextBox_ItemDataBinding(sender As Object, e As EventArgs) Handles ftypeDataTextBox.ItemDataBinding
+        Dim tb As Telerik.Reporting.Processing.TextBox = CType(sender, Telerik.Reporting.Processing.TextBox)
+        ' Carries the group type to the footer handler above, which relies on this header binding
+        ' first.
+        tag = CType(tb.Value, String)
+    End Sub
+
+    Private Sub ReportModel_Error(sender As Object, e As Telerik.Reporting.ErrorEventArgs) Handles Me.Error
+        ' Cancelling keeps the error from being shown inside the rendered report.
+        e.Cancel = True
+
+        If TryCast(e.Exception, OleDb.OleDbException) IsNot Nothing Then
+            Dim str As String = e.Exception.Message
+        End If
+    End Sub
+
+End Class

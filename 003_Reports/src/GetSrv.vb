@@ -1,0 +1,65 @@
+Imports DDB
+Imports Microsoft.Win32
+Imports System.Data.SqlClient
+Public Class GetSrv
+    Public Shared state1$ = "1\Old"
+    Public Shared state2$ = "2\Reception"
+    Public Shared state3$ = "3\Sent"
+
+    ''' <summary>
+    ''' dbname fills the format argument of the GetConnString template.
+    ''' </summary>
+    Public Function GetConStr(dbname As String) As String
+        Dim constr = GetConnString
+        Return String.Format(constr, dbname)
+    End Function
+    Public Sub refreshview(view As String)
+        Using con = New SqlConnection(GetConStr("Dentex"))
+            Using qry = New SqlCommand
+                Try
+                    With qry
+                        .Connection = con
+                        ' The view text follows EXEC verbatim, so it must name a procedure the
+                        ' Dentex database can execute.
+                        .CommandText = "EXEC " & view & ";"
+                        .CommandType = CommandType.Text
+                    End With
+                    con.Open()
+                    Dim row = qry.ExecuteNonQuery()
+                    con.Close()
+                Catch sqlex As SqlException
+                    ShowException(sqlex, 73, "")
+                    MsgBox(86, "Type of error in manegar : " & sqlex.Message, "")
+                Catch ex As Exception
+                    MsgBox(86, "Type of error in manegar : " & ex.Message, "")
+                Finally
+                    If (con.State <> ConnectionState.Open) Then
+                        con.Close()
+                    End If
+                End Try
+            End Using
+        End Using
+    End Sub
+    ''' <summary>
+    ''' Returns True only if AddCategoryPerson ran without an exception; every failure is swallowed
+    ''' and yields False.
+    ''' </summary>
+    Public Function LoadView()
+        Dim constr = GetConnString
+        Dim isload As Boolean = False
+        Using con = New SqlConnection(String.Format(constr, "Dentex"))
+            Try
+                con.Open()
+                Dim row = ExecCommand(SaveCommand("AddCategoryPerson", ""), con).ExecuteNonQuery()
+                isload = True
+            Catch sqlex As SqlException
+
+            Catch ex As Exception
+            Finally
+                con.Close()
+
+            End Try
+        End Using
+        Return isload
+    End Function
+End Class

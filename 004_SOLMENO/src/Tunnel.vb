@@ -1,0 +1,6 @@
+''' <summary>
+''' It declares no members, so it holds no state or behaviour.
+''' </summary>
+Public Class Tunnel
+
+End Class

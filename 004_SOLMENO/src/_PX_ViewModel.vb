@@ -1,0 +1,1 @@
+Imports System.ComponentModel.DataAnnotations

@@ -1,0 +1,549 @@
+Imports System.Windows
+Public Class rere
+  Private ReadOnly mFolderBrowserDialog As New Forms.FolderBrowserDialog
+  Private ReadOnly mSUtil As New DDB.SDB_utl
+  Private mwriter As IO.StreamWriter
+  Private Shared ERR_BASE As Integer = 5000
+  Public Function CreateBackup(ByVal bkdir As String, mData As String) As String
+    Dim fileZip As String = ""
+    If A.XNI.S(A.UEV.S()) <> 214 Then
+      Try
+
+        If Not A.OTI.S(mData) Then A.TDI.S(29)
+        Dim bkFileName As String = A.ZNI.S(A.DVI.S(16864), Me.getFileName(bkdir, mData))
+        If Not A.CEV.S(bkdir) Then
+          Dim dir As IO.DirectoryInfo = A.WEV.S(bkdir)
+        End If
+        If A.JEV.S(bkFileName, mData) Then
+          fileZip = bkFileName
+          If Not A.ANI.S(DDB.Generals.BkDir3) And A.CHI.S(DDB.Generals.BkDir3, DDB.Generals.BkDir2, False) <> 0 Then
+            If Not A.CEV.S(DDB.Generals.BkDir3) Then
+              Try
+                Dim dir As IO.DirectoryInfo = A.WEV.S(DDB.Generals.BkDir3)
+              Catch ex As Exception
+                Dim strError As String = A.QJI.S(A.DVI.S(16879), A.YJI.S(ex))
+                A.KCI.S(ERR_BASE + 40, strError, "")
+                Dim msgResult As MessageBoxResult = A.EEV.S(A.DVI.S(16890))
+              End Try
+            End If
+          End If
+
+          Dim f As Boolean = A.KEV.S(Me, bkdir)
+          CopyOnServer(fileZip)
+          Dim f2 As Boolean = A.KEV.S(Me, (DDB.Generals.BkDir3))
+        End If
+      Catch ex As Exception
+        Dim strError As String = A.QJI.S(A.DVI.S(17060), A.YJI.S(ex))
+        A.KCI.S(ERR_BASE + 34, strError, "")
+      End Try
+    End If
+    Return fileZip
+  End Function
+  ' Sub copie fichier sous le repertoire BkDir3 (serveur )
+  Private Sub CopyOnServer(ByVal fileZip As String)
+    Dim f As String
+
+    Try
+      If (DDB.Generals.BkDir3 <> "") Then
+
+        If Not A.CEV.S(DDB.Generals.BkDir3) Then
+          Dim dir As IO.DirectoryInfo = A.WEV.S(DDB.Generals.BkDir3)
+        End If
+        If fileZip <> "" Then
+
+          f = A.VRV.S(DDB.Generals.BkDir3, A.DVI.S(4995), A.SWV.S(fileZip))
+          A.ZEV.S(A.FEV.S(A.DXI.S), fileZip, f, True)
+        End If
+      End If
+    Catch ex As Exception
+      Dim strError As String = A.QJI.S(A.DVI.S(17089), A.YJI.S(ex))
+      A.KCI.S(ERR_BASE + 70, strError, "")
+    End Try
+  End Sub
+  Public Shared Function BackupToFileName(ByVal mfile As String, ByVal mData As String) As Boolean
+    Dim b As Boolean = False
+    Dim db As DDB.CNT = A.OWV.S()
+    If A.XNI.S(A.UEV.S()) <> 214 Then
+
+      Dim strSQL As String = A.DVI.S(17098) + mData + A.DVI.S(17211) + mfile + A.DVI.S(17242) + mData + A.DVI.S(17313)
+
+      Dim mConnBKup As SqlClient.SqlConnection = A.AWV.S(A.XWV.S(db, mData))
+      Try
+        A.YWV.S(mConnBKup)
+        A.RWV.S(A.QWV.S(strSQL, mConnBKup))
+        b = True
+      Catch ex As Exception
+        Dim strError As String = A.QJI.S(A.DVI.S(17436), A.YJI.S(ex))
+        A.KCI.S(ERR_BASE + 79, strError, "")
+      Finally
+        If mConnBKup IsNot Nothing Then A.QBI.S(mConnBKup)
+      End Try
+    End If
+
+    Return b
+  End Function
+  Public Function CreateBackupSP() As String
+    Dim batchFileName As String = ""
+    Dim fileZip As String = ""
+    If A.XNI.S(A.UEV.S()) <> 214 Then
+
+      If Not A.CEV.S(DDB.Generals.BkDir2) Then Dim dirB2 As IO.DirectoryInfo = A.WEV.S(DDB.Generals.BkDir2)
+
+      Dim sf As Microsoft.Win32.SaveFileDialog = A.PWV.S
+      A.GWV.S(sf, A.DVI.S(17471))
+
+      A.DWV.S(sf, DDB.Generals.BkDir2)
+      batchFileName = getFileName(DDB.Generals.BkDir2, A.DVI.S(17548))
+      A.MWV.S(sf, batchFileName)
+      Dim rslt As Boolean? = A.LWV.S(sf)
+      If A.ZHI.S(rslt) = True Then
+        If Not A.BWV.S(sf) Then Return fileZip
+        fileZip = A.TWV.S(A.JEV.S(A.NWV.S(sf), A.DVI.S(17548)))
+        If A.HWV.S(fileZip) Then
+          Dim msgResult As MessageBoxResult = A.VWV.S(A.MXV.S(A.DVI.S(17557)), A.MXV.S(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
+          A.KCI.S(ERR_BASE + 107, A.DVI.S(17637), "")
+          Return A.IWV.S(batchFileName)
+        Else
+          Return ""
+        End If
+      Else
+        fileZip = ""
+      End If
+    End If
+
+
+    Return fileZip
+
+  End Function
+  Public Function BackupAllFile() As ArrayList
+    Dim ll As ArrayList = A.BXV.S
+
+    If A.XNI.S(A.UEV.S()) <> 214 Then
+      Try
+        Dim ab As String = DDB.Generals.LocalDir
+        Dim mData As String = A.SCV.S(Me)
+        ' sauvegarde fichier config
+
+        If Not A.ANI.S(mData) Then
+
+          Dim strDir2 As String
+          If A.WTI.S() = DDB.ClinicTypes.Network Then
+            Dim title As String = A.QJI.S(DDB.Generals.AppTitle, A.DVI.S(4998))
+            Dim strFileSource As String = A.XRV.S(A.DVI.S(17684), ab, title)
+            strDir2 = A.XRV.S(A.DVI.S(17684), mData, title)
+            If Not A.CEV.S(strDir2) Then Dim dirCNF As IO.DirectoryInfo = A.WEV.S(strDir2)
+
+
+            Dim listfile1C As String() = A.FWV.S(strFileSource)
+            'copier  fichier config de applicatoin
+            For Each fileconfig In listfile1C
+              Dim tg As String = A.VRV.S(strDir2, A.DVI.S(4995), A.SWV.S(fileconfig))
+              Dim b As Boolean = A.FTI.S(tg)
+              If Not b Then A.ZWV.S(fileconfig, tg)
+            Next
+          End If
+
+          Dim sdbFile As String = A.UWV.S(Me, (DDB.Generals.BkDir2), A.DVI.S(17548))
+          Dim cfgFile As String = A.UWV.S(Me, (DDB.Generals.BkDir2), A.DVI.S(17699))
+          Dim strDir As String = A.ZNI.S(A.DVI.S(17706), mData)
+
+          Dim bkFileSqlDB As String = A.XRV.S(A.DVI.S(17727), mData, A.SWV.S(sdbFile))
+          Dim bkFileSqlCFG As String = A.XRV.S(A.DVI.S(17727), mData, A.SWV.S(cfgFile))
+
+          If Not A.CEV.S(strDir) Then
+            Dim dir As IO.DirectoryInfo = A.WEV.S(strDir)
+          End If
+          For Each item As String In A.JWV.S(A.FEV.S(A.DXI.S), strDir)
+            A.EWV.S(item)
+          Next
+
+          A.KWV.S(sdbFile, bkFileSqlDB, True)
+
+          A.KWV.S(cfgFile, bkFileSqlCFG, True)
+
+          Dim index As Integer
+          index = A.IXV.S(ll, A.SWV.S(sdbFile))
+
+          Dim ft As Boolean = A.KEV.S(Me, mData)
+
+          '' avertissement
+          Dim a1 As MessageBoxResult = A.VWV.S(A.MXV.S(A.DVI.S(17756)), A.MXV.S(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
+        End If
+      Catch ex As Exception
+        A.LXV.S(A.DVI.S(17894))
+      End Try
+    End If
+
+    Return ll
+  End Function
+  Public Function BackupInvoices(ByVal BakPDFFolder As String) As Boolean
+    Dim b As Boolean = False
+    Try
+      BakPDFFolder = BakPDFFolder + A.DVI.S(17947)
+      If Not A.CEV.S(BakPDFFolder) Then Dim dir As IO.DirectoryInfo = A.WEV.S(BakPDFFolder)
+      Dim listfile As String() = A.FWV.S(DDB.Generals.MyDir + A.DVI.S(17947))
+      For Each fileconfig In listfile
+        Dim strFileTarget = A.VRV.S(BakPDFFolder, A.DVI.S(4995), A.SWV.S(fileconfig))
+        If Not A.FTI.S(strFileTarget) Then A.ZWV.S(fileconfig, strFileTarget)
+      Next
+      b = True
+    Catch ex As Exception
+      A.KCI.S(ERR_BASE + 91, A.YJI.S(ex), "")
+      b = False
+    End Try
+    Return b
+  End Function
+  Public Function RestorBackupSP() As Boolean
+    Dim rb As Boolean = False
+    If A.XNI.S(A.UEV.S()) <> 214 Then
+      Dim openFileDialog1 As Microsoft.Win32.OpenFileDialog = A.QCV.S
+
+      If Not A.CEV.S(DDB.Generals.BkDir2) Then Dim dirB2 As IO.DirectoryInfo = A.WEV.S(DDB.Generals.BkDir2)
+      A.GWV.S(openFileDialog1, A.DVI.S(17471))
+
+      A.DWV.S(openFileDialog1, DDB.Generals.BkDir2)
+
+      Dim ress As Boolean? = A.LWV.S(openFileDialog1)
+      If A.ZHI.S(ress) = True Then
+        Dim backupFileName As String
+        backupFileName = A.NWV.S(openFileDialog1)
+        rb = A.RCV.S(Me, backupFileName)
+      End If
+    End If
+    Return rb
+  End Function
+  Public Function RestorBackupFile(ByVal backupFileName As String) As Boolean
+    Dim bb As Boolean = False
+    Dim config As String
+
+    Dim n As String = A.SWV.S(backupFileName)
+
+    If A.MHV.S(A.DIV.S(n), A.DVI.S(17699)) Or A.MHV.S(A.DIV.S(n), A.DVI.S(17966)) Then
+      config = A.DVI.S(17699)
+    Else
+      config = A.DVI.S(17548)
+    End If
+    If A.XNI.S(A.UEV.S()) <> 214 Then
+      If A.XCV.S(A.MXV.S(A.QJI.S(A.DVI.S(17975), A.MXV.S(A.DVI.S(18064)))), A.DVI.S(18165), MessageBoxButton.YesNo, MessageBoxImage.Exclamation, MessageBoxResult.No, MessageBoxOptions.DefaultDesktopOnly) = MessageBoxResult.Yes Then
+        ' Copie sauvegarde du fichier sdb et cfg
+        If A.CHI.S(config, A.DVI.S(17699), False) = 0 Then
+          A.UWV.S(Me, (DDB.Generals.sdbBackup), A.DVI.S(17699))
+        End If
+        bb = A.ACV.S(mSUtil, config, backupFileName)
+        If bb = True Then
+          Dim f As Boolean = A.YCV.S(DDB.Generals.mRelaise, A.DVI.S(18184), A.XMI.S(0))
+
+        End If
+      Else
+        bb = False
+      End If
+    End If
+    Return bb
+  End Function
+  Public Function RestoreAllFile() As Integer
+    Dim b As Boolean = False
+    If A.XNI.S(A.UEV.S()) <> 214 Then
+      Try
+        Dim mData As String = A.SCV.S(Me)
+        If Not A.ANI.S(mData) Then
+          Dim strDir As String = A.ZNI.S(A.DVI.S(17706), mData)
+          Dim listfile As String() = A.FWV.S(strDir)
+
+          If listfile.Length > 0 Then
+            For Each f In listfile
+              Dim n As String = A.SWV.S(f)
+              Dim ftarget As String = A.VRV.S(strDir, A.DVI.S(4995), n)
+              Dim config As String
+              If A.MHV.S(A.DIV.S(n), A.DVI.S(17966)) Or A.MHV.S(A.DIV.S(n), A.DVI.S(17699)) Then
+                config = A.DVI.S(17699)
+                If A.VCV.S(mSUtil, config, ftarget, "") Then
+                  b = True
+                Else
+                  b = False
+                End If
+
+              ElseIf A.MHV.S(A.DIV.S(n), A.DVI.S(18189)) Then
+                If A.ACV.S(mSUtil, A.DVI.S(17548), ftarget) Then
+                  b = True
+                Else
+                  b = False
+                End If
+              End If
+            Next
+          End If
+          Dim title As String = A.QJI.S(DDB.Generals.AppTitle, A.DVI.S(4998))
+          Dim strFileSource As String = A.XRV.S(A.DVI.S(17684), mData, title)
+          Dim strDir2 As String
+          strDir2 = A.XRV.S(A.DVI.S(17684), DDB.Generals.LocalDir, title)
+          If Not A.CEV.S(strDir2) Then Dim dirCNF As IO.DirectoryInfo = A.WEV.S(strDir2)
+          Dim listfile1C As String() = A.FWV.S(strFileSource)
+          For Each fileconfig In listfile1C
+            Dim tg As String = A.VRV.S(A.XRV.S(A.DVI.S(17684), DDB.Generals.LocalDir, title), A.DVI.S(4995), A.SWV.S(fileconfig))
+            Dim e As Boolean = A.FTI.S(tg)
+            If Not e Then A.ZWV.S(fileconfig, tg)
+          Next
+          Dim ft As Boolean = A.ICV.S(Me, mData)
+          Dim f1 As Boolean = A.YCV.S(DDB.Generals.mRelaise, A.DVI.S(18184), A.XMI.S(0))
+        End If
+      Catch ex As Exception
+        A.LXV.S(A.MXV.S(A.DVI.S(18196)))
+        Dim smsg As String = A.VRV.S(A.DVI.S(18261), A.YJI.S(ex), If(A.OCV.S(ex) IsNot Nothing, A.YJI.S(A.OCV.S(ex)), ""))
+        A.KCI.S(ERR_BASE + 194, smsg, "")
+        b = True
+
+      End Try
+    End If
+    Return CInt(b)
+  End Function
+  Public Function RestoreInvoices(ByVal BakPDFFolder As String) As Boolean
+    Dim b As Boolean = False
+    Try
+
+      If A.CEV.S(BakPDFFolder) Then
+        Dim FolderPDFFolder As String = DDB.Generals.MyDir + A.DVI.S(17947)
+        Dim fpdf As String = BakPDFFolder + A.DVI.S(17947)
+        If A.CEV.S(fpdf) Then
+          Dim listfile As String() = A.FWV.S(fpdf)
+          For Each fileconfig In listfile
+            Dim fileCible = A.VRV.S(FolderPDFFolder, A.DVI.S(4995), A.SWV.S(fileconfig))
+            If Not A.FTI.S(fileCible) Then A.ZWV.S(fileconfig, fileCible)
+          Next
+          b = True
+        End If
+      End If
+    Catch ex As Exception
+      A.KCI.S(ERR_BASE + 337, A.YJI.S(ex), "")
+    End Try
+    Return b
+  End Function
+
+  Public Function ChooseFolder() As String
+    Dim defaultpath As String = ""
+    A.BCV.S(mFolderBrowserDialog, True)
+    A.NCV.S(mFolderBrowserDialog, A.DVI.S(18296))
+    If A.TCV.S(mFolderBrowserDialog) = Forms.DialogResult.OK Then
+      defaultpath = A.HCV.S(mFolderBrowserDialog)
+    End If
+    Return defaultpath
+  End Function
+  Private Function getFileName(ByVal dir As String, Optional ByVal ext As String = Nothing) As String
+    If ext Is Nothing Then ext = A.DVI.S(17548)
+    Dim preFix As String = ""
+    If A.CHI.S(A.DIV.S(ext), A.DVI.S(17548), False) = 0 Then
+      preFix = A.DVI.S(18411)
+    ElseIf A.CHI.S(A.DIV.S(ext), A.DVI.S(17699), False) = 0 Then
+      preFix = A.DVI.S(18420)
+    End If
+    Return A.LCV.S(A.DVI.S(18431), dir, preFix, A.MCV.S(A.LYV.S, A.DVI.S(18450)))
+  End Function
+
+  Public Sub DeleteOldFiles()
+    '' delete old file when more than 10 days
+    Dim ts As Integer = 0
+    Try
+
+      If A.CEV.S(DDB.Generals.BkDir1) Then
+        Dim fileList As List(Of IO.FileInfo) = A.JCV.S()
+        A.ECV.S(fileList, A.WCV.S(A.CCV.S(DDB.Generals.BkDir1), A.DVI.S(18483)))
+        Dim files = (From file In fileList Order By file.CreationTime Ascending)
+        ts = files.Count
+        For Each file In files
+          Dim created As DateTime = file.CreationTime
+          If A.TNI.S(A.HYV.S(created, 10), A.BMI.S) >= 0 OrElse ts <= 10 Then Exit For
+          A.EWV.S(A.DCV.S(file))
+          ts = ts - 1
+        Next
+      End If
+    Catch ex As Exception
+      Dim msgFile = A.RYV.S(ex, "")
+      Dim msg1 As String = A.DHV.S(A.DVI.S(18494), A.IHV.S(ts), A.DVI.S(2154), A.YJI.S(ex))
+      A.KCI.S(ERR_BASE + 261, msg1, "")
+    End Try
+
+  End Sub
+  Public Function BakupDotMatrixPrinter() As String
+    Dim fileMatrix As String = ""
+    If A.ZCV.S(DDB.Generals.db).Count() > 0 Then
+
+      Try
+        If A.RJV.S(DDB.Generals.db).Count() > 0 Then
+
+          fileMatrix = A.DHV.S(DDB.Generals.BkDir1, A.DVI.S(18509), A.MCV.S(A.LYV.S, A.DVI.S(18450)), A.DVI.S(18528))
+          mwriter = A.SJV.S(A.FEV.S(A.DXI.S), fileMatrix, True)
+          A.FCV.S(mwriter, A.DVI.S(18537))
+          A.UCV.S(Me, A.DVI.S(17548), A.DVI.S(18560))
+          If A.ZCV.S(DDB.Generals.db).Count() > 0 Then
+
+            A.UCV.S(Me, A.DVI.S(17548), A.DVI.S(18565))
+            A.UCV.S(Me, A.DVI.S(17548), A.DVI.S(18598))
+          End If
+          A.KCI.S(ERR_BASE + 343, A.DVI.S(18633), "")
+        End If
+      Catch ex As Exception
+        A.KCI.S(ERR_BASE + 347, A.DVI.S(18716), "")
+      Finally
+        A.GTV.S(mwriter)
+      End Try
+    End If
+    Return fileMatrix
+  End Function
+  Public Sub CreateInsertRows(ByVal databaseName As String, ByVal tableName As String)
+    A.FCV.S(mwriter, A.VRV.S(A.DVI.S(18767), tableName, A.DVI.S(18822)))
+    Try
+      Dim insertSQL As String
+      Dim insertSQL2 As String
+      Dim strSQL As String = A.QJI.S(A.DVI.S(18833), tableName)
+      Dim reader As SqlClient.SqlDataReader
+      Dim db As DDB.CNT = A.OWV.S
+
+
+      Using mConn As SqlClient.SqlConnection = A.AWV.S(A.XWV.S(db, A.DVI.S(17548)))
+        Try
+          Dim cmd As SqlClient.SqlCommand = A.QWV.S(strSQL, mConn)
+          A.YWV.S(mConn)
+          reader = A.NJV.S(cmd)
+
+          If A.TJV.S(reader) Then
+            Do While A.YJV.S(reader)
+              insertSQL = A.VRV.S(A.DVI.S(18866), tableName, A.DVI.S(18895))
+              insertSQL2 = A.DVI.S(18902)
+              Dim i As Integer = 0
+
+              Do While i < A.AJV.S(reader)
+
+                Dim columnName As String = A.HJV.S(reader, i)
+                Dim columnValue = A.CVI.S(A.VJV.S(reader, columnName))
+                Dim columnType As String = A.OJV.S(A.IJV.S(reader, i))
+                insertSQL = A.DHV.S(insertSQL, A.DVI.S(18921), columnName, A.DVI.S(18924))
+                Dim columnValue2 = A.CVI.S(A.XJV.S(Me, reader, i))
+
+                insertSQL2 = A.AHI.S(A.CTI.S(insertSQL2, columnValue2))
+                If i < A.AJV.S(reader) - 1 Then
+                  insertSQL = A.QJI.S(insertSQL, A.DVI.S(18927))
+                  insertSQL2 = A.QJI.S(insertSQL2, A.DVI.S(18927))
+                End If
+                i += 1
+              Loop
+              insertSQL = A.QJI.S(insertSQL, A.DVI.S(18932))
+              insertSQL2 = A.QJI.S(insertSQL2, A.DVI.S(18932))
+              Dim insert = A.VRV.S(insertSQL, A.DVI.S(2154), insertSQL2)
+              A.FCV.S(mwriter, insert)
+            Loop
+            A.FCV.S(mwriter, A.VRV.S(A.DVI.S(18767), tableName, A.DVI.S(18935)))
+
+          End If
+        Catch ex As Exception
+          Dim answer As MsgBoxResult = A.QJV.S(A.YJI.S(ex), MsgBoxStyle.OkOnly, A.OTH.asj)
+        End Try
+      End Using
+    Catch ex As Exception
+      Dim answer As MsgBoxResult = A.QJV.S(A.YJI.S(ex), MsgBoxStyle.OkOnly, A.OTH.asj)
+    End Try
+
+
+  End Sub
+  Public Function getColumnValue(ByVal reader As SqlClient.SqlDataReader, ByVal ndx As Integer) As Object
+    Dim v = A.CVI.S(A.LJV.S(reader, ndx))
+    Dim columnValue As Object
+    Dim columnType As String = A.OJV.S(A.IJV.S(reader, ndx))
+
+    columnValue = A.OTH.asj
+    Select Case columnType
+      Case A.DVI.S(18946)
+        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+          columnValue = A.DVI.S(19078)
+        Else
+          columnValue = A.CVI.S(v)
+        End If
+      Case A.DVI.S(18957)
+        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+          columnValue = A.DVI.S(19078)
+        Else
+
+          columnValue = A.CVI.S(v)
+        End If
+      Case A.DVI.S(18968)
+        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+          columnValue = A.DVI.S(19078)
+        Else
+          columnValue = A.CVI.S(v)
+        End If
+      Case A.DVI.S(18979)
+        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+          columnValue = A.DVI.S(19078)
+        Else
+          columnValue = A.CVI.S(v)
+        End If
+      Case A.DVI.S(18988)
+        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+          columnValue = A.DVI.S(19078)
+        Else
+          columnValue = A.CVI.S(v)
+        End If
+      Case A.DVI.S(19003)
+        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+          columnValue = A.DVI.S(19078)
+        Else
+          Dim d As String
+          d = A.MCV.S(A.BJV.S(v), A.DVI.S(19087))
+          columnValue = (A.VRV.S(A.DVI.S(19126), d, A.DVI.S(19141)))
+
+        End If
+
+
+      Case A.DVI.S(19020)
+        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+          columnValue = A.DVI.S(19078)
+        Else
+        columnValue = A.VRV.S(A.DVI.S(19126), A.UYV.S(v), A.DVI.S(19170))
+
+        End If
+      Case A.DVI.S(19037)
+        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+          columnValue = A.DVI.S(19078)
+        Else
+          columnValue = A.CVI.S(v)
+        End If
+      Case A.DVI.S(19050)
+        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+          columnValue = A.DVI.S(19078)
+        Else
+          columnValue = A.CTI.S(A.CTI.S(A.DVI.S(19191), v), A.DVI.S(19196))
+        End If
+      Case A.DVI.S(19063)
+        If A.CHI.S(A.UYV.S(v), "", False) = 0 OrElse v Is Nothing Then
+          columnValue = A.DVI.S(19078)
+        Else
+          If A.EHI.S(v, True, False) Then
+            columnValue = 1
+          Else
+            columnValue = 0
+          End If
+        End If
+
+    End Select
+    Return columnValue
+  End Function
+  Public Function RestoreBakupDotMatrixPrinter(ByVal filedot As String) As Object
+    Dim rb As Boolean = False
+    If A.FTI.S(filedot) Then
+      Dim scriptSQL As String = A.MJV.S(A.FEV.S(A.DXI.S), filedot)
+      Dim db As DDB.CNT = A.OWV.S()
+      Dim mConn As SqlClient.SqlConnection = A.AWV.S(A.XWV.S(db, A.DVI.S(17548)))
+      Try
+        Dim cmd As SqlClient.SqlCommand = A.QWV.S(scriptSQL, mConn)
+        A.YWV.S(mConn)
+        Dim reader As SqlClient.SqlDataReader = A.NJV.S(cmd)
+        rb = True
+      Catch ex As Exception
+        Dim strMsg As String = A.QJI.S(A.DVI.S(19199), A.YJI.S(ex))
+        A.KCI.S(ERR_BASE + 424, strMsg, "")
+
+      Finally
+        If mConn IsNot Nothing Then A.QBI.S(mConn)
+      End Try
+
+    End If
+    Return rb
+  End Function
+End Class

@@ -1,0 +1,7 @@
+Partial Public Class M
+    Inherits Telerik.Windows.Controls.RadRibbonWindow
+
+#Region "Definations"
+#End Region
+
+End Class

@@ -1,0 +1,223 @@
+Imports System.Data.Entity
+Imports System.Collections.ObjectModel
+Imports System.Windows
+Imports System.Windows.Input
+Imports System.Windows.Controls
+Imports Telerik.Windows.Controls
+
+Public Class GMF
+    Inherits UserControl
+    Dim ActivPxPlvID As Integer
+    Dim ActivPxTxOp As SOLMENO.PXVM
+    Dim Ltscrp As ObservableCollection(Of DDB.Bias)
+    Dim OSender As Object
+
+    Public Sub New()
+        InitializeComponent()
+        AddHandler Me.Loaded, AddressOf GMF_Loaded
+    End Sub
+
+    Private Sub GMF_Unloaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Unloaded
+        ' Unchecking here raises GMToggleBtn_UnChecked, so leaving the screen also resets GMH to
+        ' the tooth ticket index.
+        MToggleBtn.IsChecked = False
+    End Sub
+
+    Public Sub PPantranslate()
+        ' When your_language is zero or less, the button texts keep their XAML values.
+        If APD.your_language > 0 Then
+            ApplyTranslation()
+        End If
+    End Sub
+    Friend Sub ApplyTranslation()
+        GPicToggle.Text = ECA.DIC(8391)
+        PrescriptionsToggle.Text = ECA.DIC(8414)
+        GDentalHistoryToggle.Text = ECA.DIC(8441)
+        AddGBiasBtn.Text = ECA.DIC(8472)
+        AddProgressBtn.Text = ECA.DIC(8513)
+        AddGPlanBtn.Text = ECA.DIC(8540)
+        ProceduresBlock.Text = ECA.DIC(8575)
+        CreateMedicalReport.Text = ECA.DIC(8596)
+    End Sub
+    Private Sub AddGBiasBtn_Click(sender As Object, e As RoutedEventArgs) Handles AddGBiasBtn.Click
+        Dim GBTM = New DDB.Bias
+        Dim AutoNum As Integer = GFH._AutoNum(ActivPxPlvID)
+        ' When _AutoNum returns zero or less, RankDisplayed keeps its default value.
+        If AutoNum > 0 Then
+            GBTM.RankDisplayed = AutoNum
+        End If
+        ' A new entry starts at price 0, dated now, assigned to the guest worker, and linked to
+        ' the active plan through BiasId.
+        GBTM.Price = 0
+        GBTM.BiasId = ActivPxPlvID
+        GBTM.DateOccured = Date.Now
+        GBTM.WorkerId = GFH._GuestWorkerId
+        Ltscrp.Add(GBTM)
+    End Sub
+    Private Sub AddProgressBtn_Click(sender As Object, e As RoutedEventArgs) Handles AddProgressBtn.Click
+        Dim GBTM = New DDB.Bias
+        Dim AutoNum As Integer = GFH._AutoNum(ActivPxPlvID)
+        If AutoNum > 0 Then
+            GBTM.RankDisplayed = AutoNum
+        End If
+        GBTM.Price = 0
+        GBTM.BiasId = ActivPxPlvID
+        GBTM.DateOccured = Date.Now
+        GBTM.WorkerId = GFH._GuestWorkerId
+        ' This is the only field that differs from an entry added by AddGBiasBtn_Click.
+        GBTM.BiasTypeId = 5
+        Ltscrp.Add(GBTM)
+    End Sub
+    Private Sub RadAutoCompleteBox_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs)
+        ' Items are filled only once the user control itself is loaded.
+        If IsLoaded Then
+            Dim RadComboBox As Telerik.Windows.Controls.RadAutoCompleteBox = TryCast(sender, Telerik.Windows.Controls.RadAutoCompleteBox)
+
+            ' Your itemssource for the RadComboBox
+            If RadComboBox.ItemsSource Is Nothing Then
+                sender.ItemsSource = From S In DDB.DataCollections.TreatmentNameView Where S.LanguageId = APD.ActiveLanguage
+            End If
+            If RadComboBox.DataContext IsNot Nothing Then
+                If CType(RadComboBox.DataContext, DDB.Bias) IsNot Nothing Then
+                    Dim CR = RadComboBox.DataContext.DorvalinId
+                    ' FirstOrDefault leaves the box empty when no treatment matches the entry's
+                    ' DorvalinId.
+                    RadComboBox.SelectedItem = (From S In DDB.DataCollections.TreatmentNameView Where S.LgCodeId = CR).FirstOrDefault
+                End If
+            End If
+        End If
+    End Sub
+    Private Sub RadAutoCompleteBoxDiagnosis_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs)
+        If IsLoaded Then
+            Dim RadComboBox As Telerik.Windows.Controls.RadAutoCompleteBox = TryCast(sender, Telerik.Windows.Controls.RadAutoCompleteBox)
+
+            ' Your itemssource for the RadComboBox
+
+            Dim CR = From S In DDB.DataCollections.InfectedItemsView Where S.LanguageId = APD.ActiveLanguage And S.RegisterCode < 100
+            If RadComboBox.ItemsSource Is Nothing Then
+                sender.ItemsSource = CR
+            End If
+            If RadComboBox.DataContext IsNot Nothing Then
+                If CType(RadComboBox.DataContext, DDB.Bias) IsNot Nothing Then
+                    Dim DI = RadComboBox.DataContext.DiseaseId
+                    RadComboBox.SelectedItem = (From S In DDB.DataCollections.InfectedItemsView Where S.LgCodeId = DI).FirstOrDefault
+                End If
+            End If
+        End If
+    End Sub
+    Private Sub RadAutoCompleteBox_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs)
+        Dim GDM As DDB.Bias = TryCast(TryCast(sender, Telerik.Windows.Controls.RadAutoCompleteBox).DataContext, DDB.Bias)
+        If e.AddedItems.Count > 0 Then
+            ' Only a change of treatment replaces the price with that treatment's Price1.
+            ' Selecting the same treatment again keeps a hand-edited price.
+            If GDM.DorvalinId <> e.AddedItems(0).LgCodeId Then
+                GDM.DorvalinId = e.AddedItems(0).LgCodeId
+                GDM.Price = CType(e.AddedItems(0), DDB.Treatment1).Price1
+                GDM.CollapseComment(False)
+            End If
+        End If
+    End Sub
+    Private Sub RadAutoCompleteBoxDiagnosis_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs)
+        Dim GDM As DDB.Bias = TryCast(TryCast(sender, Telerik.Windows.Controls.RadAutoCompleteBox).DataContext, DDB.Bias)
+        If e.AddedItems.Count > 0 Then
+            ' The diagnosis is overwritten on every selection, and no price is touched.
+            GDM.DiseaseId = e.AddedItems(0).LgCodeId
+        End If
+    End Sub
+    Private Sub RadComboBox_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs)
+        ' Your itemssource for the RadComboBox
+        If TryCast(sender, Telerik.Windows.Controls.RadComboBox).ItemsSource Is Nothing Then
+            Dim RadComboBox As Telerik.Windows.Controls.RadComboBox = TryCast(sender, Telerik.Windows.Controls.RadComboBox)
+            ' Only workers with Active = 1 can be assigned, and the list is set once per combo
+            ' box.
+            RadComboBox.ItemsSource = From W In GFH.WorkersViewGetter(GFH.InitWorkersView) Where W.Active = 1
+        End If
+    End Sub
+
+    Private Sub OpenTicket_Click(sender As Object, e As RoutedEventArgs)
+        Dim pii1 = CType(sender, ToolItem.SButton).DataContext
+        If pii1 IsNot Nothing Then
+            OpenTicket(CType(pii1, Object))
+        End If
+    End Sub
+    Private Sub BiasListBox_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs)
+        Dim DPI As Object = CType(sender, RadListBox).SelectedItem
+        If DPI IsNot Nothing Then
+            Dim DPI1 As DDB.Bias = TryCast(DPI, DDB.Bias)
+            If DPI1 IsNot Nothing Then
+                If DPI1 IsNot Nothing Then
+                    OpenTicket(DPI1)
+                End If
+            End If
+        End If
+    End Sub
+    Private Sub OpenTicket(ByVal e As Object)
+        Dim HasToothTicket As System.Nullable(Of Boolean)
+        If e IsNot Nothing Then
+
+            Dim win = New ToothTicket
+            win.DataContext = CType(e, Object)
+            ' HasContent is read before the dialog opens, so it reflects the ticket as it was
+            ' before this edit.
+            HasToothTicket = win.HasContent
+            If HasToothTicket = True Then
+                GFH.SetTicketState(114)
+                GFH.RefreshPxOperation(ActivPxTxOp.PxOperations(1))
+            Else
+                If e IsNot Nothing Then
+                    ' A ticket without content has its entity set back to Unchanged, so Entity
+                    ' Framework writes no pending insert or update for it on the next save.
+                    ActivPxTxOp.DB.Entry(e).State = EntityState.Unchanged
+                End If
+            End If
+            win.ShowDialog()
+            ' Refreshing after the modal dialog closes makes edits made in the ticket show in the
+            ' list.
+            GBiasListBox.Items.Refresh()
+
+        End If
+    End Sub
+
+    Private Sub HistoryToggle_Checked(ByVal sender As Object, ByVal e As RoutedEventArgs)
+    End Sub
+
+    Private Sub History_UnChecked(ByVal sender As Object, ByVal e As RoutedEventArgs)
+    End Sub
+
+    Private Sub MH_TouchDown(sender As Object, e As TouchEventArgs)
+        ' Touching the panel opens it but never closes it.
+        If Not MToggleBtn.IsChecked Then
+            MToggleBtn.IsChecked = True
+        End If
+    End Sub
+
+    Private Sub AddButtonClickedIn_MH(sender As Object, e As EventArgs) Handles GMH.AddButtonClicked
+        GCFH.GMGridSelectedChanged(Me, CType(sender, Object), e)
+    End Sub
+    Private Sub RemoveButtonClickedIn_MH(sender As Object, e As EventArgs) Handles GMH.RemoveButtonClicked
+    End Sub
+    Private Sub OpsmanagerViewToggle(sender As Object, e As EventArgs)
+    End Sub
+    Private Sub DiagToggleBtn_Click(sender As Object, e As RoutedEventArgs) Handles DiagToggleBtn.Click
+        If GMH.GData IsNot Nothing Then
+            ' The sender is passed only while GMH holds data. Otherwise Nothing is passed.
+            GCFH.GMGridSelectedChanged(Me, CType(sender, Object), idts.rien)
+        Else
+            GCFH.GMGridSelectedChanged(Me, Nothing, idts.rien)
+        End If
+    End Sub
+
+    Private Sub GMToggleBtn_UnChecked(sender As Object, e As RoutedEventArgs)
+        GCFH.GMGridSelectedChanged(Me, Nothing, idts.rien)
+        GMH.SelectedIndex = enmGridIndex.toothticket
+    End Sub
+    Private Sub DeleteButton_Click(sender As Object, e As RoutedEventArgs)
+        Dim RCheck As Boolean = INFCT.RenovSPCBiasInterfection(APD.DB, ActivPxTxOp.DPIV.InfectionsView, TryCast(CType(sender, ToolItem.SButton).DataContext, DDB.Bias), False)
+    End Sub
+    Private Sub StatusCombo_Loaded(sender As Object, e As RoutedEventArgs)
+        Dim SCMBO As Object = CType(sender, Object)
+    End Sub
+
+    Private Sub StatusCombo_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs)
+    End Sub
+End Class

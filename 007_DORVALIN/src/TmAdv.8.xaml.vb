@@ -1,0 +1,4 @@
+Partial Public Class TmAdv
+    Inherits System.Windows.Controls.UserControl
+
+End Class

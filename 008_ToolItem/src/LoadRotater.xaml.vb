@@ -1,0 +1,16 @@
+Imports System.Windows
+Imports System.Windows.Media.Animation
+Public Class LoadRotater
+    Public Sub StartRotate()
+        ListRefreshIconPath.Visibility = Visibility.Visible
+        CType(RefreshStack.FindResource("rotateAnim"), Storyboard).Begin()
+    End Sub
+    ''' <summary>
+    ''' StopRotate must be called: the storyboard repeats forever, and hiding the icon alone would
+    ''' not halt it.
+    ''' </summary>
+    Public Sub StopRotate()
+        ListRefreshIconPath.Visibility = Visibility.Collapsed
+        CType(RefreshStack.FindResource("rotateAnim"), Storyboard).Stop()
+    End Sub
+End Class

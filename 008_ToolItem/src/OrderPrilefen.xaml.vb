@@ -1,0 +1,5 @@
+''' <summary>
+''' Order window whose layout is defined entirely in XAML.
+''' </summary>
+Public Class OrderPrilefen
+End Class

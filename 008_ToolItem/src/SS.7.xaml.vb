@@ -1,0 +1,4 @@
+Partial Public Class SS
+    Inherits System.Windows.Controls.UserControl
+
+End Class

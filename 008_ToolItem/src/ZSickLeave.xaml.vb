@@ -1,0 +1,265 @@
+Imports System.Data.Common
+Imports DDB
+Imports System.Data.Entity
+Imports System.Data.SqlClient
+Imports System.Windows
+Imports System.Windows.Controls
+Imports Telerik.Windows.Controls
+Imports Prilefen.Dentex
+
+Partial Public Class ZSickLeave
+    Inherits Window
+
+    Sub New()
+        ' This call is required by the designer.
+        InitializeComponent()
+        ' Add any initialization after the InitializeComponent() call.
+
+    End Sub
+    Dim SickLeave As SickLeave
+    ''' <summary>
+    ''' Set while one handler updates fields that raise other handlers. It stops a date change and a
+    ''' period-count change from recalculating each other in a loop.
+    ''' </summary>
+    Dim apply As Boolean = False
+    Private Sub SickLeave_Loaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Loaded
+        Try
+            ' DataContext must already hold the SickLeave record before the window loads. Every
+            ' handler reads it through this field.
+            SickLeave = Me.DataContext
+
+            radWatermarkTextBox_ICD.ItemsSource = GetICDs()
+
+            SetPageForLanguage()
+
+            radWatermarkTextBox_HawehNumb.ItemsSource = GetDB().Patiants
+            radWatermarkTextBox_Patiant.ItemsSource = GetDB().Patiants
+            radWatermarkTextBox_PersFileNumb.ItemsSource = GetDB().Peoples
+
+            ' The same object is selected in all three boxes so they start in agreement.
+            Dim Patiant As Patiants = CType(CType(GetDB().Peoples, IEnumerable(Of People)).Where(Function(b) b.P_FileNumber = Me.DataContext.PersFileNumb).Select(Function(b) b).FirstOrDefault, Patiants)
+            radWatermarkTextBox_HawehNumb.SelectedItem = Patiant
+            radWatermarkTextBox_Patiant.SelectedItem = Patiant
+            radWatermarkTextBox_PersFileNumb.SelectedItem = Patiant
+
+        Catch ex As Exception
+            ' Failures are only reported; the window stays open with whatever was set before the
+            ' error.
+            ZDebug(MsgBoxStyle.Critical, "Error : " & ex.Message, "")
+        End Try
+
+
+    End Sub
+
+    Private Sub RadButton1_Click(sender As Object, e As RoutedEventArgs) Handles RadButton1.Click
+        ' Closes the dialog with a True result; this works only when the window was opened with
+        ' ShowDialog.
+        Me.DialogResult = True
+    End Sub
+
+    ''' <summary>
+    ''' Puts the chosen item into all three boxes so file number, patient and ID always show the
+    ''' same record.
+    ''' </summary>
+    Private Sub WaterSelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+        Dim Button As RadAutoCompleteBox = CType(sender, RadAutoCompleteBox)
+        radWatermarkTextBox_HawehNumb.SelectedItem = Button.SelectedItem
+        radWatermarkTextBox_Patiant.SelectedItem = Button.SelectedItem
+        radWatermarkTextBox_PersFileNumb.SelectedItem = Button.SelectedItem
+        If Button.SelectedItem IsNot Nothing Then
+            If TryCast(Button.SelectedItem, People) IsNot Nothing Then
+                Me.DataContext.P_Block = Button.SelectedItem.PersFileNumb
+            Else
+                Me.DataContext.P_Block = Button.SelectedItem.PersFileNumb
+            End If
+        End If
+    End Sub
+
+    Private Sub MySearchTextChanged(sender As Object, e As EventArgs)
+
+    End Sub
+    Private Sub SetPageForLanguage()
+        ' A value that matches none of the cases leaves the texts from the XAML in place.
+        Select Case ToolItem.LanguageIsArabic
+            Case Generals.ProgramLanguage.German
+                SetPageLangGer()
+            Case Generals.ProgramLanguage.Arabic
+                SetPageLangAra()
+            Case Generals.ProgramLanguage.Kurdish
+                SetPageLangKur()
+            Case Generals.ProgramLanguage.England
+                SetPageLangEng()
+        End Select
+    End Sub
+    Friend Sub SetPageLangGer()
+        Me.FlowDirection = FlowDirection.RightToLeft
+        RadButton3.Content = ""
+        RadButton1.Content = ""
+        RadButton2.Content = ""
+    End Sub
+    Friend Sub SetPageLangAra()
+        SickLeaveDetailsGoupBox.Header = ""
+        SickLeaveCeritficateGoupBox.Header = ""
+        Me.FlowDirection = FlowDirection.LeftToRight
+        RadButton3.Content = "حفظ الرخصة المرضية"
+        RadButton1.Content = "إنهاء اليوميات"
+        RadButton2.Content = "الحساب :"
+        Combo_PeriodType.Items.Item(0).SelectedItem = "19"
+        Combo_PeriodType.Items.Item(1).SelectedItem = "يوم"
+        radWatermarkTextBox_PersFileNumb.WatermarkContent = "إختيار رقم الملف الشخصي :"
+        radWatermarkTextBox_Patiant.WatermarkContent = "إختيار المريض :"
+        radWatermarkTextBox_HawehNumb.WatermarkContent = "إختيار رقم هوية المريض :"
+        radWatermarkTextBox_TimeFrom.WatermarkContent = "من الساعة :"
+        radWatermarkTextBox_TimeTo.WatermarkContent = "الى الساعة :"
+
+        radWatermarkTextBox_DateFrom.WatermarkContent = "التاريخ من :"
+        radWatermarkTextBox_DateTo.WatermarkContent = "التاريخ الى :"
+
+
+        radWatermarkTextBox_PeriodNumber.WatermarkContent = "عدد الأيام :"
+
+        radWatermarkTextBox_WorkFor.WatermarkContent = "عمل لدى :"
+        radWatermarkTextBox_Designation.WatermarkContent = "المشخص :"
+        radWatermarkTextBox_Diagnosises.WatermarkContent = "التشخيص :"
+        radWatermarkTextBox_Remarks.WatermarkContent = "ملاحظات :"
+    End Sub
+    Friend Sub SetPageLangKur()
+        SickLeaveDetailsGoupBox.Header = ""
+        SickLeaveCeritficateGoupBox.Header = ""
+        Me.FlowDirection = FlowDirection.LeftToRight
+        RadButton3.Content = "حفظ الرخصة المرضية"
+        RadButton1.Content = "إنهاء اليوميات"
+        RadButton2.Content = "الحساب :"
+        Combo_PeriodType.Items.Item(0).SelectedItem = "19"
+        Combo_PeriodType.Items.Item(1).SelectedItem = "يوم"
+        radWatermarkTextBox_PersFileNumb.WatermarkContent = "إختيار رقم الملف الشخصي :"
+        radWatermarkTextBox_Patiant.WatermarkContent = "إختيار المريض :"
+        radWatermarkTextBox_HawehNumb.WatermarkContent = "إختيار رقم هوية المريض :"
+        radWatermarkTextBox_TimeFrom.WatermarkContent = "من الساعة :"
+        radWatermarkTextBox_TimeTo.WatermarkContent = "الى الساعة :"
+
+        radWatermarkTextBox_DateFrom.WatermarkContent = "التاريخ من :"
+        radWatermarkTextBox_DateTo.WatermarkContent = "التاريخ الى :"
+
+
+        radWatermarkTextBox_PeriodNumber.WatermarkContent = "عدد الأيام :"
+
+        radWatermarkTextBox_WorkFor.WatermarkContent = "عمل لدى :"
+        radWatermarkTextBox_Designation.WatermarkContent = "المشخص :"
+        radWatermarkTextBox_Diagnosises.WatermarkContent = "التشخيص :"
+        radWatermarkTextBox_Remarks.WatermarkContent = "ملاحظات :"
+    End Sub
+    Friend Sub SetPageLangEng()
+        SickLeaveDetailsGoupBox.Header = ""
+        SickLeaveCeritficateGoupBox.Header = ""
+        Me.FlowDirection = FlowDirection.LeftToRight
+        RadButton3.Content = "حفظ الرخصة المرضية"
+        RadButton1.Content = "إنهاء اليوميات"
+        RadButton2.Content = "الحساب :"
+        Combo_PeriodType.Items.Item(0).SelectedItem = "19"
+        Combo_PeriodType.Items.Item(1).SelectedItem = "يوم"
+        radWatermarkTextBox_PersFileNumb.WatermarkContent = "إختيار رقم الملف الشخصي :"
+        radWatermarkTextBox_Patiant.WatermarkContent = "إختيار المريض :"
+        radWatermarkTextBox_HawehNumb.WatermarkContent = "إختيار رقم هوية المريض :"
+        radWatermarkTextBox_TimeFrom.WatermarkContent = "من الساعة :"
+        radWatermarkTextBox_TimeTo.WatermarkContent = "الى الساعة :"
+
+        radWatermarkTextBox_DateFrom.WatermarkContent = "التاريخ من :"
+        radWatermarkTextBox_DateTo.WatermarkContent = "التاريخ الى :"
+
+
+        radWatermarkTextBox_PeriodNumber.WatermarkContent = "عدد الأيام :"
+
+        radWatermarkTextBox_WorkFor.WatermarkContent = "عمل لدى :"
+        radWatermarkTextBox_Designation.WatermarkContent = "المشخص :"
+        radWatermarkTextBox_Diagnosises.WatermarkContent = "التشخيص :"
+        radWatermarkTextBox_Remarks.WatermarkContent = "ملاحظات :"
+    End Sub
+    ''' <summary>
+    ''' Selected = 1 derives the period count from the two dates. Any other value derives DT_DateTo
+    ''' from the period count and the period type. From 3rd 08:00 to 5th 23:59:59 gives (2 days
+    ''' 15:59).Days + 1 = 3, so both end days are counted.
+    ''' </summary>
+    Private Sub DueSelectionChanged(Optional ByVal Selected As Integer = 0)
+        If Selected = 1 Then
+            radWatermarkTextBox_PeriodNumber.Text = (SickLeave.DT_DateTo.Value - SickLeave.DT_DateFrom.Value).Days + 1
+            Return
+        End If
+        ' Only a positive whole count recalculates; empty, zero, negative or non-numeric text
+        ' leaves the dates unchanged.
+        If IsNumeric(radWatermarkTextBox_PeriodNumber.Text) AndAlso CInt(radWatermarkTextBox_PeriodNumber.Text) > 0 Then
+            If radWatermarkTextBox_PeriodNumber.Text Then
+                If Combo_PeriodType.SelectedIndex = 0 Then
+                    ' With no start date, the leave starts at the current time.
+                    If Not SickLeave.DT_DateFrom.HasValue Then
+                        SickLeave.DT_DateFrom = Now
+                    End If
+                    ' Index 0 counts hours, so 5 added to 09:00 ends at 14:00 on the same day.
+                    SickLeave.DT_DateTo = SickLeave.DT_DateFrom.Value.AddHours(CDbl(radWatermarkTextBox_PeriodNumber.Text))
+
+                Else
+                    If Not SickLeave.DT_DateFrom.HasValue Then
+                        SickLeave.DT_DateFrom = Now()
+                    End If
+                    ' Counting days starts on the start day itself: from the 10th, 3 days ends on
+                    ' the 12th, which is then pushed to 23:59:59 so that last day is covered in
+                    ' full.
+                    SickLeave.DT_DateTo = SickLeave.DT_DateFrom.Value.AddDays(CDbl(radWatermarkTextBox_PeriodNumber.Text) - 1)
+
+                    SickLeave.DT_DateTo = New DateTime(SickLeave.DT_DateTo.Value.Year, SickLeave.DT_DateTo.Value.Month, SickLeave.DT_DateTo.Value.Day, 23, 59, 59)
+                End If
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' This runs even when the flag is already set. It sets the flag so the end date it writes back
+    ''' through the binding does not re-derive the count.
+    ''' </summary>
+    Private Sub Combo_PeriodType_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Combo_PeriodType.SelectionChanged
+        ' XAML sets SelectedIndex during InitializeComponent, before Loaded has cached SickLeave,
+        ' so early events must stop here.
+        If SickLeave Is Nothing Then Exit Sub
+        apply = True
+        DueSelectionChanged(0)
+        apply = False
+    End Sub
+    Private Sub radWatermarkTextBox_PeriodNumber_TextChanged(sender As Object, e As TextChangedEventArgs) Handles radWatermarkTextBox_PeriodNumber.TextChanged
+        If SickLeave Is Nothing Then Exit Sub
+        If Not apply Then
+            apply = True
+            DueSelectionChanged(0)
+            apply = False
+        End If
+    End Sub
+    ''' <summary>
+    ''' Writing the period count here raises TextChanged. The flag makes that handler skip, so the
+    ''' end date is not rebuilt from the count it just produced.
+    ''' </summary>
+    Private Sub DueSelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+        If SickLeave Is Nothing Then Exit Sub
+        If Not apply Then
+            apply = True
+            DueSelectionChanged(1)
+            apply = False
+        End If
+    End Sub
+
+
+    Private Sub radWatermarkTextBox_ICD_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles radWatermarkTextBox_ICD.SelectionChanged
+        If SickLeave Is Nothing Then Exit Sub
+        Dim data As Object = sender.SelectedItem
+        If Not IsNothing(data) Then
+            ' Stored as name and text joined by " - ". It is copied into the diagnosis box, where
+            ' it can still be edited.
+            SickLeave.DT_Diagnosis = data.ICD_Nam & " - " & data.ICD_Text
+            radWatermarkTextBox_Diagnosises.Text = SickLeave.DT_Diagnosis
+        Else
+            ' Clearing the code empties DT_Diagnosis, but the diagnosis box keeps its earlier
+            ' text.
+            SickLeave.DT_Diagnosis = ""
+        End If
+    End Sub
+
+
+End Class

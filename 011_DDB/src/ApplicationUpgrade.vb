@@ -1,0 +1,3 @@
+Public Class ApplicationUpgrade
+
+End Class

@@ -1,0 +1,21 @@
+''' <summary>
+''' Coinsurance terms for one treatment plan. Coverd starts False.
+''' </summary>
+Public Class Coinsurance
+    Public Sub New()
+        Coverd = False
+    End Sub
+    Public Property Id As Integer
+    Public Property Coverd As Boolean
+    Public Property Treatment As Nullable(Of Integer)
+    Public Property TrtPerc As String
+    Public Property Infection As Nullable(Of Integer)
+    Public Property InfPerc As Nullable(Of Integer)
+
+    ''' <summary>
+    ''' Required link, since TreatPlanId is not nullable.
+    ''' </summary>
+    Public Property TreatPlanId As Integer
+    Public Overridable Property TreatPlan As TreatPlan
+
+End Class

@@ -1,0 +1,68 @@
+Imports System.ComponentModel
+Imports System.Collections.ObjectModel
+Imports System.Data.Entity
+Imports DDB.DataClasses
+
+Public Class DataCollections
+    Implements INotifyPropertyChanged
+
+    Public Shared Property PeopleView As New PeopleV
+    Public Shared Property AppointmentsView As New AppointmentsV
+    Public Shared Property PermView As New PermV
+    Public Shared Property NotifyView As New NotificationModel
+    Public Shared Property PicsData As New PicV
+    Public Shared Property DrugsData As New DrugV
+    Public Shared Property SickNPresView As New SickNPersV
+    Public Shared Property TreatType1Data As TreatType1V
+    Public Shared Property InfectionTypes1Data As InfectionTypes1V
+    Public Shared Property Settingsview As S1V
+    Public Shared InfectedItemsView As New ObservableCollection(Of InfectionItems1)
+    Public Shared TreatmentNameView As New ObservableCollection(Of Treatment1)
+    Public Shared MCoinsurance As New ObservableCollection(Of Coinsurance)
+
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+
+    Public Shared Property Settingy As S1
+
+    Public Shared Function GetDefaultFee(treatmentId As Integer)
+        ' Returns the first non-null default fee, or Nothing when the treatment has none.
+        Return (From i In TreatmentNameView Where i.TreatmentId = treatmentId And i.DefaultFee IsNot Nothing Select i.DefaultFee).FirstOrDefault
+    End Function
+
+    Public Shared Function GetTreatmentCoinsurace(trtPlnId As Integer, treatmentId As Integer) As Integer
+        With Generals.db.Coinsurances
+            ' Reloads every call and replaces the shared MCoinsurance with the context's local
+            ' collection.
+            .Load()
+            MCoinsurance = .Local
+        End With
+        ' And does not short-circuit, so every condition runs for each row and each loaded
+        ' coinsurance needs a TrtPlnDtl.
+        Dim coinsurance = (From i In MCoinsurance Where i.TreatmentId = treatmentId And i.TrtPlnDtl.TrtPlnDtlId = trtPlnId And i.TranOrDonDateCoin Select i).FirstOrDefault
+        If coinsurance IsNot Nothing Then
+            If coinsurance.Contract IsNot Nothing Then
+                ' A total assured amount of zero still counts as covering.
+                If coinsurance.Contract.TotalAssuredAmount >= 0 Then
+                    ' The result is the contract id plus one, so 0 can mean no covering contract;
+                    ' contract 4 returns 5.
+                    Return coinsurance.Contract.ContractId + 1
+                End If
+            End If
+        End If
+        Return 0
+    End Function
+    Public Shared Sub LoadingData()
+
+        Using db As New DDB1Entities
+            Dim peoples = db.People.Include(Function(p) p.PPLDetails.Select(Function(c) c.Content)).ToList
+            Dim tests = db.Companies.OfType(Of Company).Include(Function(p) p.Contracts).ToList
+
+            Dim company = db.Companies.OfType(Of Company).Include(Function(p) p.Contracts).ToList()
+
+            Dim sampleList = db.People.OfType(Of Pers).OrderBy(Function(s) s.EMEchange).ToList
+        End Using
+
+    End Sub
+
+
+End Class

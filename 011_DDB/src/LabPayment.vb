@@ -1,0 +1,15 @@
+Public Class LabPayment
+    Inherits Finance
+
+    Public Property Lpaidto As String
+    ''' <summary>
+    ''' Nullable, so a payment can exist without being tied to an order.
+    ''' </summary>
+    Public Property LabOrderId As Integer?
+    Public Property misc As String
+    Public Property misc2 As Integer?
+    Public Property misc3 As Integer?
+    Public Property misc4 As Date?
+    'FK
+    Public Overridable Property LabOrder As LabOrder
+End Class

@@ -1,0 +1,66 @@
+Imports System.Security.Cryptography
+
+Public Class MAT
+
+    ''' <summary>
+    ''' Only Deleted gets a default. Price, quantities and Deleted_Date stay Nothing, so any check
+    ''' against MinQ or MaxQ must allow for a missing value.
+    ''' </summary>
+    Public Sub New()
+		Me.Deleted = False
+    End Sub
+
+    Public Property Id As Integer
+
+
+    Public Property matName As String
+
+
+    Public Property DefPrice As Nullable(Of Decimal)
+
+
+    Public Property CurrentQ As Nullable(Of Decimal)
+
+
+    Public Property MaxQ As Nullable(Of Decimal)
+
+
+    Public Property MinQ As Nullable(Of Decimal)
+
+
+    Public Property IconUrl As String
+
+
+    Public Property Unit As Nullable(Of Integer)
+
+
+    Public Property DocId As Nullable(Of Integer)
+
+
+    Public Property RoomId As Nullable(Of Integer)
+
+
+    Public Property MatId As Nullable(Of Integer)
+
+
+    Public Property Property0 As String
+
+
+    Public Property Property1 As Nullable(Of Integer)
+
+
+    Public Property Property2 As Nullable(Of DateTime)
+
+
+    Public Property Property3 As Nullable(Of Boolean)
+
+
+    Public Property Property4 As Nullable(Of Integer)
+
+
+    Public Property Deleted As Nullable(Of Boolean)
+
+
+    Public Property Deleted_Date As Nullable(Of DateTime)
+
+End Class

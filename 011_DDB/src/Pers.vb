@@ -1,0 +1,36 @@
+Imports System.Collections.ObjectModel
+
+Partial Public Class Pers
+    Public Property Id As Integer
+
+    Public Property PX_id As Nullable(Of Integer)
+    Public Property Doc_Id As String
+
+    Public Property Bias_Id As Nullable(Of Integer)
+    Public Property App_Id As Nullable(Of Integer)
+
+    Public Property Dated As Nullable(Of DateTime)
+    Public Property Valid_To As Nullable(Of DateTime)
+
+    Public Property Times As Nullable(Of Integer)
+    Public Property Pres_Num As String
+    Public Property Unique_Id As String
+
+    Public Property P_misc1 As String
+    Public Property P_misc2 As Nullable(Of Integer)
+    ''' <summary>
+    ''' Only this misc field has a default; the others start as Nothing.
+    ''' </summary>
+    Public Property P_misc3 As Nullable(Of Boolean) = False
+    Public Property P_misc4 As Nullable(Of DateTime)
+
+    Public Property Deleted As Nullable(Of Boolean)
+    Public Property Deleted_Date As Nullable(Of DateTime)
+
+    ''' <summary>
+    ''' Created here so a new instance never has Nothing for its items; Overridable allows Entity
+    ''' Framework lazy-loading proxies.
+    ''' </summary>
+    Public Overridable Property Pers_Item As ObservableCollection(Of Pers_Item) = New ObservableCollection(Of Pers_Item)
+
+End Class

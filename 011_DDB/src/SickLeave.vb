@@ -1,0 +1,55 @@
+''' <summary>
+''' SDBEntities declares no DbSet for this class.
+''' </summary>
+Public Class SickLeave
+    Public Property Id As Int32
+
+    Public Property PersonId As Nullable(Of Int32)
+
+    Public Property Duration As Nullable(Of Int32)
+
+    Public Property DurationType As Nullable(Of Int32)
+
+    Public Property DueFrom As Nullable(Of Date)
+
+    Public Property DueTo As Nullable(Of Date)
+
+    Public Property WorkFor As String
+
+    Public Property Designation As String
+
+    Public Property Diagnosis As String
+
+    Public Property Remarks As String
+
+    Public Property SignedBy As String
+
+    Public Property Pmisc As String
+
+    Public Property Pmisc1 As String
+
+    Public Property Pmisc2 As Nullable(Of Int32)
+
+    Public Property Pmisc3 As Nullable(Of Int32)
+
+    Public Property Pmisc4 As Nullable(Of Decimal)
+
+    Public Property Pmisc5 As Nullable(Of Date)
+
+    Public Property Pmisc6 As Nullable(Of Boolean)
+
+    ''' <summary>
+    ''' Defaults to False so a new certificate is saved as not deleted, not null.
+    ''' </summary>
+    Public Property Deleted As Nullable(Of Boolean) = False
+
+    Public Property Deleted_Date As Nullable(Of Date)
+
+    ''' <summary>
+    ''' Nullable, so rows can exist with no recorded modifier or time.
+    ''' </summary>
+    Public Property ModifiedDate As Nullable(Of Date)
+
+    Public Property ModifiedPersonId As Nullable(Of Int32)
+
+End Class

@@ -1,0 +1,51 @@
+Public Class Treatment1
+    Public Property Id As Int32
+
+    Public Property Cost As Nullable(Of Int32)
+
+    Public Property Color As String
+
+    ''' <summary>
+    ''' Non-nullable and defaulted False, so it always holds a value.
+    ''' </summary>
+    Public Property collateral As Boolean = False
+
+    Public Property treatmentname As String
+
+    Public Property DefInfec As Nullable(Of Int32)
+
+    Public Property TrtPath As String
+
+    Public Property misc As String
+
+    Public Property misc2 As Nullable(Of Int32)
+
+    Public Property misc3 As Nullable(Of Int32)
+
+    Public Property misc4 As Nullable(Of Date)
+
+    Public Property Counter As Nullable(Of Int32)
+
+    Public Property LastUsed As Nullable(Of Date)
+
+    Public Property Deleted As Nullable(Of Boolean) = False
+
+    Public Property Deleted_Date As Nullable(Of Date)
+
+    ''' <summary>
+    ''' Non-nullable, so every treatment must reference a treatment type.
+    ''' </summary>
+    Public Property TreatType1Id As Int32
+
+    Public Property iPro_ID As String
+
+    Public Property tVisible As Nullable(Of Boolean)
+
+    Public Property RootColor As String
+
+    ''' <summary>
+    ''' Overridable so Entity Framework can lazy-load the related type through a proxy.
+    ''' </summary>
+    Public Overridable Property TreatType1 As TreatType1
+
+End Class

@@ -1,0 +1,75 @@
+''' <summary>
+''' Staff record on top of People. Only AccType raises PropertyChanged, so bindings to the other
+''' properties don't refresh when those values change.
+''' </summary>
+Public Class Worker
+    Inherits People
+    Implements System.ComponentModel.INotifyPropertyChanged
+
+
+    Public Sub New()
+        ' Paychecks is never Nothing after construction, so callers can add items without a
+        ' null check.
+        Me.Paychecks = New ObjectModel.ObservableCollection(Of Paycheck)
+    End Sub
+    Public Property hischool As String
+
+    Public Property college As String
+
+    Public Property birthdate As String
+
+    Public Property birthplace As String
+
+    Public Property Timy As Date?
+
+    Public Property defR As Integer?
+
+    Public Property UN As String
+
+    Public Property KS As String
+
+    Public Property SharePerc As Integer?
+
+    Public Property ShareMin As Integer?
+
+    Public Property ShareOpt As Integer?
+
+    Public Property inJob As Boolean?
+
+    Public Property EndJobDate As Date?
+
+    Private _AccType As Integer?
+    ''' <summary>
+    ''' This is the only property that notifies. A new property needs its own setter like this
+    ''' one to update bound views.
+    ''' </summary>
+    Public Property AccType As Integer?
+        Set(value As Integer?)
+            _AccType = value
+            Me.SetProperty(NameOf(AccType))
+        End Set
+        Get
+            Return _AccType
+        End Get
+    End Property
+
+
+#Region "Relacion"
+    ''' <summary>
+    ''' Overridable lets Entity Framework override the collection for lazy loading.
+    ''' </summary>
+    Public Overridable Property Paychecks As ObjectModel.ObservableCollection(Of Paycheck)
+#End Region
+#Region "Property_changed"
+    ''' <summary>
+    ''' The event is Private but still reachable through INotifyPropertyChanged, which is how
+    ''' WPF bindings subscribe.
+    ''' </summary>
+    Private Event PropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs) Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+
+    Private Sub SetProperty(Optional p As String = "")
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(p))
+    End Sub
+#End Region
+
+End Class

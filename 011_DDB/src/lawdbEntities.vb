@@ -1,0 +1,36 @@
+Imports System.Data.Entity
+Imports System.Data.Entity.Infrastructure
+
+Public Class lawdbEntities
+    Inherits DbContext
+    '   law DataBase
+    '~~~~~~~~~~~~~~~~~~~~~~~~~
+
+    Public Sub New()
+        MyBase.New("")
+    End Sub
+
+    ''' <summary>
+    ''' Takes either a configuration entry name or a full connection string.
+    ''' </summary>
+    Public Sub New(ByVal nameOrConnectionString As String)
+        MyBase.New(nameOrConnectionString)
+    End Sub
+
+    Protected Overrides Sub OnModelCreating(ByVal modelBuilder As DbModelBuilder)
+        ' Stops Code First model building, so this context works only from an existing model and
+        ' database mapping.
+        Throw New UnintentionalCodeFirstException()
+    End Sub
+
+#Region "Law1 Tables"
+    Public Overridable Property ClecheCAT1() As DbSet(Of ClecheCAT1)
+    Public Overridable Property ClecheDetails1() As DbSet(Of ClecheDetails1)
+    Public Overridable Property Door1() As DbSet(Of Door1)
+    Public Overridable Property Law1() As DbSet(Of Law1)
+    Public Overridable Property Material1() As DbSet(Of Material1)
+    Public Overridable Property ParentLaw1() As DbSet(Of ParentLaw1)
+    Public Overridable Property sysdiagrams() As DbSet(Of sysdiagrams)
+#End Region
+
+End Class
