@@ -18,12 +18,13 @@ Public Class SqlSystemManager
         Try
             Dim serverexe As String = $"{Environment.CurrentDirectory}\{Gen.appname}.exe"
             Dim shortcutFile As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, $"{Gen.appname}.lnk")
-            Gen.MyVersion = Util.File.MyVersion("APPVERSION", "APPVERSIONSUFFIX")
+            Gen.MyVersion = Gen.GetVersionFromRegistry("APPVERSION", "APPVERSIONSUFFIX")
 
             ' 1) כתיבה טיפוסית ל־programdata
             WriteToFile("1) writing typiqal to programdata")
+            FixProgramDataFolderPermissions()
             If Gen.MyVersion = "SYM" Then
-                RunCommand("sym")
+                WriteToFile("sym")
                 If File.Exists(serverexe) Then
                     ChangeSyncPort(serverexe, syncPort)
                     SendninjaEvent(40, "SYM sync port file found", "")
@@ -78,7 +79,8 @@ Public Class SqlSystemManager
                 ChangeSqlServerConf(svcname, sqlPort)
                 ChangeSqlServerConf(instancename2, sqlPort, syncPort)
                 If File.Exists(shortcutFile) Then
-                    RunCommand($"copy firewall shortcut {Gen.appname} on desktop: {shortcutFile}")
+                    WriteToFile($"copy firewall shortcut {Gen.appname} on desktop: {shortcutFile}")
+                    RunCommand($"/C copy /Y ""{shortcutFile}"" ""{Environment.GetFolderPath(Environment.SpecialFolder.CommonDesktopDirectory)}""")
                 End If
 
                 If File.Exists(serverexe) Then
@@ -86,7 +88,7 @@ Public Class SqlSystemManager
                     ChangeSyncPort(serverexe, syncPort)
                 End If
 
-                Util.Registry.WritePorts(sqlPort, syncPort)
+                Gen.SaveSettingsToRegistry(sqlPort, syncPort)
 
                 If Gen.MyVersion = "2000" Then
                     Dim newfolder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments), Gen.appname)
@@ -101,7 +103,7 @@ Public Class SqlSystemManager
                 RestartService(sqlServiceName)
 
                 ' 7) Stop and start server in SQLCMD
-                RestartServerBySqlcmdExe()
+                RestartServerBySqlcmdExe(sqlServiceName, sqlPort)
 
                 WriteToFile($"SQL Port and Sync Port found, sqlport: {sqlPort} syncport: { syncPort}")
                 SendninjaEvent(89, $"SQL Port and Sync Port found, sqlport: {sqlPort} syncport: { syncPort}", "")
@@ -139,9 +141,11 @@ Public Class SqlSystemManager
         Catch ex As Exception
             WriteToFile($"WARNING! Error starting service in regedit: {ex.Message}")
             SendninjaEvent(125, $"WARNING! Error starting service in regedit: {ex.Message}", "")
-            RunCommand($"2.1) Trying again starting service {servicename}")
+            WriteToFile($"2.1) Trying again starting service {servicename}")
+            RunCommand($"/C net start ""{servicename}""")
             Threading.Thread.Sleep(3000)
-            RunCommand($"2.2) Trying again start  service {servicename}")
+            WriteToFile($"2.2) Trying again start  service {servicename}")
+            RunCommand($"/C net start ""{servicename}""")
         End Try
     End Sub
 
@@ -269,22 +273,22 @@ Public Class SqlSystemManager
     End Sub
 
     Private Shared Sub ChangeSqlServerConf(servicename As String, sqlPort As String, synPort As String)
-        RunCommand("6) Setting ports in registry")
-        RunCommand("6.1) Changing ports in registry sqlserver.conf not sql2010")
-        RunCommand($"6.2) non SQL2010, port {sqlPort} for {servicename}")
-        RunCommand($"6.3) בדיקה אם העמודה בפורט המתאים {synPort}")
+        WriteToFile("6) Setting ports in registry")
+        WriteToFile("6.1) Changing ports in registry sqlserver.conf not sql2010")
+        WriteToFile($"6.2) non SQL2010, port {sqlPort} for {servicename}")
+        WriteToFile($"6.3) בדיקה אם העמודה בפורט המתאים {synPort}")
     End Sub
 
     Private Shared Sub ChangeSyncPort(filePath As String, syncPort As String)
         Dim FolderMSSQL13 = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, $"{Gen.appname}.lnk")
-        RunCommand($"6.4) Changing ports in registry for {Gen.appname}")
-        RunCommand($"6.5) Changing in SYM syncport {Gen.appname} folder: {FolderMSSQL13}")
+        WriteToFile($"6.4) Changing ports in registry for {Gen.appname}")
+        WriteToFile($"6.5) Changing in SYM syncport {Gen.appname} folder: {FolderMSSQL13}")
     End Sub
 
-    Private Shared Function FindFreePort(sqlPort As Integer) As Integer
+    Public Shared Function FindFreePort(sqlPort As Integer) As Integer
         Dim ii = (sqlPort + 100)
         For i As Integer = sqlPort To ii
-            If String.IsNullOrEmpty(GetSQLPortsExe(i)) Then
+            If Not IsSqlPortOpen("127.0.0.1", i) Then
                 Return i
             End If
         Next
@@ -292,7 +296,6 @@ Public Class SqlSystemManager
     End Function
 
     Private Shared Function GetSQLPortsExe(sqlPort As Integer) As String
-        Dim pid As Integer
         Try
             Dim netstat As New Process With {
                 .StartInfo = New ProcessStartInfo("cmd.exe", "/C netstat -ano") With {
@@ -306,25 +309,42 @@ Public Class SqlSystemManager
             Dim CMDresult As String = netstat.StandardOutput.ReadToEnd()
             netstat.WaitForExit()
 
-            Dim lines = CMDresult.Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
-            For Each line In lines
-                If line.Contains($":{sqlPort}") Then
-                    'TCP    *:8348   * LISTENING       ?
-                    Dim parts = line.Split(New String() {"      "}, StringSplitOptions.RemoveEmptyEntries)
-                    If parts.Length >= 4 Then
-                        If Integer.TryParse(parts.Last(), pid) AndAlso pid > 0 Then
-                            Return Process.GetProcessById(pid).ProcessName
-                        End If
-                    End If
-
-                End If
-            Next
+            Dim pid As Integer = GetPortPid(CMDresult, sqlPort)
+            If pid > 0 Then
+                Return Process.GetProcessById(pid).ProcessName
+            End If
 
         Catch ex As Exception
             Return "tasclist error listing any exe (even nothing)"
         End Try
         Return ""
     End Function
+
+    ' The id of the process that holds the local port in the netstat -ano output, 0 when none does.
+    Public Shared Function GetPortPid(CMDresult As String, sqlPort As Integer) As Integer
+        Dim pid As Integer
+        Dim lines = CMDresult.Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
+        For Each line In lines
+            'TCP    *:8348   * LISTENING       ?
+            Dim parts = line.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+            If parts.Length >= 4 AndAlso parts(1).EndsWith($":{sqlPort}") Then
+                If Integer.TryParse(parts.Last(), pid) AndAlso pid > 0 Then
+                    Return pid
+                End If
+            End If
+        Next
+        Return 0
+    End Function
+
+    Private Shared Sub RestartServerBySqlcmdExe(servicename As String, sqlPort As String)
+        WriteToFile("7) Stop and start server in SQLCMD")
+        RunCommand($"/C sqlcmd -S tcp:127.0.0.1,{sqlPort} -E -Q ""SHUTDOWN""")
+        RestartService(servicename)
+    End Sub
+
+    Private Shared Sub SendninjaEvent(code As Integer, msg As String, methodName As String)
+        Gen.SaveToLog(code, msg, methodName)
+    End Sub
 
     Private Shared Sub RunCommand(arguments As String)
         Try
@@ -413,7 +433,7 @@ Public Class SqlSystemManager
         End Try
     End Sub
 
-    Public Function IsSqlPortOpen(server As String, port As Integer) As Boolean
+    Public Shared Function IsSqlPortOpen(server As String, port As Integer) As Boolean
         Try
             Using client As New TcpClient()
                 Dim result As IAsyncResult = client.BeginConnect(server, port, Nothing, Nothing)

@@ -46,9 +46,6 @@ Namespace My
             <Global.System.ThreadStatic()>
             Private Shared s_WindowBeingCreated As Global.System.Collections.Hashtable
 
-            <Global.System.ComponentModel.EditorBrowsable(Global.System.ComponentModel.EditorBrowsableState.Never)>
-            Public m_MainWindow As Global.TellaTia.MainWindow
-
             <Global.System.Diagnostics.DebuggerHidden(),
              Global.System.ComponentModel.EditorBrowsable(Global.System.ComponentModel.EditorBrowsableState.Never)>
             Public Sub New()
@@ -95,21 +92,6 @@ Namespace My
             Public Overrides Function ToString() As String
                 Return MyBase.ToString()
             End Function
-
-            Public Property MainWindow() As Global.TellaTia.MainWindow
-                Get
-                    m_MainWindow = Create__Instance__(m_MainWindow)
-                    Return m_MainWindow
-                End Get
-                Set(value As Global.TellaTia.MainWindow)
-                    If value IsNot m_MainWindow Then
-                        If value IsNot Nothing Then
-                            Throw New Global.System.ArgumentException("Property can only be set to Nothing.")
-                        End If
-                        Dispose__Instance__(m_MainWindow)
-                    End If
-                End Set
-            End Property
 
         End Class
 
