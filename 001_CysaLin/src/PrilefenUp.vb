@@ -434,7 +434,7 @@ Public Class PrilefenUp
                     End If
                     If copy Then
                         originalUpdateCounter += 1
-                        Dim packFile As String = packName & " contain "
+                        Dim packFile As String = packName
                         If TempDirFileExists(TmpDir, packFile) Then
                             UpdateCounter += 1
                         Else
@@ -465,7 +465,7 @@ Public Class PrilefenUp
                     Dim oldpath As String = String.Format("{0}\{1}", appNewDir, getFileNameFromFullPath(newDestFile))
                     Dim newDestPath As String = String.Format("{0}\{1}", Trgpath, getFileNameFromFullPath(newDestFile))
                     If FileExists(newDestPath) Then
-                        My.Computer.FileSystem.CopyFile(newDestPath, oldpath, True)
+                        FileIO.FileSystem.CopyFile(newDestPath, oldpath, True)
                     End If
 
                 Next
@@ -524,7 +524,7 @@ Public Class PrilefenUp
                     If String.Equals(getDirectoryNameWithSeperator(ApplicationName), getDirectoryNameWithSeperator(getVersionFromFile(oldFile))) = False Then
                         Continue For
                     End If
-                    My.Computer.FileSystem.CopyFile(oldFile, newLocatoinFullPath, True)
+                    FileIO.FileSystem.CopyFile(oldFile, newLocatoinFullPath, True)
 
                 Catch ex As Exception
                     WriteToFileOfDirect(480, ex.ToString)
