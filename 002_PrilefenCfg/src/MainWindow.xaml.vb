@@ -4,8 +4,8 @@ Imports System.Windows
 Imports System.Windows.Media.Imaging
 Imports Microsoft.Win32
 Imports NetFwTypeLib
-Imports Prilefen.gInit
-Imports Prilefen.csDACData
+Imports Prilefen.Cfg.gInit
+Imports Prilefen.Cfg.csDACData
 
 Partial Public Class MainWindow
 
@@ -32,23 +32,7 @@ Partial Public Class MainWindow
     Public Sub New()
 
         Dim args() As String = Environment.GetCommandLineArgs()
-        ' args(0) is this program's own path, so exactly one extra argument is read. The matches
-        ' are case-sensitive ("up", "Update", "Log"). Any other value or argument count keeps mode
-        ' 0.
-        If args.Count = 2 Then
-            Dim argument = args(1)
-            Select Case argument
-                Case "up"
-                    Myaction = 1
-                Case "Update"
-                    Myaction = 2
-                Case "Log"
-                    Myaction = 3
-                Case Else
-                    Myaction = 0
-
-            End Select
-        End If
+        Myaction = GetMyaction(args)
 
         ' This call is required by the designer.
         InitializeComponent()
@@ -76,17 +60,20 @@ Partial Public Class MainWindow
         ApplicationName = GetSoftwareName()
         SetSoftwareName(ApplicationName)
         ' mRelaise is used afterwards as the registry key for this application's settings, so it
-        ' must be completed before any RegQueryValueEx or RegCreateKeyEx call.
+        ' must be completed before any readSubKey or CreateSubKey call.
         mRelaise = mRelaise & ApplicationName 'myLog file name
 
         Dim CC As Integer = GetInstanceCount()
+        initLogFile(ApplicationName)
+        ThisVersion()
+        SQLInstalled = GetSqlService() IsNot Nothing
 
     End Sub
 
     '*******************************************************************************************
     ' When the page is loaded, joins the notifications and hides what the version doesn't use
     '*******************************************************************************************
-    Private Sub MainWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub MainWindow_Loaded(sender As Object, e As RoutedEventArgs)
 
         AddHandler InitFolders.InitFolderEvent, AddressOf MsgsEvent
         ' ShowImages also serves these shared events, so they must raise with the same (Boolean,
@@ -97,18 +84,18 @@ Partial Public Class MainWindow
         ' Version 214 hides the firewall rows and leaves early, so the text assignment and the
         ' version 154 check below do not run for it.
         If myVersion = 214 Then
-            txtAddApp.Visibility = Windows.Visibility.Collapsed
-            txtFirewall.Visibility = Windows.Visibility.Collapsed
-            TrueImage7.Visibility = Windows.Visibility.Collapsed
-            txtAdd_BrowserPort.Visibility = Windows.Visibility.Collapsed
-            TrueImage8.Visibility = Windows.Visibility.Collapsed
+            txtAddApp.Visibility = Visibility.Collapsed
+            txtFirewall.Visibility = Visibility.Collapsed
+            TrueImage7.Visibility = Visibility.Collapsed
+            txtAdd_BrowserPort.Visibility = Visibility.Collapsed
+            TrueImage8.Visibility = Visibility.Collapsed
             Exit Sub
         End If
         txtAddApp.Text = "[txtAddApp]"
         ' The folder tick and the folder list are shown only for version 154.
         If Not myVersion = 154 Then
-            TrueImage6.Visibility = Windows.Visibility.Collapsed
-            txtblkFolders.Visibility = Windows.Visibility.Collapsed
+            TrueImage6.Visibility = Visibility.Collapsed
+            txtblkFolders.Visibility = Visibility.Collapsed
 
         End If
 
@@ -189,7 +176,7 @@ Partial Public Class MainWindow
             Dim sfile As String
 
             If myVersion = 214 Then
-                Dim path0 As String = RegQueryValueEx(mRelaise, "[release key]")
+                Dim path0 As String = readSubKey(mRelaise, "[release key]")
 
                 If Not String.IsNullOrEmpty(path0) Then
                     Dim sfileErr As String = Sync1.GetRelaises(path0, "[shared application]", "[release file]")
@@ -223,7 +210,7 @@ Partial Public Class MainWindow
             ' value.
             If (myVersion = 154) Or (myVersion = 214) Then
                 ConfigureSQL2()
-                Dim rslt As Boolean = RegCreateKeyEx(gInit.mRelaise, "IBS_Setup", "English")
+                Dim rslt As Boolean = CreateSubKey(gInit.mRelaise, "IBS_Setup", "English")
 
             End If
 
@@ -327,8 +314,8 @@ Partial Public Class MainWindow
             Else
                 TrueImage7_App.Source = LoadImage("[sql error image]")
                 TrueImage7_App.Opacity = 0.5
-                txtblkSQL1.Text = xstring_UI("[sql not started]")
-                RaiseEvent Newmsg1(134, xstring_UI("[sql not started]"))
+                txtblkSQL1.Text = TransThis("[sql not started]")
+                RaiseEvent Newmsg1(134, TransThis("[sql not started]"))
             End If
             TrueImage7_App.Source = LoadImage("[sql image]")
 
@@ -358,7 +345,7 @@ Partial Public Class MainWindow
 
 
         Else
-            Dim myString As String = xstring_UI("[sql not started]")
+            Dim myString As String = TransThis("[sql not started]")
             txtblkSQL1.Text = myString
             RaiseEvent Newmsg1(184, myString)
 
@@ -678,7 +665,7 @@ Partial Public Class MainWindow
 
     Private Sub MainWindow_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         ' This registry value is written on every close, whatever mode ran.
-        Dim bareturn As Boolean = RegCreateKeyEx(mRelaise, "[closing key]", "[closing value]")
+        Dim bareturn As Boolean = CreateSubKey(mRelaise, "[closing key]", "[closing value]")
 
     End Sub
     Private Sub MainWindow_Closed(sender As Object, e As EventArgs) Handles Me.Closed
@@ -881,12 +868,12 @@ Partial Public Class MainWindow
     End Function
 
     Public Function GetServiceFolder() As String
-        Return RegQueryPath("[service key]", "[image path value]")
+        Return readklmSubKey("[service key]", "[image path value]")
     End Function
 
     Public Function GetServiceStat() As String
         Dim stat As String = ""
-        Dim startValue As String = RegQueryValueEx("[service key]", "[start value]")
+        Dim startValue As String = CStr(Registry.GetValue("HKEY_LOCAL_MACHINE\" & "[service key]", "[start value]", ""))
         ' The raw Start value is returned, not its label. A value not listed here logs an empty
         ' label.
         Select Case startValue

@@ -31,6 +31,23 @@ Public Class gInit
 
     Public Shared SQLInstalled As Boolean = False
     Public Shared ExternalIP As String = ""
+    ' The program's folder: a path with "client" in it is a client's.
+    Public Shared CurrentDir As String = AppContext.BaseDirectory
+    ' The java setup program beside this program (killRunningProcess adds it to the folder).
+    Public Shared JavaExe As String = "\[java setup exe]"
+    ' A log line starts with TIMEFORMAT & ":" & the milliseconds (DATEFORMAT).
+    Public Const DATEFORMAT As String = "fff"
+    Public Shared ReadOnly Property TIMEFORMAT As String
+        Get
+            Return Now.ToString("yyyy-MM-dd HH:mm:ss")
+        End Get
+    End Property
+
+    ' Closes the window, as the log mode shows only the log.
+    Public Shared Function Ferme(w As Window) As Boolean
+        w.Close()
+        Return True
+    End Function
 
     Public Enum VersionType
         Server = 154
@@ -113,7 +130,7 @@ Public Class gInit
         If regKey IsNot Nothing Then
             Dim objValue As Object = CType(regKey.GetValue(rKey), [Object])
             regKey.Close()
-            ResultStr = CStr(objValue.TrimEnd(""""c)(1))
+            ResultStr = CStr(objValue.Split(""""c)(1))
         End If
         Return ResultStr
     End Function

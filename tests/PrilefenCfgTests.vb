@@ -1,0 +1,42 @@
+Public Class PrilefenCfgTests
+    <Theory>
+    <InlineData("up", 1)>
+    <InlineData("Update", 2)>
+    <InlineData("Log", 3)>
+    <InlineData("log", 0)>
+    <InlineData("", 0)>
+    Public Sub StartArgumentSelectsTheMode(argument As String, mode As Integer)
+        Assert.Equal(mode, Prilefen.Cfg.csDACData.GetMyaction({"PrilefenCfg.exe", argument}))
+        Assert.Equal(0, Prilefen.Cfg.csDACData.GetMyaction({"PrilefenCfg.exe", "up", "Log"}))
+    End Sub
+
+    <Fact>
+    Public Sub LogLinesAreReadBackWithTheFileOffset()
+        Dim logFile As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Guid.NewGuid().ToString(), "ZalneLia.log")
+        Try
+            Prilefen.Cfg.gInit.LogFile = logFile
+            Assert.Empty(Prilefen.Cfg.Log1.getFileToArray())
+            Prilefen.Cfg.Log1.AddToLog(5, "first")
+            Prilefen.Cfg.Log1.AddToLog(1111, Prilefen.Cfg.Log1.getExtendedErrMess(New InvalidOperationException("outer", New TimeoutException("inner"))))
+            Dim lines As ArrayList = Prilefen.Cfg.Log1.getFileToArray()
+            Assert.Equal(2, lines.Count)
+            Assert.EndsWith("[Line: 31005] first", CStr(lines(0)))
+            Assert.EndsWith("[Line: 32111] InvalidOperationException: outer | TimeoutException: inner", CStr(lines(1)))
+        Finally
+            Prilefen.Cfg.gInit.LogFile = ""
+            System.IO.Directory.Delete(System.IO.Path.GetDirectoryName(logFile), True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FirewallGetsTheProgramRuleAndTheUdpPort()
+        Dim exe As String = "C:\Program Files (x86)\Clinic\SQLPrilefen.exe"
+        Assert.True(Prilefen.Cfg.csDACData.AddAppurl("[application rule] Clinic", exe, NetFwTypeLib.NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NetFwTypeLib.NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY))
+        Assert.True(Prilefen.Cfg.csDACData.GetComp("[application rule] Clinic", exe.ToUpper()))
+        Assert.False(Prilefen.Cfg.csDACData.GetComp("[application rule] Clinic", "C:\other.exe"))
+        Assert.True(Prilefen.Cfg.csDACData.AddPorturl("[port rule]", 11000, NetFwTypeLib.NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NetFwTypeLib.NET_FW_IP_PROTOCOL_.NET_FW_IP_PROTOCOL_UDP, NetFwTypeLib.NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY))
+        Dim port = New NetFwTypeLib.NetFwMgr().LocalPolicy.CurrentProfile.GloballyOpenPorts.Single(Function(p) p.Name = "[port rule]")
+        Assert.Equal(11000, port.Port)
+        Assert.Equal(NetFwTypeLib.NET_FW_IP_PROTOCOL_.NET_FW_IP_PROTOCOL_UDP, port.Protocol)
+    End Sub
+End Class
