@@ -137,7 +137,7 @@ Partial Public Class AppointmentsV
                     Dim InitSchedule As New InitSchedule()
                     ' Both loads are awaited before Appointments is replaced as a whole. The
                     ' setter raises PropertyChanged so bindings pick up the new collection.
-                    Appointments = New ObservableCollection(Of SAppointment)(Await InitSchedule.LoadAppointmentToObservs(Await GetDbAppointmentsForSpanAsync(_ispan), TimeMarkers, Categories))
+                    Appointments = New ObservableCollection(Of SAppointment)(Await InitSchedule.Init(Await GetDbAppointmentsForSpanAsync(_ispan), TimeMarkers, Categories))
                     Generals.CreateSlots(RadScheduler1)
                     IsLoaded = True
                 Else
@@ -158,6 +158,10 @@ Partial Public Class AppointmentsV
     ''' <summary>
     ''' Sets the ispan which defines the DB-Load-Span
     ''' </summary>
+    Private Function canVisibleRangeChanged(param As Object) As Boolean
+        Return Not IsBusy
+    End Function
+
     Private Sub OnVisibleRangeChanged(param As Object)
         ' This only stores the span, and nothing is loaded until Reload runs. The field is set
         ' directly, so no PropertyChanged is raised for ispan.
@@ -430,8 +434,8 @@ Partial Public Class AppointmentsV
 
     Private Sub InitCategories()
         Dim init As New InitSchedule()
-        ResourceTypes = init.GetResourceTypes(Rooms)
-        Categories = init.GetCategories(AppCats)
+        ResourceTypes = init.LoadResources(Rooms)
+        Categories = init.LoadAppCategories(AppCats)
         Generals.categories = Categories
     End Sub
 
@@ -637,7 +641,7 @@ Partial Public Class AppointmentsV
         Dim addEdit As New ScheduerAdd_Edit()
         Dim appt As Appointment = CType(param.Appointment, Appointment)
         ' Body carries the patient ID, so a non-numeric Body makes CInt throw.
-        Dim existing As IEnumerable(Of DatabaseAppointments) = CType(addEdit.GetAppointmentsOfPatient(CInt(appt.Body), Me), IEnumerable(Of DatabaseAppointments))
+        Dim existing As IEnumerable(Of DatabaseAppointments) = CType(addEdit.CheckPreviousApx(CInt(appt.Body), Me), IEnumerable(Of DatabaseAppointments))
         If existing IsNot Nothing Then
             Dim patient As Patiants = (From p In Generals.Cache.Patiants Where p.ID = CDbl(appt.Body) Select p).FirstOrDefault()
             Dim count As Integer = existing.Count()
@@ -655,7 +659,7 @@ Partial Public Class AppointmentsV
                 ' inserts nothing.
                 If appt.ID = 0 Then
                     Dim dbApp As New DatabaseAppointments()
-                    addEdit.AddNew(appt, dbApp, Me)
+                    addEdit.Add_Appointment(appt, dbApp, Me)
                     If _syncPending Then
                         Dim synced As Boolean = Await Generals.SyncNow(83, Nothing, Nothing)
                         _syncPending = False
@@ -720,12 +724,12 @@ Partial Public Class AppointmentsV
                     Dim key As Object = If(appt.ID = 0, appt.ExternalId, CObj(appt.ID))
                     Dim dbApp As DatabaseAppointments = DataBaseAppointment(CStr(key))
                     If dbApp IsNot Nothing Then
-                        Call New ScheduerAdd_Edit().SaveEdit(appt, dbApp, Me)
+                        Call New ScheduerAdd_Edit().Edit_Appointment(appt, dbApp, Me)
                         Dim saved As Integer = Await Dbx.SaveChangesAsync()
                         ' Sync_Appointment reads _preDoctor and then resets it to 0, so each
                         ' saved edit uses the doctor captured by the editAppointment call
                         ' before it.
-                        Sync_Appointment(dbApp, Generals.UpdateType.edit, Generals.NotificationType.[nothing], _preDoctor)
+                        Sync_Appointment(dbApp, Generals.UpdateType.edit, Generals.NotificationType.None, _preDoctor)
                         RefreshMyApps()
                     Else
                         param.Cancel = False
@@ -791,6 +795,11 @@ Partial Public Class AppointmentsV
     ''' Dbx, which yields the instance tracked by the context. Example: "4711" is looked up as
     ''' Id 4711. A short key that is not numeric makes CDbl throw.
     ''' </summary>
+    ''' <summary>The scheduler entry of a stored appointment, built as InitSchedule builds them.</summary>
+    Private Function ToSAppointment(app As DatabaseAppointments) As SAppointment
+        Return New SAppointment With {.Category = Categories?.FirstOrDefault(Function(c) c.CategoryName = app.TagText), .idapp = app.idapp, .idroom = app.RES?.RoomsID, .Start = app.DATETIME_START, .End = app.DATETIME_END, .Summary = app.Summary, .Tags = app.Tags}
+    End Function
+
     Private Function DataBaseAppointment(id As String) As DatabaseAppointments
         Dim result As DatabaseAppointments
         If Len(id) > 10 Then
@@ -821,7 +830,7 @@ Partial Public Class AppointmentsV
 #Region "DataBase"
 
     Private Sub ResetDB()
-        Dim at As CNT = ObjectCallHistory.getAtMinMax()
+        Dim at As New CNT()
         Dbx = New DDB1Entities()
         Dbx.Database.Connection.ConnectionString = at.GetConnectionString("DDB1Entities")
         ' The connection is opened explicitly, so EF leaves it open for the lifetime of the
@@ -1018,7 +1027,7 @@ Partial Public Class AppointmentsV
                         If added.Id = 0 Then
                             Dim entity As DatabaseAppointments = Dbx.DatabaseAppointments.Add(added)
                             Dim saved As Integer = Await Dbx.SaveChangesAsync()
-                            Sync_Appointment(added, Generals.UpdateType.add, Generals.NotificationType.[nothing], 0)
+                            Sync_Appointment(added, Generals.UpdateType.add, Generals.NotificationType.None, 0)
                         End If
                     Next
                 Case NotifyCollectionChangedAction.Remove
@@ -1028,7 +1037,7 @@ Partial Public Class AppointmentsV
                         If removed.IsSynced Then
                             removed.DeletedAt = Now
                             Dim saved As Integer = Await Dbx.SaveChangesAsync()
-                            Sync_Appointment(removed, Generals.UpdateType.delete, Generals.NotificationType.[nothing], 0)
+                            Sync_Appointment(removed, Generals.UpdateType.delete, Generals.NotificationType.None, 0)
                             Dim done As Boolean = MyApps.Remove(removed)
                         Else
                             removed.Deleted = True
@@ -1587,27 +1596,27 @@ Partial Public Class AppointmentsV
     ''' <summary>
     ''' This SyncAPI
     ''' </summary>
-    Public Sub Sync_Appointment(app As DatabaseAppointments, Optional change As Generals.UpdateType = Generals.UpdateType.[nothing],
-                                Optional notification As Generals.NotificationType = Generals.NotificationType.[nothing],
+    Public Sub Sync_Appointment(app As DatabaseAppointments, Optional change As Generals.UpdateType = Generals.UpdateType.None,
+                                Optional notification As Generals.NotificationType = Generals.NotificationType.None,
                                 Optional preDoctor As Integer = 0)
 
         Select Case change
             Case Generals.UpdateType.add
-                Call New SyncData().AddCommand(Generals.Commando.Update, 6, app.Id, Generals.UpdateType.add, app.doctorID, 0)
+                Call New SyncData().Command(Generals.Commando.Update, 6, app.Id, Generals.UpdateType.add, app.doctorID, 0)
             Case Generals.UpdateType.edit
                 Dim sync As New SyncData()
-                sync.AddCommand(Generals.Commando.Update, 6, app.Id, Generals.UpdateType.edit, app.doctorID, 0)
+                sync.Command(Generals.Commando.Update, 6, app.Id, Generals.UpdateType.edit, app.doctorID, 0)
                 ' When the doctor changed, a second edit command goes to the previous doctor.
                 ' Example: preDoctor 4 and a new doctorID 7 queue one command with doctorID 7
                 ' and one addressed to 4, while preDoctor 0 queues only the first.
                 If preDoctor > 0 And preDoctor <> CDbl(app.doctorID) Then
-                    sync.AddCommand(Generals.Commando.Update, 6, app.Id, Generals.UpdateType.edit, Nothing, preDoctor)
+                    sync.Command(Generals.Commando.Update, 6, app.Id, Generals.UpdateType.edit, Nothing, preDoctor)
                 End If
                 ' This is reset on every edit, so a doctor captured for an earlier edit is not
                 ' reused.
                 _preDoctor = 0
             Case Generals.UpdateType.delete
-                Call New SyncData().AddCommand(Generals.Commando.Update, 6, app.Id, Generals.UpdateType.delete, app.doctorID, 0)
+                Call New SyncData().Command(Generals.Commando.Update, 6, app.Id, Generals.UpdateType.delete, app.doctorID, 0)
         End Select
     End Sub
 
@@ -1657,7 +1666,7 @@ Partial Public Class AppointmentsV
                 ' Each worker of the type except the current user gets one Notify command.
                 ' Nothing is queued without curApp, and the result is always True.
                 If curApp IsNot Nothing Then
-                    Call New SyncData().AddCommand(Generals.Commando.Notify, 4, curApp.Id, Generals.UpdateType.[nothing], curApp.Subject, target)
+                    Call New SyncData().Command(Generals.Commando.Notify, 4, curApp.Id, Generals.UpdateType.None, curApp.Subject, target)
                 End If
             End If
         Next
@@ -1670,7 +1679,7 @@ Partial Public Class AppointmentsV
                 Dim target As Integer = worker.ID
                 ' Each worker with the role except the current user gets one Notify command,
                 ' carrying the message and appointment ID 0.
-                Call New SyncData().AddCommand(Generals.Commando.Notify, 4, 0, Generals.UpdateType.[nothing], message, target)
+                Call New SyncData().Command(Generals.Commando.Notify, 4, 0, Generals.UpdateType.None, message, target)
             End If
         Next
         Return True

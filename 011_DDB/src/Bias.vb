@@ -281,6 +281,7 @@ Public Class Bias
     End Function
 
     Private _IsSelected As Boolean
+    <DataAnnotations.Schema.NotMapped>
     Public Property IsSelected As Boolean
         Get
             Return _IsSelected
@@ -288,6 +289,83 @@ Public Class Bias
         Set(ByVal value As Boolean)
             _IsSelected = value
             OnPropertyChanged()
+        End Set
+    End Property
+#End Region
+
+#Region "names the fiscal code uses"
+    Public Property Status As Nullable(Of Integer)
+    Public Property BYMFinCompletion As Nullable(Of Boolean)
+    Public Property ByPatient As Nullable(Of Decimal)
+    Public Property RETEN_GAIN As Nullable(Of Decimal)
+    Public Property USD_BY_Insurance As Nullable(Of Decimal)
+    Public Property InsuranceCovered As Nullable(Of Boolean)
+    Public Property TREAT_TYPE_ID As Nullable(Of Integer)
+    Public ReadOnly Property pxOidB As Nullable(Of Integer)
+        Get
+            Return PatiantsPersonId
+        End Get
+    End Property
+    Public ReadOnly Property DB_BIAS_OWNER_ID As Nullable(Of Integer)
+        Get
+            Return PatiantsPersonId
+        End Get
+    End Property
+    Public ReadOnly Property BIAS_DATE As Nullable(Of DateTime)
+        Get
+            Return Idate
+        End Get
+    End Property
+    Public ReadOnly Property FEE_AMOUNT As Nullable(Of Decimal)
+        Get
+            Return PXTrtCost
+        End Get
+    End Property
+    Public ReadOnly Property TRAY_FROM As Nullable(Of Integer)
+        Get
+            Return DiscPerc
+        End Get
+    End Property
+    ''' <summary>The patient, whose insurer the insurance share is computed from.</summary>
+    Public ReadOnly Property BiasInsurance As Patiants
+        Get
+            Return Patiant
+        End Get
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DISCOUNT_VALUE As Nullable(Of Decimal)
+        Get
+            Return DiscValu
+        End Get
+        Set(value As Nullable(Of Decimal))
+            DiscValu = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property USD_Value As Nullable(Of Decimal)
+        Get
+            Return DiscInsVal
+        End Get
+        Set(value As Nullable(Of Decimal))
+            DiscInsVal = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property VAT_PERCENT As Nullable(Of Integer)
+        Get
+            Return bTaxPerc
+        End Get
+        Set(value As Nullable(Of Integer))
+            bTaxPerc = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property ins_VAT As Nullable(Of Decimal)
+        Get
+            Return btax
+        End Get
+        Set(value As Nullable(Of Decimal))
+            btax = value
         End Set
     End Property
 #End Region

@@ -5,4 +5,5 @@ Public Class Bill
     Public Property misc2 As Nullable(Of Integer)
     Public Property misc3 As Nullable(Of Integer)
     Public Property misc4 As Nullable(Of DateTime)
+    Public Property bankTransactionsId As Nullable(Of Integer)
 End Class

@@ -17,7 +17,7 @@ Partial Public Class CNT
         If Backg.TESTMODE Then
             lServer = Backg.ServerMachine
         Else
-            lServer = "sql-server.example"
+            lServer = My.Settings.Server
         End If
         Dim sb As New SqlClient.SqlConnectionStringBuilder
         With sb
@@ -45,8 +45,8 @@ Partial Public Class CNT
                 .LoadBalanceTimeout = 30
             End If
 
-            .UserID = "YOUR_SQL_USER"
-            .Password = "YOUR_SQL_PASSWORD"
+            .UserID = My.Settings.UserId
+            .Password = My.Settings.Password
 
         End With
 
@@ -56,16 +56,16 @@ Partial Public Class CNT
 
         Dim sb As New MySql.Data.MySqlClient.MySqlConnectionStringBuilder
 
-        sb.Server = "127.0.0.1"
-        sb.UserID = "root"
-        sb.Password = "YOUR_DB_PASSWORD"
-        sb.Port = 3306
+        sb.Server = My.Settings.WebServer
+        sb.UserID = My.Settings.WebUserId
+        sb.Password = My.Settings.WebPassword
+        sb.Port = CUInt(My.Settings.WebPort)
 
         sb.MaximumPoolSize = 60
-        sb.ConnectionIdleTimeout = 60
+        sb.ConnectionLifeTime = 60
         sb.ConnectionTimeout = 50
 
-        sb.Database = "prilefen"
+        sb.Database = My.Settings.WebDB
 
         Return sb.ConnectionString
 
@@ -110,20 +110,19 @@ Partial Public Class CNT
         Dim ok As Boolean = False
         Try
             dbName = Trim(dbName)
-            Dim entityBuilder As EntityConnectionStringBuilder =
-                        S(dbName)
-            Dim linqConStr As EntityConnection = New EntityConnection(entityBuilder.ConnectionString)
+            ' The contexts are mapped code-first, so they take the plain SQL Server connection string.
+            Dim linqConStr As New SqlConnection(GetConStr(dbName))
             Select Case dbName
                 Case "prilefen"
                     If db IsNot Nothing Then Return True
-                    db = New prilefenEntities(linqConStr)
+                    db = New DDB1Entities(linqConStr.ConnectionString)
 
                 Case "syrteccost"
                     If dbs IsNot Nothing Then Return True
-                    dbs = New syrteccostEntities(linqConStr)
+                    dbs = New SDBEntities(linqConStr.ConnectionString)
                 Case "syrteconline"
                     If dbst IsNot Nothing Then Return True ' No need to reconnect
-                    dbst = New syrteconlineEntities(linqConStr)
+                    dbst = New dbsettingEntities(linqConStr.ConnectionString)
 
             End Select
 
@@ -132,6 +131,7 @@ Partial Public Class CNT
                 ok = True
 
             End If
+            linqConStr.Close()
 
         Catch ex As System.Data.SqlClient.SqlException
             WriteErrorToLog(mn + 202, dbName & ", " & ex.State & ", " & ex.Number)
@@ -142,24 +142,6 @@ Partial Public Class CNT
         End Try
 
         Return ok
-    End Function
-    Private Function S(dbName As String) As EntityConnectionStringBuilder
-        Dim entityBuilder As EntityConnectionStringBuilder = New EntityConnectionStringBuilder With {
-            .Provider = "System.Data.SqlClient",
-            .ProviderConnectionString = GetConStr(dbName)}
-
-        With entityBuilder
-            Select Case dbName
-                Case "prilefen"
-                    .Metadata = "res://*/"
-                Case "syrteccost"
-                    .Metadata = "res://*/"
-                Case "syrteconline"
-                    .Metadata = "res://*/"
-            End Select
-        End With
-
-        Return entityBuilder
     End Function
     Public Sub DeletedReport()
         If DataLoaded Then
@@ -483,7 +465,7 @@ Partial Public Class CNT
         End If
 
         Dim CanConnect = Await TryConnectWithDiagnostic()
-        If Not CanConnect Then Log("CANNOT CONNECT TO SQLSERVER MACHINE")
+        If Not CanConnect Then Generals.Log("CANNOT CONNECT TO SQLSERVER MACHINE")
         Return CanConnect
 
     End Function
@@ -491,7 +473,7 @@ Partial Public Class CNT
     Public Shared Async Function TryConnectWithDiagnostic() As Task(Of Boolean)
         Dim portOpen = Await Task.Run(Function() IsServerPortReachable(Backg.ServerMachine, 4305))
         If Not portOpen Then
-            Log("SQL port 4305 is blocked or server is down.")
+            Generals.Log("SQL port 4305 is blocked or server is down.")
 
             Return False
         End If

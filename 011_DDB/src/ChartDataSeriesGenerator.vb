@@ -135,7 +135,7 @@ Public Class ChartDataSeriesGenerator
                     If fin.FinanceTypeN = 3 Then sumWages += fin.CostN
                     If fin.FinanceTypeN = 2 Then sumOutward += fin.CostN
                 Next
-                wagesPoints.Add(New MyDataPoint(label, sumWages, CStr(IIf(Generals.prLang = Generals.ProgramLanguage.Arabic, Generals.AllWorkers, Generals.AllEmployees))))
+                wagesPoints.Add(New MyDataPoint(label, sumWages, CStr(IIf(Generals.prLang = Generals.ProgramLanguage.Arabic, Generals.AllWorkersTitle, Generals.AllEmployees))))
                 obligationsPoints.Add(New MyDataPoint(label, sumObligations, CStr(IIf(Generals.prLang = Generals.ProgramLanguage.Arabic, Generals.Obligations1, Generals.Obligations2))))
                 outwardPoints.Add(New MyDataPoint(label, sumOutward, CStr(IIf(Generals.prLang = Generals.ProgramLanguage.Arabic, Generals.Outward, Generals.Outward2))))
                 ' This holds the current month's sum and is replaced each month. Adding the

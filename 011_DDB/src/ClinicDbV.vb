@@ -6,7 +6,7 @@ Public Class PicV
     Dim vn As DbSet(Of Pic)
 
     Sub Source()
-        BeginNotifyCollectionChanged()
+        Me.BeginNotifyCollectionChanged2()
         Dim q
         If Generals.db IsNot Nothing Then
             ' A Dentex clinic sees every picture that is not deleted. Any other clinic type sees
@@ -15,7 +15,7 @@ Public Class PicV
                 Case ClinicTypes.Dentex
                     q = From p In Generals.db.Pics Where p.Deleted = False
                 Case Else
-                    q = From p In Generals.db.Pics Where p.Deleted = False AndAlso p.PPath.Contains(LM.ClnAlias)
+                    q = From p In Generals.db.Pics Where p.Deleted = False AndAlso p.PPath.Contains(Generals.Cln_Type.ToString())
             End Select
             For Each in_q In q
                 Add(in_q)
@@ -75,6 +75,9 @@ End Class
 Public Class S1V
     Inherits ObservableCollection(Of S1)
 
+    ''' <summary>The settings row in use.</summary>
+    Public Property selected_item As S1
+
     Sub Source()
         If Generals.db IsNot Nothing Then
             Dim q = From p In Generals.db.Settings2 Select p
@@ -85,14 +88,14 @@ Public Class S1V
             ' Source.
             If Count = 0 Then
                 Dim new_set As New S1
-                new_set = New Settings
+                new_set = New Settings().SettingContent
                 Add(new_set)
             End If
             selected_item = Me.FirstOrDefault
         Else
             ' With no database, the list holds a single new Settings that is never read from the
             ' store.
-            Dim new_set As New Settings
+            Dim new_set As S1 = New Settings().SettingContent
             Add(new_set)
             selected_item = new_set
         End If

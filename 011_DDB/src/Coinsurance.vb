@@ -18,4 +18,20 @@ Public Class Coinsurance
     Public Property TreatPlanId As Integer
     Public Overridable Property TreatPlan As TreatPlan
 
+    Public Property TranOrDonDateCoin As Nullable(Of Boolean)
+    Public ReadOnly Property TreatmentId As Nullable(Of Integer)
+        Get
+            Return Treatment
+        End Get
+    End Property
+    Public ReadOnly Property TrtPlnDtl As TreatPlan
+        Get
+            Return TreatPlan
+        End Get
+    End Property
+    Public ReadOnly Property Contract As Contract
+        Get
+            Return TreatPlan?.Contract
+        End Get
+    End Property
 End Class

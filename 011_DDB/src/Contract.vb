@@ -27,4 +27,10 @@ Public Class Contract
     Public Overridable Property company As Company
     Public Overridable Property TreatPlans As ObservableCollection(Of TreatPlan)
 
+    Public ReadOnly Property ContractId As Integer
+        Get
+            Return Id
+        End Get
+    End Property
+    Public Property TotalAssuredAmount As Nullable(Of Decimal)
 End Class

@@ -403,4 +403,72 @@ Public Class FiscalHeader
         ' Nothing.
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs($"{propertyName}"))
     End Sub
+
+#Region "columns the fiscal calculations use"
+    Public Property AvgBills1 As Decimal
+    Public Property AvgBills2 As Decimal
+    Public Property AvgBills3 As Decimal
+    Public Property AvgBills4 As Decimal
+    Public Property AvgBills5 As Decimal
+    Public Property AvgBills6 As Decimal
+    Public Property SumBills1 As Decimal
+    Public Property SumBills2 As Decimal
+    Public Property SumBills3 As Decimal
+    Public Property SumBills4 As Decimal
+    Public Property SumBills5 As Decimal
+    Public Property SumBills6 As Decimal
+    Public Property SumBillsTotal As Decimal
+    Public Property MonthBills1 As Decimal
+    Public Property MonthBills2 As Decimal
+    Public Property MonthBills3 As Decimal
+    Public Property MonthBills4 As Decimal
+    Public Property MonthBills5 As Decimal
+    Public Property MonthBills6 As Decimal
+    Public Property MonthBillsTotal As Decimal
+    Public Property Balance As Decimal
+    Public Property BalanceMonth As Decimal
+    Public Property ExpensesMonth As Decimal
+    Public Property ExpensesTotal As Decimal
+    Public Property IncomeMonth As Decimal
+    Public Property IncomeTotal As Decimal
+    Public Property NetMonth As Decimal
+    Public Property OtherExpensesMonth As Decimal
+    Public Property OtherIncome As Decimal
+    Public Property PatientsIncome As Decimal
+    Public Property LabPaymentsMonth As Decimal
+    Public Property LabPaymentsTotal As Decimal
+    Public Property PaychecksMonth As Decimal
+    Public Property PaychecksTotal As Decimal
+    Public Property SumBiasGained As Decimal
+    Public Property SumLabPRemPymnts As Decimal
+    Public Property SumbiasCollected As Decimal
+    Public Property SumbiasDebtor As Decimal
+    Public Property SumbiasDeptrs As Decimal
+    Public Property SumbiasFees As Decimal
+    Public Property SumbiasInsurance As Decimal
+    Public Property SumbiasMaid_Ins_PARTIAL As Decimal
+    Public Property SumbiasMaid_PARTIAL As Decimal
+    Public Property SumbiasPrepaid As Decimal
+    Public Property SumbiasRetGained As Decimal
+    Public Property TotalDebToSum As Decimal
+    Public Property removed As Boolean?
+    <DataAnnotations.Schema.NotMapped>
+    Public Property FH_YEAR As String
+        Get
+            Return Year
+        End Get
+        Set(value As String)
+            Year = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property FH_MONTH As String
+        Get
+            Return Month
+        End Get
+        Set(value As String)
+            Month = value
+        End Set
+    End Property
+#End Region
 End Class

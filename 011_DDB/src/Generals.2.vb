@@ -14,8 +14,6 @@ Partial Public Class Generals
     Inherits ViewModelBase
     Implements INotifyPropertyChanged
 
-    Friend Declare Auto Function GetVolumeInformation Lib "kernel32.dll" (ByVal p0 As String, ByVal p1 As System.Text.StringBuilder, ByVal p2 As Integer, ByRef p3 As Integer, ByRef p4 As Integer, ByRef p5 As Integer, ByVal p6 As System.Text.StringBuilder, ByVal p7 As Integer) As Boolean
-
     Public Shared Function OldToothNumb() As ArrayList
         Dim ListOldTooth As New ArrayList
         ListOldTooth.Add(New Object() {1, 21, 9, "Β", "Ι", "Χ", "Ξ", "Τ"})
@@ -96,8 +94,8 @@ Partial Public Class Generals
     Public Shared Function GetInfoPc() As String
         Return _
         ("<gd>" &
-            GetHDDSerial() & "</gd>" &
-            "<sd>" & xGetCpuid() & "</sd>" &
+            GetVolumeSerial() & "</gd>" &
+            "<sd>" & GetProcessorId() & "</sd>" &
             "<LocalUsername>" & Environment.UserName & "</LocalUsername>")
     End Function
 
@@ -204,7 +202,7 @@ Partial Public Class Generals
 
             strPlainText = Replace(strPlainText, My.Settings.Stab, String.Empty)
             Dim bytArrPlainText() As Byte = Encoding.UTF8.GetBytes(strPlainText)
-            Dim bytArrKey() As Byte = GetValueFromByte(strKey)
+            Dim bytArrKey() As Byte = GetEncryptionKey(strKey)
 
             'κρυπτογράφηση δεδομένων
             cryptostream = New CryptoStream(ms, nCp.CreateEncryptor(bytArrKey, bytIV), CryptoStreamMode.Write)
@@ -235,28 +233,35 @@ Partial Public Class Generals
         Else
             Dim bytArrK As Byte()
             Dim msOut As MemoryStream = Nothing
+            Dim StrOut As Integer = 0
             Try
                 Dim nCp As New RijndaelManaged
                 Dim bytArrCryptData As Byte()
                 bytArrCryptData = Convert.FromBase64String(strCryptText)
 
 
-                bytArrK = GetValueFromByte(strKey)
+                bytArrK = GetEncryptionKey(strKey)
                 Dim btA(CInt(bytArrCryptData.Length)) As Byte
 
                 msOut = New MemoryStream(bytArrCryptData)
 
                 Using cs As CryptoStream = New CryptoStream(msOut, nCp.CreateDecryptor(bytArrK, bytIV), CryptoStreamMode.Read)
                     Try
-                        Dim StrOut As Integer = cs.Read(btA, 0, btA.Length)
+                        ' A CryptoStream may return fewer bytes than asked, so read until it ends.
+                        Dim n As Integer
+                        Do
+                            n = cs.Read(btA, StrOut, btA.Length - StrOut)
+                            StrOut += n
+                        Loop While n > 0
                     Catch ex As Exception
                         SaveToLog(626, "Ο κωδικός του τερματικού δεν πέρασε τον έλεγχο - " & order & " - ...εκτελείται έξοδος από το πρόγραμμα" & ex.Message)
                         nNumError = 3
+                        StrOut = 0
                     End Try
                 End Using
 
                 nNumError = 4
-                nPlainText = Replace(System.Text.Encoding.UTF8.GetString(btA), My.Settings.Stab, String.Empty)
+                nPlainText = Replace(System.Text.Encoding.UTF8.GetString(btA, 0, StrOut), My.Settings.Stab, String.Empty)
             Catch ex As Exception
                 Dim ex1 As Object = ex
                 RegistrTypeOfEx(nNumError, ex, strCryptText, order)

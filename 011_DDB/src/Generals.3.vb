@@ -8,12 +8,6 @@ Partial Public Class Generals
     Inherits Telerik.Windows.Controls.ViewModelBase
     Implements System.ComponentModel.INotifyPropertyChanged
 
-#Region " Declaration "
-
-    <Runtime.InteropServices.DllImport("kernel32.dll", CharSet:=Runtime.InteropServices.CharSet.Auto, SetLastError:=True)>
-    Friend Shared Function GetVolumeInformation(<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.VBByRefStr)> ByRef p0 As String, <Runtime.InteropServices.Out()> ByVal p1 As System.Text.StringBuilder, ByVal p2 As Integer, <Runtime.InteropServices.Out()> ByRef p3 As Integer, <Runtime.InteropServices.Out()> ByRef p4 As Integer, <Runtime.InteropServices.Out()> ByRef p5 As Integer, <Runtime.InteropServices.Out()> ByVal p6 As System.Text.StringBuilder, ByVal p7 As Integer) As Boolean
-    End Function
-#End Region
 
     Public Shared Function CHah(ByVal strPlainText As String, Optional ByVal bytSalt() As Byte = Nothing) As String
         Try

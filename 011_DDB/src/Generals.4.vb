@@ -659,7 +659,7 @@ Partial Public Class Generals
         ' A non-positive HasSriaVer4 means no person is looked up. The result is "" also when no
         ' row or no name is found.
         If HasSriaVer4 > 0 Then
-            _cuser = db.People.Where(Function(s) s.PeopleId = _peopleId).Select(Function(s) s.FullName).FirstOrDefault()
+            _cuser = db.People.Where(Function(s) s.PersonId = _peopleId).Select(Function(s) s.name).FirstOrDefault()
             If String.IsNullOrEmpty(_cuser) Then _cuser = ""
         End If
 
@@ -745,7 +745,7 @@ Partial Public Class Generals
 
     Public Shared Function LogStartHeader() As String
         ' Refreshes UserPrilefenId and WhatsupNumber before the header is formatted.
-        UserPrilefenId = S()
+        UserPrilefenId = GetUserPrilefenId()
         WhatsupNumber = modGenFunctions.WhatsupNumber()
         Return S28.S2(10305).StringFormat(FullAppNameWithRelease, AppTitle, CurDayNow4Gr, UserPrilefenId, WhatsupNumber)
     End Function

@@ -14,13 +14,6 @@ Partial Public Class Generals
 
     Private ReadOnly errCodeOffset As Integer
 
-#Region "Device ID detection"
-    ''' <summary>
-    ''' Declare Auto selects the ANSI or Unicode entry point at run time. The StringBuilder buffers
-    ''' must hold at least nVolumeNameSize and nFileSystemNameSize characters.
-    ''' </summary>
-    Friend Declare Auto Function GetVolumeInformation Lib "kernel32.dll" (ByRef lpRootPathName As String, <Out()> lpVolumeNameBuffer As StringBuilder, nVolumeNameSize As Integer, <Out()> ByRef lpVolumeSerialNumber As Integer, <Out()> ByRef lpMaximumComponentLength As Integer, <Out()> ByRef lpFileSystemFlags As Integer, <Out()> lpFileSystemNameBuffer As StringBuilder, nFileSystemNameSize As Integer) As Boolean
-#End Region
 
     ''' <summary>
     ''' Text of 90 words or fewer is centred to width 90, and longer text is shown unchanged.
@@ -128,12 +121,12 @@ Partial Public Class Generals
     ''' Because this is an Async Sub, callers cannot await it or see its failures. The insert runs
     ''' on a thread-pool thread after the caller has moved on.
     ''' </summary>
-    Private Shared Async Sub Log(msg As String)
+    Friend Shared Async Sub Log(msg As String)
         Await Task.Run(Sub()
                            Dim cntSelector As New CNT
                            ' Without internet access the message is dropped, not queued.
                            If GetNetworkStatus() = NetworkStatus.InternetAvailable Then
-                               Using cna As New MySqlConnection(WriteConnection(cntSelector.MainConn))
+                               Using cna As New MySqlConnection(cntSelector.MainConn)
                                    Using cma As New MySqlCommand
                                        cma.Connection = cna
                                        With cma
@@ -206,6 +199,21 @@ Partial Public Class Generals
         Public Shared DateReceived As Date = Nothing
         Public Shared ActivationCode As String = ""
         Public Shared ServerMachine As String = ""
+        ''' <summary>The connections of this run; CNT builds them from the settings.</summary>
+        Public Shared CNTobj As New CNT
+        ''' <summary>True points the connections at ServerMachine instead of the Server setting.</summary>
+        Public Shared TESTMODE As Boolean = False
+        Public Shared ReadOnly Property TempDir As String
+            Get
+                Return IO.Path.Combine(IO.Path.GetTempPath(), AppTitle & "")
+            End Get
+        End Property
+        ''' <summary>The version type as a short code, for file names.</summary>
+        Public Shared ReadOnly Property VersionToShortS As String
+            Get
+                Return VersionType
+            End Get
+        End Property
     End Structure
     Structure CurrentAct
         ''' <summary>
@@ -231,6 +239,24 @@ Partial Public Class Generals
         [add] = 1
         [edit] = 2
         [delete] = 3
+        DBDeleted
+        DBInserted
+        Deleted
+        Updated
+        KillOtherUsers
+        RefreshOtherUsers
+        Change
+        Chairside
+        Bias
+        Insert
+        Replace
+        Printed
+        Normal
+        None
+        All
+        Update
+        Add_ = add
+        Delite = delete
     End Enum
     ''' <summary>
     ''' Unnumbered members take the previous value plus one, so Update is 4 and Restart is 7.
@@ -246,6 +272,20 @@ Partial Public Class Generals
         Restart_with_maintenance_Mode
         Restart_with_Activation_Mode
         Restart_with_RGR_Mode = 9
+        UpdateData
+        DataSync
+        Update_Send_Reminder
+        DataDeleted
+        DataInserted
+        UpdateEntity
+        Payment
+        People
+        UpdateBias
+        Print
+        Add
+        FullUpdate
+        AddImage
+        Payments = Payment
     End Enum
 
 #Region "All Generals global Property"
@@ -322,6 +362,8 @@ Partial Public Class Generals
         vAdvanced = 238
         vStarter = 246
         vDemo = 147
+        Network2 = 247
+        StationWantsToBe
     End Enum
     Enum MasterNotification
         UpdateAvailable = 1
@@ -332,6 +374,10 @@ Partial Public Class Generals
         NotLoaded = 0
         Loading = 1
         Completed = 2
+        Ready
+        Loaded = Completed
+        Running = Loading
+        Finished = Completed
     End Enum
     Enum SQLStatus
         NotInstalled = 0
@@ -343,6 +389,10 @@ Partial Public Class Generals
         ConnectedNoInternet = 1
         InternetAvailable = 2
         LanNetworkavailable = 3
+        Connected = ConnectedNoInternet
+        Online = InternetAvailable
+        Offline = Disconnected
+        LocalOnly = LanNetworkavailable
     End Enum
 
     Enum RoomTypo
@@ -387,6 +437,26 @@ Partial Public Class Generals
         Order = 8
         Progress = 9
         Service = 10
+        Teeth
+        Paymnets
+        Scales
+        Plans
+        ToothLesions
+        ToothActions
+        DentalHistory
+        Bias_treatmentplan
+        Pers_LetterwithoutBias
+        Pers_Prescription
+        MedicalHistory
+        Pers_Picture
+        PreffedCalendarForm
+        LabOrder
+        Treatment
+        Prescriptions = Perscription
+        TreatmentPlans = TreatmentPlan
+        Pictures = Pic
+        LabOrders = LabOrder
+        Services = Service
     End Enum
     Enum Billo
         ''' <summary>
@@ -446,11 +516,18 @@ Partial Public Class Generals
         AppointmentPropertyChange = 3
         AppointmentTransfer = 4
         Bell = 5
+        [None] = 0
     End Enum
     Enum StartupMode
         ServerReady = 1
         StationReady = 2
         Fault = 3
+        _3_Exit
+        _2_Login
+        _1_Sync
+        Remote
+        Local
+        Failed = Fault
     End Enum
     Enum ProgramLanguage
         Arabic = 0 '1256
@@ -458,6 +535,73 @@ Partial Public Class Generals
         French = 2
         Spanish = 3
         kurdish = 4
+        Russian
+        All
+        German
+        Local
+        Greek
+        Slovak
+        Czech
+        Norwegian
+        Polish
+        Hebrew
+        [Default]
+        it_JUV
+        TURKISH
+        None
+        Hindish
+        UR
+        Hebrew_LTR
+        Tigrigna
+        Swidish
+        Badini
+        Italian_
+        Azeri
+        kurmanji
+        Indian
+        Kurdish_Sorani
+        bangeno
+        Kuwaiti
+        Standard
+        Nauro
+        Albanian
+        Serbian
+        Eng = English
+        Fr = French
+        En = English
+        Ar = Arabic
+        Kr = kurdish
+        Tr = TURKISH
+        Deutsch = German
+        ru_RU = Russian
+        Arabe = Arabic
+        gr = Greek
+        Franch = French
+        FC = French
+        English_LTR = English
+        Francais = French
+        Anglais = English
+        Defaut = [Default]
+        English_ = English
+        Arabic_ = Arabic
+        Deutsch_ = German
+        _English = English
+        _Arabic = Arabic
+        _France = French
+        _Deutchland = German
+        France = French
+        ArabicLang = Arabic
+        EnglishLang = English
+        KurdishLang = kurdish
+        SpanishFR = French
+        England = English
+        en_US = English
+        rus = Russian
+        ArabLang = Arabic
+        Turky = TURKISH
+        Arabic_Language = Arabic
+        English_Language = English
+        France_Language = French
     End Enum
     Enum PicSelector
         one = 1
@@ -606,4 +750,62 @@ Public MustInherit Class Finance
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
     End Sub
 
+
+#Region "names other code uses"
+    Public Property removed() As System.Nullable(Of Boolean)
+    Public Property synced() As System.Nullable(Of Boolean)
+    Public Property CHECK_STATUS() As System.Nullable(Of Integer)
+    Public ReadOnly Property id() As Integer
+        Get
+            Return buulshitID
+        End Get
+    End Property
+    Public ReadOnly Property CostN() As System.Nullable(Of Decimal)
+        Get
+            Return Famount
+        End Get
+    End Property
+    Public ReadOnly Property FinanceTypeN() As System.Nullable(Of Short)
+        Get
+            Return Ftype
+        End Get
+    End Property
+    Public ReadOnly Property DateDG() As System.Nullable(Of Date)
+        Get
+            Return Fdate
+        End Get
+    End Property
+    Public ReadOnly Property [Date]() As System.Nullable(Of Date)
+        Get
+            Return Fdate
+        End Get
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property Amount() As System.Nullable(Of Decimal)
+        Get
+            Return Famount
+        End Get
+        Set(value As System.Nullable(Of Decimal))
+            Famount = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property PayDate() As System.Nullable(Of Date)
+        Get
+            Return Fdate
+        End Get
+        Set(value As System.Nullable(Of Date))
+            Fdate = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DeletedDate() As System.Nullable(Of Date)
+        Get
+            Return Deleted_Date
+        End Get
+        Set(value As System.Nullable(Of Date))
+            Deleted_Date = value
+        End Set
+    End Property
+#End Region
 End Class

@@ -13,6 +13,8 @@ Public Class HRResource
 #End Region
     Public Property Photo() As String
     Public Property Room() As String
+    Public Property Tooltip() As String
+    Public Property AutoAssignmentKey() As String
 
 #Region "Properties"
 

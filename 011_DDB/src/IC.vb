@@ -26,4 +26,12 @@ Partial Public Class IC
     Public Property nType As Nullable(Of Integer)
 
 
+    Public Property ACT As Integer?
+    Public Property MSGNOSEEN As Integer?
+    Public Property ICId As Integer?
+    Public Property OpMode As Integer?
+    Public Property ProcessResult As Integer?
+    Public Property The_CRUD_Method As Integer?
+    Public Property FK_Appointment_ID As Integer?
+    Public Property St As String
 End Class

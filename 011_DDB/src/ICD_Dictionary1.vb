@@ -21,4 +21,9 @@ Public Class ICD_Dictionary1
     ''' </summary>
     Public Overridable Property MainICD As MainICD
 
+    Public ReadOnly Property Sys_ICD_Count As Integer
+        Get
+            Return Id
+        End Get
+    End Property
 End Class

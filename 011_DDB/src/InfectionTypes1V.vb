@@ -43,7 +43,7 @@ Public Class InfectionTypes1V
             ' The per-clinic filters apply only to system administrators, and only when a MainICD
             ' row matches the user's ICD10 id. Everyone else gets the plain clinic filter.
             If CurrentUser.ISSYSadmin And MainICD_Id > 0 Then
-                Select Case GD.ClinicType
+                Select Case Generals.Cln_Type
                     Case ClinicTypes.Dentex
                         Dim vfirstsys As ICD_Dictionary1 = (From ICD_Dictionary1 In dbs.ICD_Dictionary1
                                                             Where ICD_Dictionary1.Sys_Codes_Range.Contains("59360") _

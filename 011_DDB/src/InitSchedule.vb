@@ -77,7 +77,7 @@ Public Class InitSchedule
         ' ordered by Ord.
         If Generals.CurUserType = Generals.UserType.Doctor Then
 
-            For Each cw As Worker In CurrentWorkers.Where(Function(e) e.IsDoctor = 1 And e.WID = Generals.CurUserID).[Select](Function(e) e).ToList()
+            For Each cw As Worker In Generals.Cache.Workers.Where(Function(e) e.IsDoctor = 1 And e.WID = Generals.CurUserID).[Select](Function(e) e).ToList()
 
                 ' Workers without an Ord are never listed as resources.
                 If cw.Ord.HasValue Then
@@ -93,7 +93,7 @@ Public Class InitSchedule
             Next
         Else
 
-            For Each cw As Worker In CurrentWorkers.Where(Function(e) e.IsDoctor = 1 AndAlso e.IsActive).[Select](Function(e) e).OrderBy(Function(e) e.Ord).ToList()
+            For Each cw As Worker In Generals.Cache.Workers.Where(Function(e) e.IsDoctor = 1 AndAlso e.IsActive).[Select](Function(e) e).OrderBy(Function(e) e.Ord).ToList()
 
                 If cw.Ord.HasValue Then
                     Dim rname As String = String.Empty
@@ -113,10 +113,10 @@ Public Class InitSchedule
     End Function
     Public Function LoadAppCategories(categories As ObservableCollection(Of AppCat)) As CategoryCollection
         Dim _categories As New CategoryCollection
-        For Each str In categories
-            ' Categories with no module are skipped, so they get no colour entry.
-            If AppModule(str) IsNot Nothing Then
-                _categories.Add(New Category() With {.CategoryName = CatName(str), .CategoryBrush = Generals.ModuleColors(AppModule(str)).ToBrush()})
+        For Each str As AppCat In categories
+            ' Categories with no colour are skipped.
+            If Not String.IsNullOrEmpty(str.CategoryBrush) Then
+                _categories.Add(New Category() With {.CategoryName = str.CategoryName, .CategoryBrush = CType(New BrushConverter().ConvertFromString(str.CategoryBrush), Brush)})
             End If
         Next
         Return _categories

@@ -18,4 +18,10 @@ Partial Public Class InvoiceDesign
     ''' Framework lazy-load the elements.
     ''' </summary>
     Public Overridable Property InvoiceElement As New ObjectModel.ObservableCollection(Of InvoiceElement)
+    <DataAnnotations.Schema.NotMapped>
+    Public ReadOnly Property InvoiceElements As ObjectModel.ObservableCollection(Of InvoiceElement)
+        Get
+            Return InvoiceElement
+        End Get
+    End Property
 End Class

@@ -8,4 +8,44 @@ Public Class LOG
     Public Property Ltarget As String
     Public Property Ldate As Date?
 
+    Public Property LobjectType As Integer?
+    Public Property Amount As String
+    Public Property Time As Date?
+    <DataAnnotations.Schema.NotMapped>
+    Public Property LogId As Integer
+        Get
+            Return Id
+        End Get
+        Set(value As Integer)
+            Id = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property LogActivity As String
+        Get
+            Return Laction
+        End Get
+        Set(value As String)
+            Laction = value
+        End Set
+    End Property
+    ' Luser holds the worker's id as text.
+    <DataAnnotations.Schema.NotMapped>
+    Public Property LogWorkerId As Integer
+        Get
+            Return CInt(Val(Luser))
+        End Get
+        Set(value As Integer)
+            Luser = CStr(value)
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property LogDate As Date?
+        Get
+            Return Ldate
+        End Get
+        Set(value As Date?)
+            Ldate = value
+        End Set
+    End Property
 End Class

@@ -58,4 +58,18 @@ Public Class LabOrder
 
     Public Event PropertyChanged(sender As Object, e As PropertyChangedEventArgs) Implements INotifyPropertyChanged.PropertyChanged
 
+    Public ReadOnly Property Code As Integer
+        Get
+            Return Id
+        End Get
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DeletedDate As Date?
+        Get
+            Return Deleted_Date
+        End Get
+        Set(value As Date?)
+            Deleted_Date = value
+        End Set
+    End Property
 End Class

@@ -12,4 +12,14 @@ Public Class LabPayment
     Public Property misc4 As Date?
     'FK
     Public Overridable Property LabOrder As LabOrder
+    Public ReadOnly Property Code As Integer
+        Get
+            Return buulshitID
+        End Get
+    End Property
+    Public ReadOnly Property LabOrderCode As Integer?
+        Get
+            Return LabOrderId
+        End Get
+    End Property
 End Class

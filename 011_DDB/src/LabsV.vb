@@ -37,8 +37,6 @@ Public Class LabsV
         Dim cn As New CNT
         dbx = New DDB1Entities()
 
-        CollectionTracker.GetCollectionTracker(dbx.LabOrders).Track(New CollectionTrackerRequest(cn))
-        CollectionTracker.GetCollectionTracker(dbx.LabOrders).Clear()
     End Sub
     ''' <summary>
     ''' Creates dbx on first use. Until then every CollectionChanged handler does nothing, so edits
@@ -87,7 +85,7 @@ Public Class LabsV
                             Dim qid As Integer = dbx.SaveChanges()
                             ' This runs after SaveChanges, so the Code queued is the value the
                             ' item holds once the save is done.
-                            Generals.getsync.implementChange(Generals.Commando.Update, Generals.TableCode.LabOrders, itm.Code, Generals.UpdateType.add)
+                            Generals.getsync.Command(Generals.Commando.Update, Generals.TableCode.LabOrders, itm.Code, Generals.UpdateType.add)
                         End If
 
                     Next
@@ -101,7 +99,7 @@ Public Class LabsV
                         If itm.Deleted = True Then
                             itm.DeletedDate = Date.Now
                             Dim qid As Integer = dbx.SaveChanges()
-                            Generals.getsync.implementChange(Generals.Commando.Update, Generals.TableCode.LabOrders, itm.Code, Generals.UpdateType.delete)
+                            Generals.getsync.Command(Generals.Commando.Update, Generals.TableCode.LabOrders, itm.Code, Generals.UpdateType.delete)
                         Else
                             itm.Deleted = True
                         End If
@@ -174,7 +172,7 @@ Public Class LabsV
                                 ' synced under the Finance table.
                                 Dim dbm As Finance = dbx.Finances.Add(itm)
                                 Dim qid As Integer = dbx.SaveChanges()
-                                dump.implementChange(Generals.Commando.Update, Generals.TableCode.Finance, itm.Code, Generals.UpdateType.add)
+                                dump.Command(Generals.Commando.Update, Generals.TableCode.Finance, itm.Code, Generals.UpdateType.add)
                             End If
                         Next
                     Case Specialized.NotifyCollectionChangedAction.Remove
@@ -182,7 +180,7 @@ Public Class LabsV
                             If itm.Deleted = True Then
                                 itm.DeletedDate = Date.Now
                                 Dim qid As Integer = dbx.SaveChanges()
-                                Generals.getsync.implementChange(Generals.Commando.Update, Generals.TableCode.Finance, itm.Code, Generals.UpdateType.delete)
+                                Generals.getsync.Command(Generals.Commando.Update, Generals.TableCode.Finance, itm.Code, Generals.UpdateType.delete)
                             Else
                                 itm.Deleted = True
                             End If
@@ -190,7 +188,7 @@ Public Class LabsV
                 End Select
             End If
         Catch ex As Exception
-            Generals.debug(318, "Lab Payment" & ex.Message, "")
+            Generals.SaveToLog(318, "Lab Payment" & ex.Message, "")
         End Try
     End Sub
 
@@ -261,7 +259,7 @@ Public Class LabsV
             LabPayments = New RadObservableCollection(Of LabPayment)((From lo In LabOrders Join lp In dbx.Finances.OfType(Of LabPayment)() On lo.Code Equals lp.LabOrderCode Select lp).Where(Function(x) Not x.Deleted OrElse x.Deleted Is Nothing).ToList())
         End If
     End Sub
-    Public Property loadLabOrdersCommand As Windows.Input.ICommand = New DelegateCommand(AddressOf LoadLabs)
+    Public Property loadLabOrdersCommand As ICommand = New DelegateCommand(AddressOf LoadLabs)
 
     Private Async Sub LoadLabs(e As Object)
         ' A second run while a load is in progress returns without loading.
@@ -274,4 +272,9 @@ Public Class LabsV
         _busy = False
     End Sub
     Private _busy As Boolean = False
+
+    ''' <summary>The LabsV that a grid's Tag holds; a new one when the Tag holds none.</summary>
+    Public Shared Function GetLabsV(tag As Object) As LabsV
+        Return If(TryCast(tag, LabsV), New LabsV)
+    End Function
 End Class

@@ -107,4 +107,27 @@ Public Class M2
 
     Public Property AccessShare As Nullable(Of Boolean)
 
+    Public Property BackageStrofStore As String
+    Public Property CliniqueId As String
+    Public Property DaysLeft As Integer?
+    Public Property EndDate_s As Date?
+    Public Property HasLisence_Nullable As Boolean?
+    Public Property In_Server_Machine As String
+    Public Property IsDirector_b_Nullable As Integer?
+    Public Property IsFirstRunTxt_5658_Nullable As Boolean?
+    Public Property IsLastVersion As Boolean?
+    Public Property IsRuErr_5680_Nullable As Boolean?
+    Public Property IsTVA_Logique_Nullable As Boolean?
+    Public Property LastPaimentDt As Date?
+    Public Property LastStoreBackage_Time As Date?
+    Public Property PayError As Boolean?
+    Public Property PayTryCounter As Integer?
+    Public Property RequestTime_5648_Nullable_date As Date?
+    Public Property ServerInUse As Boolean?
+    Public Property ServerinUse_Time As Date?
+    Public Property UserFinId As String
+    Public Property VersionDurationStr As String
+    Public Property VersionType As String
+    Public Property mDetails As String
+    Public Property mStatus As Boolean?
 End Class

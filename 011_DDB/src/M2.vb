@@ -115,18 +115,22 @@ Public Class dbsettingEntities
     Inherits DbContext
 
     Public Sub New()
-        ' The name= form requires a matching entry in the config file's connection strings.
-        MyBase.New("name=dbsettingEntities")
+        MyBase.New(New CNT().GetConnectionString("dbsettingEntities"))
     End Sub
 
     Public Sub New(nameOrConnectionString As String)
         MyBase.New(nameOrConnectionString)
     End Sub
 
+    Public Sub New(existingConnection As System.Data.Common.DbConnection)
+        MyBase.New(existingConnection, True)
+    End Sub
+
+    ''' <summary>
+    ''' Mapped code first like DDB1Entities.
+    ''' </summary>
     Protected Overrides Sub OnModelCreating(modelBuilder As DbModelBuilder)
-        ' The model comes from the mapping named in the connection string; this stops Code First
-        ' from building one.
-        Throw New UnintentionalCodeFirstException()
+        DDB1Entities.MapByEntityNames(modelBuilder)
     End Sub
 
     Public Overridable Property M2 As DbSet(Of M2)

@@ -63,4 +63,9 @@ Public Class MAT
 
     Public Property Deleted_Date As Nullable(Of DateTime)
 
+    Public ReadOnly Property Code As Integer
+        Get
+            Return Id
+        End Get
+    End Property
 End Class

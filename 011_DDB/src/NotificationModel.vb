@@ -301,12 +301,12 @@ Partial Public Class NotificationModel
             NotifyPropertyChanged(Gmydrs(11729))
         End Set
     End Property
-    Private _StartupState As StartupStates
-    Property StartupState As StartupStates
+    Private _StartupState As StartupMode
+    Property StartupState As StartupMode
         Get
             Return _StartupState
         End Get
-        Set(ByVal value As StartupStates)
+        Set(ByVal value As StartupMode)
             _StartupState = value
             NotifyPropertyChanged(Gmydrs(11748))
         End Set

@@ -79,7 +79,6 @@ Public Class OfferV
         CenterDevProgramValue = 13
 
 
-        Dim d = MBL.GetRandomMillsec(S_Mac)
 
 
         ' Each list is filled before it is assigned, so no CollectionChanged fires during the
@@ -373,7 +372,7 @@ Public Class OfferV
         Catch ex As Exception
 
 
-            SaveLog(318, MyExceptionMsg(ex), "")
+            SaveToLog(318, ErrMsg(ex), "")
 
         End Try
         Return res
@@ -590,6 +589,8 @@ Public Class OfferV
     ''' Lists and totals are not rebuilt here. Rooms already created keep their old prices until
     ''' repriced.
     ''' </summary>
+    ''' <summary>The price query of the licence server's MySQL database (a string-table entry).</summary>
+    Private ReadOnly MySqlP As String = StringTable.Lookup(NameOf(MySqlP))
     Public Sub GetPrices()
         Dim myconn = (New CNT)
         Using conn As New MySqlConnection(myconn.GetConnectionString())

@@ -125,4 +125,24 @@ Partial Public Class OrderItem
     Private Sub RaisePropertyChanged(Optional ByVal P As String = "")
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(P))
     End Sub
+    Public ReadOnly Property Code As Integer
+        Get
+            Return Id
+        End Get
+    End Property
+    Public ReadOnly Property LabOrderCode As Integer
+        Get
+            Return LabOrderId
+        End Get
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DeletedDate As Nullable(Of Date)
+        Get
+            Return Deleted_Date
+        End Get
+        Set(value As Nullable(Of Date))
+            Deleted_Date = value
+        End Set
+    End Property
+    Public Property IsUsed As Boolean?
 End Class

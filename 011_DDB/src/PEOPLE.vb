@@ -252,6 +252,7 @@ Public Class People
     End Property
 
     Private _MissedMessagesIndicator As Integer
+    <DataAnnotations.Schema.NotMapped>
     Public Property MissedMessagesIndicator() As Integer
         Get
             Return _MissedMessagesIndicator
@@ -266,6 +267,7 @@ Public Class People
     ''' This is a plain Boolean, unlike the other flags, so it is never Nothing.
     ''' </summary>
     Private _HideCurrentUser As Boolean
+    <DataAnnotations.Schema.NotMapped>
     Public Property HideCurrentUser() As Boolean
         Get
             Return _HideCurrentUser
@@ -277,6 +279,7 @@ Public Class People
     End Property
 
     Private _IsTyping As String
+    <DataAnnotations.Schema.NotMapped>
     Public Property IsTyping() As String
         Get
             Return _IsTyping
@@ -302,6 +305,64 @@ Public Class People
             _PPLDetails = value
         End Set
     End Property
+
+#Region "names other code uses"
+    Public Property [Date] As Date?
+    Public Property Status As Integer?
+    Public ReadOnly Property ID As Integer
+        Get
+            Return PersonId
+        End Get
+    End Property
+    Public ReadOnly Property PeopleId As Integer
+        Get
+            Return PersonId
+        End Get
+    End Property
+    Public ReadOnly Property IDPeople As Integer
+        Get
+            Return PersonId
+        End Get
+    End Property
+    Public ReadOnly Property FullName As String
+        Get
+            Return name
+        End Get
+    End Property
+    Public ReadOnly Property PersonType As Integer?
+        Get
+            Return Ptype
+        End Get
+    End Property
+    Public ReadOnly Property INS_COMPANY_ID As Integer?
+        Get
+            Return Ins_CompanyId
+        End Get
+    End Property
+    Public ReadOnly Property Patient As Patiants
+        Get
+            Return TryCast(Me, Patiants)
+        End Get
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DateDeleted As Date?
+        Get
+            Return Deleted_Date
+        End Get
+        Set(value As Date?)
+            Deleted_Date = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property ModifiedBy As Integer?
+        Get
+            Return PModifiedPersonId
+        End Get
+        Set(value As Integer?)
+            PModifiedPersonId = value
+        End Set
+    End Property
+#End Region
 End Class
 
 Public Class BillsGroup
@@ -314,12 +375,43 @@ Public Class BillsGroup
     Public Property Rent() As Double
 
     Public Property Highest() As Integer
+    Public Property Bills1() As Double
+    Public Property Bills2() As Double
+    Public Property Bills3() As Double
+    Public Property Bills4() As Double
+    Public Property Bills5() As Double
+    Public Property Bills6() As Double
 End Class
 
 Public Class BillsVM
     Public Property MaximumVal() As Double
     Public Property MajStep() As Double
     Public Property ProductSales() As List(Of BillsGroup)
+    Public Property Groups() As List(Of BillsGroup)
+        Get
+            Return ProductSales
+        End Get
+        Set(value As List(Of BillsGroup))
+            ProductSales = value
+        End Set
+    End Property
+    Public Property MaxMonthBills() As Double
+        Get
+            Return MaximumVal
+        End Get
+        Set(value As Double)
+            MaximumVal = value
+        End Set
+    End Property
+    ''' <summary>A quarter of the largest month, the chart's major step.</summary>
+    Public Property QuarterMax() As Double
+        Get
+            Return MajStep
+        End Get
+        Set(value As Double)
+            MajStep = value
+        End Set
+    End Property
 End Class
 
 ''' <summary>

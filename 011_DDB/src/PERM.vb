@@ -27,4 +27,21 @@ Partial Public Class PERM
     Public Property Deleted As Nullable(Of Boolean)
     Public Property Deleted_Date As Nullable(Of DateTime)
 
+
+    Public Property UsrrId As Integer
+    Public Property Role As String
+    Public Property Visibility As Integer
+    Public Property PERM_DESC As String
+    Public Property CreateRight As Boolean
+    Public Property EditRight As Boolean
+    Public Property DeleteRight As Boolean
+    Public Property PrintRight As Boolean
+    Public Property IsActive As Boolean
+    Public Property IsEnabled As Boolean
+    Public Property DeletedBy As Date?
+    Public ReadOnly Property PERM_ID As Integer
+        Get
+            Return Id
+        End Get
+    End Property
 End Class

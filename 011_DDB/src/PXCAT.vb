@@ -19,4 +19,9 @@ Public Class PXCAT
     Public Property Deleted As System.Nullable(Of Boolean)
     Public Property Deleted_Date As System.Nullable(Of Date)
 
+    Public ReadOnly Property PxCatId As Integer
+        Get
+            Return Id
+        End Get
+    End Property
 End Class

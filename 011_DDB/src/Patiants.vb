@@ -32,4 +32,27 @@ Partial Public Class Patiants
     Public Overridable Property TreatPayments As ObservableCollection(Of TreatPayment) = New ObservableCollection(Of TreatPayment)
     Public Overridable Property DatabaseAppointments As ObservableCollection(Of DatabaseAppointments) = New ObservableCollection(Of DatabaseAppointments)
 
+    Public Property Balance As Nullable(Of Decimal)
+    Public Property PayCheckCount As Nullable(Of Integer)
+    Public Property TotalOCL As Nullable(Of Decimal)
+    Public Property due As Nullable(Of Decimal)
+    Public Property paidu As Nullable(Of Decimal)
+    Public Property rest As Nullable(Of Decimal)
+    Public Property retBack As Nullable(Of Decimal)
+    Public Property xPrc As Nullable(Of Decimal)
+    Public ReadOnly Property DoctorId As String
+        Get
+            Return DocId
+        End Get
+    End Property
+    Public ReadOnly Property Code As Integer
+        Get
+            Return PersonId
+        End Get
+    End Property
+    Public ReadOnly Property Name_Patiant As String
+        Get
+            Return name
+        End Get
+    End Property
 End Class

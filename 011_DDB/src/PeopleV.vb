@@ -16,9 +16,8 @@ Partial Public Class PeopleV
     ''' </summary>
     Public Sub New()
         If Not DesignerProperties.GetIsInDesignMode(New DependencyObject()) Then
-            AddHandler MySQLBroker.WorkersUpdateChanged, New EventHandler(AddressOf Me.WorkersUpdateChanged)
-            AddHandler MySQLBroker.PatiantsUpdateChanged, New EventHandler(AddressOf Me.PatiantUpdateChanged)
-            AddHandler MySQLBroker.PersonUpdateChanged, New EventHandler(AddressOf Me.PersonUpdateChanged)
+            AddHandler SyncData.UpdatePeopleVHandler, New EventHandler(AddressOf Me.WorkersUpdateChanged)
+            AddHandler SyncData.UpdatePersonVHandler, New EventHandler(AddressOf Me.Process_Refresh)
 
             _usersButtonChecked = New DelegateCommand(Sub(o) UsersButtonChecked_Execute())
             _filter = New DelegateCommand(AddressOf Me.Filter_Execute)
@@ -415,7 +414,7 @@ Partial Public Class PeopleV
                                     px.DateDeleted = Now
                                     px.ModifiedBy = UserId
                                     perForDelete = True
-                                    MySQLBroker.AddMessages(MySQLBroker.Messages, Commando.Update, 2, px.PersonId, UpdateType.delete, "", 0)
+                                    Generals.getsync.Command(Commando.Update, 2, px.PersonId, UpdateType.delete, "", 0)
                                 End If
 
                             Next

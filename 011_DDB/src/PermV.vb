@@ -128,6 +128,7 @@ Public Class PermV
     ''' error is posted.
     ''' </summary>
     Public Sub New()
+        If Generals.permV Is Nothing Then Generals.permV = Me
 
         PermPXFile = New PERM
         PermScheduler = New PERM

@@ -33,4 +33,13 @@ Partial Public Class Pers
     ''' </summary>
     Public Overridable Property Pers_Item As ObservableCollection(Of Pers_Item) = New ObservableCollection(Of Pers_Item)
 
+    Public ReadOnly Property Pref As Integer
+        Get
+            Return Id
+        End Get
+    End Property
+    Public Property PC_FRID As Integer?
+    Public Property RxnSyncd As Boolean?
+    Public Property Pers_Syncd As Date?
+    Public Property EMEchange As Integer?
 End Class

@@ -27,4 +27,10 @@ Public Class Pers_Item
     ''' </summary>
     Public Overridable Property Per As Pers
 
+    Public ReadOnly Property Pref As Integer
+        Get
+            Return Id
+        End Get
+    End Property
+    Public Property Rx_ItemSyncd As Boolean?
 End Class

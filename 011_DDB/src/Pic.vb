@@ -32,4 +32,12 @@ Public Class Pic
     ''' </summary>
     Public Overridable Property Infection As Bias
 
+    Public ReadOnly Property Pref As Integer
+        Get
+            Return Id
+        End Get
+    End Property
+    Public Property PClnID As Integer?
+    Public Property Syncd As Boolean?
+    Public Property Pic_Syncd As Date?
 End Class

@@ -17,4 +17,33 @@ Public Class R
     Public Property Deleted As System.Nullable(Of Boolean)
     Public Property Deleted_Date As System.Nullable(Of Date)
 
+    Public Property Ord As Integer?
+    Public Property Position As Short?
+    <DataAnnotations.Schema.NotMapped>
+    Public Property Name As String
+        Get
+            Return Rname
+        End Get
+        Set(value As String)
+            Rname = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property Type As Short?
+        Get
+            Return Rtype
+        End Get
+        Set(value As Short?)
+            Rtype = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DeletedAt As Date?
+        Get
+            Return Deleted_Date
+        End Get
+        Set(value As Date?)
+            Deleted_Date = value
+        End Set
+    End Property
 End Class

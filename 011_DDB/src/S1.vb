@@ -136,4 +136,54 @@ Public Class S1 : Implements INotifyPropertyChanged
     Private Sub OnPropertyChanged(Optional ByVal [property] As String = "")
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs([property]))
     End Sub
+    Public Property HasMorning As Boolean?
+    Public Property HasAfternoon As Boolean?
+    Public Property OpeningTime As TimeSpan?
+    Public Property ClosingTime As TimeSpan?
+    Public Property BreakStart As TimeSpan?
+    Public Property BreakEnd As TimeSpan?
+    Public Property WorkHourFrom As TimeSpan?
+    Public Property WorkHourTo As TimeSpan?
+    Public Property WorkHourAfFrom As TimeSpan?
+    Public Property WorkHourAfTo As TimeSpan?
+    Public Property IsAfTimeEnabled As Boolean?
+    Public Property IsWorkHourGenEnabled As Boolean?
+    Public Property IsWorkHourGenFreeEnabled As Boolean?
+    Public Property GenWorkHourInterval As Integer?
+    Public Property AfWorkHourInterval As Integer?
+    Public Property GenFreeWorkHour As Integer?
+    Public Property GenWorkHour As Integer?
+    Public Property GenWorkHourSC As Integer?
+    Public Property IsCurUser As Boolean?
+    Public Property IsCurDate As Boolean?
+    Public Property IsFreeCategories As Boolean?
+    Public Property IsFreeRooms As Boolean?
+    Public Property IsNotSMS As Boolean?
+    Public Property IsWorkPhone As Boolean?
+    Public Property IsEpalInHtml As Boolean?
+    Public Property IsAppCatUsing As Boolean?
+    Public Property IsCompanyName As Boolean?
+    Public Property IsCompanyPhone As Boolean?
+    Public Property IsAppIDEn As Boolean?
+    Public Property ListDate As Date?
+    Public Property IsDateMargin As Boolean?
+    Public Property DateMarginInterval As Integer?
+    Public Property IsCompInterval As Boolean?
+    Public Property IsAppConfirm As Boolean?
+    Public Property IsShowNotes As Boolean?
+    Public Property IsAutoRefresh As Boolean?
+    Public Property NumType As Integer?
+    Public Property NamingConv As Integer?
+    Public Property IsWorkCountrySMS As Boolean?
+    Public Property IsSendSMSUsing As Boolean?
+    Public ReadOnly Property Separation As String
+        Get
+            Return Seperation
+        End Get
+    End Property
+    Public ReadOnly Property Pref As Integer
+        Get
+            Return Id
+        End Get
+    End Property
 End Class

@@ -37,4 +37,41 @@ Public Class SAppointment
         MyBase.CopyFrom(other)
     End Sub
 
+
+    ' Values the scheduler's other code keeps on an appointment.
+    Public Property idroom As Integer
+    Public Property Tags As String
+    Public Property RepeatInfo As String
+    Public Property ExternalId As String
+    Public Property AppType As Integer?
+    Public Property AdminResourceId As Integer?
+    Public Property id_Service_Provider As Integer?
+    ''' <summary>The room resource chosen (its RoomName is stored).</summary>
+    Public Property Resource As Object
+    ''' <summary>The worker resource chosen (its Name is stored).</summary>
+    Public Property Admin_Resource As Object
+    Public Property idapp As Integer
+        Get
+            Return Id
+        End Get
+        Set(value As Integer)
+            Id = value
+        End Set
+    End Property
+    Public Property Summary As String
+        Get
+            Return Subject
+        End Get
+        Set(value As String)
+            Subject = value
+        End Set
+    End Property
+    Public Property Note As String
+        Get
+            Return Body
+        End Get
+        Set(value As String)
+            Body = value
+        End Set
+    End Property
 End Class

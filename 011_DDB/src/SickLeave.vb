@@ -52,4 +52,10 @@ Public Class SickLeave
 
     Public Property ModifiedPersonId As Nullable(Of Int32)
 
+    Public ReadOnly Property Pref As Integer
+        Get
+            Return Id
+        End Get
+    End Property
+    Public Property SL_Syncd As Boolean?
 End Class

@@ -33,4 +33,38 @@ Public Class TreatPayment
 
 #End Region
 
+    Public Property Collected As Nullable(Of Decimal)
+    Public Property CreditCollect As Nullable(Of Decimal)
+    Public Property TrdRET As Nullable(Of Decimal)
+    Public Property usd_value As Nullable(Of Decimal)
+    Public Property payType As Nullable(Of Integer)
+    Public ReadOnly Property DB_PAYCHECK_ID As Integer
+        Get
+            Return buulshitID
+        End Get
+    End Property
+    Public ReadOnly Property DB_PAYCHECK_OWNER_ID As Nullable(Of Integer)
+        Get
+            Return PatiantsPersonId
+        End Get
+    End Property
+    Public ReadOnly Property Year As Nullable(Of Integer)
+        Get
+            Return Fdate?.Year
+        End Get
+    End Property
+    Public ReadOnly Property Month As Nullable(Of Integer)
+        Get
+            Return Fdate?.Month
+        End Get
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property income As Nullable(Of Boolean)
+        Get
+            Return Fincome
+        End Get
+        Set(value As Nullable(Of Boolean))
+            Fincome = value
+        End Set
+    End Property
 End Class

@@ -26,4 +26,9 @@ Public Class TreatPlan
     Public Overridable Property Coinsurances As System.Collections.ObjectModel.ObservableCollection(Of Coinsurance) = New System.Collections.ObjectModel.ObservableCollection(Of Coinsurance)
     Public Overridable Property Contract As Contract
 
+    Public ReadOnly Property TrtPlnDtlId As Integer
+        Get
+            Return Id
+        End Get
+    End Property
 End Class

@@ -29,4 +29,9 @@ Public Class TreatType1
     Public Overridable Property Treatment1 As System.Collections.ObjectModel.ObservableCollection(Of Treatment1) = New System.Collections.ObjectModel.ObservableCollection(Of Treatment1)
     Public Overridable Property Treat_Dictionary1 As Treat_Dictionary1
 
+    Public ReadOnly Property iID As Integer
+        Get
+            Return Id
+        End Get
+    End Property
 End Class

@@ -48,4 +48,14 @@ Public Class Treatment1
     ''' </summary>
     Public Overridable Property TreatType1 As TreatType1
 
+    Public ReadOnly Property TreatmentId As Int32
+        Get
+            Return Id
+        End Get
+    End Property
+    Public ReadOnly Property DefaultFee As Nullable(Of Int32)
+        Get
+            Return Cost
+        End Get
+    End Property
 End Class

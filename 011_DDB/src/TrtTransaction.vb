@@ -104,4 +104,29 @@ Public Class TrtTransaction
 
 #End Region
 
+    Public Property BiasOwnerID As Nullable(Of Integer)
+    Public Property BiasFee As Nullable(Of Decimal)
+    Public Property trtrrmvAmo As Nullable(Of Decimal)
+    Public Property removed As Nullable(Of Boolean)
+    Public ReadOnly Property BiasIdofTheTrans As Nullable(Of Integer)
+        Get
+            Return TBiasId
+        End Get
+    End Property
+    Public ReadOnly Property trtrVALUE As Nullable(Of Decimal)
+        Get
+            Return Tvalue
+        End Get
+    End Property
+    Public Property WorkerN As Nullable(Of Integer)
+    Public ReadOnly Property PaiedDate As Nullable(Of Date)
+        Get
+            Return Tdate
+        End Get
+    End Property
+    Public ReadOnly Property Cu_Subtotal As Nullable(Of Decimal)
+        Get
+            Return TPaid
+        End Get
+    End Property
 End Class

@@ -72,4 +72,60 @@ Public Class Worker
     End Sub
 #End Region
 
+
+#Region "names other code uses"
+    Public Property Role As String
+    Public Property TemplateID As Integer?
+    Public Property UserType As Integer?
+    Public Property LastSeen As Date?
+    Public Property Ord As Integer?
+    Public Property RoomId As Integer?
+    Public Property IsDefaultOutsidedayget As Integer?
+    Public Property SeqId As Integer?
+    Public Property AutoKey As String
+    Public ReadOnly Property UsrrId As Integer
+        Get
+            Return PersonId
+        End Get
+    End Property
+    Public ReadOnly Property WID As Integer
+        Get
+            Return PersonId
+        End Get
+    End Property
+    Public ReadOnly Property W_DISPLAYNAME As String
+        Get
+            Return name
+        End Get
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property USER_NAME As String
+        Get
+            Return UN
+        End Get
+        Set(value As String)
+            UN = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property PASSWORD As String
+        Get
+            Return KS
+        End Get
+        Set(value As String)
+            KS = value
+        End Set
+    End Property
+    Public Property WorkerTypeN As Integer?
+    Public Property RoleId As Integer?
+    Public Property IsDoctor As Integer?
+    Public Property IsActive As Boolean?
+    Public Property pbICD10Id As Integer?
+    Public Property ISSYSadmin As Boolean?
+    Public ReadOnly Property StateN As Integer?
+        Get
+            Return Active
+        End Get
+    End Property
+#End Region
 End Class

@@ -7,7 +7,7 @@ Public Class lawdbEntities
     '~~~~~~~~~~~~~~~~~~~~~~~~~
 
     Public Sub New()
-        MyBase.New("")
+        MyBase.New(New CNT().GetConnectionString("lawdbEntities"))
     End Sub
 
     ''' <summary>
@@ -17,10 +17,16 @@ Public Class lawdbEntities
         MyBase.New(nameOrConnectionString)
     End Sub
 
+    Public Sub New(existingConnection As System.Data.Common.DbConnection)
+        MyBase.New(existingConnection, True)
+    End Sub
+
+    ''' <summary>
+    ''' Mapped code first like DDB1Entities.
+    ''' </summary>
     Protected Overrides Sub OnModelCreating(ByVal modelBuilder As DbModelBuilder)
-        ' Stops Code First model building, so this context works only from an existing model and
-        ' database mapping.
-        Throw New UnintentionalCodeFirstException()
+        DDB1Entities.MapByEntityNames(modelBuilder)
+        modelBuilder.Entity(Of sysdiagrams).HasKey(Function(d) d.diagram_id)
     End Sub
 
 #Region "Law1 Tables"

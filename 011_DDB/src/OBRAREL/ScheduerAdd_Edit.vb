@@ -6,7 +6,6 @@ Imports System.Windows.Controls.Primitives
 Imports System.Windows
 Imports System.Windows.Controls
 Imports Telerik.Windows.Controls.Legends
-Namespace Global.OBRAREL
 ''' <summary>
 ''' Writes SAppointment edits into DatabaseAppointments records and fills in the doctor and room
 ''' from defaults or from current activity when none was chosen.
@@ -14,7 +13,7 @@ Namespace Global.OBRAREL
 Public Class ScheduerAdd_Edit
 #Region "Add Appointment :Ok"
     ''' <summary>
-    ''' Adds a new record. The record reaches VM.AllAppointmentsList only after every field and
+    ''' Adds a new record. The record reaches VM.DbAppointments only after every field and
     ''' resource has been set.
     ''' </summary>
     Public Sub Add_Appointment(ByVal Appointment As SAppointment, ByVal DB_Appointment As DatabaseAppointments, ByVal VM As AppointmentsV)
@@ -40,7 +39,7 @@ Public Class ScheduerAdd_Edit
             End If
             If Appointment.Subject IsNot String.Empty Then BindResources(Appointment, DB_Appointment, VM)
             .AppointmentsConfirmDate = Now
-            VM.AllAppointmentsList.Add(DB_Appointment)
+            VM.DbAppointments.Add(DB_Appointment)
         End With
     End Sub
 #End Region
@@ -204,10 +203,10 @@ Public Class ScheduerAdd_Edit
 ' This function takes roomId and Appointrment and returns a doctor currently handling patient in "RoomId".
 Public Function SuggestDoctor_basedOnActivity(ByVal RoomId As String, appy As SAppointment, VM As AppointmentsV) As String
     ' Find the appointment that overlaps with the selected appointment times and roomId
-    Dim ActivityAppointment As String = (From appt As DatabaseAppointments In VM.AllAppointmentsList Where appt.RoomId = RoomId And appt.DoctorResourceID <> String.Empty And (appt.StartDateTime > appy.End Or appt.EndDateTime < appy.Start) Select appt.DoctorResourceID).LastOrDefault()
+    Dim ActivityAppointment As String = (From appt As DatabaseAppointments In VM.DbAppointments Where appt.RoomId = RoomId And appt.DoctorResourceID <> String.Empty And (appt.StartDateTime > appy.End Or appt.EndDateTime < appy.Start) Select appt.DoctorResourceID).LastOrDefault()
     ' If such an appointment found take the doctor and look for his other appointments
     If ActivityAppointment IsNot String.Empty Then
-       Dim apx = (From fA As DatabaseAppointments In VM.AllAppointmentsList Where fA.DoctorResourceID = ActivityAppointment And (fA.StartDateTime > appy.End Or fA.EndDateTime < appy.Start) Select fA).ToList
+       Dim apx = (From fA As DatabaseAppointments In VM.DbAppointments Where fA.DoctorResourceID = ActivityAppointment And (fA.StartDateTime > appy.End Or fA.EndDateTime < appy.Start) Select fA).ToList
         For Each At In apx
             Return At.DoctorResourceID
         Next
@@ -220,9 +219,9 @@ End Function
     ''' "6056" when nothing matches.
     ''' </summary>
     Public Function SuggestRoom_basedOnAvailability(ByVal RoomId As String, appy As SAppointment, VM As AppointmentsV) As String
-        For Each items In (From D In VM.AllDocList_And_Properties Where D.IsActive = 1)
+        For Each items In (From D In Generals.Cache.Workers Where D.IsActive = 1)
             Dim DocID = String.Format("0000{0}", items.Id)
-            Dim ActivityAppointment = (From Dat As DatabaseAppointments In VM.AllAppointmentsList Where Dat.RoomId = DocID And (Dat.StartDateTime > appy.End Or Dat.EndDateTime < appy.Start) Select Dat).ToList
+            Dim ActivityAppointment = (From Dat As DatabaseAppointments In VM.DbAppointments Where Dat.RoomId = DocID And (Dat.StartDateTime > appy.End Or Dat.EndDateTime < appy.Start) Select Dat).ToList
             For Each At In ActivityAppointment
                 Return At.RoomId
             Next
@@ -234,9 +233,8 @@ End Function
     ''' cancelled. The list is empty when none match.
     ''' </summary>
     Public Function CheckPreviousApx(pxid As Integer, VM As AppointmentsV)
-        Return (From F As DatabaseAppointments In VM.AllAppointmentsList Where F.PXId = pxid And F.StartDateTime > Now Where Not F.IsCanceled OrElse F.IsCanceled Is Nothing Select F).ToList()
+        Return (From F As DatabaseAppointments In VM.DbAppointments Where F.PXId = pxid And F.StartDateTime > Now Where Not F.IsCanceled OrElse F.IsCanceled Is Nothing Select F).ToList()
     End Function
 #End Region
 End Class
 
-End Namespace

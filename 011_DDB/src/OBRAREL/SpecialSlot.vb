@@ -2,7 +2,6 @@ Imports DDB
 Imports Telerik.Windows.Controls
 Imports Telerik.Windows.Controls.ScheduleView
 Imports Telerik.Windows.Controls.RadialMenu
-Namespace Global.OBRAREL
     ''' <summary>
     ''' A ScheduleView slot that carries doctor and room names so it can be tied to Doctor and Room
     ''' resources.
@@ -45,4 +44,3 @@ Namespace Global.OBRAREL
         End Sub
 
     End Class
-End Namespace

@@ -1,0 +1,283 @@
+' Stands in for Telerik UI for WPF (Telerik.Windows.Controls, ScheduleView): resources, categories,
+' time markers and a plain RadScheduleView control that holds its appointments source.
+Imports System.Collections.Specialized
+Imports Telerik.Windows.Controls.ScheduleView
+
+Namespace Telerik.Windows.Controls
+
+    Public Interface IResource
+        Property ResourceName As String
+        Property ResourceType As String
+        Property DisplayName As String
+        ReadOnly Property Name As String
+    End Interface
+
+    ''' <summary>A resource; two resources with the same name and type are equal.</summary>
+    Public Class Resource
+        Implements IResource
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(resourceName As String, resourceType As String)
+            Me.ResourceName = resourceName
+            Me.ResourceType = resourceType
+        End Sub
+
+        Public Property ResourceName As String Implements IResource.ResourceName
+        Public Property ResourceType As String Implements IResource.ResourceType
+        Public Property DisplayName As String Implements IResource.DisplayName
+
+        Private ReadOnly Property IResource_Name As String Implements IResource.Name
+            Get
+                Return ResourceName
+            End Get
+        End Property
+
+        Public Overrides Function Equals(obj As Object) As Boolean
+            Dim other = TryCast(obj, IResource)
+            Return other IsNot Nothing AndAlso other.ResourceName = ResourceName AndAlso other.ResourceType = ResourceType
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Return (If(ResourceName, "") & ChrW(0) & If(ResourceType, "")).GetHashCode()
+        End Function
+
+        Public Overrides Function ToString() As String
+            Return If(DisplayName, ResourceName)
+        End Function
+    End Class
+
+    Public Class ResourceCollection
+        Inherits ObservableCollection(Of IResource)
+    End Class
+
+    Public Class ResourceType
+        Public Property Name As String
+        Public Property DisplayName As String
+        Public ReadOnly Property Resources As New ResourceCollection()
+    End Class
+
+    Public Class ResourceTypeCollection
+        Inherits ObservableCollection(Of ResourceType)
+    End Class
+
+    Public Interface ICategory
+        Property CategoryName As String
+        Property CategoryBrush As Brush
+    End Interface
+
+    Public Class Category
+        Implements ICategory
+        Public Property CategoryName As String Implements ICategory.CategoryName
+        Public Property CategoryBrush As Brush Implements ICategory.CategoryBrush
+    End Class
+
+    Public Class CategoryCollection
+        Inherits ObservableCollection(Of Category)
+    End Class
+
+    Public Interface ITimeMarker
+        Property TimeMarkerName As String
+        Property TimeMarkerBrush As Brush
+    End Interface
+
+    Public Class TimeMarker
+        Implements ITimeMarker
+        Public Property TimeMarkerName As String Implements ITimeMarker.TimeMarkerName
+        Public Property TimeMarkerBrush As Brush Implements ITimeMarker.TimeMarkerBrush
+    End Class
+
+    Public Class TimeMarkerCollection
+        Inherits ObservableCollection(Of TimeMarker)
+    End Class
+
+    ''' <summary>A length of time given in minutes, hours, days, months and years.</summary>
+    Public Class DateTimeInterval
+        Public Sub New(minutes As Integer, hours As Integer, days As Integer, months As Integer, years As Integer)
+            Me.Minutes = minutes
+            Me.Hours = hours
+            Me.Days = days
+            Me.Months = months
+            Me.Years = years
+        End Sub
+        Public ReadOnly Property Minutes As Integer
+        Public ReadOnly Property Hours As Integer
+        Public ReadOnly Property Days As Integer
+        Public ReadOnly Property Months As Integer
+        Public ReadOnly Property Years As Integer
+    End Class
+
+    ''' <summary>Ticks of the time ruler at a fixed interval.</summary>
+    Public Class FixedTickProvider
+        Public Sub New(interval As DateTimeInterval)
+            Me.Interval = interval
+        End Sub
+        Public ReadOnly Property Interval As DateTimeInterval
+    End Class
+
+    Public Class AppointmentEditingEventArgs
+        Inherits EventArgs
+        Public Sub New(appointment As IAppointment)
+            Me.Appointment = appointment
+        End Sub
+        Public ReadOnly Property Appointment As IAppointment
+        Public Property Cancel As Boolean
+    End Class
+
+    ''' <summary>What an appointment's on-screen item and its tooltip bind to.</summary>
+    Public Class AppointmentItemProxy
+        Public Property Appointment As IAppointment
+        Public Property ToolTip As Object
+    End Class
+
+    Public MustInherit Class ViewDefinitionBase
+        Inherits DependencyObject
+    End Class
+
+    Public Class DayViewDefinition
+        Inherits ViewDefinitionBase
+    End Class
+
+    Public Class WeekViewDefinition
+        Inherits ViewDefinitionBase
+    End Class
+
+    Public Class TimelineViewDefinition
+        Inherits ViewDefinitionBase
+    End Class
+
+    Public Class ResourceGroupDescription
+        Public Property ResourceName As String
+    End Class
+
+    Public Class GroupDescriptionCollection
+        Inherits ObservableCollection(Of Object)
+    End Class
+
+    Public Class ScheduleViewStyleSelector
+        Inherits StyleSelector
+
+        Public Overridable Overloads Function SelectStyle(item As Object, container As DependencyObject, activeViewDefinition As ViewDefinitionBase) As Style
+            Return MyBase.SelectStyle(item, container)
+        End Function
+    End Class
+
+    Public Class OrientedGroupHeaderContentTemplateSelector
+        Inherits DataTemplateSelector
+        Public Property HorizontalTemplate As DataTemplate
+        Public Property VerticalTemplate As DataTemplate
+
+        Public Overrides Function SelectTemplate(item As Object, container As DependencyObject) As DataTemplate
+            Return HorizontalTemplate
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' A plain schedule control: it keeps the appointments source and the settings it is given, and adds
+    ''' or removes appointments in that source. Laying out days and times is not rebuilt.
+    ''' </summary>
+    Public Class RadScheduleView
+        Inherits Control
+
+        Public Shared ReadOnly AppointmentsSourceProperty As DependencyProperty = DependencyProperty.Register("AppointmentsSource", GetType(IEnumerable), GetType(RadScheduleView))
+        Public Shared ReadOnly GroupDescriptionsSourceProperty As DependencyProperty = DependencyProperty.Register("GroupDescriptionsSource", GetType(IEnumerable), GetType(RadScheduleView))
+        Public Shared ReadOnly GroupHeaderContentTemplateSelectorProperty As DependencyProperty = DependencyProperty.Register("GroupHeaderContentTemplateSelector", GetType(DataTemplateSelector), GetType(RadScheduleView))
+        Public Shared ReadOnly ToolTipTemplateProperty As DependencyProperty = DependencyProperty.Register("ToolTipTemplate", GetType(DataTemplate), GetType(RadScheduleView))
+
+        Public Property AppointmentsSource As IEnumerable
+            Get
+                Return CType(GetValue(AppointmentsSourceProperty), IEnumerable)
+            End Get
+            Set(value As IEnumerable)
+                SetValue(AppointmentsSourceProperty, value)
+            End Set
+        End Property
+
+        Public Property GroupDescriptionsSource As IEnumerable
+            Get
+                Return CType(GetValue(GroupDescriptionsSourceProperty), IEnumerable)
+            End Get
+            Set(value As IEnumerable)
+                SetValue(GroupDescriptionsSourceProperty, value)
+            End Set
+        End Property
+
+        Public Property GroupHeaderContentTemplateSelector As DataTemplateSelector
+            Get
+                Return CType(GetValue(GroupHeaderContentTemplateSelectorProperty), DataTemplateSelector)
+            End Get
+            Set(value As DataTemplateSelector)
+                SetValue(GroupHeaderContentTemplateSelectorProperty, value)
+            End Set
+        End Property
+
+        Public Property ToolTipTemplate As DataTemplate
+            Get
+                Return CType(GetValue(ToolTipTemplateProperty), DataTemplate)
+            End Get
+            Set(value As DataTemplate)
+                SetValue(ToolTipTemplateProperty, value)
+            End Set
+        End Property
+
+        Public ReadOnly Property ViewDefinitions As New ObservableCollection(Of ViewDefinitionBase)
+        Public Property FirstDayOfWeek As DayOfWeek?
+        Public ReadOnly Property IsActiveDateBusy As Boolean
+        Public ReadOnly Property IsViewInEditMode As Boolean
+
+        Public ReadOnly Property Appointments As IEnumerable(Of IAppointment)
+            Get
+                If AppointmentsSource Is Nothing Then Return Nothing
+                Return AppointmentsSource.OfType(Of IAppointment)().ToList()
+            End Get
+        End Property
+
+        Public ReadOnly Property Occurrences As IList(Of IOccurrence)
+            Get
+                If AppointmentsSource Is Nothing Then Return New List(Of IOccurrence)
+                Return AppointmentsSource.OfType(Of IOccurrence)().ToList()
+            End Get
+        End Property
+
+        ''' <summary>Adds the appointment to the appointments source and returns it.</summary>
+        Public Function CreateAppointment(appointment As IAppointment) As IAppointment
+            Dim list = TryCast(AppointmentsSource, IList)
+            If list Is Nothing Then Return Nothing
+            list.Add(appointment)
+            Return appointment
+        End Function
+
+        ''' <summary>Removes the appointment from the appointments source; False when it is not there.</summary>
+        Public Function Remove(appointment As IAppointment) As Boolean
+            Dim list = TryCast(AppointmentsSource, IList)
+            If list Is Nothing OrElse appointment Is Nothing OrElse Not list.Contains(appointment) Then Return False
+            list.Remove(appointment)
+            Return True
+        End Function
+    End Class
+
+    ''' <summary>Decides what a drag over the schedule may do; derived classes override the checks.</summary>
+    Public Class ScheduleViewDragDropBehavior
+        Public Overridable Function CanDrop(state As DragDropState) As Boolean
+            Return True
+        End Function
+
+        Public Overridable Function CanResize(state As DragDropState) As Boolean
+            Return True
+        End Function
+
+        Public Overridable Function ConvertDraggedData(data As Object) As IEnumerable(Of IOccurrence)
+            Return TryCast(data, IEnumerable)?.OfType(Of IOccurrence)()
+        End Function
+    End Class
+
+End Namespace
+
+Namespace Telerik.Windows.Controls.ScheduleView
+
+    Public Class GroupHeaderProxy
+        Public Property Name As Object
+    End Class
+
+End Namespace

@@ -1,0 +1,61 @@
+Imports System.Globalization
+Imports DDB
+
+Public Class DDBCoreTests
+    <Fact>
+    Public Sub ConnectionStringsFillTheSettingsTemplates()
+        Dim c As New CNT()
+        Dim main As String = c.GetConnectionString("Reservations")
+        Assert.Contains("Data Source=localhost;", main)
+        Assert.Contains("Initial Catalog=prilefen;", main)
+        Assert.Contains("Initial Catalog=syrteccost;", c.GetConnectionString("SDB"))
+        Assert.Contains("Initial Catalog=syrteconline;", c.GetConnectionString("dbsettingEntities"))
+        Assert.Contains("Initial Catalog=E." & Environment.MachineName & "LIB;", c.ConLibraryString)
+        Assert.DoesNotContain("#", main)
+        Assert.Equal("server=localhost;Uid=;Pwd=;port=3306;database=prilefen;Connect Timeout=50", c.FullString)
+        Assert.Equal(1, c.Count)
+    End Sub
+
+    <Fact>
+    Public Sub BuiltConnectionStringPointsAtTheServerSetting()
+        Dim b As New System.Data.SqlClient.SqlConnectionStringBuilder(New CNT().GetConStr("prilefen"))
+        Assert.Equal("localhost,4305", b.DataSource)
+        Assert.Equal("prilefen", b.InitialCatalog)
+        Assert.True(b.MultipleActiveResultSets)
+    End Sub
+
+    <Fact>
+    Public Sub EncryptionRoundTrip()
+        Dim plain As String = "Ασθενής 42; patient ñ " & New String("x"c, 100)
+        Dim key As String = "clinic-key"
+        Dim crypt As String = Generals.Enk(plain, key)
+        Assert.NotEqual(plain, crypt)
+        Assert.Equal(plain, Generals.Dnk(crypt, key))
+    End Sub
+
+    <Fact>
+    Public Sub MachineHashIsCheckedWithTheSaltOfItsTail()
+        Assert.Equal("900150983cd24fb0d6963f7d28e17f72", Generals.getMD5Hash("abc"))
+        Dim stored As String = Generals.CHah("board+disk+cpu")
+        Dim salt As Byte() = Convert.FromBase64String(stored).Skip(16).ToArray()
+        Assert.InRange(salt.Length, 4, 7)
+        Assert.Equal(stored, Generals.CHah("board+disk+cpu", salt))
+        Assert.NotEqual(stored, Generals.CHah("board+disk+cpx", salt))
+    End Sub
+
+    <Fact>
+    Public Sub HiddenTextMissingFromTheTableIsEmpty()
+        Assert.Equal("", StringTable.Lookup(144761))
+        Assert.Equal("", 3159.Txt)
+        Assert.Equal("", S21.S2(1564))
+        Assert.Equal("", Generals.GetText(3614, Date.Today))
+    End Sub
+
+    <Fact>
+    Public Sub PersianDateAndGroupedAmount()
+        Assert.Equal("1404/01/01", #2025-03-21#.ToPersianDate("", CultureInfo.InvariantCulture))
+        Assert.Equal("1403/12/30", #2025-03-20#.ToPersianDate("", CultureInfo.InvariantCulture))
+        Assert.Equal("1 234 567.5", 1234567.5D.ToStringPlus(" ", CultureInfo.InvariantCulture))
+        Assert.Equal("-12", (-12D).ToStringPlus(" ", CultureInfo.InvariantCulture))
+    End Sub
+End Class
