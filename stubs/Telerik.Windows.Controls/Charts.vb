@@ -14,26 +14,8 @@ Namespace Telerik.Windows.Controls
     Public Class RadCartesianChart
         Inherits Control
 
-        Public Shared ReadOnly HorizontalAxisProperty As DependencyProperty = DependencyProperty.Register("HorizontalAxis", GetType(Axis), GetType(RadCartesianChart))
-        Public Shared ReadOnly VerticalAxisProperty As DependencyProperty = DependencyProperty.Register("VerticalAxis", GetType(Axis), GetType(RadCartesianChart))
-
         Public Property HorizontalAxis As Axis
-            Get
-                Return CType(GetValue(HorizontalAxisProperty), Axis)
-            End Get
-            Set(value As Axis)
-                SetValue(HorizontalAxisProperty, value)
-            End Set
-        End Property
-
         Public Property VerticalAxis As Axis
-            Get
-                Return CType(GetValue(VerticalAxisProperty), Axis)
-            End Get
-            Set(value As Axis)
-                SetValue(VerticalAxisProperty, value)
-            End Set
-        End Property
     End Class
 
 End Namespace
@@ -151,7 +133,6 @@ End Namespace
 Namespace Telerik.Charting
 
     Public Class CategoricalDataPoint
-        Public Property Category As Object
         Public Property Value As Double?
     End Class
 

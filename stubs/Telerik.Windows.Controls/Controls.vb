@@ -47,6 +47,7 @@ Namespace Telerik.Windows.Controls
 
         Public Sub New()
             _popup.PlacementTarget = Me
+            _popup.SetBinding(FrameworkElement.DataContextProperty, New System.Windows.Data.Binding("DataContext") With {.Source = Me})
             AddHandler _popup.Closed, Sub() IsOpen = False
         End Sub
 
@@ -58,6 +59,15 @@ Namespace Telerik.Windows.Controls
             End Get
             Set(value As Boolean)
                 SetValue(IsOpenProperty, value)
+            End Set
+        End Property
+
+        Public Property IsDropDownOpen As Boolean
+            Get
+                Return IsOpen
+            End Get
+            Set(value As Boolean)
+                IsOpen = value
             End Set
         End Property
 
@@ -140,20 +150,20 @@ Namespace Telerik.Windows.Controls
     Public Class RadMaskedCurrencyInput
         Inherits TextBox
 
-        Public Shared ReadOnly ValueProperty As DependencyProperty = DependencyProperty.Register("Value", GetType(Decimal?), GetType(RadMaskedCurrencyInput),
-            New FrameworkPropertyMetadata(Nothing, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault, Sub(d, e) CType(d, RadMaskedCurrencyInput).OnValueChanged(CType(e.NewValue, Decimal?))))
-
         Public Shared ReadOnly ValueChangedRoutedEvent As RoutedEvent = EventManager.RegisterRoutedEvent("ValueChanged", RoutingStrategy.Bubble,
             GetType(EventHandler(Of RadRoutedEventArgs)), GetType(RadMaskedCurrencyInput))
 
         Private _syncing As Boolean
+        Private _value As Decimal?
 
         Public Property Value As Decimal?
             Get
-                Return CType(GetValue(ValueProperty), Decimal?)
+                Return _value
             End Get
             Set(value As Decimal?)
-                SetValue(ValueProperty, value)
+                If Nullable.Equals(_value, value) Then Return
+                _value = value
+                OnValueChanged(value)
             End Set
         End Property
 
@@ -200,17 +210,7 @@ Namespace Telerik.Windows.Controls
 
     Public Class RadBusyIndicator
         Inherits ContentControl
-
-        Public Shared ReadOnly IsBusyProperty As DependencyProperty = DependencyProperty.Register("IsBusy", GetType(Boolean), GetType(RadBusyIndicator))
-
         Public Property IsBusy As Boolean
-            Get
-                Return CBool(GetValue(IsBusyProperty))
-            End Get
-            Set(value As Boolean)
-                SetValue(IsBusyProperty, value)
-            End Set
-        End Property
     End Class
 
     Public Class RadProgressBar
@@ -304,6 +304,7 @@ Namespace Telerik.Windows.Controls
 
         Public Property Culture As CultureInfo
         Public Property WatermarkContent As Object
+        Public Property Header As Object
 
         Public Event SelectionChanged As SelectionChangedEventHandler
 

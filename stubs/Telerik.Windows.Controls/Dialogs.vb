@@ -5,9 +5,7 @@ Namespace Telerik.Windows.Controls
 
     Public Class DialogParameters
         Public Property Content As Object
-        Public Property Header As Object
         Public Property DefaultPromptResultValue As Object
-        Public Property Owner As Window
         Public Property Closed As EventHandler(Of WindowClosedEventArgs)
     End Class
 
@@ -27,17 +25,20 @@ Namespace Telerik.Windows.Controls
     Public Class RadWindow
         Inherits Window
 
-        Public Shared ReadOnly HeaderProperty As DependencyProperty = DependencyProperty.Register("Header", GetType(Object), GetType(RadWindow),
-            New PropertyMetadata(Nothing, Sub(d, e) CType(d, Window).Title = If(e.NewValue Is Nothing, "", e.NewValue.ToString())))
+        Private _header As Object
 
+        ''' <summary>The window's header; a text header is also its title.</summary>
         Public Property Header As Object
             Get
-                Return GetValue(HeaderProperty)
+                Return _header
             End Get
             Set(value As Object)
-                SetValue(HeaderProperty, value)
+                _header = value
+                If TypeOf value Is String Then Title = CStr(value)
             End Set
         End Property
+
+        Public Property CanClose As Boolean = True
 
         Shared Sub New()
             CommandManager.RegisterClassCommandBinding(GetType(RadWindow), New CommandBinding(WindowCommands.Close, Sub(s, e) CType(s, Window).Close()))
@@ -63,12 +64,12 @@ Namespace Telerik.Windows.Controls
         End Sub
 
         Public Shared Sub Alert(parameters As DialogParameters)
-            MessageBox.Show(Text(parameters.Content), Text(parameters.Header), MessageBoxButton.OK)
+            MessageBox.Show(Text(parameters.Content), "", MessageBoxButton.OK)
             Report(parameters, True, Nothing)
         End Sub
 
         Public Shared Sub Confirm(parameters As DialogParameters)
-            Dim answer = MessageBox.Show(Text(parameters.Content), Text(parameters.Header), MessageBoxButton.OKCancel, MessageBoxImage.Question)
+            Dim answer = MessageBox.Show(Text(parameters.Content), "", MessageBoxButton.OKCancel, MessageBoxImage.Question)
             Report(parameters, answer = MessageBoxResult.OK, Nothing)
         End Sub
 
@@ -84,10 +85,13 @@ Namespace Telerik.Windows.Controls
             panel.Children.Add(New TextBlock With {.Text = Text(parameters.Content), .TextWrapping = TextWrapping.Wrap})
             panel.Children.Add(input)
             panel.Children.Add(buttons)
-            Dim dialog As New Window With {.Title = Text(parameters.Header), .Content = panel, .SizeToContent = SizeToContent.WidthAndHeight,
-                .MinWidth = 300, .ResizeMode = ResizeMode.NoResize, .WindowStartupLocation = WindowStartupLocation.CenterOwner,
-                .Owner = If(parameters.Owner, Application.Current?.MainWindow)}
-            If dialog.Owner Is Nothing Then dialog.WindowStartupLocation = WindowStartupLocation.CenterScreen
+            Dim dialog As New Window With {.Content = panel, .SizeToContent = SizeToContent.WidthAndHeight,
+                .MinWidth = 300, .ResizeMode = ResizeMode.NoResize, .WindowStartupLocation = WindowStartupLocation.CenterScreen}
+            Dim owner = Application.Current?.MainWindow
+            If owner IsNot Nothing AndAlso owner.IsLoaded Then
+                dialog.Owner = owner
+                dialog.WindowStartupLocation = WindowStartupLocation.CenterOwner
+            End If
             AddHandler ok.Click, Sub() dialog.DialogResult = True
             Dim result = dialog.ShowDialog()
             Report(parameters, result, If(result = True, input.Text, Nothing))

@@ -62,6 +62,7 @@ Namespace Telerik.Windows.Controls
         Public Property Title As Object
         Public Property TitleTemplate As DataTemplate
         Public Property CanUserClose As Boolean = True
+        Public Property CanClose As Boolean
         Public Property IsPinned As Boolean = True
         Public ReadOnly Property IsFloating As Boolean
         Public ReadOnly Property IsDockable As Boolean = True

@@ -103,11 +103,6 @@ Namespace Telerik.Windows.Controls.GridView
         Inherits DataGridRow
     End Class
 
-    Public Class GridViewCellEditEndedEventArgs
-        Inherits EventArgs
-        Public Property EditAction As DataGridEditAction
-    End Class
-
     ''' <summary>
     ''' The grid: a DataGrid with Telerik's settings, filter descriptors that really filter, Telerik's
     ''' selection and delete events, and export of the shown rows.
@@ -218,12 +213,16 @@ Namespace Telerik.Windows.Controls.GridView
             RaiseEvent SelectionChanging(Me, changing)
             If changing.Cancel Then
                 _reverting = True
-                For Each added In e.AddedItems
-                    SelectedItems.Remove(added)
-                Next
-                For Each removed In e.RemovedItems
-                    SelectedItems.Add(removed)
-                Next
+                If SelectionMode = DataGridSelectionMode.Single Then
+                    SelectedItem = If(e.RemovedItems.Count > 0, e.RemovedItems(0), Nothing)
+                Else
+                    For Each added In e.AddedItems
+                        SelectedItems.Remove(added)
+                    Next
+                    For Each removed In e.RemovedItems
+                        SelectedItems.Add(removed)
+                    Next
+                End If
                 _reverting = False
                 Return
             End If
@@ -342,6 +341,11 @@ Namespace Telerik.Windows.Controls
         Public Property Cancel As Boolean
     End Class
 
+    Public Class GridViewCellEditEndedEventArgs
+        Inherits EventArgs
+        Public Property EditAction As DataGridEditAction
+    End Class
+
     Public Class GridViewDeletingEventArgs
         Inherits EventArgs
         Public Sub New(items As IEnumerable(Of Object))
@@ -367,7 +371,19 @@ Namespace Telerik.Windows.Controls
     Public Class GridViewDataColumn
         Inherits GridViewColumn
 
+        Private _dataMemberBinding As Binding
+
+        ''' <summary>The bound member; the column also sorts by its path.</summary>
         Public Property DataMemberBinding As Binding
+            Get
+                Return _dataMemberBinding
+            End Get
+            Set(value As Binding)
+                _dataMemberBinding = value
+                SortMemberPath = value?.Path?.Path
+            End Set
+        End Property
+
         Public Property DataFormatString As String
         Public Property IsFilterable As Boolean = True
         Public Property TextAlignment As TextAlignment

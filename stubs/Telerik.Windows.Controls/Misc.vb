@@ -18,6 +18,7 @@ Namespace Telerik.Windows.Controls
         Public Property BarcodeSymbologyType As BarcodeSymbologyType
         Public Property BarcodeWidth As Double
         Public Property BarcodeHeight As Double
+        Public Property Text As String
     End Class
 
     Public Class RadDiagram

@@ -32,14 +32,24 @@ Namespace Telerik.Windows.Controls
             _canExecute = canExecute
         End Sub
 
-        Public Event CanExecuteChanged As EventHandler Implements System.Windows.Input.ICommand.CanExecuteChanged
+        ''' <summary>Raised whenever WPF asks commands to re-check, so the predicate is asked again.</summary>
+        Public Custom Event CanExecuteChanged As EventHandler Implements System.Windows.Input.ICommand.CanExecuteChanged
+            AddHandler(value As EventHandler)
+                AddHandler System.Windows.Input.CommandManager.RequerySuggested, value
+            End AddHandler
+            RemoveHandler(value As EventHandler)
+                RemoveHandler System.Windows.Input.CommandManager.RequerySuggested, value
+            End RemoveHandler
+            RaiseEvent(sender As Object, e As EventArgs)
+            End RaiseEvent
+        End Event
 
         Public Function CanExecute(parameter As Object) As Boolean Implements System.Windows.Input.ICommand.CanExecute
             Return _canExecute Is Nothing OrElse _canExecute(parameter)
         End Function
 
         Public Sub Execute(parameter As Object) Implements System.Windows.Input.ICommand.Execute
-            If CanExecute(parameter) Then _execute(parameter)
+            _execute(parameter)
         End Sub
     End Class
 

@@ -42,10 +42,6 @@ Namespace Telerik.Windows.Controls
         Public Overrides Function GetHashCode() As Integer
             Return (If(ResourceName, "") & ChrW(0) & If(ResourceType, "")).GetHashCode()
         End Function
-
-        Public Overrides Function ToString() As String
-            Return If(DisplayName, ResourceName)
-        End Function
     End Class
 
     Public Class ResourceCollection
@@ -174,16 +170,18 @@ Namespace Telerik.Windows.Controls
     End Class
 
     ''' <summary>
-    ''' A plain schedule control: it keeps the appointments source and the settings it is given, and adds
-    ''' or removes appointments in that source. Laying out days and times is not rebuilt.
+    ''' A plain schedule control: it lists the appointments source by subject, keeps the settings it is
+    ''' given, and adds or removes appointments in that source. Laying out days and times is not rebuilt.
     ''' </summary>
     Public Class RadScheduleView
-        Inherits Control
+        Inherits ItemsControl
 
-        Public Shared ReadOnly AppointmentsSourceProperty As DependencyProperty = DependencyProperty.Register("AppointmentsSource", GetType(IEnumerable), GetType(RadScheduleView))
-        Public Shared ReadOnly GroupDescriptionsSourceProperty As DependencyProperty = DependencyProperty.Register("GroupDescriptionsSource", GetType(IEnumerable), GetType(RadScheduleView))
-        Public Shared ReadOnly GroupHeaderContentTemplateSelectorProperty As DependencyProperty = DependencyProperty.Register("GroupHeaderContentTemplateSelector", GetType(DataTemplateSelector), GetType(RadScheduleView))
-        Public Shared ReadOnly ToolTipTemplateProperty As DependencyProperty = DependencyProperty.Register("ToolTipTemplate", GetType(DataTemplate), GetType(RadScheduleView))
+        Public Shared ReadOnly AppointmentsSourceProperty As DependencyProperty = DependencyProperty.Register("AppointmentsSource", GetType(IEnumerable), GetType(RadScheduleView),
+            New PropertyMetadata(Nothing, Sub(d, e) CType(d, ItemsControl).ItemsSource = CType(e.NewValue, IEnumerable)))
+
+        Public Sub New()
+            DisplayMemberPath = "Subject"
+        End Sub
 
         Public Property AppointmentsSource As IEnumerable
             Get
@@ -195,34 +193,13 @@ Namespace Telerik.Windows.Controls
         End Property
 
         Public Property GroupDescriptionsSource As IEnumerable
-            Get
-                Return CType(GetValue(GroupDescriptionsSourceProperty), IEnumerable)
-            End Get
-            Set(value As IEnumerable)
-                SetValue(GroupDescriptionsSourceProperty, value)
-            End Set
-        End Property
-
         Public Property GroupHeaderContentTemplateSelector As DataTemplateSelector
-            Get
-                Return CType(GetValue(GroupHeaderContentTemplateSelectorProperty), DataTemplateSelector)
-            End Get
-            Set(value As DataTemplateSelector)
-                SetValue(GroupHeaderContentTemplateSelectorProperty, value)
-            End Set
-        End Property
-
         Public Property ToolTipTemplate As DataTemplate
-            Get
-                Return CType(GetValue(ToolTipTemplateProperty), DataTemplate)
-            End Get
-            Set(value As DataTemplate)
-                SetValue(ToolTipTemplateProperty, value)
-            End Set
-        End Property
 
         Public ReadOnly Property ViewDefinitions As New ObservableCollection(Of ViewDefinitionBase)
         Public Property FirstDayOfWeek As DayOfWeek?
+        Public Property IsReadOnly As Boolean
+        Public ReadOnly Property IsLoading As Boolean
         Public ReadOnly Property IsActiveDateBusy As Boolean
         Public ReadOnly Property IsViewInEditMode As Boolean
 

@@ -152,10 +152,6 @@ Namespace Telerik.Windows.Controls.ScheduleView
                 _resources.Add(r)
             Next
         End Sub
-
-        Public Overrides Function ToString() As String
-            Return Subject
-        End Function
     End Class
 
     Public Enum RecurrenceFrequency
@@ -172,9 +168,6 @@ Namespace Telerik.Windows.Controls.ScheduleView
     ''' <summary>A span of time (optionally repeating) for the given resources.</summary>
     Public Class Slot
         Implements IDateSpan
-
-        Public Sub New()
-        End Sub
 
         Public Sub New(start As DateTime, [end] As DateTime)
             Me.Start = start
