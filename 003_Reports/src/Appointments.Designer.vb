@@ -7,22 +7,22 @@ Partial Class Appointments
         Dim currentCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
         Dim cultureNames As String() = {currentCulture.ToString(), "ar-SA", "en-US", "fr-FR"}
         Dim reportCulture As System.Globalization.CultureInfo
-        reportCulture = New System.Globalization.CultureInfo(cultureNames(DDB.Generals.Language))
+        reportCulture = New System.Globalization.CultureInfo(cultureNames(DDB.Generals.CurrentLang))
         System.Threading.Thread.CurrentThread.CurrentCulture = reportCulture
         System.Threading.Thread.CurrentThread.CurrentUICulture = reportCulture
         Try
             Dim s As GetSrv = New GetSrv()
-            SqlDataSource1.ConnectionString = s.GetConnectionString("Reservations")
+            SqlDataSource1.ConnectionString = s.GetConnString
             SqlDataSource1.Name = "SqlDataSource1"
             SqlDataSource1.ProviderName = "System.Data.SqlClient"
             SqlDataSource1.SelectCommand = "SP_GetAppoints"
-            SqlDataSource2.ConnectionString = s.GetConnectionString("Reservations")
+            SqlDataSource2.ConnectionString = s.GetConnString
             SqlDataSource2.Name = "SqlDataSource2"
             SqlDataSource2.ProviderName = "System.Data.SqlClient"
             SqlDataSource2.SelectCommand = "Select DoctorName,RoomNameAr As RoomName,ClinicName From Fnc_GetReservationDetails( ) Where AppointId = @AppointId"
             If Not (String.IsNullOrEmpty(DDB.Generals.LogoPath)) Then
                 If System.IO.File.Exists(DDB.Generals.LogoPath) Then
-                    Me.PictureBox1.Value = DDB.ReportUtils.ImageToByte(DDB.Generals.LogoPath)
+                    Me.PictureBox1.Value = System.IO.File.ReadAllBytes(DDB.Generals.LogoPath)
                 End If
             Else
                 Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()

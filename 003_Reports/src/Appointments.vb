@@ -9,6 +9,52 @@ Partial Public Class Appointments
     Public docID As Integer = 0
     Public patID As Integer = 0
 
+    ''' <summary>
+    ''' The filters of a (from, until, patient, doctor) choice, in the order Appointments_ItemDataBinding reads
+    ''' them: the doctor, the patient, the period's start and its end.
+    ''' </summary>
+    Public Shared Function ChoiceFilters(from As Date?, until As Date?, px As DDB.Patiants, doctor As DDB.Worker) As List(Of Filter)
+        Dim filters As New List(Of Filter)
+        ' Only an empty from triggers these defaults. When from is given, until must have a
+        ' value too.
+        If Not from.HasValue Then 'normal appointments report
+            from = Today
+            until = Today.AddDays(1)
+        End If
+        'pass parameters 
+        Dim FromYYYYMMDD As String = from.Value.ToShortDateString()
+        ' The end bound is until plus one day and is used with LessThan, so the whole until
+        ' day is included. With no dates on 5 May, until becomes 6 May and the bound 7 May,
+        ' which covers today and tomorrow.
+        Dim ToYYYYMMDD As String = until.Value.AddDays(1).ToShortDateString()
+        Dim DocName As String = String.Empty
+        If Not doctor Is Nothing Then
+            DocName = doctor.FullName
+        End If
+        Dim PxName As String = String.Empty
+        If Not px Is Nothing Then
+            PxName = px.FullName
+        End If
+        Dim DocId As Integer = 0
+        Dim pxId As Integer = 0
+        ' The doctor filter is added only when the doctor has a non-empty full name. docID is
+        ' set either way, to 0 when there is no doctor.
+        If Not String.IsNullOrEmpty(DocName) Then
+            If Not doctor Is Nothing Then
+                DocId = doctor.PersonId
+            End If
+            filters.Add(New Filter With {.Expression = A.LZY.S(3764), .Operator = FilterOperator.Equal, .Value = CStr(DocId)})
+        End If
+        If Not String.IsNullOrEmpty(PxName) Then
+            pxId = px.PersonId
+            filters.Add(New Filter With {.Expression = A.LZY.S(3797), .Operator = FilterOperator.Equal, .Value = CStr(pxId)})
+        End If
+        ' Filter values are strings, with dates in the current culture's short date format.
+        filters.Add(New Filter With {.Expression = A.LZY.S(1318), .Operator = FilterOperator.GreaterOrEqual, .Value = FromYYYYMMDD})
+        filters.Add(New Filter With {.Expression = A.LZY.S(1318), .Operator = FilterOperator.LessThan, .Value = ToYYYYMMDD})
+        Return filters
+    End Function
+
     Private Sub Appointments_Error(ByVal sender As Object, ByVal e As Telerik.Reporting.ErrorEventArgs) Handles Me.Error
         Dim ex As Exception = e.Exception
         Dim trace As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace(ex, True)
@@ -91,12 +137,12 @@ Partial Public Class Appointments
                     ' whether this line is filled.
                     Dim doctor As DDB.People = (From l In DDB.Generals.db.People
                                                 Where l.PersonId = docID).FirstOrDefault
-                    Me.TextBoxDoctor.Value = "الطبيب : " & DDB.Main.GetName(doctor)
+                    Me.TextBoxDoctor.Value = "الطبيب : " & doctor.FullName
                 End If
                 If patobj <> String.Empty Then
                     Dim patient As DDB.People = (From l In DDB.Generals.db.People
                                                  Where l.PersonId = patobj).FirstOrDefault
-                    Me.TextBoxPatient.Value = "سيد/ة : " & DDB.Main.GetName(patient)
+                    Me.TextBoxPatient.Value = "سيد/ة : " & patient.FullName
                 End If
 
                 Me.TextBoxperiod.Value = fromobj & vbNewLine & datobj

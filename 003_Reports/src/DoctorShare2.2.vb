@@ -1011,7 +1011,7 @@ Partial Public Class DoctorShare2
         styleRule4.Style.Font.Size = Global.Telerik.Reporting.Drawing.Unit.Point(10.0R)
         styleRule4.Style.VerticalAlign = Telerik.Reporting.Drawing.VerticalAlign.Middle
         Me.StyleSheet.AddRange(New Telerik.Reporting.Drawing.StyleRule() {styleRule1, styleRule2, styleRule3, styleRule4})
-        Me.UnitType = Telerik.Reporting.Drawing.UnitType.Mm
+        Me.UnitOfMeasure = Telerik.Reporting.Drawing.UnitType.Mm
         Me.Width = Global.Telerik.Reporting.Drawing.Unit.Cm(18.461R)
         CType(Me, System.ComponentModel.ISupportInitialize).EndInit()
     End Sub

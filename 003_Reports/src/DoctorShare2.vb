@@ -134,7 +134,7 @@ Partial Public Class DoctorShare2
         ' and 1 to 3 take names from resources. Any other value throws IndexOutOfRangeException. A
         ' resource string that is not a valid culture name throws CultureNotFoundException.
         Dim ReportsCulture As CultureInfo =
-        New CultureInfo(StartupLanguage(CInt(ProgramLanguage)))
+        New CultureInfo(StartupLanguage(CInt(CurrentLang)))
         ' Only the UI culture switches to the report language, so resource lookups follow
         ' ProgramLanguage. Number and date formatting stay on the startup culture.
         Threading.Thread.CurrentThread.CurrentCulture = StartupCulture
@@ -142,13 +142,13 @@ Partial Public Class DoctorShare2
 
         ' Both data sources get the same three parameters. Their names and types must match the
         ' parameters that each source's SQL uses.
-        SqlDataSource1.Parameters.Add("@UserID", System.Data.DbType.Int32, "@UserID")
-        SqlDataSource1.Parameters.Add("Fdate", System.Data.DbType.DateTime, "@Fdate")
-        SqlDataSource1.Parameters.Add("Edate", System.Data.DbType.DateTime, "@Edate")
+        SqlDataSource1.Parameters.Add("@UserID", System.Data.DbType.Int32, "=Parameters.UserID.Value")
+        SqlDataSource1.Parameters.Add("Fdate", System.Data.DbType.DateTime, "=Parameters.Fdate.Value")
+        SqlDataSource1.Parameters.Add("Edate", System.Data.DbType.DateTime, "=Parameters.Edate.Value")
 
-        SqlDataSource2.Parameters.Add("@UserID", System.Data.DbType.Int32, "@UserID")
-        SqlDataSource2.Parameters.Add("Fdate", System.Data.DbType.DateTime, "@Fdate")
-        SqlDataSource2.Parameters.Add("Edate", System.Data.DbType.DateTime, "@Edate")
+        SqlDataSource2.Parameters.Add("@UserID", System.Data.DbType.Int32, "=Parameters.UserID.Value")
+        SqlDataSource2.Parameters.Add("Fdate", System.Data.DbType.DateTime, "=Parameters.Fdate.Value")
+        SqlDataSource2.Parameters.Add("Edate", System.Data.DbType.DateTime, "=Parameters.Edate.Value")
     End Sub
 #End Region
 

@@ -1,7 +1,7 @@
 Partial Public Class DoctorTreatShare
     Inherits Telerik.Reporting.Report
     Private jz As Decimal
-    Private Sub DoctorTreatShare_ItemDataBinding(sender As Object, e As EventArgs)
+    Private Sub DoctorTreatShare_ItemDataBinding(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
         TextBox16.Value = Period
         TextBox1.Value = docname
         If Filters.Count > 0 Then
@@ -30,36 +30,36 @@ Partial Public Class DoctorTreatShare
                 ' The heading shows the day before the period start, so a period starting on the
                 ' 1st shows the last day of the previous month.
                 Dim Tu = PeriodFrom.AddDays(-1)
-                periodText = dTos(Tu)
-                TextBox16.Value = KomrāK(doctorName, CommonUi.LocalizationHelper.S(2314), periodText)
+                periodText = Tu.ToShortDateString()
+                TextBox16.Value = String.Concat(doctorName, CommonUi.LocalizationHelper.S(2314), periodText)
             Catch ex As Exception
-                LogError(116, ex.Message, "")
+                WriteLog(116, ex.Message, "")
             End Try
         End If
     End Sub
     Public Shared Function IfSingleDoctore() As Object
         Return rs
     End Function
-    Private Sub TextBox4_ItemDataBound(sender As Object, e As EventArgs)
+    Private Sub TextBox4_ItemDataBound(sender As Object, e As EventArgs) Handles TextBox4.ItemDataBound
         Dim Objt As Telerik.Reporting.Processing.TextBox = CType(sender, Telerik.Reporting.Processing.TextBox)
         If IsNothing(Objt.Value) Then Objt.Value = CommonUi.LocalizationHelper.S(41214)
     End Sub
-    Private Sub TextBox4_Error(sender As Object, e As Telerik.Reporting.ErrorEventArgs)
+    Private Sub TextBox4_Error(sender As Object, e As Telerik.Reporting.ErrorEventArgs) Handles TextBox4.Error
         ' Cancelling hides the default error output; the error is logged only when an exception is
         ' supplied.
         e.Cancel = True
         If e.Exception IsNot Nothing Then
             Dim errorMessage = e.Exception.Message
-            LogError(108, CommonUi.LocalizationHelper.S(41251) & errorMessage, "")
+            WriteLog(108, CommonUi.LocalizationHelper.S(41251) & errorMessage, "")
         End If
     End Sub
-    Private Sub TextBox11_ItemDataBound(sender As Object, e As EventArgs)
+    Private Sub TextBox11_ItemDataBound(sender As Object, e As EventArgs) Handles TextBox11.ItemDataBound
         Dim Objt As Telerik.Reporting.Processing.TextBox = CType(sender, Telerik.Reporting.Processing.TextBox)
         If Not IsNothing(Objt.Value) Then
             ' jz only grows during this report instance's rendering, so the total covers all rows
             ' bound so far.
             jz += Objt.Value
-            TextBox41.Value = dtos(jz)
+            TextBox41.Value = jz.ToString()
         End If
     End Sub
 End Class

@@ -88,6 +88,19 @@ Partial Public Class DoctorTreatShare
     Friend WithEvents TextBox42 As Telerik.Reporting.TextBox
     Friend WithEvents TextBox41 As Telerik.Reporting.TextBox
     Friend WithEvents TextBox39 As Telerik.Reporting.TextBox
+    Friend WithEvents SqlDataSourcePatient, SqlDataSourcePaid As Telerik.Reporting.SqlDataSource
+    Friend ReportParameterPatient, ReportParameterDoctor, ReportParameterTreat, ReportParameterFrom, ReportParameterTo, ReportParameterTreatedTeeth, ReportParameterNotTreated, ReportParameterAnesthesia, ReportParameterAdmission, ReportParameterRadiology, ReportParameterLab, ReportParameterShare As Telerik.Reporting.ReportParameter
+    ' Hidden texts of the parameter captions, by name, from the program's one string table.
+    Private ReadOnly MultiSelctstr As String = StringTable.Lookup("MultiSelctstr")
+    Private ReadOnly drNameEng As String = StringTable.Lookup("drNameEng")
+    Private ReadOnly fromstrEn As String = StringTable.Lookup("fromstrEn")
+    Private ReadOnly tostrEn As String = StringTable.Lookup("tostrEn")
+    Private ReadOnly treatedtoothStrEn As String = StringTable.Lookup("treatedtoothStrEn")
+    Private ReadOnly NotreatedtoothStrEn As String = StringTable.Lookup("NotreatedtoothStrEn")
+    Private ReadOnly anasthestrEn As String = StringTable.Lookup("anasthestrEn")
+    Private ReadOnly AdmissionstrEn As String = StringTable.Lookup("AdmissionstrEn")
+    Private ReadOnly radiolostrEn As String = StringTable.Lookup("radiolostrEn")
+    Private ReadOnly labstrEn As String = StringTable.Lookup("labstrEn")
 
     ''' <summary>
     ''' Shared means every instance of this report in the process sees and changes the same value.
@@ -102,10 +115,10 @@ Partial Public Class DoctorTreatShare
     Public Sub New()
         InitializeComponent()
         Dim oldCulture As CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
-        ' Generals.Language indexes this array, so it must be 0 to 3 or an
-        ' IndexOutOfRangeException is thrown. Index 0 reuses the current culture's name.
-        Dim cultures() As String = {oldCulture.Name, 1032, 1036, 1031}
-        Dim temCult As New CultureInfo(cultures(Generals.Language))
+        ' Generals.CurrentLang indexes this array, so it must be 0 to 3 or an
+        ' IndexOutOfRangeException is thrown. Index 0 reuses the current culture's LCID.
+        Dim cultures() As Integer = {oldCulture.LCID, 1032, 1036, 1031}
+        Dim temCult As New CultureInfo(cultures(Generals.CurrentLang))
         ' CurrentCulture gets back its own earlier value, so number and date formatting keep the
         ' thread's culture. Only the UI culture below changes, and the change stays on the thread
         ' after this constructor returns.
@@ -113,8 +126,8 @@ Partial Public Class DoctorTreatShare
         System.Threading.Thread.CurrentThread.CurrentUICulture = temCult
         ' Only English sets every parameter caption. The other languages set the patient caption
         ' alone, and the rest keep the text InitializeComponent gave them.
-        Select Case Generals.Language
-            Case Generals.ProgramLanguage.En
+        Select Case Generals.CurrentLang
+            Case Generals.ProgramLanguage.English
                 Me.ReportParameterPatient.Text = Me.MultiSelctstr
                 Me.ReportParameterDoctor.Text = Me.drNameEng
                 Me.ReportParameterTreat.Text = Me.MultiSelctstr
@@ -127,31 +140,24 @@ Partial Public Class DoctorTreatShare
                 Me.ReportParameterRadiology.Text = Me.radiolostrEn
                 Me.ReportParameterLab.Text = Me.labstrEn
                 Me.ReportParameterShare.Text = ""
-            Case Generals.ProgramLanguage.Ar
+            Case Generals.ProgramLanguage.Arabic
                 Me.ReportParameterPatient.Text = Me.MultiSelctstr
-            Case Generals.ProgramLanguage.Kr
+            Case Generals.ProgramLanguage.kurdish
                 Me.ReportParameterPatient.Text = Me.MultiSelctstr
-            Case Generals.ProgramLanguage.Tr
-                Me.ReportParameterPatient.Text = ""
         End Select
-        ' The connection string resource goes through Edit before use. The same edited result
-        ' feeds all three data sources, so they share one connection string.
+        ' All three data sources share the program's one connection string.
         Dim editHelper As New GetSrv()
-        ' Replacements must be registered before the first Edit call, or they would not apply to
-        ' the connection strings below.
-        editHelper.AddStringReplacement("{paramspace}")
-        editHelper.AddStringReplacement("{ comma }")
         ' Each data source takes its query from a resource, so changing a query means changing the
         ' resource, not this class.
-        Me.SqlDataSourcePatient.ConnectionString = editHelper.Edit(My.Resources.SQLDATA)
+        Me.SqlDataSourcePatient.ConnectionString = editHelper.GetConnString
         Me.SqlDataSourcePatient.Name = ""
         Me.SqlDataSourcePatient.ProviderName = ""
         Me.SqlDataSourcePatient.SelectCommand = My.Resources.SQLPATIENT
-        Me.SqlDataSource1.ConnectionString = editHelper.Edit(My.Resources.SQLDATA)
+        Me.SqlDataSource1.ConnectionString = editHelper.GetConnString
         Me.SqlDataSource1.Name = ""
         Me.SqlDataSource1.ProviderName = ""
         Me.SqlDataSource1.SelectCommand = My.Resources.selectShareTreat
-        Me.SqlDataSourcePaid.ConnectionString = editHelper.Edit(My.Resources.SQLDATA)
+        Me.SqlDataSourcePaid.ConnectionString = editHelper.GetConnString
         Me.SqlDataSourcePaid.Name = ""
         Me.SqlDataSourcePaid.ProviderName = ""
         Me.SqlDataSourcePaid.SelectCommand = My.Resources.selectGetPaid
@@ -165,7 +171,7 @@ Partial Public Class DoctorTreatShare
         Else
             ' The fallback logo is passed through a GDI bitmap handle, and FromHbitmap builds a
             ' new Image from it.
-            Dim db As IntPtr = GetClinicLogo().GetHbitmap()
+            Dim db As IntPtr = My.Resources.Logo.GetHbitmap()
             PictureBox1.Value = System.Drawing.Image.FromHbitmap(db)
             ' The transparent background is set only for the fallback logo, not for a logo loaded
             ' from a file.
@@ -174,6 +180,45 @@ Partial Public Class DoctorTreatShare
         ' This sizing applies to whichever logo was loaded, and also to the designer image when
         ' the file was missing.
         PictureBox1.Sizing = ImageSizeMode.ScaleProportional
+    End Sub
+
+    ''' <summary>
+    ''' The layout that the code fills: the three data sources (rows from SqlDataSource1), the parameters, the
+    ''' doctor (TextBox1), period (TextBox16) and logo in the report header, the treatment (TextBox4) and paid
+    ''' (TextBox11) cells of the detail, and the paid total (TextBox41) in the report footer.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        Me.SqlDataSourcePatient = New Telerik.Reporting.SqlDataSource()
+        Me.SqlDataSource1 = New Telerik.Reporting.SqlDataSource()
+        Me.SqlDataSourcePaid = New Telerik.Reporting.SqlDataSource()
+        Me.reportHeader = New Telerik.Reporting.ReportHeaderSection()
+        Me.detail = New Telerik.Reporting.DetailSection()
+        Me.reportFooter = New Telerik.Reporting.ReportFooterSection()
+        Me.PictureBox1 = New Telerik.Reporting.PictureBox()
+        Me.TextBox1 = New Telerik.Reporting.TextBox()
+        Me.TextBox16 = New Telerik.Reporting.TextBox()
+        Me.TextBox4 = New Telerik.Reporting.TextBox()
+        Me.TextBox11 = New Telerik.Reporting.TextBox()
+        Me.TextBox41 = New Telerik.Reporting.TextBox()
+        Me.ReportParameterPatient = New Telerik.Reporting.ReportParameter With {.Name = "Patient"}
+        Me.ReportParameterDoctor = New Telerik.Reporting.ReportParameter With {.Name = "Doctor"}
+        Me.ReportParameterTreat = New Telerik.Reporting.ReportParameter With {.Name = "Treat"}
+        Me.ReportParameterFrom = New Telerik.Reporting.ReportParameter With {.Name = "From"}
+        Me.ReportParameterTo = New Telerik.Reporting.ReportParameter With {.Name = "To"}
+        Me.ReportParameterTreatedTeeth = New Telerik.Reporting.ReportParameter With {.Name = "TreatedTeeth"}
+        Me.ReportParameterNotTreated = New Telerik.Reporting.ReportParameter With {.Name = "NotTreated"}
+        Me.ReportParameterAnesthesia = New Telerik.Reporting.ReportParameter With {.Name = "Anesthesia"}
+        Me.ReportParameterAdmission = New Telerik.Reporting.ReportParameter With {.Name = "Admission"}
+        Me.ReportParameterRadiology = New Telerik.Reporting.ReportParameter With {.Name = "Radiology"}
+        Me.ReportParameterLab = New Telerik.Reporting.ReportParameter With {.Name = "Lab"}
+        Me.ReportParameterShare = New Telerik.Reporting.ReportParameter With {.Name = "Share"}
+        Me.reportHeader.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.TextBox1, Me.TextBox16, Me.PictureBox1})
+        Me.detail.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.TextBox4, Me.TextBox11})
+        Me.reportFooter.Items.Add(Me.TextBox41)
+        Me.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.reportHeader, Me.detail, Me.reportFooter})
+        Me.ReportParameters.AddRange({Me.ReportParameterPatient, Me.ReportParameterDoctor, Me.ReportParameterTreat, Me.ReportParameterFrom, Me.ReportParameterTo, Me.ReportParameterTreatedTeeth, Me.ReportParameterNotTreated, Me.ReportParameterAnesthesia, Me.ReportParameterAdmission, Me.ReportParameterRadiology, Me.ReportParameterLab, Me.ReportParameterShare})
+        Me.DataSource = Me.SqlDataSource1
+        Me.Name = "DoctorTreatShare"
     End Sub
 
 End Class

@@ -59,10 +59,10 @@ Public Class Expenses
     Public Sub New()
         InitializeComponent()
         Dim ci As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        ' Indexed by ProgramLanguage(). Index 0 keeps the current culture name. A value outside 0
+        ' Indexed by CurrentLang. Index 0 keeps the current culture name. A value outside 0
         ' to 3 throws here, outside the Try, so construction fails.
         Dim arrChange() As String = {ci.Name, "en-US", "ar-EG", "fr-FR"}
-        Dim CI_new As New Globalization.CultureInfo(arrChange(ProgramLanguage()))
+        Dim CI_new As New Globalization.CultureInfo(arrChange(CurrentLang))
         ' CurrentCulture is put back to its own value, so number and date formatting keep the
         ' thread's culture. Only CurrentUICulture follows the language setting.
         Threading.Thread.CurrentThread.CurrentCulture = ci
@@ -70,7 +70,7 @@ Public Class Expenses
         Try
             ' Cases 1 to 3 set the same Arabic captions, and TextBox5 is emptied for them. Any
             ' other value keeps the captions loaded from resources.
-            Select Case ProgramLanguage()
+            Select Case CurrentLang
                 Case Is = 0
                     famountCaptionTextBox.Value = "Amount"
                     fdateCaptionTextBox.Value = "Date"
@@ -118,9 +118,9 @@ Public Class Expenses
             ' This replaces the designer's select command and provider with the program's
             ' connection.
             Dim srv As New GetSrv()
-            Me.SqlDataSource1.ConnectionString = srv.strConnection
+            Me.SqlDataSource1.ConnectionString = srv.GetConnString
             Me.SqlDataSource1.Name = "SqlDataSource1"
-            Me.SqlDataSource1.ProviderName = globalProviderName
+            Me.SqlDataSource1.ProviderName = "System.Data.SqlClient"
             ' Both bounds are inclusive. Detail rows are limited to ftype = 1.
             Me.SqlDataSource1.SelectCommand = "SELECT *" _
                 & vbCrLf & " FROM Fico" _
@@ -131,9 +131,9 @@ Public Class Expenses
             Me.SqlDataSource1.Parameters.Add("@DateFrom", DbType.DateTime, "=Parameters.DateFrom.Value")
             Me.SqlDataSource1.Parameters.Add("@DateTo", DbType.DateTime, "=Parameters.DateTo.Value")
 
-            Me.SqlDataSource2.ConnectionString = srv.strConnection
+            Me.SqlDataSource2.ConnectionString = srv.GetConnString
             Me.SqlDataSource2.Name = "SqlDataSource2"
-            Me.SqlDataSource2.ProviderName = globalProviderName
+            Me.SqlDataSource2.ProviderName = "System.Data.SqlClient"
             ' Rows with ftype = 0 feed Table1.
             Me.SqlDataSource2.SelectCommand = "SELECT *" _
                 & vbCrLf & " FROM Fico" _
@@ -160,7 +160,7 @@ Public Class Expenses
         Catch ex As Exception
             ' Any failure in captions, data sources or the logo is reported through message 76.
             ' The report object is still created with whatever was set before the failure.
-            MessageBoxManagment(76, "Error: " & ex.Message & vbCrLf & ex.GetBaseException.Message, "")
+            ShowMessage(76, "Error: " & ex.Message & vbCrLf & ex.GetBaseException.Message, "")
         End Try
 
     End Sub
@@ -372,7 +372,7 @@ Public Class Expenses
         'SqlDataSource1
         '
         Me.SqlDataSource1.Name = "SqlDataSource1"
-        Me.SqlDataSource1.ProviderName = globalProviderName
+        Me.SqlDataSource1.ProviderName = "System.Data.SqlClient"
         Me.SqlDataSource1.SelectCommand = resources.GetString("SqlDataSource1.SelectCommand")
         '
         'pageHeader

@@ -10,9 +10,8 @@ Partial Class FinanceAllInComs
     Public Shared Function GetPersonName(ByVal value As Integer)
         Dim perOut As String = ""
         If value <> 0 Then
-            Dim p = (From c In BL.getPeople()
-                        Where c.id = value
-                        Select c.efullname).FirstOrDefault
+            Dim p = (From c In Generals.db.People
+                        Where c.PersonId = value).FirstOrDefault?.FullName
             If Not IsNothing(p) Then
                 perOut = p
             End If
@@ -53,17 +52,17 @@ Partial Class FinanceAllInComs
         revenuesTotal = 1
         netTotal = 0
         Dim culture As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        Dim arr As String() = New String(3) {culture.NativeName, "en-GB", "fr-FR", "it-IT"}
+        Dim arr As String() = New String(3) {culture.Name, "en-GB", "fr-FR", "it-IT"}
         ' ProgramLanguage must be 0 to 3, or indexing arr throws.
-        Dim newculture As New CultureInfo(arr(Generals.ProgramLanguage))
+        Dim newculture As New CultureInfo(arr(Generals.CurrentLang))
         ' Only the UI culture changes. Number and date formats stay with the thread's current
         ' culture.
         System.Threading.Thread.CurrentThread.CurrentCulture = culture
         System.Threading.Thread.CurrentThread.CurrentUICulture = newculture
 
         ' Any other language keeps the captions applied from resources.
-        Select Case Generals.ProgramLanguage
-            Case Generals.eLanguage.Eng
+        Select Case Generals.CurrentLang
+            Case Generals.ProgramLanguage.English
                 titleTextBox.Value = "Incomes Report"
                 ftypeCaptionTextBox.Value = "Type"
                 fsubtypeCaptionTextBox.Value = "Sub Type"
@@ -71,23 +70,7 @@ Partial Class FinanceAllInComs
                 fdateCaptionTextBox.Value = "Date"
                 TextBox8.Value = "From:"
                 TextBox13.Value = "To"
-            Case Generals.eLanguage.Fr
-                ftypeCaptionTextBox.Value = "Type"
-                fsubtypeCaptionTextBox.Value = "Sub Type"
-                famountCaptionTextBox.Value = "Amount"
-                fdateCaptionTextBox.Value = "Date"
-                TextBox8.Value = "From:"
-                TextBox13.Value = "To"
-                titleTextBox.Value = "Incomes Report"
-            Case Generals.eLanguage.Ger
-                ftypeCaptionTextBox.Value = "Type"
-                fsubtypeCaptionTextBox.Value = "Sub Type"
-                famountCaptionTextBox.Value = "Amount"
-                fdateCaptionTextBox.Value = "Date"
-                TextBox8.Value = "From:"
-                titleTextBox.Value = "Incomes Report"
-                TextBox13.Value = "To"
-            Case Generals.eLanguage.Ita
+            Case Generals.ProgramLanguage.French
                 ftypeCaptionTextBox.Value = "Type"
                 fsubtypeCaptionTextBox.Value = "Sub Type"
                 famountCaptionTextBox.Value = "Amount"
@@ -99,7 +82,7 @@ Partial Class FinanceAllInComs
 
         Dim srv As GetSrv = New GetSrv()
         Try
-            SqlDataIncoms.ConnectionString = srv.GetConnectionString("Main")
+            SqlDataIncoms.ConnectionString = srv.GetConnString
             SqlDataIncoms.Name = "SqlDataIncoms"
             SqlDataIncoms.ProviderName = "System.Data.SqlClient"
             SqlDataIncoms.SelectCommand = "SqlDataIncoms"
@@ -107,7 +90,7 @@ Partial Class FinanceAllInComs
             SqlDataIncoms.Parameters.Add("@from", DbType.DateTime, "[Parameters.from.Value]")
             SqlDataIncoms.Parameters.Add("@to", DbType.DateTime, "[Parameters.to.Value]")
 
-            SqlDataSource2.ConnectionString = srv.GetConnectionString("Main")
+            SqlDataSource2.ConnectionString = srv.GetConnString
             SqlDataSource2.Name = "SqlDataSource2"
             SqlDataSource2.ProviderName = "System.Data.SqlClient"
             SqlDataSource2.SelectCommand = "ReportImgPath"
@@ -119,14 +102,13 @@ Partial Class FinanceAllInComs
                     PictureBox1.Value = System.IO.File.ReadAllBytes(DDB.Generals.LogoPath)
                 End If
             Else
-                Dim teler = Bl2.Get2().Item1
+                Dim teler = My.Resources.Logo.GetHbitmap()
                 PictureBox1.Value = System.Drawing.Image.FromHbitmap(teler)
                 PictureBox1.Style.Color = System.Drawing.Color.White
             End If
             PictureBox1.Sizing = Telerik.Reporting.Drawing.ImageSizeMode.ScaleProportional
         Catch e As Exception
             WriteLog(86, "Error occurred during FinanceAllInComs: " & e.Message & ":" & e.InnerException?.Message, "")
-            Generals.NotifyResults()
         End Try
 
     End Sub
@@ -137,13 +119,13 @@ Partial Class FinanceAllInComs
         ' the current group's type. A "getall" group's total goes to the revenues box, and any
         ' other group's total goes to the expenses box.
         If tag = "getall" Then
-            netTotal = BL.ConvertToInt(tb.Value)
+            netTotal = CInt(Val(tb.Value))
             ' Each later group of the same kind overwrites this, so the box shows the last such
             ' group's total. "n3" gives three decimals in the current culture, e.g. 1234 gives
             ' "1,234.000" under en-GB.
             TextBoxRvenues.Value = netTotal.ToString("n3")
         Else
-            expensesTotal = BL.ConvertToInt(tb.Value)
+            expensesTotal = CInt(Val(tb.Value))
             TextBoxexpensesTotal.Value = expensesTotal.ToString("n3")
         End If
     End Sub

@@ -8,8 +8,8 @@ Public Class GeneralReportViewer
         ' This call is required by the designer.
         InitializeComponent()
         ' LoadPreset changes the Office2019 palette for the whole application, not just this
-        ' viewer. ThemeIndex 1 gives Gray, and any other value gives Dark.
-        If Generals.ThemeIndex = 1 Then
+        ' viewer. Theme 1 gives Gray, and any other value gives Dark.
+        If Generals.CurrTheme = 1 Then
             Telerik.Windows.Controls.Office2019Palette.LoadPreset(Telerik.Windows.Controls.Office2019Palette.ColorVariation.Gray)
         Else
             Telerik.Windows.Controls.Office2019Palette.LoadPreset(Telerik.Windows.Controls.Office2019Palette.ColorVariation.Dark)
@@ -17,31 +17,12 @@ Public Class GeneralReportViewer
         ' Add any initialization after the InitializeComponent() call.
     End Sub
 
-    Public Sub AppointmentsReportInit(from As Date?, until As Date?, px As Patiants, doctor As Worker)
+    ''' <summary>
+    ''' The appointments report (tile Appointments; the scheduler prints through SetReportParameters).
+    ''' </summary>
+    Public Sub PatientAddTreatements(from As Date?, until As Date?, px As Patiants, doctor As Worker)
         reportviewer1.RefreshData()
-        ' Only an empty from triggers these defaults. When from is given, until must have a
-        ' value too.
-        If Not from.HasValue Then 'normal appointments report
-            from = Today
-            until = Today.AddDays(1)
-        End If
-        'pass parameters 
-        Dim FromYYYYMMDD As String = from.Value.ToShortDateString()
-        ' The end bound is until plus one day and is used with LessThan, so the whole until
-        ' day is included. With no dates on 5 May, until becomes 6 May and the bound 7 May,
-        ' which covers today and tomorrow.
-        Dim ToYYYYMMDD As String = until.Value.AddDays(1).ToShortDateString()
-        'Init report instance and add PxAppoints items
-        Dim DocName As String = String.Empty
-        If Not doctor Is Nothing Then
-            DocName = doctor.FullName
-        End If
-        Dim PxName As String = String.Empty
-        If Not px Is Nothing Then
-            PxName = px.FullName
-        End If
         Dim DocId As Integer = 0
-        Dim pxId As Integer = 0
         If Not doctor Is Nothing Then
             DocId = doctor.PersonId
         End If
@@ -51,27 +32,21 @@ Public Class GeneralReportViewer
         ' Clearing first drops any filters defined in the report itself, so only the filters
         ' added below apply.
         rptAppoints.Filters.Clear()
-        ' The doctor filter is added only when the doctor has a non-empty full name. docID is
-        ' set either way, to 0 when there is no doctor.
-        If Not String.IsNullOrEmpty(DocName) Then
-            If Not doctor Is Nothing Then
-                DocId = doctor.PersonId
-            End If
-            rptAppoints.Filters.Add(New Filter With {.Expression = A.LZY.S(3764), .Operator = FilterOperator.Equal, .Value = CStr(DocId)})
-        End If
-        If Not String.IsNullOrEmpty(PxName) Then
-            pxId = px.PersonId
-            rptAppoints.Filters.Add(New Filter With {.Expression = A.LZY.S(3797), .Operator = FilterOperator.Equal, .Value = CStr(pxId)})
-        End If
-        ' Filter values are strings, with dates in the current culture's short date format.
-        rptAppoints.Filters.Add(New Filter With {.Expression = A.LZY.S(1318), .Operator = FilterOperator.GreaterOrEqual, .Value = FromYYYYMMDD})
-        rptAppoints.Filters.Add(New Filter With {.Expression = A.LZY.S(1318), .Operator = FilterOperator.LessThan, .Value = ToYYYYMMDD})
+        rptAppoints.Filters.AddRange(Appointments.ChoiceFilters(from, until, px, doctor))
         repInstOPS.ReportDocument = rptAppoints
         reportviewer1.ReportSource = repInstOPS
         reportviewer1.RefreshReport()
     End Sub
 
-    Public Sub GenFinanceReportInit(from As Date?, until As Date?, px As Patiants, doctor As Worker)
+    ''' <summary>
+    ''' The scheduler's print (008 PaneShed): the appointments of its date range, for the doctor given, or for all
+    ''' doctors when it passes no Worker.
+    ''' </summary>
+    Public Sub SetReportParameters(from As Date?, until As Date?, px As Patiants, doctor As Object)
+        PatientAddTreatements(from, until, px, TryCast(doctor, Worker))
+    End Sub
+
+    Public Sub PatientsAppointmentAddTreatments(from As Date?, until As Date?, px As Patiants, doctor As Worker)
         'financial monthes and years report
         If Not from.HasValue Then
             ' With no from, the period is the whole current year, from 1 January to 31
@@ -92,7 +67,7 @@ Public Class GeneralReportViewer
         reportviewer1.ReportSource = MoniesReportpurameters
     End Sub
 
-    Public Sub PatiantsIncomsReportInit(from As Date?, until As Date?, px As Patiants, doctor As Worker)
+    Public Sub PatientRequestAddTreatment(from As Date?, until As Date?, px As Patiants, doctor As Worker)
 
         If Not from.HasValue Then
             from = New Date(Now.Year, 1, 1)
@@ -120,7 +95,7 @@ Public Class GeneralReportViewer
         reportviewer1.ReportSource = repInst
     End Sub
 
-    Public Sub ExpensesReportInit(from As Date?, until As Date?, px As Patiants, doctor As Worker)
+    Public Sub PatientAllTreatementsAddTreatments(from As Date?, until As Date?, px As Patiants, doctor As Worker)
 
         'financial monthes and years report
         If Not from.HasValue Then
@@ -139,7 +114,7 @@ Public Class GeneralReportViewer
         reportviewer1.ReportSource = MoniesReportpurameters
     End Sub
 
-    Public Sub PXMedicalReportReportInit(from As Date?, until As Date?, px As Patiants, doctor As Worker)
+    Public Sub PatientTreatAddTreatements(from As Date?, until As Date?, px As Patiants, doctor As Worker)
         ' init medical report 
         Try
             ' Without a patient nothing is set, and the viewer keeps whatever report it showed
@@ -147,9 +122,9 @@ Public Class GeneralReportViewer
             If Not IsNothing(px) Then ' Null check for th patiant object
                 Dim PxId As Integer = px.PersonId
                 If Not from.HasValue Then 'if the 1st start treatment date is empty from drop down list then take the 1st ever treatment bias start date
-                    Dim frsTrtBias As DDB.Bias = Generals.db.PxTreatPlanPrices.Where(Function(p) p.PatiantsPersonId = PxId).FirstOrDefault ' get the 1st ever Bias for this patiant
+                    Dim frsTrtBias As DDB.Bias = Generals.db.Bias.Where(Function(p) p.PatiantsPersonId = PxId).FirstOrDefault ' get the 1st ever Bias for this patiant
                     If Not IsNothing(frsTrtBias) Then ' if there was any treatment bias by engineer then take its date
-                        from = frsTrtBias.StartDate
+                        from = frsTrtBias.Idate
                     Else ' if there was not any treatment bias by engineer then take the 1st day in the same year
                         from = New Date(Now.Year, 1, 1)
                     End If
@@ -173,15 +148,96 @@ Public Class GeneralReportViewer
         Catch ex As Exception
             ' Any failure, including a date string CDate cannot read, is shown to the user and
             ' not rethrown.
-            MSG.ShowMessage(330, A.LZY.S(3978) & ex.Message, "")
+            ShowMessage(330, A.LZY.S(3978) & ex.Message, "")
         End Try
     End Sub
 
-    Public Sub orderReportinit(from As Date?, until As Date?, px As Patiants, doctor As Worker)
-
+    ''' <summary>The lab report (tile AllOrders): the period and the doctor's name on its header.</summary>
+    Public Sub LabAddTreatments(from As Date?, until As Date?, px As Patiants, doctor As Worker)
+        If Not from.HasValue Then
+            from = New Date(Now.Year, 1, 1)
+            until = New Date(Now.Year, 12, 31)
+        End If
+        ShowReport(New Lab With {.period = from.Value.ToShortDateString() & A.LZY.S(2314) & until.Value.ToShortDateString(), .docname = doctor?.FullName})
     End Sub
 
-    Public Sub ClearReport()
+    ''' <summary>
+    ''' Treatments grouped by doctor (Treat3, tile DoctorTreat). Its filters are read back by position: the doctor
+    ''' (when one is chosen), from, and until + 1 day (LessThan, so the whole until day is in).
+    ''' </summary>
+    Public Sub AllOrdersDoctorAddTreatements(from As Date?, until As Date?, px As Patiants, doctor As Worker)
+        If Not from.HasValue Then
+            from = New Date(Now.Year, Now.Month, 1)
+            until = from.Value.AddMonths(1).AddDays(-1)
+        End If
+        Dim rptTreat As New Treat3
+        If doctor IsNot Nothing Then
+            rptTreat.Filters.Add(New Filter With {.Expression = "=Fields.dr", .Operator = FilterOperator.Equal, .Value = doctor.FullName})
+        End If
+        rptTreat.Filters.Add(New Filter With {.Expression = "=Fields.idate", .Operator = FilterOperator.GreaterOrEqual, .Value = from.Value.ToShortDateString()})
+        rptTreat.Filters.Add(New Filter With {.Expression = "=Fields.idate", .Operator = FilterOperator.LessThan, .Value = until.Value.AddDays(1).ToShortDateString()})
+        ShowReport(rptTreat)
+    End Sub
+
+    ''' <summary>A doctor's treatments and share (DoctorTreatShare, tile Doctor2Treat): his name, the period and its parameters.</summary>
+    Public Sub DoctorAddTreatements(from As Date?, until As Date?, px As Patiants, doctor As Worker)
+        If Not from.HasValue Then
+            from = New Date(Now.Year, Now.Month, 1)
+            until = from.Value.AddMonths(1).AddDays(-1)
+        End If
+        Dim rptShare As New DoctorTreatShare With {.docname = doctor?.FullName, .Period = from.Value.ToShortDateString() & A.LZY.S(2314) & until.Value.ToShortDateString()}
+        rptShare.ReportParameterDoctor.Value = doctor?.PersonId
+        rptShare.ReportParameterFrom.Value = from.Value
+        rptShare.ReportParameterTo.Value = until.Value
+        ShowReport(rptShare)
+    End Sub
+
+    ''' <summary>A doctor's income and commission over a period (DoctorShare2, tile IncomeGrpBydoc): UserID, Fdate, Edate.</summary>
+    Public Sub DoctorsAddTreatementss(from As Date?, until As Date?, px As Patiants, doctor As Worker)
+        Dim rptShare As New DoctorShare2 With {.docname = doctor?.FullName}
+        If from.HasValue Then
+            rptShare.fDate = from.Value
+            rptShare.eDate = until.Value
+        End If
+        rptShare.Period = rptShare.fDate.ToShortDateString() & A.LZY.S(2314) & rptShare.eDate.ToShortDateString()
+        rptShare.ReportParameters.Add("UserID", ReportParameterType.Integer, doctor?.PersonId)
+        rptShare.ReportParameters.Add("Fdate", ReportParameterType.DateTime, rptShare.fDate)
+        rptShare.ReportParameters.Add("Edate", ReportParameterType.DateTime, rptShare.eDate)
+        ShowReport(rptShare)
+    End Sub
+
+    ''' <summary>The patient's last prescription (PrescriptionReport, 007 DMF's print).</summary>
+    Public Sub GetPresc(from As Date?, until As Date?, px As Patiants, doctor As Worker)
+        If px Is Nothing Then Return
+        Dim presc As Pers = Generals.db.Prescriptions.Where(Function(p) p.PX_id = px.PersonId).OrderByDescending(Function(p) p.Id).FirstOrDefault()
+        If presc Is Nothing Then Return
+        Dim rptPresc As New PrescriptionReport With {.prsId = presc.Id, .PatName = px.FullName, .Docname = doctor?.FullName, .Dated = CStr(presc.Dated)}
+        rptPresc.ReportParameters.Add(A.LZY.S(4220), ReportParameterType.Integer, presc.Id)
+        ShowReport(rptPresc)
+    End Sub
+
+    ''' <summary>
+    ''' The patient's payments (PxPayements, 007 Pxfinan's print) over from-until; with no from, fill gives the
+    ''' period (DATE_MONTH: this month).
+    ''' </summary>
+    Public Sub ProcessReport(from As Date?, until As Date?, px As Patiants, fill As FillType)
+        If Not from.HasValue AndAlso fill = FillType.DATE_MONTH Then
+            from = New Date(Now.Year, Now.Month, 1)
+            until = from.Value.AddMonths(1).AddDays(-1)
+        End If
+        Dim rptPayments As New PxPayements With {.patid = px.PersonId, .rPatient = px.FullName, .period = from.Value.ToShortDateString() & A.LZY.S(2314) & until.Value.ToShortDateString()}
+        rptPayments.ReportParameters.Add("ID", ReportParameterType.Integer, px.PersonId)
+        rptPayments.ReportParameters.Add("FromDate", ReportParameterType.DateTime, from.Value)
+        rptPayments.ReportParameters.Add("ToDate", ReportParameterType.DateTime, until.Value)
+        ShowReport(rptPayments)
+    End Sub
+
+    Private Sub ShowReport(report As Report)
+        reportviewer1.ReportSource = New InstanceReportSource With {.ReportDocument = report}
+        reportviewer1.RefreshReport()
+    End Sub
+
+    Public Sub Clear()
         reportviewer1.ReportSource = Nothing
     End Sub
 

@@ -7,7 +7,16 @@ Public Class GetSrv
     Public Shared state3$ = "3\Sent"
 
     ''' <summary>
-    ''' dbname fills the format argument of the GetConnString template.
+    ''' The program's connection string (DDB.CNT): every report reads the main database, whatever name it asks for.
+    ''' </summary>
+    Public ReadOnly Property GetConnString As String
+        Get
+            Return New CNT().GetConStr(Generals.ConDDB1)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The connection string of GetConnString; it holds no format argument, so dbname changes nothing.
     ''' </summary>
     Public Function GetConStr(dbname As String) As String
         Dim constr = GetConnString
@@ -28,10 +37,10 @@ Public Class GetSrv
                     Dim row = qry.ExecuteNonQuery()
                     con.Close()
                 Catch sqlex As SqlException
-                    ShowException(sqlex, 73, "")
-                    MsgBox(86, "Type of error in manegar : " & sqlex.Message, "")
+                    WriteLog(73, sqlex.Message, "")
+                    ShowMessage(86, "Type of error in manegar : " & sqlex.Message, "")
                 Catch ex As Exception
-                    MsgBox(86, "Type of error in manegar : " & ex.Message, "")
+                    ShowMessage(86, "Type of error in manegar : " & ex.Message, "")
                 Finally
                     If (con.State <> ConnectionState.Open) Then
                         con.Close()
@@ -50,7 +59,7 @@ Public Class GetSrv
         Using con = New SqlConnection(String.Format(constr, "Dentex"))
             Try
                 con.Open()
-                Dim row = ExecCommand(SaveCommand("AddCategoryPerson", ""), con).ExecuteNonQuery()
+                Dim row = New SqlCommand("AddCategoryPerson", con) With {.CommandType = CommandType.StoredProcedure}.ExecuteNonQuery()
                 isload = True
             Catch sqlex As SqlException
 

@@ -10,7 +10,7 @@ Partial Class Lab
         Dim langlist() As String = {curca.Name, "el-GR", "en-US", "fr-FR"}
         ' Language 0 keeps the thread's culture, and 1 to 3 pick el-GR, en-US or fr-FR. Any
         ' other value throws here, outside the Try.
-        Dim ci As New System.Globalization.CultureInfo(langlist(DDB.Generals.Language))
+        Dim ci As New System.Globalization.CultureInfo(langlist(DDB.Generals.CurrentLang))
         ' CurrentCulture is set back to itself, so dates and N2 amounts keep the thread's
         ' formatting. Only the UI culture follows the language setting.
         System.Threading.Thread.CurrentThread.CurrentCulture = curca
@@ -19,7 +19,7 @@ Partial Class Lab
         System.Threading.Thread.CurrentThread.CurrentUICulture = ci
         Try
             Dim barm3 As New GetSrv
-            Me.SqlDataSource1.ConnectionString = barm3.GetConnectionString("Dentex")
+            Me.SqlDataSource1.ConnectionString = barm3.GetConnString
             Me.SqlDataSource1.Name = "SqlDataSource1"
             Me.SqlDataSource1.ProviderName = "System.Data.SqlClient"
             Me.SqlDataSource1.SelectCommand = "uspDiagramLabels"
@@ -29,7 +29,7 @@ Partial Class Lab
             Me.SqlDataSource1.Parameters.Add("@dd", DbType.DateTime, "6/18/2011")
 
 
-            Me.SqlDataSource2.ConnectionString = barm3.GetConnectionString("Dentex")
+            Me.SqlDataSource2.ConnectionString = barm3.GetConnString
             Me.SqlDataSource2.Name = "SqlDataSource2"
             Me.SqlDataSource2.ProviderName = "System.Data.SqlClient"
             Me.SqlDataSource2.SelectCommand = "uspPrintCards"
@@ -44,14 +44,14 @@ Partial Class Lab
                 End If
                 ' A missing logo file leaves the picture box empty.
                 If IO.File.Exists(DDB.Generals.LogoPath) Then
-                    Me.PictureBox1.Value = DDB.GetImageFromString(DDB.Generals.LogoPath)
+                    Me.PictureBox1.Value = System.Drawing.Image.FromFile(DDB.Generals.LogoPath)
                 End If
             End If
             Me.PictureBox1.Sizing = Telerik.Reporting.Drawing.ImageSizeMode.ScaleProportional
         Catch ex As Exception
             ' Failures in data source or logo setup are only reported, and the report is still
             ' built.
-            CreateMessage(ErrorLevel.Critical, "Lab: " + ex.Message + "  " + ex.GetBaseException.Message, "")
+            ShowMessage(0, "Lab: " + ex.Message + "  " + ex.GetBaseException.Message, "")
         End Try
 
 

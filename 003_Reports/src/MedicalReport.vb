@@ -26,7 +26,7 @@ Partial Public Class MedicalReport
             If Not String.IsNullOrEmpty(TName) Then
                 Return TName
             Else
-                If DDB.Generals.ProgramLanguage = DDB.Generals.ProgramLanguage.Arabic Then
+                If DDB.Generals.CurrentLang = DDB.Generals.ProgramLanguage.Arabic Then
                     Return (My.Resources.Notfound)
                 Else
                     Return (My.Resources.Notfound1)
@@ -34,7 +34,7 @@ Partial Public Class MedicalReport
 
             End If
         Else
-            If DDB.Generals.ProgramLanguage = DDB.Generals.ProgramLanguage.Arabic Then
+            If DDB.Generals.CurrentLang = DDB.Generals.ProgramLanguage.Arabic Then
                 Return (My.Resources.Notfound)
             Else
                 Return (My.Resources.Notfound1)
@@ -48,7 +48,7 @@ Partial Public Class MedicalReport
 
         ' The ProgramLanguage enum value indexes arr, so position 0 keeps the thread's own culture
         ' name and 1 to 3 pick a resource culture.
-        newCulture = New System.Globalization.CultureInfo(arr(CInt(DDB.Generals.ProgramLanguage)))
+        newCulture = New System.Globalization.CultureInfo(arr(CInt(DDB.Generals.CurrentLang)))
         ' Only the UI culture switches, so labels follow the program language while dates and
         ' numbers keep the thread's formatting culture.
         System.Threading.Thread.CurrentThread.CurrentCulture = oldCulture
@@ -57,10 +57,10 @@ Partial Public Class MedicalReport
         Try
 
             Dim srv As New GetSrv
-            SqlDataSource1.ConnectionString = srv.CnString(My.Resources.CnKey)
+            SqlDataSource1.ConnectionString = srv.GetConnString
             SqlDataSource1.Name = "SqlDataSource1"
             SqlDataSource1.ProviderName = My.Resources.ProviderNames
-            Me.SqlDataSource1.SelectCommand = DDB.Queries.Medicalreports
+            Me.SqlDataSource1.SelectCommand = My.Resources.Medicalreports
 
             ' Parameters are added once per constructed report, and their values come from the
             ' resource expressions.
@@ -68,19 +68,18 @@ Partial Public Class MedicalReport
             Me.SqlDataSource1.Parameters.Add(My.Resources.ST_date0, DbType.DateTime, My.Resources.SFR_sdate)
             Me.SqlDataSource1.Parameters.Add(My.Resources.EN_Date, DbType.DateTime, My.Resources.EN_Datev)
 
-            SqlDataSource2.ConnectionString = srv.CnString(My.Resources.CnKey)
+            SqlDataSource2.ConnectionString = srv.GetConnString
             SqlDataSource2.Name = "SqlDataSource2"
             SqlDataSource2.ProviderName = My.Resources.ProviderNames
             SqlDataSource2.SelectCommand = My.Resources.SL_SM
             ' A logo path that is set but points to a missing file leaves the picture empty; the
             ' stored byte image is used only when no path is set.
-            If Not DDB.isNullOrEmptystr(DDB.Generals.LogoPath) Then
+            If Not String.IsNullOrEmpty(DDB.Generals.LogoPath) Then
                 If IO.File.Exists(DDB.Generals.LogoPath) Then
                     PictureBox1.Value = System.Drawing.Image.FromFile(DDB.Generals.LogoPath)
                 End If
             Else
-                Dim redat As Array = DDB.Generals.cs.GetByteform
-                PictureBox1.Value = DDB.Generals.cs.toByteImage(redat)
+                PictureBox1.Value = My.Resources.Logo
                 PictureBox1.Style.Color = System.Drawing.Color.White
             End If
 
@@ -91,7 +90,7 @@ Partial Public Class MedicalReport
 
             ' On failure the report keeps whatever data source settings were applied before the
             ' exception.
-            DDB.Saveerror(recnum + 84, My.Resources.ErrorPrefix & ex.Message & " - " & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""))
+            WriteLog(recnum + 84, My.Resources.ErrorPrefix & ex.Message & " - " & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""), "")
         End Try
     End Sub
 
@@ -99,12 +98,12 @@ Partial Public Class MedicalReport
         ' PX only decides whether this runs; the patient is looked up by patid.
         If Not PX Is Nothing Then
             Try
-                Dim x As DDB.Patiants = (From i In DDB.DataCollections.PatiantsView Where i.patie_ID = patid).FirstOrDefault
-                If DDB.Generals.ProgramLanguage = DDB.Generals.ProgramLanguage.Arabic Then
+                Dim x As DDB.Patiants = (From i In DDB.Generals.db.People.OfType(Of DDB.Patiants)() Where i.PersonId = patid).FirstOrDefault
+                If DDB.Generals.CurrentLang = DDB.Generals.ProgramLanguage.Arabic Then
                     If Not x Is Nothing Then
 
-                        ' A true pgender selects the male texts.
-                        If x.pgender Then
+                        ' A true Gender selects the male texts.
+                        If x.Gender Then
 
                             Me.TextBox11.Value = My.Resources.male & x.pfile
 
@@ -124,7 +123,7 @@ Partial Public Class MedicalReport
                     Me.idateCaptionTextBox.Value = My.Resources.I_Dnum
                 Else
                     If Not x Is Nothing Then
-                        If x.pgender Then
+                        If x.Gender Then
 
                             Me.TextBox11.Value = My.Resources.male2 & x.pfile
 
@@ -150,12 +149,12 @@ Partial Public Class MedicalReport
                 Me.TextBoxPeriod.Value = period
 
                 Dim gsrv As GetSrv = New GetSrv
-                Me.SqlDataSource3.ConnectionString = gsrv.CnString(My.Resources.CnKey)
+                Me.SqlDataSource3.ConnectionString = gsrv.GetConnString
                 Me.SqlDataSource3.Name = "SqlDataSource3"
                 Me.SqlDataSource3.ProviderName = My.Resources.ProviderNames
                 Me.SqlDataSource3.SelectCommand = My.Resources.PatientQuery1 & patid.ToString() & My.Resources.PatientQuery2
             Catch ex As Exception
-                DDB.Saveerror(recnum + 161, "")
+                WriteLog(recnum + 161, "", "")
             End Try
         End If
     End Sub
@@ -179,17 +178,17 @@ Partial Public Class MedicalReport
 
         Next
 
-        DDB.Saveerror(recnum + 156, ex.Message & If(ex.InnerException IsNot Nothing, My.Resources.InnerErrorPrefix & ex.InnerException.Message, ""))
+        WriteLog(recnum + 156, ex.Message & If(ex.InnerException IsNot Nothing, My.Resources.InnerErrorPrefix & ex.InnerException.Message, ""), "")
 
 
     End Sub
 
     Private Sub TotaldeTextBox_ItemDataBound(sender As Object, e As EventArgs)
         Dim TextBox1 As Telerik.Reporting.Processing.TextBox = sender
-        If Not DDB.isNullOrEmptystr(TextBox1.Value) Then
+        If Not String.IsNullOrEmpty(TextBox1.Value) Then
 
             ' An empty total resets cost to 0 instead of leaving the previous row's value.
-            cost = DDB.Updatpmt(TextBox1.Value)
+            cost = CDec(TextBox1.Value)
 
         Else
 

@@ -12,17 +12,17 @@ Partial Public Class PrescriptionReport
         InitializeComponent()
 
         Dim currentCi = System.Threading.Thread.CurrentThread.CurrentCulture
-        ' Indexed by Generals.ProgramLanguage: 0 keeps the thread's culture, 1–3 pick a fixed one;
+        ' Indexed by Generals.CurrentLang: 0 keeps the thread's culture, 1–3 pick a fixed one;
         ' other values throw here, outside the Try.
         Dim ci = {currentCi.Name, "ar-SA", "en-US", "fr-FR"}
 
-        Dim newCi As New System.Globalization.CultureInfo(ci(Generals.ProgramLanguage))
+        Dim newCi As New System.Globalization.CultureInfo(ci(Generals.CurrentLang))
         ' Only the UI culture changes; dates and numbers still format with the thread's original
         ' culture.
         System.Threading.Thread.CurrentThread.CurrentCulture = currentCi
         System.Threading.Thread.CurrentThread.CurrentUICulture = newCi
         Try
-            Dim PanoramicRadiography = Generals.ProgramLanguage
+            Dim PanoramicRadiography = Generals.CurrentLang
             Dim gs As New GetSrv
             SqlDataSource1.ConnectionString = gs.GetConnString
             SqlDataSource1.Name = "SqlDataSource1"
@@ -38,18 +38,18 @@ Partial Public Class PrescriptionReport
             ' back to the embedded logo.
             If Not String.IsNullOrEmpty(Generals.LogoPath) Then
                 If IO.File.Exists(Generals.LogoPath) Then
-                    Dim pic = Generals.GetByteArrayFromImage(Generals.LogoPath)
+                    Dim pic = IO.File.ReadAllBytes(Generals.LogoPath)
                     PictureBox1.Value = pic
                 End If
             Else
-                Dim hBitmap As IntPtr = Global.Reports.My.Resources.Resource1.logo.GetHbitmap()
+                Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()
                 PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
                 PictureBox1.Style.Color = System.Drawing.Color.White
             End If
             PictureBox1.Sizing = CType(3, Telerik.Reporting.Drawing.ImageSizeMode)
         Catch ex As Exception
             ' Setup failures are shown, not rethrown, so the report still constructs.
-            DDB.SmartMes(84, My.Resources.StringsOfMessagess.Error1TrapBox & vbNewLine & ex.Message & "2314" & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""), "")
+            ShowMessage(84, My.Resources.Error1TrapBox & vbNewLine & ex.Message & "2314" & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""), "")
         End Try
     End Sub
 
@@ -59,11 +59,11 @@ Partial Public Class PrescriptionReport
     ''' its name is Nothing.
     ''' </summary>
     Public Shared Function GetDrug(value As Integer)
-        Dim oDrug = (From n In Generals.dbs.Drugs Where n.Id = value Select n.PackageName).FirstOrDefault
+        Dim oDrug = (From n In Generals.dbs.Drug1Set Where n.Id = value Select n.PackageName).FirstOrDefault
         If Not IsNothing(oDrug) Then
             Return oDrug
         Else
-            If Generals.ProgramLanguage = 0 Then
+            If Generals.CurrentLang = 0 Then
                 Return "امتحان"
             Else
                 Return "test"
@@ -78,7 +78,7 @@ Partial Public Class PrescriptionReport
     End Sub
 
     Private Sub PrescriptionReport_Error(sender As System.Object, e As Telerik.Reporting.ErrorEventArgs) Handles Me.Error
-        Dim ne = SmartErrorDetails(e)
+        WriteLog(0, e.Exception.Message, "")
     End Sub
 
 End Class

@@ -2,6 +2,24 @@ Option Strict Off
 Option Explicit On
 Partial Class PxPayements
     Inherits Telerik.Reporting.Report
+
+    ''' <summary>
+    ''' The layout that the code fills: the two data sources (rows from SqlDataSource1), the title (TextBox1), logo
+    ''' and period line in the report header, and the detail section.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        Me.SqlDataSource1 = New Telerik.Reporting.SqlDataSource()
+        Me.SqlDataSource2 = New Telerik.Reporting.SqlDataSource()
+        Me.reportHeader = New Telerik.Reporting.ReportHeaderSection()
+        Me.detail = New Telerik.Reporting.DetailSection()
+        Me.TextBox1 = New Telerik.Reporting.TextBox()
+        Me.PictureBox1 = New Telerik.Reporting.PictureBox()
+        Me.TextBoxPeriod = New Telerik.Reporting.TextBox()
+        Me.reportHeader.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.TextBox1, Me.PictureBox1, Me.TextBoxPeriod})
+        Me.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.reportHeader, Me.detail})
+        Me.DataSource = Me.SqlDataSource1
+        Me.Name = "PxPayements"
+    End Sub
     
     Friend WithEvents SqlDataSource1 As Telerik.Reporting.SqlDataSource
     Friend WithEvents labelsGroupHeaderSection As Telerik.Reporting.GroupHeaderSection

@@ -24,14 +24,14 @@ Partial Public Class PxPayements
         ' and 1 to 3 pick fixed cultures. Any value outside 0 to 3 throws here, before the Try, so
         ' the constructor fails rather than reaching the error report below.
         Dim strArrayForArabic() As String = {initCulture.Name, "ar-SA", "en-US", "fr-FR"}
-        newCulture = New System.Globalization.CultureInfo(strArrayForArabic(DDB.Generals.ProgramLanguage))
+        newCulture = New System.Globalization.CultureInfo(strArrayForArabic(DDB.Generals.CurrentLang))
         System.Threading.Thread.CurrentThread.CurrentCulture = initCulture
         ' Only the UI culture follows the program language. CurrentCulture stays as the thread had
         ' it, so number and date formatting are not switched to the chosen language.
         System.Threading.Thread.CurrentThread.CurrentUICulture = newCulture
         Try
             ' A language with no case here leaves the title text as InitializeComponent set it.
-            Select Case DDB.Generals.ProgramLanguage
+            Select Case DDB.Generals.CurrentLang
                 Case GPL.Arabic
                     Me.TextBox1.Value = "المدفوعات"
                 Case GPL.English
@@ -44,17 +44,17 @@ Partial Public Class PxPayements
             Dim gets As New GetSrv
             ' Both data sources read the same named connection string, so they always point at the
             ' same database.
-            Me.SqlDataSource1.ConnectionString = gets.ConnectionString("ConnectionString")
+            Me.SqlDataSource1.ConnectionString = gets.GetConnString
             Me.SqlDataSource1.Name = "SqlDataSource1"
             Me.SqlDataSource1.ProviderName = "System.Data.SqlClient"
             Me.SqlDataSource1.SelectCommand = "GRECEIPT_VIEW_SELECT"
             ' The patient id and the date range go to the stored procedure. These names must match
             ' the ones it declares.
-            Me.SqlDataSource1.Parameters.Add("@ID", DbType.Int32, "ID")
-            Me.SqlDataSource1.Parameters.Add("@FromDate", DbType.DateTime, "FromDate")
-            Me.SqlDataSource1.Parameters.Add("@ToDate", DbType.DateTime, "ToDate")
+            Me.SqlDataSource1.Parameters.Add("@ID", DbType.Int32, "=Parameters.ID.Value")
+            Me.SqlDataSource1.Parameters.Add("@FromDate", DbType.DateTime, "=Parameters.FromDate.Value")
+            Me.SqlDataSource1.Parameters.Add("@ToDate", DbType.DateTime, "=Parameters.ToDate.Value")
 
-            Me.SqlDataSource2.ConnectionString = gets.ConnectionString("ConnectionString")
+            Me.SqlDataSource2.ConnectionString = gets.GetConnString
             Me.SqlDataSource2.Name = "SqlDataSource2"
             Me.SqlDataSource2.ProviderName = "System.Data.SqlClient"
             Me.SqlDataSource2.SelectCommand = "Sp_GetDoctorTbl"
@@ -77,10 +77,14 @@ Partial Public Class PxPayements
         Catch e As Exception
             ' A failure here is reported and not rethrown. The report is still built, with every
             ' step before the failure applied and the rest left as designed.
-            DDB.Scriptures.GetReportErrorResult(84, "PxPayements : " & e.Message & " : " & e.GetBaseException().Message, "")
+            ShowMessage(84, "PxPayements : " & e.Message & " : " & e.GetBaseException().Message, "")
         End Try
 
 
+    End Sub
+
+    Private Sub PxPayements_ItemDataBinding(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
+        TextBoxPeriod.Value = period
     End Sub
 
 End Class

@@ -1,4 +1,4 @@
-Partial Class repbdr
+Partial Class SickLivesReport
     Inherits Telerik.Reporting.Report
 
     ''' <summary>
@@ -8,7 +8,7 @@ Partial Class repbdr
     ''' </summary>
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(repbdr))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SickLivesReport))
         Dim Group1 As Telerik.Reporting.Group = New Telerik.Reporting.Group()
         Dim Group2 As Telerik.Reporting.Group = New Telerik.Reporting.Group()
         Dim StyleRule1 As Telerik.Reporting.Drawing.StyleRule = New Telerik.Reporting.Drawing.StyleRule()
@@ -403,7 +403,7 @@ Partial Class repbdr
         Me.detail.Height = Telerik.Reporting.Drawing.Unit.Cm(0.46448391675949097R)
         Me.detail.Name = "detail"
         '
-        'repbdr
+        'SickLivesReport
         '
         Me.DataSource = Me.SqlDataTreatments
         Group1.GroupFooter = Me.drGroupFooterSection

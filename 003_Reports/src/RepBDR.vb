@@ -7,16 +7,17 @@ Imports SOLBETRA
 Imports DDB
 Imports Prilefen.Dentex.Managment
 
-Partial Public Class repbdr
-    Public CurUserName As String = ""
+Partial Public Class SickLivesReport
+    Public unm As String = ""
     Public sickid As Integer = 0
+    Public pid As Integer = 0
     Public Shared Function UserName(ByVal value As Integer)
         Dim uname As String = ""
         ' Only value > 0 decides; zero or negative ids return an empty string without a lookup.
         If Not IsNothing(CInt(value)) And value > 0 Then
-            Dim wlist = GetAll(Of Worker)().Where(Function(p) ID(p) = value)
+            Dim wlist = Generals.db.People.OfType(Of Worker)().Where(Function(p) p.PersonId = value)
             ' Takes the first matching worker's name; no match leaves the result empty.
-            Dim name = wlist.Select(Function(p) Name1(p)).FirstOrDefault
+            Dim name = wlist.Select(Function(p) p.name).FirstOrDefault
             If Not IsNothing(name) Then
                 uname = name
             End If
@@ -46,7 +47,7 @@ Partial Public Class repbdr
         System.Threading.Thread.CurrentThread.CurrentUICulture = NewCulture
         Dim _Srv As New GetSrv
         ' These runtime values replace the connection string and query the designer set.
-        SqlDataTreatments.ConnectionString = _Srv.GetConnectionString("")
+        SqlDataTreatments.ConnectionString = _Srv.GetConnString
         SqlDataTreatments.Name = "SqlDataTreatments"
         SqlDataTreatments.ProviderName = "System.Data.SqlClient"
         SqlDataTreatments.SelectCommand = My.Resources.RepBDRSql1
@@ -65,5 +66,17 @@ Partial Public Class repbdr
             PictureBox1.Style.Color = System.Drawing.Color.Empty
         End If
         PictureBox1.Sizing = Telerik.Reporting.Drawing.ImageSizeMode.Stretch
+    End Sub
+
+    Private Shared Function GetClinic() As DDB.S1
+        Return Generals.db.Settings2.FirstOrDefault()
+    End Function
+
+    ''' <summary>Shows this sick-leave form (patient pid, leave sickid, printed by unm) in a report viewer window.</summary>
+    Public Sub ShowSickLivesReporte()
+        Dim viewer As New Telerik.ReportViewer.Wpf.ReportViewer With {.ReportSource = New InstanceReportSource With {.ReportDocument = Me}}
+        Dim win As New Window With {.Content = viewer}
+        win.Show()
+        viewer.RefreshReport()
     End Sub
 End Class

@@ -5,11 +5,10 @@ Imports PRILEFEN.DENTEX.Managment
 
 Class RepPayementViewer
     ''' <summary>
-    ''' Field initializers run at construction, so the operator and frm.SelctedPay are captured
-    ''' when the window is created, not when it loads.
+    ''' The caller (008 PaymentForWorkerWindow) sets the worker and the paycheck before the window loads.
     ''' </summary>
-    Public wrk As Worker = App.OperatorInfo.OperatorObj
-    Public pay As Paycheck = frm.SelctedPay
+    Public wrk As Worker
+    Public pay As Paycheck
     Public docMonthIncom As String
     Public ClinicMonthIncom As String
     Public payor As String

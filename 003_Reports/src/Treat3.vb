@@ -22,16 +22,16 @@ Partial Public Class Treat3
             currentCulture.Name,
             My.Resources.en, My.Resources.fr, My.Resources.ar
         }
-        ' MultiLang picks the culture: 0 keeps the current UI culture's name and 1 to 3 take names
+        ' CurrentLang picks the culture: 0 keeps the current UI culture's name and 1 to 3 take names
         ' from resources; any other value throws here.
-        Dim specificculture As New System.Globalization.CultureInfo(cultureNames(MultiLang))
+        Dim specificculture As New System.Globalization.CultureInfo(cultureNames(CurrentLang))
         System.Threading.Thread.
             CurrentThread.CurrentUICulture = currentCulture
         System.Threading.Thread.
             CurrentThread.CurrentCulture = specificculture
         ' Only case 0 sets every column caption. Cases 1 to 3 change TextBox1 alone, and the other
         ' captions keep their resource values.
-        Select Case MultiLang
+        Select Case CurrentLang
             Case 0
                 TextBox1.Value = My.Resources.LastName
                 idateCaptionTextBox.Value = My.Resources.FirstName
@@ -51,13 +51,11 @@ Partial Public Class Treat3
                 TextBox1.Value = My.Resources.ptstr2
         End Select
         Dim docs As New GetSrv
-        docs.Include("user")
-        docs.Include("user.contact")
-        SqlDataSource2.ConnectionString = docs.GetConnectionString("user.contact.patient")
+        SqlDataSource2.ConnectionString = docs.GetConnString
         SqlDataSource2.Name = "SqlDataSource2"
         SqlDataSource2.ProviderName = "System.Data.SqlClient"
         SqlDataSource2.SelectCommand = ""
-        SqlDataTreatments.ConnectionString = docs.GetConnectionString("user.contact.patient")
+        SqlDataTreatments.ConnectionString = docs.GetConnString
         SqlDataTreatments.Name = "SqlDataTreatments"
         SqlDataTreatments.ProviderName = "System.Data.SqlClient"
         SqlDataTreatments.SelectCommand = ""
@@ -68,8 +66,8 @@ Partial Public Class Treat3
                 PictureBox1.Value = System.Drawing.Image.FromFile(Generals.LogoPath)
             End If
         Else
-            Dim photo As IntPtr = Generals.SetBitmapPhoto()
-            PictureBox1.Value = Generals.GetBitmapPhoto(photo)
+            Dim photo As IntPtr = My.Resources.Logo.GetHbitmap()
+            PictureBox1.Value = System.Drawing.Image.FromHbitmap(photo)
             PictureBox1.Style.Color = System.Drawing.Color.White
         End If
         PictureBox1.Sizing = ImageSizeMode.ScaleProportional

@@ -5,13 +5,50 @@ Imports DDB
 
 Partial Public Class inCome1
     Inherits Telerik.Reporting.Report
+    ' Hidden texts (captions, messages, provider, queries), by name, from the program's one string table.
+    Private Shared ReadOnly AP20 As String = StringTable.Lookup("AP20")
+    Private Shared ReadOnly AP23 As String = StringTable.Lookup("AP23")
+    Private Shared ReadOnly AP27 As String = StringTable.Lookup("AP27")
+    Private Shared ReadOnly CFR2 As String = StringTable.Lookup("CFR2")
+    Private Shared ReadOnly CH18 As String = StringTable.Lookup("CH18")
+    Private Shared ReadOnly CH19 As String = StringTable.Lookup("CH19")
+    Private Shared ReadOnly CH20 As String = StringTable.Lookup("CH20")
+    Private Shared ReadOnly CH21 As String = StringTable.Lookup("CH21")
+    Private Shared ReadOnly CH22 As String = StringTable.Lookup("CH22")
+    Private Shared ReadOnly CH23 As String = StringTable.Lookup("CH23")
+    Private Shared ReadOnly CH24 As String = StringTable.Lookup("CH24")
+    Private Shared ReadOnly CH25 As String = StringTable.Lookup("CH25")
+    Private Shared ReadOnly CH26 As String = StringTable.Lookup("CH26")
+    Private Shared ReadOnly CH27 As String = StringTable.Lookup("CH27")
+    Private Shared ReadOnly CH28 As String = StringTable.Lookup("CH28")
+    Private Shared ReadOnly CH31 As String = StringTable.Lookup("CH31")
+    Private Shared ReadOnly EFA As String = StringTable.Lookup("EFA")
+    Private Shared ReadOnly EFE As String = StringTable.Lookup("EFE")
+    Private Shared ReadOnly EFF As String = StringTable.Lookup("EFF")
+    Private Shared ReadOnly EFH As String = StringTable.Lookup("EFH")
+    Private Shared ReadOnly GWDG As String = StringTable.Lookup("GWDG")
+    Private Shared ReadOnly LB833 As String = StringTable.Lookup("LB833")
+    Private Shared ReadOnly LB834 As String = StringTable.Lookup("LB834")
+    Private Shared ReadOnly LB835 As String = StringTable.Lookup("LB835")
+    Private Shared ReadOnly LB836 As String = StringTable.Lookup("LB836")
+    Private Shared ReadOnly LB837 As String = StringTable.Lookup("LB837")
+    Private Shared ReadOnly LB838 As String = StringTable.Lookup("LB838")
+    Private Shared ReadOnly LVAT As String = StringTable.Lookup("LVAT")
+    Private Shared ReadOnly SM1 As String = StringTable.Lookup("SM1")
+    Private Shared ReadOnly SQLI1 As String = StringTable.Lookup("SQLI1")
+    Private Shared ReadOnly SQLI2 As String = StringTable.Lookup("SQLI2")
+    Private Class Cultures
+        Public Shared ReadOnly FRcul As String = StringTable.Lookup("FRcul")
+        Public Shared ReadOnly ENcul As String = StringTable.Lookup("ENcul")
+        Public Shared ReadOnly SPcul As String = StringTable.Lookup("SPcul")
+    End Class
     Public Sub New()
         InitializeComponent()
         Dim culture1 As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
         Dim cultureInfoNames As String() = New String() {culture1.ToString(), Cultures.FRcul, Cultures.ENcul, Cultures.SPcul}
         ' ProgramLanguage must be 0 to 3. Index 0 keeps the current culture, and other values
         ' throw before the Try block.
-        Dim cultureInfo As New System.Globalization.CultureInfo(cultureInfoNames(ProgramLanguage))
+        Dim cultureInfo As New System.Globalization.CultureInfo(cultureInfoNames(CurrentLang))
         ' Only the UI culture follows ProgramLanguage. The thread keeps its current culture for
         ' formatting numbers and dates.
         System.Threading.Thread.CurrentThread.CurrentCulture = culture1
@@ -19,7 +56,7 @@ Partial Public Class inCome1
         Try
             ' Cases 1 to 3 differ only in TextBox20. Other values keep the captions from
             ' resources.
-            Select Case ProgramLanguage
+            Select Case CurrentLang
                 Case 0
                     TextBox1.Value = CH18
                     TextBox2.Value = CH19
@@ -60,12 +97,12 @@ Partial Public Class inCome1
             Dim z As New GetSrv()
             ' Both data sources get the same connection at runtime, replacing the placeholder
             ' connection names.
-            SqlDataSource1.ConnectionString = z.GetServeur(conName)
+            SqlDataSource1.ConnectionString = z.GetConnString
             SqlDataSource1.Name = "SqlDataSource1"
             SqlDataSource1.ProviderName = CFR2
             SqlDataSource1.SelectCommand = SQLI1
 
-            SqlDataSource2.ConnectionString = z.GetServeur(conName)
+            SqlDataSource2.ConnectionString = z.GetConnString
             SqlDataSource2.Name = "SqlDataSource2"
             SqlDataSource2.ProviderName = CFR2
             SqlDataSource2.SelectCommand = SQLI2
@@ -85,12 +122,12 @@ Partial Public Class inCome1
 
         Catch ex As Exception
             ' A setup failure is reported, and the report is still created.
-            ShowW(76, String.Concat(AP23, ex.Message, AP20, If(ex.InnerException IsNot Nothing, ex.InnerException.Message, "")), "")
+            ShowMessage(76, String.Concat(AP23, ex.Message, AP20, If(ex.InnerException IsNot Nothing, ex.InnerException.Message, "")), "")
         End Try
     End Sub
 
     Private Sub inCome1_Error(ByVal sender As Object, ByVal eventArgs As Telerik.Reporting.ErrorEventArgs) Handles Me.Error
-        Dim ex As Exception = DirectCast(sender, Exception).GetBaseException()
+        Dim ex As Exception = eventArgs.Exception.GetBaseException()
         Dim st As New StackTrace(ex, True)
         Dim lineNumber As Integer = 0
         Dim fullPath As String = ""
@@ -107,10 +144,10 @@ Partial Public Class inCome1
             End If
         Next
         If fileName <> "" Then
-            ShowW(22108, LB834 & CStr(lineNumber) & LB835 & fileName & LB836 & ex.Message & If(ex.InnerException IsNot Nothing, LB837 & ex.InnerException.Message, ""), "")
+            ShowMessage(22108, LB834 & CStr(lineNumber) & LB835 & fileName & LB836 & ex.Message & If(ex.InnerException IsNot Nothing, LB837 & ex.InnerException.Message, ""), "")
             Return
         End If
-        ShowW(22110, LB838 & ex.Message & If(ex.InnerException IsNot Nothing, LB837 & ex.InnerException.Message, ""), "")
+        ShowMessage(22110, LB838 & ex.Message & If(ex.InnerException IsNot Nothing, LB837 & ex.InnerException.Message, ""), "")
     End Sub
 
     Private Sub inCome1_ItemDataBinding(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
@@ -160,16 +197,16 @@ Partial Public Class inCome1
                 End If
             End If
             ' Any failure from here on shows LB833 and leaves TextBoxperiod unchanged.
-            Dim prgd As DateTime = ConvertDateU(gendday)
+            Dim prgd As DateTime = CDate(gendday)
             ' The end filter value is treated as exclusive, so the header shows the day before it.
             ' An end value of the 10th prints as the 9th.
             Dim endperiod As DateTime = prgd.AddDays(-1)
-            gendday = FixDateFormatU(endperiod)
+            gendday = endperiod.ToShortDateString()
             TextBoxperiod.Value = String.Concat(gsrtday, AP20, gendday)
 
 
         Catch ex As Exception
-            ShowW(161, LB833, "")
+            ShowMessage(161, LB833, "")
         End Try
 
     End Sub

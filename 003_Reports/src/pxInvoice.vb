@@ -84,32 +84,42 @@ Public Class pxInvoice
 
     Public piee As String = ""
 
+    Public mDiscount As Integer = 0
+
+    ''' <summary>
+    ''' The balance line of a payment's invoice: what remains (total less paid), the paid amount, the number of
+    ''' treatments and the total, between the table's texts. A total of 500 with 200 paid leaves 300.
+    ''' </summary>
+    Public Shared Function BalanceText(payment As TreatPayment) As String
+        Dim remaining As Decimal = payment.FTotRequest.Value - payment.Famount.Value
+        Return A.LZY.S(4320) & remaining & A.LZY.S(4339) & payment.Famount.Value & A.LZY.S(4346) & A.LZY.S(4351) & payment.TreatmentsCount.GetValueOrDefault & A.LZY.S(4362) & payment.FTotRequest.Value
+    End Function
+
+    ''' <summary>The value of the invoice's QR code: the payment's number, date, total and paid amount, one a line.</summary>
+    Public Shared Function GetQRValue(payment As TreatPayment) As String
+        Return String.Join(vbLf, payment.Id, payment.Fdate, payment.FTotRequest, payment.Famount)
+    End Function
+
     Sub New()
         MyBase.New()
 
         InitializeComponent()
 
-        ' German and Czech also get the English label. A language not listed keeps the designer's
-        ' Slovak text. The label is hidden unless something else makes it visible.
-        Select Case Generals.Language
-            Case Generals.ProgramLanguage.Slovak
-                Me.TextBoxResult.Value = "Kód výsledku "
+        ' A language other than English keeps the designer's text. The label is hidden unless
+        ' something else makes it visible.
+        Select Case Generals.CurrentLang
             Case Generals.ProgramLanguage.English
-                Me.TextBoxResult.Value = "Result code "
-            Case Generals.ProgramLanguage.German
-                Me.TextBoxResult.Value = "Result code "
-            Case Generals.ProgramLanguage.Czech
                 Me.TextBoxResult.Value = "Result code "
         End Select
 
         Dim mstr As New GetSrv
-        Me.SqlDataSource1.ConnectionString = mstr.Getstr(14)
+        Me.SqlDataSource1.ConnectionString = mstr.GetConnString
         Me.SqlDataSource1.Name = "SqlDataSource1"
         Me.SqlDataSource1.ProviderName = "System.Data.SqlClient"
         Me.SqlDataSource1.SelectCommand = "Repx_Invoice"
         Me.SqlDataSource1.Parameters.Add("@Id", DbType.Int32, "=Parameters.Id.Value")
 
-        Me.SqlDataSource2.ConnectionString = mstr.Getstr(14)
+        Me.SqlDataSource2.ConnectionString = mstr.GetConnString
         Me.SqlDataSource2.Name = "SqlDataSource2"
         Me.SqlDataSource2.ProviderName = "System.Data.SqlClient"
         Me.SqlDataSource2.SelectCommand = "Repx_Invoice3"
@@ -131,7 +141,7 @@ Public Class pxInvoice
             End If
             Me.PictureBox1.Sizing = ImageSizeMode.ScaleProportional
         Catch ex As Exception
-            AddException(61, "Logo " & ex.Message & vbCrLf & ex.GetBaseException().Message, "")
+            WriteLog(61, "Logo " & ex.Message & vbCrLf & ex.GetBaseException().Message, "")
         End Try
     End Sub
 
@@ -784,7 +794,7 @@ Public Class pxInvoice
     ''' </summary>
     Private Sub pxInvoice_ItemDataBinding(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
         Dim mstr As New GetSrv
-        Me.SqlDataSource1.ConnectionString = mstr.Getstr(14)
+        Me.SqlDataSource1.ConnectionString = mstr.GetConnString
         Me.SqlDataSource1.Name = "SqlDataSource1"
         Me.SqlDataSource1.ProviderName = "System.Data.SqlClient"
         Me.SqlDataSource1.SelectCommand = "Repx_Invoice"
@@ -792,7 +802,7 @@ Public Class pxInvoice
         ' field.
         Me.SqlDataSource1.Parameters.Add("@Id", DbType.Int32, "=Parameters.Id.Value")
 
-        Me.SqlDataSource2.ConnectionString = mstr.Getstr(14)
+        Me.SqlDataSource2.ConnectionString = mstr.GetConnString
         Me.SqlDataSource2.Name = "SqlDataSource2"
         Me.SqlDataSource2.ProviderName = "System.Data.SqlClient"
         Me.SqlDataSource2.SelectCommand = "Repx_Invoice3"
@@ -810,7 +820,7 @@ Public Class pxInvoice
     ''' </summary>
     Private Sub pxInvoice_Error(sender As Object, e As Telerik.Reporting.ErrorEventArgs) Handles Me.[Error]
         Dim ex As Exception = e.Exception
-        AddException(102, "Error " & ex.Message, "")
+        WriteLog(102, "Error " & ex.Message, "")
     End Sub
 
     ''' <summary>

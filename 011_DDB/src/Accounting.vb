@@ -242,7 +242,7 @@ Partial Public Class Accounting
 
     End Function
     ''' <summary>
-    ''' Returns the header for yeary and month from vm.Fiscals, adding a new one when none exists,
+    ''' Returns the header for yeary and month from vm.FiscalHeaders, adding a new one when none exists,
     ''' so repeated calls for the same period return the same object. A yeary of 0 means the current
     ''' year.
     ''' </summary>
@@ -257,30 +257,30 @@ Partial Public Class Accounting
 
         ' A month above 0 selects a monthly header.
         If month > 0 Then
-            HeadChosen = vm.Fiscals.Where(Function(x) CDbl(x.FH_YEAR) = yeary And CDbl(x.FH_MONTH) = month).Select(Function(x) x).FirstOrDefault
+            HeadChosen = vm.FiscalHeaders.Where(Function(x) CDbl(x.FH_YEAR) = yeary And CDbl(x.FH_MONTH) = month).Select(Function(x) x).FirstOrDefault
             If HeadChosen Is Nothing Then
                 Dim newFiscal = New FiscalHeader
                 newFiscal.FH_YEAR = yeary
                 newFiscal.FH_MONTH = month
-                vm.Fiscals.Add(newFiscal)
+                vm.FiscalHeaders.Add(newFiscal)
                 HeadChosen = newFiscal
             End If
         Else
             ' A yearly header is one whose FH_MONTH is Nothing or 0. A new one is stored with
             ' FH_MONTH 0 so later lookups find it.
-            HeadChosen = vm.Fiscals.Where(Function(x) CDbl(x.FH_YEAR) = yeary AndAlso (x.FH_MONTH Is Nothing OrElse CDbl(x.FH_MONTH) = 0)).Select(Function(x) x).FirstOrDefault
+            HeadChosen = vm.FiscalHeaders.Where(Function(x) CDbl(x.FH_YEAR) = yeary AndAlso (x.FH_MONTH Is Nothing OrElse CDbl(x.FH_MONTH) = 0)).Select(Function(x) x).FirstOrDefault
             If HeadChosen Is Nothing Then
                 Dim newFiscal = New FiscalHeader
                 newFiscal.FH_YEAR = yeary
                 newFiscal.FH_MONTH = month
-                vm.Fiscals.Add(newFiscal)
+                vm.FiscalHeaders.Add(newFiscal)
                 HeadChosen = newFiscal
             End If
         End If
         Return HeadChosen
     End Function
     ''' <summary>
-    ''' Runs on a thread-pool thread and changes vm.PayChecksOfTheMonths, vm.Fiscals and the bias
+    ''' Runs on a thread-pool thread and changes vm.PayChecksOfTheMonths, vm.FiscalHeaders and the bias
     ''' summaries. Callers must await it before reading those.
     ''' </summary>
     Public Async Function FH_ClacAllPXStats(vm As FinanceV, Optional ByVal year As Integer = Nothing, Optional ByVal month As Integer = Nothing) As Task(Of Decimal)
@@ -488,7 +488,7 @@ Partial Public Class Accounting
                                                                   Dim CurrentMonthBiases = vm.BiasAttached.Where(Function(x) x.TimeYear = fsY And x.TimeMonth = xMonth)
                                                                   Dim curSum = vm.BiasPaysSummary.Where(Function(xyz) xyz.Year = fsY And xyz.Month = xMonth).FirstOrDefault
                                                                   If curSum Is Nothing Then
-                                                                      curSum = New BillsGroup
+                                                                      curSum = New BiasMonthSummary
                                                                   End If
                                                                   'Now we will initialize The sum by zero
                                                                   curSum.YearSumBiasTotal = 0
@@ -549,7 +549,7 @@ Partial Public Class Accounting
                                                                                   ' Unlike the other statuses, this only updates an
                                                                                   ' existing header whose FH_MONTH equals fsM; none is
                                                                                   ' created here.
-                                                                                  specFiscal = vm.Fiscals.Where(Function(nt) nt.FH_MONTH = fsM And nt.FH_YEAR = fsY).FirstOrDefault
+                                                                                  specFiscal = vm.FiscalHeaders.Where(Function(nt) nt.FH_MONTH = fsM And nt.FH_YEAR = fsY).FirstOrDefault
                                                                                   If specFiscal IsNot Nothing Then
                                                                                       'Here we will summarize the monthly
                                                                                       ValueZNull = vor.PayByPatients
@@ -1157,7 +1157,7 @@ Partial Public Class Accounting
     ''' </summary>
     Public Async Function Calc_Balance(finstat As FinanceV, Optional yeary As Integer = 0, Optional month As Integer = 0) As Task(Of FiscalHeader)
         Dim BalanceFiscal As FiscalHeader = Nothing
-        If finstat.Fiscals IsNot Nothing Then
+        If finstat.FiscalHeaders IsNot Nothing Then
             If yeary = 0 Then
                 yeary = Now.Year
             End If
@@ -1174,17 +1174,17 @@ Partial Public Class Accounting
                     BalanceFiscal.NetMonth = PxStats - CDec(BalanceFiscal.IncomeMonth)
                     BalanceFiscal.Balance = CDec(BalanceFiscal.BalanceMonth)
                     ' Saved once, after all figures for the month are set.
-                    finstat.db.SaveChanges()
+                    finstat.dbx.SaveChanges()
                 Else
                     Await BillsStatistics(finstat, yeary)
                     Dim YearStats As Decimal = Await FH_ClacAllPXStats(finstat, yeary, 0)
-                    ' Fetched again after the statistics runs, which add to vm.Fiscals. The lookup
+                    ' Fetched again after the statistics runs, which add to vm.FiscalHeaders. The lookup
                     ' returns the existing year header.
                     BalanceFiscal = MoveToYearOrCreateIt(finstat, yeary, month)
                     ' Example: PatientsIncome 5000 + SumBillsTotal 3000 + OtherIncome 200 = 8200.
                     BalanceFiscal.IncomeTotal = CDec(BalanceFiscal.PatientsIncome) + CDec(BalanceFiscal.SumBillsTotal) + CDec(BalanceFiscal.OtherIncome)
                     BalanceFiscal.Balance = YearStats - CDec(BalanceFiscal.ExpensesTotal)
-                    finstat.db.SaveChanges()
+                    finstat.dbx.SaveChanges()
                 End If
             End If
         End If

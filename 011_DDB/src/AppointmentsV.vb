@@ -138,7 +138,7 @@ Partial Public Class AppointmentsV
                     ' Both loads are awaited before Appointments is replaced as a whole. The
                     ' setter raises PropertyChanged so bindings pick up the new collection.
                     Appointments = New ObservableCollection(Of SAppointment)(Await InitSchedule.Init(Await GetDbAppointmentsForSpanAsync(_ispan), TimeMarkers, Categories))
-                    Generals.CreateSlots(RadScheduler1)
+                    CreateSpecialSlots(DayStartTime, DayEndTime)
                     IsLoaded = True
                 Else
                     _relayTimer.Start()
@@ -1408,6 +1408,14 @@ Partial Public Class AppointmentsV
             OnPropertyChanged(NameOf(ispan))
         End Set
     End Property
+    ''' <summary>The visible range, as the scheduler pane's reports name it.</summary>
+    Public ReadOnly Property DateScope As IDateSpan
+        Get
+            Return _ispan
+        End Get
+    End Property
+    ''' <summary>Set by the pane while it prints one doctor's report.</summary>
+    Public Property IsPrinting As Boolean
 
 #Region "Refresh Handler"
 
@@ -1564,7 +1572,7 @@ Partial Public Class AppointmentsV
 
                                 ic.ProcessResult = 0    'Hier muss unabhängig davon wo er herkommt resettet werden
                                 If RadScheduler1 IsNot Nothing Then
-                                    Generals.CreateSlots(RadScheduler1)
+                                    CreateSpecialSlots(DayStartTime, DayEndTime)
                                 End If
                             End If
                         End If

@@ -369,4 +369,137 @@ Public Class Bias
         End Set
     End Property
 #End Region
+    Public Property canBeEdited As Boolean
+    Public Property OsFull_InsuranceMo As Nullable(Of Decimal)
+    Public Property ForeignMo As Nullable(Of Decimal)
+    Public Property Fomo As Nullable(Of Decimal)
+    Public Property OsFromPatFs As Nullable(Of Decimal)
+    Public Property Refund As Nullable(Of Decimal)
+    Public Property InsurancePercentage As Nullable(Of Decimal)
+    Public Property TrtID As Nullable(Of Integer)
+    Public Property DebtId As Nullable(Of Integer)
+    Public Property InsuranceID As Nullable(Of Integer)
+    Public Property wNo As Nullable(Of Integer)
+    Public Property ClinicType As Nullable(Of Integer)
+    Public Property BiasBaseId As Nullable(Of Integer)
+    Public Property Quantity As Nullable(Of Integer)
+    <DataAnnotations.Schema.NotMapped>
+    Public Property Order As LabOrder
+    Public Property Active As Nullable(Of Boolean)
+    Public Property IsCaninTool As Nullable(Of Boolean)
+    Public Property IsClosed As Nullable(Of Boolean)
+    Public Property IsMissingtooth As Nullable(Of Boolean)
+    Public Property IsReved As Nullable(Of Boolean)
+    Public Property IsTemp As Nullable(Of Boolean)
+    Public Property IsTooth As Nullable(Of Boolean)
+    Public Property IsUnschedule As Nullable(Of Boolean)
+    Public Property ReturnBias As Nullable(Of Boolean)
+    Public Property Contages As Nullable(Of Boolean)
+    Public Property isDisable As Nullable(Of Boolean)
+    Public Property isactive As Nullable(Of Boolean)
+    Public Property istmp As Nullable(Of Boolean)
+    Public Property DH_DHBias As Nullable(Of Boolean)
+    Public Property DH_Distal As Nullable(Of Boolean)
+    Public Property DH_Mesial As Nullable(Of Boolean)
+    Public Property DH_Mesio_Palatal As Nullable(Of Boolean)
+    Public Property DH_Occlusal As Nullable(Of Boolean)
+    Public Property DH_Palatal As Nullable(Of Boolean)
+    Public Property Hitpath_0 As Nullable(Of Boolean)
+    Public Property Hitpath_1 As Nullable(Of Boolean)
+    Public Property Hitpath_2 As Nullable(Of Boolean)
+    Public Property Hitpath_3 As Nullable(Of Boolean)
+    Public Property Hitpath_4 As Nullable(Of Boolean)
+    Public Property Hitpath_rct As Nullable(Of Boolean)
+    Public Property Hitpath_acr As Nullable(Of Boolean)
+    Public Property isbiteGuttaDistal As Nullable(Of Boolean)
+    Public Property isbiteGuttaFacail As Nullable(Of Boolean)
+    Public Property isbiteGuttaMesial As Nullable(Of Boolean)
+    Public Property isbiteGuttaOral As Nullable(Of Boolean)
+    Public Property isbiteGuttaPiul As Nullable(Of Boolean)
+    Public Property [NEW] As Nullable(Of Boolean)
+    Public Property upd As Nullable(Of Boolean)
+    Public Property ActionNum As Nullable(Of Integer)
+    Public Property AddedBy As Nullable(Of Integer)
+    Public Property BiasId As Nullable(Of Integer)
+    Public Property BiasTypeId As Nullable(Of Integer)
+    Public Property Color_index As Nullable(Of Integer)
+    Public Property DiseaseId As Nullable(Of Integer)
+    Public Property DorvalinId As Nullable(Of Integer)
+    Public Property FingersCount As Nullable(Of Integer)
+    Public Property PatientId As Nullable(Of Integer)
+    Public Property PicNum As Nullable(Of Integer)
+    Public Property PlnStages As Nullable(Of Integer)
+    Public Property Pos_tag As Nullable(Of Integer)
+    Public Property RankDisplayed As Nullable(Of Integer)
+    Public Property ScaleSize As Nullable(Of Integer)
+    Public Property ScheduleTreatment As Nullable(Of Integer)
+    Public Property SectionID As Nullable(Of Integer)
+    Public Property TM_Owner As Nullable(Of Integer)
+    Public Property TOOTHID As Nullable(Of Integer)
+    Public Property TRTC As Nullable(Of Integer)
+    Public Property ToothValues As Nullable(Of Integer)
+    Public Property Treatment1_ID As Nullable(Of Integer)
+    Public Property UnscheduleTreatmentId As Nullable(Of Integer)
+    Public Property WorkerId As Nullable(Of Integer)
+    Public Property cur_Num_DH As Nullable(Of Integer)
+    Public Property ortho_class As Nullable(Of Integer)
+    Public Property pt_ortho As Nullable(Of Integer)
+    Public Property ZoneNo As Nullable(Of Integer)
+    Public Property Unschedulenextsetcount As Nullable(Of Integer)
+    Public Property Nominatornextsetcount As Nullable(Of Integer)
+    Public Property DirectNXTSetCount As Nullable(Of Integer)
+    Public Property Bridgenextsetcount As Nullable(Of Integer)
+    Public Property Pontinextsetcount As Nullable(Of Integer)
+    Public Property CantiNextSetCount As Nullable(Of Integer)
+    Public Property LingualNXtSetCount As Nullable(Of Integer)
+    Public Property BiasValue As Nullable(Of Decimal)
+    Public Property COST As Nullable(Of Decimal)
+    Public Property DISCOUNT As Nullable(Of Decimal)
+    Public Property PAID As Nullable(Of Decimal)
+    Public Property ORDPLACE As Nullable(Of Decimal)
+    Public Property Price As Nullable(Of Decimal)
+    Public Property ToolAmount As Nullable(Of Decimal)
+    Public Property FingerNo As Nullable(Of Decimal)
+    Public Property Createdate As Nullable(Of DateTime)
+    Public Property created_Date As Nullable(Of DateTime)
+    Public Property DateOccured As Nullable(Of DateTime)
+    Public Property OptDate As Nullable(Of DateTime)
+    Public Property disable_date As Nullable(Of DateTime)
+    Public Property Pos As String
+    Public Property Position As String
+    Public Property INT As String
+    Public Property SURFACE As String
+    Public Property ToothNo As String
+    Public Property ToothNum As String
+    Public Property [Type] As String
+    Public Property ZoneItem As String
+    Public Property VssTreatmentInstance As String
+    Public Property Vssincrement As String
+    <DataAnnotations.Schema.NotMapped>
+    Public Property IsHighlighted As Boolean
+    <DataAnnotations.Schema.NotMapped>
+    Public Property IsCommentCollapsed As Boolean
+
+    ''' <summary>Collapses or expands the finding's comment on the chart (a view state).</summary>
+    Public Sub CollapseComment(collapsed As Boolean)
+        IsCommentCollapsed = collapsed
+    End Sub
+    <DataAnnotations.Schema.NotMapped>
+    Public Property IsDeleted As Nullable(Of Boolean)
+        Get
+            Return Deleted
+        End Get
+        Set(value As Nullable(Of Boolean))
+            Deleted = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DateDeleted As Nullable(Of Date)
+        Get
+            Return Deleted_Date
+        End Get
+        Set(value As Nullable(Of Date))
+            Deleted_Date = value
+        End Set
+    End Property
 End Class

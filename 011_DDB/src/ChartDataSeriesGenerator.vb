@@ -150,7 +150,7 @@ Public Class ChartDataSeriesGenerator
             mark = 2
             allSpent = allSpent + (allOutward + allWages + allObligations)
             obligationsSeries = New MySeries With {.Items = obligationsPoints, .Maximum = maxY, .Minimum = minY, .Interval = stepY, .Title = CStr(IIf(Generals.prLang = Generals.ProgramLanguage.Arabic, Generals.Obligations1, Generals.Obligations2))}
-            wagesSeries = New MySeries With {.Items = wagesPoints, .Maximum = maxY, .Minimum = minY, .Interval = stepY, .Title = CStr(IIf(Generals.prLang = Generals.ProgramLanguage.Arabic, Generals.AllWorkers, Generals.AllEmployees))}
+            wagesSeries = New MySeries With {.Items = wagesPoints, .Maximum = maxY, .Minimum = minY, .Interval = stepY, .Title = CStr(IIf(Generals.prLang = Generals.ProgramLanguage.Arabic, Generals.AllWorkersTitle, Generals.AllEmployees))}
             outwardSeries = New MySeries With {.Items = outwardPoints, .Maximum = maxY, .Interval = stepY, .Title = CStr(IIf(Generals.prLang = Generals.ProgramLanguage.Arabic, Generals.OutwardTitle, Generals.Outward2))}
             ' AverageLine is the mean of the monthly totals shown.
             totalSeries = New MySeries With {.Items = totalPoints, .Maximum = maxY, .Interval = stepY, .AverageLine = CDec(totalPoints.Average(Function(p) p.DataChartV))}
@@ -181,4 +181,8 @@ Public Class ChartDataSeriesGenerator
         End Try
     End Function
 
+
+    Private Shared Sub AddPOut(code As Integer, msg As String, methodName As String)
+        Generals.SaveToLog(code, msg, methodName)
+    End Sub
 End Class

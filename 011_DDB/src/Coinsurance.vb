@@ -34,4 +34,13 @@ Public Class Coinsurance
             Return TreatPlan?.Contract
         End Get
     End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property TreatId As Nullable(Of Integer)
+        Get
+            Return Treatment
+        End Get
+        Set(value As Nullable(Of Integer))
+            Treatment = value
+        End Set
+    End Property
 End Class

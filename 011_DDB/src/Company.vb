@@ -13,4 +13,6 @@ Public Class Company : Inherits People
     Public Property misc3 As Nullable(Of Integer)
     Public Property misc4 As Nullable(Of Date)
     Public Overridable Property Contracts As ObservableCollection(Of Contract)
+    Public Property ContractStartDate As Nullable(Of Date)
+    Public Property ContractType As Nullable(Of Integer)
 End Class

@@ -33,4 +33,23 @@ Public Class Contract
         End Get
     End Property
     Public Property TotalAssuredAmount As Nullable(Of Decimal)
+    Public Property Title As String
+    <DataAnnotations.Schema.NotMapped>
+    Public Property ContractStartDate As Nullable(Of Date)
+        Get
+            Return EffectiveStartDate
+        End Get
+        Set(value As Nullable(Of Date))
+            EffectiveStartDate = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property ContractEndDate As Nullable(Of Date)
+        Get
+            Return EffectiveEndDate
+        End Get
+        Set(value As Nullable(Of Date))
+            EffectiveEndDate = value
+        End Set
+    End Property
 End Class

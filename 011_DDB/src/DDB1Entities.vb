@@ -102,6 +102,8 @@ Public Class DDB1Entities
     Public Overridable Property Companies() As DbSet(Of Company)
     Public Overridable Property Patiants() As DbSet(Of Patiants)
     Public Overridable Property Workers() As DbSet(Of Worker)
+    Public Overridable Property Referrers() As DbSet(Of Referrer)
+    Public Overridable Property Suppliers() As DbSet(Of Supplier)
 
     ''' <summary>
     ''' Other names of the sets above. Functions, since Entity Framework takes every DbSet property

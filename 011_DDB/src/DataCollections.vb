@@ -24,6 +24,36 @@ Public Class DataCollections
 
     Public Shared Property Settingy As S1
 
+    ' The names other parts use for these holders
+    Public Shared ReadOnly Property Notification As NotificationModel
+        Get
+            Return NotifyView
+        End Get
+    End Property
+    Public Shared ReadOnly Property Context As DDB1Entities
+        Get
+            Return Generals.db
+        End Get
+    End Property
+    Public Shared ReadOnly Property PatiantsView As ObservableCollection(Of Patiants)
+        Get
+            Return PeopleView.Patiants
+        End Get
+    End Property
+    Public Shared ReadOnly Property docs As ObservableCollection(Of Worker)
+        Get
+            Return PeopleView.Workers
+        End Get
+    End Property
+    ''' <summary>The tooth grid the patient card shows, set by the card.</summary>
+    Public Shared Property ToothGrid As System.Windows.Controls.Primitives.Selector
+    Public Shared Property InfectedItems As New InfectedItemsSource
+
+    ''' <summary>The treatment steps (1 to 9) and their names from the string table.</summary>
+    Public Shared Function GetAllStats() As List(Of STat)
+        Return Enumerable.Range(1, 9).Select(Function(i) New STat With {.STeps = i, .name = StringTable.Lookup("STat" & i)}).ToList()
+    End Function
+
     Public Shared Function GetDefaultFee(treatmentId As Integer)
         ' Returns the first non-null default fee, or Nothing when the treatment has none.
         Return (From i In TreatmentNameView Where i.TreatmentId = treatmentId And i.DefaultFee IsNot Nothing Select i.DefaultFee).FirstOrDefault
@@ -65,4 +95,19 @@ Public Class DataCollections
     End Sub
 
 
+End Class
+
+''' <summary>A treatment step and its name.</summary>
+Public Class STat
+    Public Property STeps As Integer
+    Public Property name As String
+End Class
+
+''' <summary>The diagnosis items of the dictionaries database, reloaded on demand.</summary>
+Public Class InfectedItemsSource
+    Public Property View As New ObservableCollection(Of InfectionItems1)
+    Public Sub Refresh(force As Boolean)
+        If Generals.dbs Is Nothing OrElse (View.Count > 0 AndAlso Not force) Then Return
+        View = New ObservableCollection(Of InfectionItems1)(Generals.dbs.InfectionItems1.ToList())
+    End Sub
 End Class

@@ -506,4 +506,24 @@ Public Class DatabaseAppointments
             Return CInt(Val(doctorID))
         End Get
     End Property
+    Public Property SyncedOn As Boolean?
+    Public Property ToBeSynced As Boolean?
+    <DataAnnotations.Schema.NotMapped>
+    Public Property IsDeleted As Nullable(Of Boolean)
+        Get
+            Return Deleted
+        End Get
+        Set(value As Nullable(Of Boolean))
+            Deleted = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DateDeleted As Nullable(Of Date)
+        Get
+            Return Deleted_Date
+        End Get
+        Set(value As Nullable(Of Date))
+            Deleted_Date = value
+        End Set
+    End Property
 End Class

@@ -59,7 +59,7 @@ Partial Public Class FinanceV
                 fn_defaults()
             End If
             Dim loaded = Await LoadFinanceData()
-            Dim fh = Await (New Accounting).GetFiscalHeader(Me, SelectedYear.Year, 0)
+            Dim fh = Await (New Accounting).Calc_Balance(Me, SelectedYear.Year, 0)
             ' _busy must be cleared before this call. HndSelectChartModeCommand exits at once
             ' while the flag is set, so the chart would not be rebuilt.
             _busy = False
@@ -123,11 +123,11 @@ Partial Public Class FinanceV
                                                   _chartMode = CStr(param)
                                               End If
                                               If _chartMode = "" Then
-                                                  ChartDataSeriesGenerator = gen.CreateDefault()
+                                                  ChartDataSeriesGenerator = gen.IncomeStatistics()
                                               ElseIf _chartMode = "" Then
-                                                  ChartDataSeriesGenerator = gen.CreateAlternative()
+                                                  ChartDataSeriesGenerator = gen.CostsStatistics()
                                               ElseIf _chartMode = "" Then
-                                                  ChartDataSeriesGenerator = gen.CreateThird()
+                                                  ChartDataSeriesGenerator = gen.IncomeStatistics()
                                               End If
                                               Return True
                                           End Function)
@@ -136,8 +136,8 @@ Partial Public Class FinanceV
     Public Async Function BillsStatistics() As Task
         If _busy Then Exit Function
         _busy = True
-        BillsChartVM = Await (New Accounting).GetBillsChart(Me, SelectedYear.Year)
-        SingleChartSeries = Await (New CreateBillsGraphs).CreateSeries(Me, SelectedYear.Year)
+        BillsChartVM = Await (New Accounting).BillsStatistics(Me, SelectedYear.Year)
+        SingleChartSeries = Await (New CreateBillsGraphs).CreatGraphs(Me, SelectedYear.Year)
         _busy = False
     End Function
 
@@ -192,16 +192,16 @@ Partial Public Class FinanceV
 
                             If TypeOf z Is Paycheck Then
 
-                                erq.Add(Generals.Commando.Update, 23, z.id, Generals.UpdateType.add, "", 0)
+                                erq.Command(Generals.Commando.Update, 23, z.id, Generals.UpdateType.add, "", 0)
                             ElseIf TypeOf z Is Bill Then
                                 ' Adding a bill reloads the bills for its bank transaction. If
                                 ' another load holds _busy, the reload is silently skipped.
                                 _bankTransactionsId = CType(z, Bill).bankTransactionsId
                                 LoadBills(_bankTransactionsId)
-                                erq.Add(Generals.Commando.Update, 25, z.id, Generals.UpdateType.add, "", 0)
+                                erq.Command(Generals.Commando.Update, 25, z.id, Generals.UpdateType.add, "", 0)
 
                             ElseIf TypeOf z Is TreatPayment Then
-                                erq.Add(Generals.Commando.Update, 26, z.id, Generals.UpdateType.add, "", 0)
+                                erq.Command(Generals.Commando.Update, 26, z.id, Generals.UpdateType.add, "", 0)
 
                             End If
 
@@ -217,17 +217,17 @@ Partial Public Class FinanceV
                         ' flagged removed; nothing is saved or queued here. Paychecks queue no
                         ' delete entry.
                         If z.synced Then
-                            z.deleted = DateTime.Now
+                            z.Deleted = True : z.Deleted_Date = DateTime.Now
                             Dim saved = dbx.SaveChanges()
                             Dim erq = New SyncData()
 
 
                             If TypeOf z Is Bill Then
 
-                                erq.Add(Generals.Commando.Update, 25, z.id, Generals.UpdateType.delete, "", 0)
+                                erq.Command(Generals.Commando.Update, 25, z.id, Generals.UpdateType.delete, "", 0)
                             ElseIf TypeOf z Is TreatPayment Then
 
-                                erq.Add(Generals.Commando.Update, 26, z.id, Generals.UpdateType.delete, "", 0)
+                                erq.Command(Generals.Commando.Update, 26, z.id, Generals.UpdateType.delete, "", 0)
                             End If
                         Else
                             z.removed = True
@@ -447,7 +447,7 @@ Partial Public Class FinanceV
                     For Each itm In e.OldItems
                         Dim z = CType(itm, TrtTransaction)
                         z.removed = True
-                        z.deleted = Now
+                        z.Deleted = True : z.Deleted_Date = Now
                     Next
                     Dim saved = dbx.SaveChanges()
 

@@ -760,6 +760,11 @@ Public MustInherit Class Finance
             Return buulshitID
         End Get
     End Property
+    Public ReadOnly Property PXpayId() As Integer
+        Get
+            Return buulshitID
+        End Get
+    End Property
     Public ReadOnly Property CostN() As System.Nullable(Of Decimal)
         Get
             Return Famount
@@ -796,6 +801,24 @@ Public MustInherit Class Finance
         End Get
         Set(value As System.Nullable(Of Date))
             Fdate = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property IsDeleted() As System.Nullable(Of Boolean)
+        Get
+            Return Deleted
+        End Get
+        Set(value As System.Nullable(Of Boolean))
+            Deleted = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DateDeleted() As System.Nullable(Of Date)
+        Get
+            Return Deleted_Date
+        End Get
+        Set(value As System.Nullable(Of Date))
+            Deleted_Date = value
         End Set
     End Property
     <DataAnnotations.Schema.NotMapped>

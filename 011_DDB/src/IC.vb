@@ -34,4 +34,15 @@ Partial Public Class IC
     Public Property The_CRUD_Method As Integer?
     Public Property FK_Appointment_ID As Integer?
     Public Property St As String
+    Public Property Cns As Nullable(Of Boolean)
+    Public Property Message As String
+    <DataAnnotations.Schema.NotMapped>
+    Public Property Cni As Date
+        Get
+            Return MessTime.GetValueOrDefault()
+        End Get
+        Set(value As Date)
+            MessTime = value
+        End Set
+    End Property
 End Class

@@ -42,4 +42,12 @@ Partial Public Class InfectionItems1
     Public Overridable Property InfectionTypes1 As InfectionTypes1
 
 
+    Public Property BiasTypeNum As Nullable(Of Integer)
+    Public Property IsDh As Nullable(Of Boolean)
+    Public Property OccurrenceNum As Nullable(Of Integer)
+    Public Property RepeatCount As Nullable(Of Integer)
+    Public Property V As Nullable(Of Integer)
+    Public Property UsageCount As Nullable(Of Integer)
+    Public Property LanguageId As Nullable(Of Integer)
+    Public Property RegisterCode As Nullable(Of Integer)
 End Class

@@ -38,4 +38,5 @@ Public Class InfectionTypes1
     ''' </summary>
     <ForeignKey("ICD_Dictionary1Id")>
     Public Overridable Property ICD_Dictionary1 As ICD_Dictionary1
+    Public Property DeleteMark As Boolean
 End Class

@@ -77,7 +77,7 @@ Public Class InitSchedule
         ' ordered by Ord.
         If Generals.CurUserType = Generals.UserType.Doctor Then
 
-            For Each cw As Worker In Generals.Cache.Workers.Where(Function(e) e.IsDoctor = 1 And e.WID = Generals.CurUserID).[Select](Function(e) e).ToList()
+            For Each cw As Worker In Generals.Cache.Workers.Where(Function(e) e.IsDoctor = 1 And e.WID = Generals.CurrentUserId).[Select](Function(e) e).ToList()
 
                 ' Workers without an Ord are never listed as resources.
                 If cw.Ord.HasValue Then

@@ -75,7 +75,7 @@ Public Class InvoiceDesignV
 
             If tmpHasChanges Then
 
-                SC.TT(47)
+                db.SaveChanges(47)
             End If
         End If
 
@@ -125,7 +125,7 @@ Public Class InvoiceDesignV
             End Select
 
             If tmpHasChanges Then
-                SC.TT(130)
+                db.SaveChanges(130)
             End If
         End If
 

@@ -9,8 +9,6 @@ Public Class LOG
     Public Property Ldate As Date?
 
     Public Property LobjectType As Integer?
-    Public Property Amount As String
-    Public Property Time As Date?
     <DataAnnotations.Schema.NotMapped>
     Public Property LogId As Integer
         Get
@@ -46,6 +44,79 @@ Public Class LOG
         End Get
         Set(value As Date?)
             Ldate = value
+        End Set
+    End Property
+    Public Property TableID As Integer?
+    <DataAnnotations.Schema.NotMapped>
+    Public Property Amount As String
+        Get
+            Return Laction
+        End Get
+        Set(value As String)
+            Laction = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property LogMsg As String
+        Get
+            Return Laction
+        End Get
+        Set(value As String)
+            Laction = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property User As String
+        Get
+            Return Luser
+        End Get
+        Set(value As String)
+            Luser = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property Table As String
+        Get
+            Return Ltarget
+        End Get
+        Set(value As String)
+            Ltarget = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property Time As Date?
+        Get
+            Return Ldate
+        End Get
+        Set(value As Date?)
+            Ldate = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property EventTime As Date?
+        Get
+            Return Ldate
+        End Get
+        Set(value As Date?)
+            Ldate = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DateStaf As Date?
+        Get
+            Return Ldate
+        End Get
+        Set(value As Date?)
+            Ldate = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property UserCode As Integer?
+        Get
+            Return CInt(Val(Luser))
+        End Get
+        Set(value As Integer?)
+            Luser = CStr(value)
         End Set
     End Property
 End Class

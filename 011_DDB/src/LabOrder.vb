@@ -72,4 +72,5 @@ Public Class LabOrder
             Deleted_Date = value
         End Set
     End Property
+    Public Property Ordered As Integer?
 End Class

@@ -273,6 +273,21 @@ Public Class LabsV
     End Sub
     Private _busy As Boolean = False
 
+    ' The names the storage tab uses
+    Public ReadOnly Property AvailableMaterials As Telerik.Windows.Data.RadObservableCollection(Of MAT)
+        Get
+            Return Mats
+        End Get
+    End Property
+    Public ReadOnly Property Context As DDB1Entities
+        Get
+            Return dbx
+        End Get
+    End Property
+    Public Sub ReloadOrders()
+        LoadLabs(Nothing)
+    End Sub
+
     ''' <summary>The LabsV that a grid's Tag holds; a new one when the Tag holds none.</summary>
     Public Shared Function GetLabsV(tag As Object) As LabsV
         Return If(TryCast(tag, LabsV), New LabsV)

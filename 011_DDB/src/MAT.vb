@@ -68,4 +68,33 @@ Public Class MAT
             Return Id
         End Get
     End Property
+    Public Property MatNo As Nullable(Of Integer)
+    Public Property DefaultUnitCost As Nullable(Of Decimal)
+    <DataAnnotations.Schema.NotMapped>
+    Public Property AvailableCount As Nullable(Of Decimal)
+        Get
+            Return CurrentQ
+        End Get
+        Set(value As Nullable(Of Decimal))
+            CurrentQ = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DefaultUnitPrice As Nullable(Of Decimal)
+        Get
+            Return DefPrice
+        End Get
+        Set(value As Nullable(Of Decimal))
+            DefPrice = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property MinimumCount As Nullable(Of Decimal)
+        Get
+            Return MinQ
+        End Get
+        Set(value As Nullable(Of Decimal))
+            MinQ = value
+        End Set
+    End Property
 End Class

@@ -18,5 +18,12 @@ Public Class MyDataPoint
 
     ReadOnly Property PointTitly As String
 
+    ''' <summary>The value the charts sum and average: Y.</summary>
+    ReadOnly Property DataChartV As Double
+        Get
+            Return Y
+        End Get
+    End Property
+
     ReadOnly Property Brushy As Brush
 End Class

@@ -65,4 +65,49 @@ Public Class MySeries
             Return _DataPoints
         End Get
     End Property
+
+    ' The names the chart generator uses for the same values
+    Property Items As List(Of MyDataPoint)
+        Get
+            Return DataPoints
+        End Get
+        Set(value As List(Of MyDataPoint))
+            DataPoints = value
+        End Set
+    End Property
+    Property Maximum As Double
+        Get
+            Return MaximumVal
+        End Get
+        Set(value As Double)
+            MaximumVal = value
+        End Set
+    End Property
+    Property Minimum As Double
+        Get
+            Return MinimumVal
+        End Get
+        Set(value As Double)
+            MinimumVal = value
+        End Set
+    End Property
+    Property Interval As Double
+        Get
+            Return MajStep
+        End Get
+        Set(value As Double)
+            MajStep = value
+        End Set
+    End Property
+    Property Title As String
+        Get
+            Return Titly
+        End Get
+        Set(value As String)
+            Titly = value
+        End Set
+    End Property
+    Property TotalMoney As Decimal
+    Property Average As Decimal
+    Property AverageLine As Decimal
 End Class

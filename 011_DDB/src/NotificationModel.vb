@@ -531,8 +531,8 @@ Partial Public Class NotificationModel
                     MyNetwork = Await GetNetworkStatusAsync()
                 End If
                 If IsValidEmail(UserPrilefenId) Then
-                    If Await LicenseServer().RegisterUserAsync(UserPrilefenId, Gmydrs(142941)) Then
-                        Dim saved As Boolean = LicenseServer().SaveValue(Gmydrs(136455), UserPrilefenId)
+                    If Await New LicenseServer().RegisterUserAsync(UserPrilefenId, Gmydrs(142941)) Then
+                        Dim saved As Boolean = New LicenseServer().SaveValue(Gmydrs(136455), UserPrilefenId)
                         Dim stored As Boolean = mRelaise.WriteValue(Gmydrs(4019), UserPrilefenId)
                         If Not String.IsNullOrEmpty(Trim(WhatsUpText)) Then
                             Dim storedNumber As Boolean = mRelaise.WriteValue(Gmydrs(12003), WhatsUpText)
@@ -600,7 +600,7 @@ Partial Public Class NotificationModel
                 ' polling simply ends.
                 If GetNetworkStatus() = Generals.NetworkStatus.InternetAvailable Then
                     Try
-                        If Await LicenseServer().CheckActivationAsync(True) Then
+                        If Await New LicenseServer().CheckActivationAsync(True) Then
                             RequestNotification = GetLangText(Gmydrs(144761))
                             _CallerLine = 6
                         Else

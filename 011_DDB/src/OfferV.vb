@@ -593,7 +593,7 @@ Public Class OfferV
     Private ReadOnly MySqlP As String = StringTable.Lookup(NameOf(MySqlP))
     Public Sub GetPrices()
         Dim myconn = (New CNT)
-        Using conn As New MySqlConnection(myconn.GetConnectionString())
+        Using conn As New MySqlConnection(myconn.FullString)
             conn.Open()
 
 

@@ -309,6 +309,38 @@ Public Class People
 #Region "names other code uses"
     Public Property [Date] As Date?
     Public Property Status As Integer?
+    Public Property IsActive As Boolean?
+    Public Property GUID As Guid
+    Public Property IsTreasury As Boolean
+    Public Property TextCounter As Integer
+    Public Property PhotoURI As String
+    <DataAnnotations.Schema.NotMapped>
+    Public Property Code As Integer
+        Get
+            Return PersonId
+        End Get
+        Set(value As Integer)
+            PersonId = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property IsDeleted As Boolean
+        Get
+            Return Deleted.GetValueOrDefault()
+        End Get
+        Set(value As Boolean)
+            Deleted = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property INS_ID As Integer?
+        Get
+            Return Ins_CompanyId
+        End Get
+        Set(value As Integer?)
+            Ins_CompanyId = value
+        End Set
+    End Property
     Public ReadOnly Property ID As Integer
         Get
             Return PersonId
@@ -363,6 +395,7 @@ Public Class People
         End Set
     End Property
 #End Region
+    Public Property Photop As Byte()
 End Class
 
 Public Class BillsGroup

@@ -30,4 +30,5 @@ Public Class PPLDetail
 
     Public Overridable Property Person As People
 
+    Public Property ActionID As System.Nullable(Of Integer)
 End Class

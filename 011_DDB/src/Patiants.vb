@@ -45,14 +45,16 @@ Partial Public Class Patiants
             Return DocId
         End Get
     End Property
-    Public ReadOnly Property Code As Integer
-        Get
-            Return PersonId
-        End Get
-    End Property
     Public ReadOnly Property Name_Patiant As String
         Get
             Return name
         End Get
     End Property
+    Public Property CurrDebtId As Nullable(Of Integer)
+    Public Property pfile As String
+    Public Property pBirthDate As Nullable(Of Date)
+    Public Property pPassportID As String
+    Public Property AddDate As Nullable(Of Date)
+    Public Property BirthDate As Nullable(Of Date)
+    Public Property Actor As String
 End Class

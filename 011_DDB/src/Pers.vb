@@ -42,4 +42,8 @@ Partial Public Class Pers
     Public Property RxnSyncd As Boolean?
     Public Property Pers_Syncd As Date?
     Public Property EMEchange As Integer?
+    Public Property GlobalID As Nullable(Of Integer)
+    ''' <summary>True unless the row is locked; only such rows are soft-deleted from the lists.</summary>
+    <DataAnnotations.Schema.NotMapped>
+    Public Property CanDelete As Boolean = True
 End Class

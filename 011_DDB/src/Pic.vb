@@ -40,4 +40,40 @@ Public Class Pic
     Public Property PClnID As Integer?
     Public Property Syncd As Boolean?
     Public Property Pic_Syncd As Date?
+    Public Property GlobalID As Nullable(Of Integer)
+    ''' <summary>True unless the row is locked; only such rows are soft-deleted from the lists.</summary>
+    <DataAnnotations.Schema.NotMapped>
+    Public Property CanDelete As Boolean = True
+    Public Property ModifiedDate As System.Nullable(Of Date)
+    Public Property ShowOpted As System.Nullable(Of Boolean)
+    Public Property Tooth As String
+    Public Property Pos As String
+    Public Property ActionNum As System.Nullable(Of Integer)
+    <DataAnnotations.Schema.NotMapped>
+    Public Property IsDeleted As Nullable(Of Boolean)
+        Get
+            Return Deleted
+        End Get
+        Set(value As Nullable(Of Boolean))
+            Deleted = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DateDeleted As Nullable(Of Date)
+        Get
+            Return Deleted_Date
+        End Get
+        Set(value As Nullable(Of Date))
+            Deleted_Date = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property FileName As String
+        Get
+            Return PPath
+        End Get
+        Set(value As String)
+            PPath = value
+        End Set
+    End Property
 End Class

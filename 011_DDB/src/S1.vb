@@ -186,4 +186,33 @@ Public Class S1 : Implements INotifyPropertyChanged
             Return Id
         End Get
     End Property
+    Public Property PicPath As String
+    <DataAnnotations.Schema.NotMapped>
+    Public Property VAT_PERCENT As Nullable(Of Integer)
+        Get
+            Return sTaxPercent
+        End Get
+        Set(value As Nullable(Of Integer))
+            sTaxPercent = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property VAT_DATE As Nullable(Of Date)
+        Get
+            Return sTaxDateStart
+        End Get
+        Set(value As Nullable(Of Date))
+            sTaxDateStart = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DoctorName As String
+        Get
+            Return SickLeavesDoctor
+        End Get
+        Set(value As String)
+            SickLeavesDoctor = value
+        End Set
+    End Property
+    Public Property PaymentDeletion As Nullable(Of Boolean)
 End Class

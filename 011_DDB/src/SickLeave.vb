@@ -58,4 +58,43 @@ Public Class SickLeave
         End Get
     End Property
     Public Property SL_Syncd As Boolean?
+    Public Property DateCreated As Nullable(Of Date)
+    Public Property DoctorId As Nullable(Of Int32)
+    Public Property DateFromReading As Nullable(Of Date)
+    <DataAnnotations.Schema.NotMapped>
+    Public Property SickLeaveID As Int32
+        Get
+            Return Id
+        End Get
+        Set(value As Int32)
+            Id = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property PatientId As Nullable(Of Int32)
+        Get
+            Return PersonId
+        End Get
+        Set(value As Nullable(Of Int32))
+            PersonId = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property IsDeleted As Nullable(Of Boolean)
+        Get
+            Return Deleted
+        End Get
+        Set(value As Nullable(Of Boolean))
+            Deleted = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DateModifikation As Nullable(Of Date)
+        Get
+            Return ModifiedDate
+        End Get
+        Set(value As Nullable(Of Date))
+            ModifiedDate = value
+        End Set
+    End Property
 End Class

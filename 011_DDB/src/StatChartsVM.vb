@@ -115,4 +115,13 @@ Public Class StatChartsVM
 
 #End Region
 
+
+    ' The income charts (per doctor, payments, shares) and the cost charts; each build replaces the whole StatChartsVM
+    Public Property Series As List(Of MySeries)
+    Public Property SeriesAverage As MySeries
+    Public Property SeriesConfirm As MySeries
+    Public Property ObligationsSeries As MySeries
+    Public Property WagesSeries As MySeries
+    Public Property OutwardSeries As MySeries
+    Public Property TotalSeries As MySeries
 End Class

@@ -67,4 +67,10 @@ Public Class TreatPayment
             Fincome = value
         End Set
     End Property
+    Public Property IsFinal As Nullable(Of Integer)
+    Public Property TimeStamp As Nullable(Of Integer)
+    Public Property FinLogId As Nullable(Of Integer)
+    Public Property TreatmentsCount As Nullable(Of Integer)
+    Public Property Updated As Nullable(Of Boolean)
+    Public Property ToBeDeleted As Nullable(Of Boolean)
 End Class

@@ -31,4 +31,13 @@ Public Class TreatPlan
             Return Id
         End Get
     End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property Title As String
+        Get
+            Return Name
+        End Get
+        Set(value As String)
+            Name = value
+        End Set
+    End Property
 End Class

@@ -58,4 +58,36 @@ Public Class Treatment1
             Return Cost
         End Get
     End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DefaultValue As Nullable(Of Int32)
+        Get
+            Return Cost
+        End Get
+        Set(value As Nullable(Of Int32))
+            Cost = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property Name As String
+        Get
+            Return treatmentname
+        End Get
+        Set(value As String)
+            treatmentname = value
+        End Set
+    End Property
+    Public Property TRTC As Nullable(Of Int32)
+    Public Property FULLTOOTH As Nullable(Of Boolean)
+    Public Property SYRTCONTRL As Nullable(Of Int32)
+    Public Property Price1 As Nullable(Of Decimal)
+    Public Property Contage As Nullable(Of Int32)
+    Public Property sectionID As Nullable(Of Int32)
+    Public Property tooth As Nullable(Of Int32)
+    Public Property collctions As Nullable(Of Int32)
+    Public Property RepeatCount As Nullable(Of Int32)
+    Public Property DentalItemFlag As Nullable(Of Int32)
+    Public Property ImageAssocFlag As Nullable(Of Int32)
+    Public Property UsageCount As Nullable(Of Int32)
+    Public Property IsMultiUnit As Nullable(Of Boolean)
+    Public Property LanguageId As Nullable(Of Int32)
 End Class

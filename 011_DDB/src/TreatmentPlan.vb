@@ -38,4 +38,11 @@ Public Class TreatmentPlan
     ''' </summary>
     Public Property PatiantsPersonId As Nullable(Of Int32)
 
+    Public Property GlobalID As Nullable(Of Integer)
+    ''' <summary>True unless the row is locked; only such rows are soft-deleted from the lists.</summary>
+    <DataAnnotations.Schema.NotMapped>
+    Public Property CanDelete As Boolean = True
+    Public Property Status As Nullable(Of Int32)
+    <DataAnnotations.Schema.NotMapped>
+    Public Property IsTemp As Nullable(Of Boolean)
 End Class

@@ -129,4 +129,48 @@ Public Class TrtTransaction
             Return TPaid
         End Get
     End Property
+    Public Property ToPay As Nullable(Of Decimal)
+    Public Property PayMol As Nullable(Of Decimal)
+    Public Property PatSpcl As Nullable(Of Decimal)
+    Public Property TrtSpcl As Nullable(Of Decimal)
+    Public Property TrtCost As Nullable(Of Decimal)
+    Public Property PrinmoPat As Nullable(Of Decimal)
+    Public Property XrinmoPat As Nullable(Of Decimal)
+    Public Property wPrice As Nullable(Of Decimal)
+    Public Property osFromPat As Nullable(Of Decimal)
+    Public Property PatMo As Nullable(Of Decimal)
+    Public Property AmountFromPat As Nullable(Of Decimal)
+    Public Property Amount_per As Nullable(Of Decimal)
+    Public Property PayMo As Nullable(Of Decimal)
+    Public Property MatCost As Nullable(Of Decimal)
+    Public Property Arinum As Nullable(Of Decimal)
+    Public Property DID As Nullable(Of Integer)
+    Public Property TrtID As Nullable(Of Integer)
+    Public Property PayType As Nullable(Of Integer)
+    Public Property DebtID As Nullable(Of Integer)
+    Public Property wNo As Nullable(Of Integer)
+    Public Property isPaid As Nullable(Of Boolean)
+    Public ReadOnly Property BiasId As Integer
+        Get
+            Return TBiasId.GetValueOrDefault()
+        End Get
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property IsDeleted As Nullable(Of Boolean)
+        Get
+            Return Deleted
+        End Get
+        Set(value As Nullable(Of Boolean))
+            Deleted = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property DateDeleted As Nullable(Of Date)
+        Get
+            Return Deleted_Date
+        End Get
+        Set(value As Nullable(Of Date))
+            Deleted_Date = value
+        End Set
+    End Property
 End Class

@@ -4,7 +4,7 @@ Imports System.Net
 Imports System.Data.Entity
 Imports Ionic.Zip
 
-Public Class UpdateSoftware
+Partial Public Class UpdateSoftware
     ReadOnly UpdateDir As String = Generals.SoftwareUpdateDir & "\Update"
     ReadOnly newFilesDir As String = Generals.SoftwareUpdateDir & "\Update_Files"
     ReadOnly PreviousVersionDir As String = Generals.SoftwareUpdateDir & "\Previous_Version"
@@ -87,7 +87,7 @@ Public Class UpdateSoftware
                                                        Dim response As FtpWebResponse = Nothing
                                                        Try
                                                            Using outputStream As FileStream = New FileStream(filePath & "\" & fileName, FileMode.Create)
-                                                               Dim request As FtpWebRequest = CType(WebRequest.Create(New Uri("ftp://updates.example/" & fileName)), FtpWebRequest)
+                                                               Dim request As FtpWebRequest = CType(WebRequest.Create(New Uri(UpdateServer & fileName)), FtpWebRequest)
                                                                request.Method = WebRequestMethods.Ftp.DownloadFile
                                                                request.UseBinary = True
                                                                request.Credentials = New NetworkCredential("FTP_USER", "FTP_PASSWORD")
@@ -110,7 +110,7 @@ Public Class UpdateSoftware
                                                                    res = True
                                                                Catch ex As WebException
                                                                    res = False
-                                                                   PrintLine(VersionMinIndex + 117 + VersionMinIndex, "FTP error:" & Trim(CType(ex.Response, FtpWebResponse).StatusDescription).Replace("ftp://updates.example/", ""), "")
+                                                                   PrintLine(VersionMinIndex + 117 + VersionMinIndex, "FTP error:" & Trim(CType(ex.Response, FtpWebResponse).StatusDescription).Replace(UpdateServer, ""), "")
                                                                Catch ex As Exception
                                                                    res = False
                                                                    PrintLine(VersionMinIndex + 97 + VersionMinIndex, "Download failed", "")
@@ -220,7 +220,7 @@ Public Class UpdateSoftware
 
     Public Function GetServerVersion() As String
         GetServerVersion = ""
-        Dim dbst As DbSet(Of M2) = CType(Generals.dbst, DbSet(Of M2))
+        Dim dbst As DbSet(Of M2) = Generals.dbst.M2
         Dim res As M2 = (From bt As M2 In dbst
                         Where bt.mVersionType = Generals.AppTitle And bt.mStatus = False).FirstOrDefault
         If IsNothing(res) Then Return GetServerVersion

@@ -119,9 +119,51 @@ Public Class Worker
     Public Property WorkerTypeN As Integer?
     Public Property RoleId As Integer?
     Public Property IsDoctor As Integer?
-    Public Property IsActive As Boolean?
     Public Property pbICD10Id As Integer?
     Public Property ISSYSadmin As Boolean?
+    Public Property IsParnter As Integer?
+    Public Property Typg As String
+    Public Property Typeg As Integer?
+    Public Property UserMApping As String
+    Public Property Avatar As String
+    Public Property PermGr As Integer?
+    Public Property ActiveStatus As Integer?
+    Public Property DeActiveDate As Date?
+    Public Property DisplayName As Integer?
+    Public Property DefualtCashBox As Integer?
+    Public Property MaxDiscountAsAccountantSale As Integer?
+    <DataAnnotations.Schema.NotMapped>
+    Public Property UserName As String
+        Get
+            Return UN
+        End Get
+        Set(value As String)
+            UN = value
+        End Set
+    End Property
+    <DataAnnotations.Schema.NotMapped>
+    Public Property UserPassWord As String
+        Get
+            Return KS
+        End Get
+        Set(value As String)
+            KS = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Copies the picture at path into the pictures folder and makes it the worker's photo;
+    ''' Nothing clears the photo.
+    ''' </summary>
+    Public Sub CREATEIMAGEFILE(path As String)
+        If path Is Nothing Then
+            PhotoURI = Nothing
+        Else
+            Dim target As String = IO.Path.Combine(Generals.dcPics, IO.Path.GetFileName(path))
+            IO.File.Copy(path, target, True)
+            PhotoURI = target
+        End If
+    End Sub
     Public ReadOnly Property StateN As Integer?
         Get
             Return Active

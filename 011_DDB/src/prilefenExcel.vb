@@ -73,15 +73,13 @@ Public Class prilefenExcel
 
             Dim sfd As Microsoft.Win32.SaveFileDialog = New Microsoft.Win32.SaveFileDialog
 
-            sfd.Filter = "*.xlsx"
+            sfd.Filter = "Excel|*.xlsx"
             sfd.FileName = "Rapport"
             sfd.InitialDirectory = path
             ' ShowDialog returns a nullable Boolean, and a Nothing result counts as not confirmed.
             Dim res? As Boolean = sfd.ShowDialog
             If res Then
-                If sfd.CheckFileExists Then
-                    ReportName = sfd.FileName
-                End If
+                ReportName = sfd.FileName
             End If
         Else
             Dim path As String = strGetFolderPath(ReportName)
@@ -118,13 +116,9 @@ Public Class prilefenExcel
                     If (i = 2) Then
                         excelWorkSheet.Cells(1, j) = dt.Columns(j - 1).ColumnName
                     End If
-                    Dim num As Integer = CInt(row(j - 1))
                     Dim IsDate As Boolean = Information.IsDate(row(j - 1))
-                    If (excelWorkSheet.Columns(j).Value = num) Then
-                        If (IsDate) Then
-                            excelWorkSheet.Cells(i, j).Cells.NumberFormat = "dd/mm/yyyy"
-                        End If
-                        excelWorkSheet.Columns(j).Value = num + 1
+                    If (IsDate) Then
+                        excelWorkSheet.Cells(i, j).Cells.NumberFormat = "dd/mm/yyyy"
                     End If
                     excelWorkSheet.Cells(i, j) = CType(row(j - 1), Object)
                 Next j
@@ -146,12 +140,12 @@ Public Class prilefenExcel
             PrintLog(132, "Erreur d'execution : " & MyBaseException(ex), "")
         Finally
             ' Every COM reference is released, even on failure, so the Excel process can exit.
-            If Not excelCelRange Is Nothing Then Marshal.ReleaseComObject(excelCelRange)
-            If Not excelWorkSheet Is Nothing Then Marshal.ReleaseComObject(excelWorkSheet)
-            If Not excelWorkSheets Is Nothing Then Marshal.ReleaseComObject(excelWorkSheets)
-            If Not excelWorkBook Is Nothing Then Marshal.ReleaseComObject(excelWorkBook)
-            If Not excelWorkBooks Is Nothing Then Marshal.ReleaseComObject(excelWorkBooks)
-            If Not excelApp Is Nothing Then Marshal.ReleaseComObject(excelApp)
+            If Not excelCelRange Is Nothing AndAlso Marshal.IsComObject(excelCelRange) Then Marshal.ReleaseComObject(excelCelRange)
+            If Not excelWorkSheet Is Nothing AndAlso Marshal.IsComObject(excelWorkSheet) Then Marshal.ReleaseComObject(excelWorkSheet)
+            If Not excelWorkSheets Is Nothing AndAlso Marshal.IsComObject(excelWorkSheets) Then Marshal.ReleaseComObject(excelWorkSheets)
+            If Not excelWorkBook Is Nothing AndAlso Marshal.IsComObject(excelWorkBook) Then Marshal.ReleaseComObject(excelWorkBook)
+            If Not excelWorkBooks Is Nothing AndAlso Marshal.IsComObject(excelWorkBooks) Then Marshal.ReleaseComObject(excelWorkBooks)
+            If Not excelApp Is Nothing AndAlso Marshal.IsComObject(excelApp) Then Marshal.ReleaseComObject(excelApp)
         End Try
     End Sub
     ''' <summary>
@@ -231,5 +225,31 @@ Public Class prilefenExcel
             dTable.Rows.Remove(dRow)
         Next
         Return dTable
+    End Function
+
+    Private Shared Sub Alert(msg As String)
+        MsgBox(msg, MsgBoxStyle.Exclamation)
+    End Sub
+    Private Shared Sub PrintLog(code As Integer, msg As String, methodName As String)
+        Generals.SaveToLog(code, msg, methodName)
+    End Sub
+    Private Shared Sub PrintLog(ex As SqlException, code As Integer, methodName As String)
+        Generals.SaveSqlErrors(ex, code)
+    End Sub
+    Private Shared Function MyBaseException(ex As Exception) As String
+        Return ex.GetBaseException().Message
+    End Function
+    ''' <summary>A connection to database dbName, not yet open.</summary>
+    Private Shared Function GetDDBcnx(cnts As CNT, dbName As String) As SqlConnection
+        Return New SqlConnection(cnts.GetCntct(dbName))
+    End Function
+    Private Shared Sub OpenDDB(conn As SqlConnection)
+        conn.Open()
+    End Sub
+    Private Shared Sub CloseDDB(conn As SqlConnection)
+        conn.Close()
+    End Sub
+    Private Shared Function strGetFolderPath(filePath As String) As String
+        Return IO.Path.GetDirectoryName(filePath)
     End Function
 End Class

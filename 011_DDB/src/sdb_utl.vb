@@ -609,7 +609,7 @@ Public Class SDB_utl
                     i = CInt(cmd.ExecuteScalar())
 
 
-                Catch sqlEx As Data.SqlClient.SqlException
+                Catch sqlEx As SqlException
                     LogException(sqlEx, 401, "")
                 Catch ex As Exception
                     Derma_message(395, ex.ToString)
@@ -637,7 +637,7 @@ Public Class SDB_utl
                     OpenCon(Conn)
                     cmd.CommandText = "SELECT count(*) FROM Treatments_MX where SN_LN_ID=0"
                     i = CInt(cmd.ExecuteScalar())
-                Catch sqlEx As Data.SqlClient.SqlException
+                Catch sqlEx As SqlException
                     LogException(sqlEx, 448, "")
                 Catch ex As Exception
                     Derma_message(506, ex.ToString)

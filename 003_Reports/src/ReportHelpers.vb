@@ -1,0 +1,44 @@
+''' <summary>
+''' The message and log helpers of the report library: every report's (code, text, extra) call comes here.
+''' </summary>
+Friend Module ReportMessages
+    ''' <summary>Shows text to the user, with its message code as the caption.</summary>
+    Public Sub ShowMessage(code As Integer, text As String, extra As String)
+        MessageBox.Show(text & extra, CStr(code))
+    End Sub
+
+    ''' <summary>Writes text, with its message code, to the program's trace log.</summary>
+    Public Sub WriteLog(code As Integer, text As String, extra As String)
+        Trace.WriteLine(CStr(code) & ": " & text & extra)
+    End Sub
+End Module
+
+Public Module ReportWindows
+    ''' <summary>Opens the prescription window that 008 PrescriptionForm has filled.</summary>
+    Public Sub PereReport(report As PersReport)
+        report.Show()
+    End Sub
+End Module
+
+''' <summary>How a report's period is filled (007 Pxfinan: by month).</summary>
+Public Enum FillType
+    DATE_MONTH
+End Enum
+
+Namespace A
+    ''' <summary>Hidden texts of the viewers, by number, from the program's one string table.</summary>
+    Friend Class LZY
+        Public Shared Function S(n As Integer) As String
+            Return StringTable.Lookup(n)
+        End Function
+    End Class
+End Namespace
+
+Namespace CommonUi
+    ''' <summary>Hidden texts of DoctorTreatShare, by number, from the program's one string table.</summary>
+    Friend Class LocalizationHelper
+        Public Shared Function S(n As Integer) As String
+            Return StringTable.Lookup(n)
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,34 @@
+Imports System.Globalization
+Imports Telerik.Reporting
+
+Public Class ReportsTests
+    <Fact>
+    Public Sub DoctorShareIsThePercentOfTheNetAboveTheMinimum()
+        Assert.Equal(1500, Reports.DoctorShare2.Commission(15000, 10000, 30))
+    End Sub
+
+    <Fact>
+    Public Sub AppointmentsChoiceFiltersDoctorThenPeriodWithTheWholeUntilDay()
+        Dim saved = CultureInfo.CurrentCulture
+        CultureInfo.CurrentCulture = CultureInfo.InvariantCulture
+        Try
+            Dim doctor As New DDB.Worker With {.PersonId = 7, .name = "Dr A"}
+            Dim filters = Reports.Appointments.ChoiceFilters(New Date(2024, 5, 5), New Date(2024, 5, 6), Nothing, doctor)
+            ' Three filters, read back with docID > 0 as doctor, from, until.
+            Assert.Equal(3, filters.Count)
+            Assert.Equal({FilterOperator.Equal, FilterOperator.GreaterOrEqual, FilterOperator.LessThan}, filters.Select(Function(f) f.Operator))
+            Assert.Equal({"7", "05/05/2024", "05/07/2024"}, filters.Select(Function(f) f.Value))
+            ' A patient without a name adds no filter.
+            Assert.Equal(3, Reports.Appointments.ChoiceFilters(New Date(2024, 5, 5), New Date(2024, 5, 6), New DDB.Patiants, doctor).Count)
+        Finally
+            CultureInfo.CurrentCulture = saved
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceBalanceIsTotalLessPaidFirst()
+        Dim payment As New DDB.TreatPayment With {.FTotRequest = 500D, .Famount = 200D, .TreatmentsCount = 3}
+        ' The string table ships empty, so only the figures remain: remaining, paid, count, total.
+        Assert.Equal("3002003500", Reports.pxInvoice.BalanceText(payment))
+    End Sub
+End Class
