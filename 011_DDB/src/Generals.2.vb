@@ -112,8 +112,8 @@ Partial Public Class Generals
     Public Shared Sub SaveToLog(ByVal LineNumber As Integer, ByVal Message As String, Optional ByVal MethodName As String = "")
         Dim myEncoding As Encoding = Encoding.UTF8
         If String.IsNullOrEmpty(Generals.ErrorFileName) Then Generals.ErrorFileName = CreateLogDir()
-        Dim str As String = String.Format("{0};{1};{2};{3};{4};{5}", DateTime.Now, My.Application.Info.Version.ToString(),
-                                    My.Computer.Clock.LocalTime.ToLongTimeString, LineNumber, Message, MethodName)
+        Dim str As String = String.Format("{0};{1};{2};{3};{4};{5}", DateTime.Now, GetType(Generals).Assembly.GetName().Version.ToString(),
+                                    DateTime.Now.ToLongTimeString, LineNumber, Message, MethodName)
         Try
             If Not File.Exists(Generals.ErrorFileName) Then
                 Using objStreamWriter As StreamWriter = New StreamWriter(Generals.ErrorFileName)

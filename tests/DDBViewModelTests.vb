@@ -1,0 +1,94 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports DDB
+
+Public Class DDBViewModelTests
+    <Fact>
+    Public Sub LicenceRefusesAPackageWhoseCodeDoesNotMatch()
+        Mouse1.Backage = "package-key"
+        Mouse1.RUserId = "PRL0123456789ABCDEFGHIJK"
+        Generals.Backg.DateReceived = Date.Today
+        Generals.Backg.ActivationCode = "ABCDEFGHIJKLMNOPQRSTUVWX"
+        Assert.False(New Mouse1().UpdateFromBackage(False))
+        ' The right code without a receive date is refused too.
+        Generals.Backg.ActivationCode = Generals.chraine8(Mouse1.RUserId, Mouse1.Backage, "").Substring(0, 24)
+        Generals.Backg.DateReceived = Nothing
+        Assert.False(New Mouse1().UpdateFromBackage(False))
+    End Sub
+
+    <Fact>
+    Public Sub BiasGetsInsuranceDiscountVatAndPatientShare()
+        Generals.Settings = New S1 With {.VAT_PERCENT = 15, .VAT_DATE = New Date(2020, 1, 1)}
+        Dim px As New Patiants With {.PersonId = 5}
+        MainData.Patients = {px}
+        Dim bias As New Bias With {.PXTrtCost = 1000, .DiscPerc = 10, .PatiantsPersonId = 5, .Idate = New Date(2024, 3, 1), .Patiant = px}
+        Dim acc As New Accounting With {.BiasView = New ObjectModel.ObservableCollection(Of Bias) From {bias}}
+        acc.ValidateBias(5)
+        Assert.Equal(100D, CDec(bias.DISCOUNT_VALUE))
+        Assert.Equal(15, CInt(bias.VAT_PERCENT))
+        Assert.Equal(135D, CDec(bias.ins_VAT))
+        Assert.Equal(1035D, CDec(bias.ByPatient))
+        Assert.Equal(1, CInt(bias.Status))
+        ' Before the VAT date no VAT is charged.
+        Assert.Equal(0, acc.VatPersFromDate(New Date(2019, 12, 31), 5))
+    End Sub
+
+    <Fact>
+    Public Sub DoctorRoleGetsItsDefaultRights()
+        ' Without a database the rights list only logs that nothing was loaded.
+        Generals.LocalDir = IO.Path.Combine(IO.Path.GetTempPath(), "ddbvm")
+        Dim pv As New PermV()
+        pv.CreateDoctorProfile(7)
+        Generals.CurrentUserId = 7
+        Generals.permV.DefinePermission()
+        Assert.Equal(26, Generals.permV.Where(Function(p) p.UsrrId = 7).Count())
+        Assert.True(Generals.permV.PermScheduler.EditRight)
+        Assert.True(Generals.permV.permPXPay.CreateRight)
+        Assert.False(Generals.permV.permPXPay.EditRight)
+        Assert.False(Generals.permV.PermBills.CreateRight)
+    End Sub
+
+    <Fact>
+    Public Sub SyncCommandIsSentAsTabSeparatedText()
+        Using listener As New UdpClient(New IPEndPoint(IPAddress.Loopback, 0))
+            listener.Client.ReceiveTimeout = 5000
+            Generals.IPMask = New List(Of String) From {"127.0.0.1"}
+            Generals.SocketNO = CType(listener.Client.LocalEndPoint, IPEndPoint).Port
+            Generals.CurrentUserId = 3
+            Call New SyncData().Command(Generals.Commando.Update, 6, 42, Generals.UpdateType.edit, "7", 9)
+            Dim from As IPEndPoint = Nothing
+            Dim received As String = System.Text.Encoding.UTF8.GetString(listener.Receive(from))
+            Assert.Equal("4" & vbTab & "6" & vbTab & "42" & vbTab & "2" & vbTab & "7" & vbTab & "9" & vbTab & "3" & vbTab & CStr(Social.SocEnabled), received)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReceivedCommandRaisesTheEventOfItsFile()
+        Dim people As Integer = 0, scheduler As Integer = 0
+        Dim onPeople As EventHandler = Sub(s, e) people += 1
+        Dim onScheduler As EventHandler = Sub(s, e) scheduler += 1
+        AddHandler SyncData.UpdatePeopleVHandler, onPeople
+        AddHandler SyncData.ReloadScheduler, onScheduler
+        Try
+            SyncData.UpdateInterpreter(New IC With {.nFile = 2})
+            Assert.Equal(1, people)
+            Assert.Equal(0, scheduler)
+            ' An appointment change addressed to no single doctor reloads every scheduler.
+            SyncData.UpdateInterpreter(New IC With {.nFile = 6, .Song = ""})
+            Assert.Equal(1, scheduler)
+        Finally
+            RemoveHandler SyncData.UpdatePeopleVHandler, onPeople
+            RemoveHandler SyncData.ReloadScheduler, onScheduler
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExtraRoomsAreCheaperUpToAFloor()
+        Dim offer As New OfferV()
+        offer.SelectedOffer = OfferV.OfferType.Center
+        offer.AddRoom(Generals.RoomTypo.Reception)
+        Dim extras = offer.CenterOfferItems.Where(Function(r) r.RoomNumber = 1).Select(Function(r) r.Price).ToList()
+        Assert.Equal({75, 65, 55, 45, 45}, extras)
+        Assert.Equal(CDec(offer.CenterServerValue + 75 + 65 + 55 + 45 + 45), offer.CenterOfferValue)
+    End Sub
+End Class
