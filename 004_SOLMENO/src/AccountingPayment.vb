@@ -5,7 +5,7 @@ Public Class AccountingPayment
     ''' those that were paid in full or in part. Transactions without a ToPay value are skipped
     ''' entirely.
     ''' </summary>
-    Public Function Finalize_Payment(ByVal availableCash As Decimal,
+    Public Function DistributePayment(ByVal availableCash As Decimal,
                                      ByVal biasCollection As IEnumerable(Of DDB.Bias),
                                      ByVal selectedBiasTransactions As IEnumerable(Of DDB.TrtTransaction),
                                      ByVal thisTreatPayment As DDB.TreatPayment) As System.Threading.Tasks.Task(Of List(Of DDB.TrtTransaction))
@@ -20,10 +20,10 @@ Public Class AccountingPayment
                                 For Each trtItem As DDB.TrtTransaction In selectedBiasTransactions.Where(Function(t) t.ToPay.HasValue).OrderBy(Function(t) t.ToPay)
 
                                     Dim toPayMo As Decimal = trtItem.ToPay.Value
-                                    ' The query selects WorkerID itself, so this holds the
-                                    ' matching worker's ID, or 0 when no worker has WorkerID
+                                    ' The query selects the worker's PersonId itself, so this holds the
+                                    ' matching worker's ID, or 0 when no worker has PersonId
                                     ' equal to DID.
-                                    Dim tempWorkerCode As Integer = App.DB.tblWorker.Where(Function(w) w.WorkerID = trtItem.DID).Select(Function(w) w.WorkerID).FirstOrDefault
+                                    Dim tempWorkerCode As Integer = DDB.Generals.db.Workers.Where(Function(w) w.PersonId = trtItem.DID).Select(Function(w) w.PersonId).FirstOrDefault
 
                                     'Supose that selectedBiasTransaction has only 1 record for each trt
                                     If trtItem.TrtID IsNot Nothing Then
@@ -52,7 +52,7 @@ Public Class AccountingPayment
                                                 trtItem.wPrice = (trtItem.PayMol * tempWorkerCode) / 100
                                             End If
 
-                                            trtItem.TreatPaymentID = thisTreatPayment.ID
+                                            trtItem.PxpayId = thisTreatPayment.buulshitID
 
                                             'Now substract the available cash because we paid from the trtItem
                                             availableCash = availableCash -
@@ -81,7 +81,7 @@ Public Class AccountingPayment
 
                                             trtItem.osFromPat = biasCorrespondToThisTrtItem.OsFull_InsuranceMo.GetValueOrDefault()
 
-                                            trtItem.TreatPaymentID = thisTreatPayment.ID
+                                            trtItem.PxpayId = thisTreatPayment.buulshitID
 
                                             availableCash = availableCash - toPayMo
 
@@ -100,7 +100,7 @@ Public Class AccountingPayment
 
                                             ' Clears the link so the unpaid item is not tied to
                                             ' this payment.
-                                            trtItem.TreatPaymentID = Nothing
+                                            trtItem.PxpayId = Nothing
 
                                         End If
 
@@ -215,7 +215,7 @@ Public Class AccountingPayment
 
             paymentPart.DebtID = debtCode
 
-            ' Same percentage extraction as in Finalize_Payment, applied to OsFromPatFs.
+            ' Same percentage extraction as in DistributePayment, applied to OsFromPatFs.
             paymentPart.PatSpcl = Math.Round(osFromPatFs * paymentPart.TrtSpcl.Value / (paymentPart.TrtSpcl.Value + 100), 2)
 
             paymentPart.TrtCost = osFromPatFs - paymentPart.PrinmoPat
@@ -322,10 +322,10 @@ Public Class AccountingPayment
         With returnTrtItem
             .DebtID = thisBias.DebtId.Value
 
-            .BiaID = thisBias.ID
+            .TBiasId = thisBias.ID
 
             ' The paid date is the payment's creation date, not the current time.
-            .PaidDate = thisTreatPayment.CreateDate
+            .Tdate = thisTreatPayment.Fdate
 
             .wNo = thisBias.wNo
 

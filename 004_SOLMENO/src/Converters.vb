@@ -22,7 +22,7 @@ Public Class NumberFormatter
             ' Anything CInt cannot convert, or any error from formatting, is swallowed and the raw
             ' value is shown unchanged. For example, a Long of 3,000,000,000 overflows Int32 and
             ' comes back as it was.
-            Return Common.FormatBigInt(CInt(value), CStr(parameter))
+            Return CInt(value).ToString(CStr(parameter))
         Catch ex As Exception
 
         End Try
@@ -79,6 +79,29 @@ End Class
 Public Class PX_Bias
     Inherits PXItem
     Public BiasBase As PX_BiasBase
+    ' The names the patient card (007) reads the account by.
+    Public ReadOnly Property Bias_Data As ObjectModel.ObservableCollection(Of Bias)
+        Get
+            Return Items
+        End Get
+    End Property
+    Public ReadOnly Property Bias As ObjectModel.ObservableCollection(Of Bias)
+        Get
+            Return Items
+        End Get
+    End Property
+    Public ReadOnly Property BiasCount As Integer
+        Get
+            Return Count
+        End Get
+    End Property
+    ''' <summary>Reads the charges again from the context.</summary>
+    Public Sub Reload()
+        If Context Is Nothing Then Exit Sub
+        For Each b As Bias In Items.Where(Function(x) x.Id <> 0)
+            Context.Entry(b).Reload()
+        Next
+    End Sub
     Private WithEvents _Items As New ObjectModel.ObservableCollection(Of Bias)
     Public Property Items As ObjectModel.ObservableCollection(Of Bias)
         Get
@@ -88,78 +111,78 @@ Public Class PX_Bias
             ' Change notice is raised only when a different instance is assigned.
             If _Items IsNot value Then
                 _Items = value
-                NotiFy()
+                OnPropertyChanged("Items")
             End If
         End Set
     End Property
     ''' <summary>
     ''' Assigning a new collection through Items moves this handler to it but raises no
-    ''' CollectionChanged, so ItemsCount is recounted only on the next change.
+    ''' CollectionChanged, so Count is recounted only on the next change.
     ''' </summary>
     Private Sub _Items_CollectionChanged(d As Object, e As Specialized.NotifyCollectionChangedEventArgs) Handles _Items.CollectionChanged
         ' In a child clinic only charges tied to a tooth are counted. For example, three items
-        ' with one lacking ToothID give ItemsCount 2.
+        ' with one lacking a tooth give Count 2.
         If ClinicType = ClinicTypes.Child Then
-            ItemsCount = Items.Where(Function(x) x.ToothID.HasValue).Count()
+            Count = Items.Where(Function(x) x.ToothN IsNot Nothing).Count()
         Else
-            ItemsCount = Items.Count
+            Count = Items.Count
         End If
-        ' When MyLabsV is Nothing the count still updates, but nothing is saved, mirrored or sent.
-        If MyLabsV IsNot Nothing Then
+        ' When Context is Nothing the count still updates, but nothing is saved, mirrored or sent.
+        If Context IsNot Nothing Then
             Select Case e.Action
                 Case Specialized.NotifyCollectionChangedAction.Add
                     For Each I As Bias In e.NewItems
                         ' Only records with ID 0 are saved here. Items that already carry an ID
                         ' are shown without being added again.
                         If I.ID = 0 Then
-                            I.IsDeleted = False
+                            I.Deleted = False
                             ' A quantity is filled in only when none is set. A positive balance
                             ' gives 5 and takes precedence over a tooth. Otherwise a tooth gives
                             ' 1, and anything else gives 4.
                             If Not I.Quantity.HasValue Then
-                                If I.Ballance > 0 Then
+                                If I.bRemain > 0 Then
                                     I.Quantity = 5
-                                ElseIf I.ToothID.HasValue Then
+                                ElseIf I.ToothN IsNot Nothing Then
                                     I.Quantity = 1
                                 Else
                                     I.Quantity = 4
                                 End If
                             End If
-                            ' A missing Amount counts as zero, so the order is marked only for a
+                            ' A missing PXTrtCost counts as zero, so the order is marked only for a
                             ' positive amount and only when an Order is attached.
-                            If If(I.Amount, 0) > 0 Then
+                            If If(I.PXTrtCost, 0) > 0 Then
                                 If I.Order IsNot Nothing Then
                                     I.Order.Ordered = 1
                                 End If
                             End If
-                            I.SectionID = ClinicType
+                            I.ClinicType = ClinicType
                             ' The item goes into BiasBase and the context before SaveChanges, so
                             ' the single save writes it. BiasBase has no handler of its own, so
                             ' its count is kept here by hand.
                             BiasBase.Items.Add(I)
-                            BiasBase.ItemsCount += 1
-                            MyLabsV.BiasList.Add(I)
+                            BiasBase.Count += 1
+                            Context.Bias.Add(I)
                             ' SaveChanges runs once per item. If it throws, the rest of the batch
                             ' is left unprocessed.
-                            MyLabsV.SaveChanges()
+                            Context.SaveChanges()
                         End If
                     Next
                 ' Reset, Move and Replace reach no case. Clearing the collection raises Reset with
                 ' no OldItems, so cleared items are neither soft-deleted nor announced.
                 Case Specialized.NotifyCollectionChangedAction.Remove
                     For Each I As Bias In e.OldItems
-                        ' Stored records are soft-deleted by stamping DateDeleted and announcing
-                        ' the deletion. Unsaved items are only flagged IsDeleted.
-                        If I.IsDataBaseItem Then
+                        ' Stored records are soft-deleted by stamping Deleted_Date and announcing
+                        ' the deletion. Unsaved items are only flagged Deleted.
+                        If I.Id <> 0 Then
                             BiasBase.Items.Remove(I)
-                            BiasBase.ItemsCount -= 1
-                            I.DateDeleted = Date.Now
-                            MyLabsV.SaveChanges()
+                            BiasBase.Count -= 1
+                            I.Deleted_Date = Date.Now
+                            Context.SaveChanges()
                             ' The notice follows SaveChanges, so peers hear only of a deletion
                             ' already written.
-                            SyncClient.SendCommand(Generals.Commando.UpdateData, 4, I.ID, Generals.UpdateType.DBDeleted, CommandConstantParaMeter(I.DdlID), 0)
+                            Call New SyncData().Command(Generals.Commando.UpdateData, 4, I.ID, Generals.UpdateType.DBDeleted, CStr(I.Itreatment), 0)
                         Else
-                            I.IsDeleted = True
+                            I.Deleted = True
                         End If
                     Next
             End Select
@@ -169,7 +192,7 @@ Public Class PX_Bias
 End Class
 
 ''' <summary>
-''' Holds no change handler, so edits made directly to its Items leave ItemsCount unchanged.
+''' Holds no change handler, so edits made directly to its Items leave Count unchanged.
 ''' </summary>
 Public Class PX_BiasBase
     Inherits PXItem
@@ -181,7 +204,7 @@ Public Class PX_BiasBase
         Set(value As ObjectModel.ObservableCollection(Of Bias))
             If _Items IsNot value Then
                 _Items = value
-                NotiFy()
+                OnPropertyChanged("Items")
             End If
         End Set
     End Property
@@ -197,12 +220,12 @@ Public Class PX_Appointments
         Set(value As ObjectModel.ObservableCollection(Of DatabaseAppointments))
             If _Items IsNot value Then
                 _Items = value
-                NotiFy()
+                OnPropertyChanged("Items")
             End If
         End Set
     End Property
     Private Sub _Items_CollectionChanged(d As Object, e As Specialized.NotifyCollectionChangedEventArgs) Handles _Items.CollectionChanged
-        ItemsCount = _Items.Count
+        Count = _Items.Count
         Dim CanvasCapacityLenght As Boolean = False
         Select Case e.Action
             Case Specialized.NotifyCollectionChangedAction.Add
@@ -210,7 +233,7 @@ Public Class PX_Appointments
                     ' Only unsaved appointments are put on the calendar, while removals take any
                     ' item.
                     If I.ID = 0 Then
-                        AppointmentsCalander.Items.Add(I)
+                        Generals.db.DatabaseAppointments.Local.Add(I)
                         CanvasCapacityLenght = True
                     End If
                 Next
@@ -226,19 +249,25 @@ Public Class PX_Appointments
                 For Each I As DatabaseAppointments In e.OldItems
                     ' An item absent from the calendar makes Remove return False and is otherwise
                     ' ignored.
-                    Dim tmp As Boolean = AppointmentsCalander.Items.Remove(I)
+                    Dim tmp As Boolean = Generals.db.DatabaseAppointments.Local.Remove(I)
                     CanvasCapacityLenght = True
                 Next
         End Select
         ' The canvas is notified once per change event, however many items it carries.
         If CanvasCapacityLenght Then
-            NotifyCanvasCapacityLenght(215)
+            OnPropertyChanged("Items")
         End If
     End Sub
 End Class
 
 Public Class PX_Services
     Inherits PXItem
+    ''' <summary>The services charged to the account, as the payment screen (007 Pxfinan) reads them.</summary>
+    Public ReadOnly Property PaymentService As ObjectModel.ObservableCollection(Of Bias)
+        Get
+            Return Items
+        End Get
+    End Property
     Private WithEvents _Items As New ObjectModel.ObservableCollection(Of Bias)
     Public Property Items As ObjectModel.ObservableCollection(Of Bias)
         Get
@@ -247,41 +276,41 @@ Public Class PX_Services
         Set(value As ObjectModel.ObservableCollection(Of Bias))
             If _Items IsNot value Then
                 _Items = value
-                NotiFy()
+                OnPropertyChanged("Items")
             End If
         End Set
     End Property
     Private Sub _Items_CollectionChanged(d As Object, e As Specialized.NotifyCollectionChangedEventArgs) Handles _Items.CollectionChanged
-        ItemsCount = Items.Count
-        If MyLabsV IsNot Nothing Then
+        Count = Items.Count
+        If Context IsNot Nothing Then
             Select Case e.Action
                 Case Specialized.NotifyCollectionChangedAction.Add
                     For Each I As Bias In e.NewItems
                         If I.ID = 0 Then
-                            I.IsDeleted = False
+                            I.Deleted = False
                             ' Services always get 999, overwriting any quantity already set.
                             ' PX_Bias, by contrast, keeps a set quantity.
                             I.Quantity = 999
-                            If If(I.Amount, 0) > 0 Then
+                            If If(I.PXTrtCost, 0) > 0 Then
                                 If I.Order IsNot Nothing Then
                                     I.Order.Ordered = 1
                                 End If
                             End If
-                            I.SectionID = ClinicType
+                            I.ClinicType = ClinicType
                             ' Services are saved without being mirrored into a BiasBase.
-                            MyLabsV.BiasList.Add(I)
-                            MyLabsV.SaveChanges()
+                            Context.Bias.Add(I)
+                            Context.SaveChanges()
                         End If
 
                     Next
                 Case Specialized.NotifyCollectionChangedAction.Remove
                     For Each I As Bias In e.OldItems
-                        If I.IsDataBaseItem Then
-                            I.DateDeleted = Date.Now
-                            MyLabsV.SaveChanges()
-                            SyncClient.SendCommand(Generals.Commando.UpdateData, 4, I.ID, Generals.UpdateType.DBDeleted, CommandConstantParaMeter(I.DdlID), 0)
+                        If I.Id <> 0 Then
+                            I.Deleted_Date = Date.Now
+                            Context.SaveChanges()
+                            Call New SyncData().Command(Generals.Commando.UpdateData, 4, I.ID, Generals.UpdateType.DBDeleted, CStr(I.Itreatment), 0)
                         Else
-                            I.IsDeleted = True
+                            I.Deleted = True
                         End If
                     Next
             End Select
@@ -300,35 +329,35 @@ Public Class PX_History
         Set(value As ObjectModel.ObservableCollection(Of PPLDetail))
             If _Items IsNot value Then
                 _Items = value
-                NotiFy()
+                OnPropertyChanged("Items")
             End If
         End Set
     End Property
     Private Sub _Items_CollectionChanged(d As Object, e As Specialized.NotifyCollectionChangedEventArgs) Handles _Items.CollectionChanged
-        ItemsCount = Items.Count
+        Count = Items.Count
         Select Case e.Action
             Case Specialized.NotifyCollectionChangedAction.Add
                 For Each I As PPLDetail In e.NewItems
                     If I.ID = 0 Then
-                        MyLabsV.History.Add(I)
-                        MyLabsV.SaveChanges()
+                        Context.PPLDetails.Add(I)
+                        Context.SaveChanges()
                         ' An insert is announced only for a positive ActionID, and only after
                         ' SaveChanges.
                         If I.ActionID > 0 Then
-                            SyncClient.SendCommand(Generals.Commando.UpdateData, 27, I.ID, Generals.UpdateType.DBInserted, CommandConstantParaMeter(I.ActionID), 0)
+                            Call New SyncData().Command(Generals.Commando.UpdateData, 27, I.ID, Generals.UpdateType.DBInserted, CStr(I.ActionID), 0)
                         End If
                     End If
 
                 Next
             Case Specialized.NotifyCollectionChangedAction.Remove
                 For Each I As PPLDetail In e.OldItems
-                    If I.IsDataBaseItem Then
-                        I.DateDeleted = Date.Now
-                        MyLabsV.SaveChanges()
+                    If I.Id <> 0 Then
+                        I.Deleted_Date = Date.Now
+                        Context.SaveChanges()
                         ' Deletions are announced whatever the ActionID, unlike inserts.
-                        SyncClient.SendCommand(Generals.Commando.UpdateData, 27, I.ID, Generals.UpdateType.DBDeleted, CommandConstantParaMeter(I.ActionID), 0)
+                        Call New SyncData().Command(Generals.Commando.UpdateData, 27, I.ID, Generals.UpdateType.DBDeleted, CStr(I.ActionID), 0)
                     Else
-                        I.IsDeleted = True
+                        I.Deleted = True
                     End If
 
                 Next
@@ -347,32 +376,32 @@ Public Class PX_DentalHistory
         Set(value As ObjectModel.ObservableCollection(Of Bias))
             If _Items IsNot value Then
                 _Items = value
-                NotiFy()
+                OnPropertyChanged("Items")
             End If
         End Set
     End Property
     Private Sub _Items_CollectionChanged(d As Object, e As Specialized.NotifyCollectionChangedEventArgs) Handles _Items.CollectionChanged
-        ItemsCount = Items.Count
-        If MyLabsV IsNot Nothing Then
+        Count = Items.Count
+        If Context IsNot Nothing Then
             Select Case e.Action
                 Case Specialized.NotifyCollectionChangedAction.Add
                     For Each I As Bias In e.NewItems
                         If I.ID = 0 Then
-                            I.IsDeleted = False
-                            I.SectionID = ClinicType
-                            MyLabsV.BiasList.Add(I)
-                            MyLabsV.SaveChanges()
+                            I.Deleted = False
+                            I.ClinicType = ClinicType
+                            Context.Bias.Add(I)
+                            Context.SaveChanges()
                         End If
 
                     Next
                 Case Specialized.NotifyCollectionChangedAction.Remove
                     For Each I As Bias In e.OldItems
-                        If I.IsDataBaseItem Then
-                            I.DateDeleted = Date.Now
-                            MyLabsV.SaveChanges()
-                            SyncClient.SendCommand(Generals.Commando.UpdateData, 4, I.ID, Generals.UpdateType.DBDeleted, CommandConstantParaMeter(I.DdlID), 0)
+                        If I.Id <> 0 Then
+                            I.Deleted_Date = Date.Now
+                            Context.SaveChanges()
+                            Call New SyncData().Command(Generals.Commando.UpdateData, 4, I.ID, Generals.UpdateType.DBDeleted, CStr(I.Itreatment), 0)
                         Else
-                            I.IsDeleted = True
+                            I.Deleted = True
                         End If
 
                     Next
@@ -388,6 +417,7 @@ End Class
 Public Class PX_Order
     Inherits PXItem
     Public Property MyLabsV As LabsV
+    Public laborder As LabOrderManager
     Private WithEvents _items As New ObjectModel.ObservableCollection(Of LabOrder)
     Public Property Items As ObjectModel.ObservableCollection(Of LabOrder)
         Get
@@ -396,7 +426,7 @@ Public Class PX_Order
         Set(value As ObjectModel.ObservableCollection(Of LabOrder))
             If _items IsNot value Then
                 _items = value
-                NotiFy()
+                OnPropertyChanged("Items")
             End If
         End Set
     End Property

@@ -303,3 +303,22 @@ Public Class Countries
         End Set
     End Property
 End Class
+
+''' <summary>One entry of the country list; CountryFlagPath is the flag's file name that CountryFlagConverter completes.</summary>
+Public Class Country
+    Public Property Code As String
+    Public ReadOnly Property Id As Integer
+        Get
+            Return CInt(Code)
+        End Get
+    End Property
+    ''' <summary>The name the program matches against the PC's country (007 PPane).</summary>
+    Public ReadOnly Property CountryEN As String
+        Get
+            Return Name
+        End Get
+    End Property
+    Public Property Name As String
+    Public Property ReversName As String
+    Public Property CountryFlagPath As String
+End Class

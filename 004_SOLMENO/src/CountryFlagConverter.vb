@@ -8,7 +8,7 @@ Public Class CountryFlagConverter
     Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.Convert
         If value IsNot Nothing Then
             ' The image path is the logo prefix, the value, then the logo extension.
-            Return Generals.MyLogo & value & Generals.LG_Exten
+            Return Generals.LogoPath & value & Generals.LG_Exten
         Else
             ' A null value yields vbNullString rather than a partial path.
             Return vbNullString

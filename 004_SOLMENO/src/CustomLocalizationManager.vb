@@ -2,7 +2,7 @@ Imports Telerik.Windows.Controls
 
 ''' <summary>
 ''' Supplies the texts the Telerik controls show for their resource keys. Each key listed below gets
-''' a fixed replacement, a few are passed on to A.FJV.S, and every other key comes back unchanged.
+''' a fixed replacement, a few are passed on to the base manager, and every other key comes back unchanged.
 ''' </summary>
 Public Class CustomLocalizationManager
     Inherits LocalizationManager
@@ -370,31 +370,31 @@ Public Class CustomLocalizationManager
                 Return A.DVI.S(26604)
 
             ' These eight keys get no fixed text here. Each is handed, with this manager and the
-            ' key, to A.FJV.S, and whatever that returns is shown. Moving one of them to a fixed
+            ' key, to the base manager, and whatever that returns is shown. Moving one of them to a fixed
             ' text takes it away from that path.
             Case A.DVI.S(22573)
-                Return A.FJV.S(Me, key)
+                Return MyBase.GetStringOverride(key)
 
             Case A.DVI.S(22592)
-                Return A.FJV.S(Me, key)
+                Return MyBase.GetStringOverride(key)
 
             Case A.DVI.S(22641)
-                Return A.FJV.S(Me, key)
+                Return MyBase.GetStringOverride(key)
 
             Case A.DVI.S(22686)
-                Return A.FJV.S(Me, key)
+                Return MyBase.GetStringOverride(key)
 
             Case A.DVI.S(22731)
-                Return A.FJV.S(Me, key)
+                Return MyBase.GetStringOverride(key)
 
             Case A.DVI.S(22796)
-                Return A.FJV.S(Me, key)
+                Return MyBase.GetStringOverride(key)
 
             Case A.DVI.S(22827)
-                Return A.FJV.S(Me, key)
+                Return MyBase.GetStringOverride(key)
 
             Case A.DVI.S(22868)
-                Return A.FJV.S(Me, key)
+                Return MyBase.GetStringOverride(key)
 
             Case A.DVI.S(22909)
                 Return A.DVI.S(26637)

@@ -25,15 +25,15 @@ Public Class FilesHelper
                 Dim ouputfile As String = ""
                 Dim justName As String = Path.GetFileName(inputFle)
                 If Not Directory.Exists(backUpDir) Then
-                    Dim justDIR As DirectoryInfo = New DirectoryInfo(backUpDir)
+                    Dim justDIR As DirectoryInfo = Directory.CreateDirectory(backUpDir)
                 End If
 #End Region
 
                 'verity dir exists
                 If Directory.Exists(backUpDir) Then
-                    ' Target path is "z:" & ImgsRelated, then backUpDir, then the file name. If
+                    ' Target path is MyDir, then backUpDir, then the file name. If
                     ' backUpDir is rooted, Path.Combine drops the earlier parts.
-                    ouputfile = Path.Combine("z:" & DDB.Generals.ImgsRelated, backUpDir, justName)
+                    ouputfile = Path.Combine(DDB.Generals.MyDir, backUpDir, justName)
                     If File.Exists(ouputfile) Then
                         Dim mbr As MsgBoxResult = MsgBox("This file already exists." & vbNewLine & "Do you want to replace it?", MsgBoxStyle.YesNoCancel, "File Already Exists")
 
@@ -65,7 +65,7 @@ Public Class FilesHelper
 
                 Else
 
-                    WPFMessageBox.ShowError(882, String.Format("{0} {1}{2}{3} {4}", Translate("The backup folder"), "'", backUpDir, "'", Translate("was not found.")), "")
+                    WPFMessageBox.ShowError(882, String.Format("{0} {1}{2}{3} {4}", SLanguage("The backup folder"), "'", backUpDir, "'", SLanguage("was not found.")), "")
                     ' Code 5 is not handled by AddNewPic, so that file gets no record.
                     acceptCopy = 5
 
@@ -94,7 +94,7 @@ Public Class FilesHelper
     End Function
 
     ''' <summary>
-    ''' Late-bound: collection must expose AddItem, and pica is one item or a sequence of items.
+    ''' Late-bound: collection must expose Add, and pica is one item or a sequence of items.
     ''' PersonId and AppointmentId are only written when above zero, so omitted arguments (0) leave
     ''' the items' values untouched.
     ''' </summary>
@@ -111,7 +111,7 @@ Public Class FilesHelper
                     If AppointmentId > 0 Then
                         pi.AppointmentId = AppointmentId
                     End If
-                    collection.AddItem(pi)
+                    collection.Add(pi)
                 Next
 #End Region
 
@@ -120,11 +120,11 @@ Public Class FilesHelper
                 If PersonId > 0 Then
                     pica.PersonId = PersonId
                 End If
-                pica.ImageId = pica.ImageId
+                pica.Id = pica.Id
                 If AppointmentId > 0 Then
                     pica.AppointmentId = AppointmentId
                 End If
-                collection.AddItem(pica)
+                collection.Add(pica)
 #End Region
 
             End If
@@ -136,6 +136,18 @@ Public Class FilesHelper
 
         End Try
     End Sub
+
+    ' The dialog stands apart so that AddNewPic holds no WPF type.
+    Private Function SelectPicFiles(MultiSelect As Boolean) As String()
+        Dim dlg As OpenFileDialog = New OpenFileDialog()
+
+        dlg.Title = "Locating Your Destination Images"
+        dlg.CheckFileExists = False
+        dlg.Multiselect = MultiSelect
+
+        Dim fFiles = dlg.ShowDialog()
+        Return dlg.FileNames
+    End Function
 
     ''' <summary>
     ''' Returns the new Pic records, or Nothing when the user cancels a replace prompt or a copy
@@ -151,15 +163,7 @@ Public Class FilesHelper
 
             If Pathee Is String.Empty Then
 
-                Dim dlg As OpenFileDialog = New OpenFileDialog()
-
-                dlg.Title = "Locating Your Destination Images"
-                dlg.CheckFileExists = False
-                dlg.Multiselect = MultiSelect
-
-                Dim fFiles = dlg.ShowDialog()
-
-                For Each aFile As String In dlg.FileNames
+                For Each aFile As String In SelectPicFiles(MultiSelect)
                     Select Case PerformFileCopy(aFile, backUpDirGallries)
                         Case 3
                             ' Records built for earlier files are discarded, though those files
@@ -170,15 +174,15 @@ Public Class FilesHelper
                         ' Unlike the single-path branch below, answer No (2) still adds a record
                         ' here.
                         Case 1, 2, 4
-                            Dim OutputFile As String = Path.Combine("z:" & DDB.Generals.ImgsRelated, backUpDirGallries, Path.GetFileName(aFile))
+                            Dim OutputFile As String = Path.Combine(DDB.Generals.MyDir, backUpDirGallries, Path.GetFileName(aFile))
                             Dim pic As New DDB.Pic()
                             With pic
                                 ' Stores the lower-cased target path with MyDir removed. For
                                 ' example, MyDir "z:\imgs\" and target "z:\imgs\gallery\a.jpg"
                                 ' give "gallery\a.jpg".
-                                .ImgBase64 = OutputFile.ToLower().Replace(DDB.Generals.MyDir.ToLower(), "")
-                                .ImgPropertyName = Path.GetFileNameWithoutExtension(aFile)
-                                .AddDateTime = Date.Now()
+                                .PPath = OutputFile.ToLower().Replace(DDB.Generals.MyDir.ToLower(), "")
+                                .Picname = Path.GetFileNameWithoutExtension(aFile)
+                                .[date] = Date.Now()
                                 ' For an Integer, comparing with Nothing means comparing with 0.
                                 If pId <> Nothing Then
                                     .PersonId = pId
@@ -203,12 +207,12 @@ Public Class FilesHelper
 
                     ' Only 1 and 4 add a record, so answering No returns an empty list.
                     Case 1, 4
-                        Dim OutputFile As String = Path.Combine("z:" & DDB.Generals.ImgsRelated, backUpDirGallries, Path.GetFileName(Pathee))
+                        Dim OutputFile As String = Path.Combine(DDB.Generals.MyDir, backUpDirGallries, Path.GetFileName(Pathee))
                         Dim pic As New DDB.Pic()
                         With pic
-                            .ImgBase64 = OutputFile.ToLower().Replace(DDB.Generals.MyDir.ToLower(), "")
-                            .ImgPropertyName = Path.GetFileNameWithoutExtension(Pathee)
-                            .AddDateTime = Date.Now()
+                            .PPath = OutputFile.ToLower().Replace(DDB.Generals.MyDir.ToLower(), "")
+                            .Picname = Path.GetFileNameWithoutExtension(Pathee)
+                            .[date] = Date.Now()
                             If pId <> Nothing Then
                                 .PersonId = pId
                             End If
@@ -222,6 +226,38 @@ Public Class FilesHelper
             WPFMessageBox.ShowError(19132, ex.Message, "")
         End Try
         Return al
+    End Function
+
+    ' The names that the screens of 007 and 008 call.
+    Public Function GetFilesList(Optional Pathee As String = "", Optional MultiSelect As Boolean = True, Optional pId As Integer = Nothing) As Object
+        Return AddNewPic(Pathee, MultiSelect, pId)
+    End Function
+    Public Function SelectFiles(Optional Pathee As String = "", Optional MultiSelect As Boolean = True, Optional pId As Integer = Nothing) As Object
+        Return AddNewPic(Pathee, MultiSelect, pId)
+    End Function
+    Public Function GetImageName(Optional Pathee As String = "", Optional MultiSelect As Boolean = True, Optional pId As Integer = Nothing) As Object
+        Return AddNewPic(Pathee, MultiSelect, pId)
+    End Function
+    Public Function DupPicFile(Optional Pathee As String = "", Optional MultiSelect As Boolean = True, Optional pId As Integer = Nothing) As Object
+        Return AddNewPic(Pathee, MultiSelect, pId)
+    End Function
+    Public Sub UpsertPic(collection As Object, pica As Object, Optional PersonId As Integer = Nothing, Optional AppointmentId As Integer = Nothing)
+        CopyFromAnd_AddToCollection(collection, pica, PersonId, AppointmentId)
+    End Sub
+    Public Sub SaveImage(collection As Object, pica As Object, Optional PersonId As Integer = Nothing, Optional AppointmentId As Integer = Nothing)
+        CopyFromAnd_AddToCollection(collection, pica, PersonId, AppointmentId)
+    End Sub
+    Public Sub AddFileToCollection(collection As Object, pica As Object, Optional PersonId As Integer = Nothing, Optional AppointmentId As Integer = Nothing)
+        CopyFromAnd_AddToCollection(collection, pica, PersonId, AppointmentId)
+    End Sub
+    Public Sub AddFiles(collection As Object, pica As Object, Optional PersonId As Integer = Nothing, Optional AppointmentId As Integer = Nothing)
+        CopyFromAnd_AddToCollection(collection, pica, PersonId, AppointmentId)
+    End Sub
+    Public Shared Sub DeleteFiles(fileName As Object)
+        File.Delete(CStr(fileName))
+    End Sub
+    Public Shared Function CreateFolder(dir As String) As Boolean
+        Return Directory.CreateDirectory(dir).Exists
     End Function
 
 End Class

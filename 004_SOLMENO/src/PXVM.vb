@@ -60,11 +60,11 @@ Public Class PXVM
         End If
         If Not DesignerProperties.GetIsInDesignMode(New DependencyObject()) Then
             If Person Is Nothing Then
-                Person = CType(Generals.CurrentPerson, DDB.People)
+                Person = CType(Generals.SelectedPerson, DDB.People)
             End If
             _loadRelativeDataCommand = New DelegateCommand(AddressOf LoadRelativeData)
             _loadAllDataCommand = New DelegateCommand(AddressOf LoadAllData)
-            AddHandler ITMS.SyncDataClass.RefreshPxFromOutside, AddressOf Process_RefreshRelay
+            AddHandler SyncData.NewSyncObjReceived, AddressOf Process_RefreshRelay
             AddHandler ITMS.SyncDataClass.PaymentUpdated, AddressOf SyncDataClass_PaymentUpdated
         End If
     End Sub
@@ -75,7 +75,7 @@ Public Class PXVM
     ''' Dispose through a ViewModelBase reference runs the base method, not this one.
     ''' </summary>
     Public Shadows Sub Dispose()
-        RemoveHandler ITMS.SyncDataClass.RefreshPxFromOutside, AddressOf Process_RefreshRelay
+        RemoveHandler SyncData.NewSyncObjReceived, AddressOf Process_RefreshRelay
         RemoveHandler ITMS.SyncDataClass.PaymentUpdated, AddressOf SyncDataClass_PaymentUpdated
         GC.SuppressFinalize(Me)
     End Sub
@@ -221,21 +221,21 @@ Public Class PXVM
                                                           With Data
                                                               ' Treatment plans and dental history are added only
                                                               ' for the dental clinic type.
-                                                              If Generals.WTI() = DDB.ClinicTypes.Dental Then
+                                                              If Generals.CurrentUserClinicType = DDB.ClinicTypes.Dental Then
                                                                   TreatmentPlan = New PX_TreatmentPlans
                                                                   With TreatmentPlan
-                                                                      .Db = Dbx
-                                                                      If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                                      .Context = Dbx
+                                                                      If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                                           .Name = "خطط العلاج"
                                                                       Else
                                                                           .Name = "Treatment Plans"
                                                                       End If
                                                                       .Id = -1
-                                                                      .Type = Generals.PXItem_Type.TreatmentPlans
+                                                                      .OpsItemType = Generals.PXItem_Type.TreatmentPlans
                                                                       ' Rows whose Deleted is Nothing count as not
                                                                       ' deleted; every section below uses the same filter.
-                                                                      .PXItemsSource = New ObservableCollection(Of DDB.TreatmentPlan)((From x In Dbx.TreatmentPlans Where x.PatiantsPersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
-                                                                      .Count = .PXItemsSource.Count
+                                                                      .Items = New ObservableCollection(Of DDB.TreatmentPlan)((From x In Dbx.TreatmentPlans Where x.PatiantsPersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
+                                                                      .Count = .Items.Count
                                                                   End With
                                                                   .Add(TreatmentPlan)
                                                               End If
@@ -247,80 +247,80 @@ Public Class PXVM
                                                               'Appointments
                                                               Apps = New PX_Appointments
                                                               With Apps
-                                                                  .Db = Dbx
-                                                                  If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                                  .Context = Dbx
+                                                                  If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                                       .Name = "المواعيد"
                                                                   Else
                                                                       .Name = "Appointments"
                                                                   End If
                                                                   .Id = -1
-                                                                  .Type = Generals.PXItem_Type.Appointments
-                                                                  .apps = New ObservableCollection(Of DDB.DatabaseAppointments)((From x In Dbx.DatabaseAppointments Where x.PatiantsPersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
-                                                                  .Count = .apps.Count
+                                                                  .OpsItemType = Generals.PXItem_Type.Appointments
+                                                                  .Items = New ObservableCollection(Of DDB.DatabaseAppointments)((From x In Dbx.DatabaseAppointments Where x.PatiantsPersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
+                                                                  .Count = .Items.Count
                                                               End With
                                                               .Add(Apps)
 
                                                               'Pics
                                                               Pic = New PX_Pics
                                                               With Pic
-                                                                  .Db = Dbx
-                                                                  If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                                  .Context = Dbx
+                                                                  If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                                       .Name = "صور"
                                                                   Else
                                                                       .Name = "Pictures"
                                                                   End If
                                                                   .Id = -1
-                                                                  .Type = Generals.PXItem_Type.Pictures
-                                                                  .ItemsSource = New ObservableCollection(Of DDB.Pic)((From x In Dbx.Pics Where x.PersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
-                                                                  .Count = .ItemsSource.Count
+                                                                  .OpsItemType = Generals.PXItem_Type.Pictures
+                                                                  .Items = New ObservableCollection(Of DDB.Pic)((From x In Dbx.Pics Where x.PersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
+                                                                  .Count = .Items.Count
                                                               End With
                                                               .Add(Pic)
 
                                                               'Prescriptions
                                                               Pers = New PX_Prescriptions
                                                               With Pers
-                                                                  .Db = Dbx
-                                                                  If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                                  .Context = Dbx
+                                                                  If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                                       .Name = "الأدوية"
                                                                   Else
                                                                       .Name = "Prescriptions"
                                                                   End If
                                                                   .Id = -1
-                                                                  .Type = Generals.PXItem_Type.Prescriptions
-                                                                  .Items = New ObservableCollection(Of DDB.Pers)((From x In Dbx.Pers Where x.PX_id = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
+                                                                  .OpsItemType = Generals.PXItem_Type.Prescriptions
+                                                                  .Items = New ObservableCollection(Of DDB.Pers)((From x In Dbx.Prescriptions Where x.PX_id = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
                                                                   .Count = .Items.Count
                                                                   ' Pers.Items is an in-memory collection, so this
                                                                   ' join and the Deleted filter run in memory. Items
                                                                   ' whose Deleted is Nothing are kept.
                                                                   Dim persitems = From p In Pers.Items Join pi In Dbx.Pers_Item On p.Id Equals pi.PersId Select pi
-                                                                  .PersItems = New ObservableCollection(Of DDB.Pers_Item)(persitems.Where(Function(x) Not x.Deleted OrElse x.Deleted Is Nothing))
+                                                                  .PresItems = New ObservableCollection(Of DDB.Pers_Item)(persitems.Where(Function(x) Not x.Deleted OrElse x.Deleted Is Nothing))
                                                               End With
                                                               .Add(Pers)
 
                                                               'History
                                                               History = New PX_History
                                                               With History
-                                                                  .Db = Dbx
-                                                                  If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                                  .Context = Dbx
+                                                                  If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                                       .Name = "التاريخ"
                                                                   Else
                                                                       .Name = "History"
                                                                   End If
                                                                   .Id = -1
-                                                                  .Type = Generals.PXItem_Type.History
-                                                                  .ItemsSource = New ObservableCollection(Of DDB.PPLDetail)((From x In Dbx.PPLDetails Where x.PeoplePersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
-                                                                  .Count = .Itms.Count
+                                                                  .OpsItemType = Generals.PXItem_Type.History
+                                                                  .Items = New ObservableCollection(Of DDB.PPLDetail)((From x In Dbx.PPLDetails Where x.PeoplePersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
+                                                                  .Count = .Items.Count
                                                               End With
                                                               .Add(History)
 
-                                                              If Generals.WTI() = DDB.ClinicTypes.Dental Then
-                                                                  DenHistory.Db = Dbx
-                                                                  If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                              If Generals.CurrentUserClinicType = DDB.ClinicTypes.Dental Then
+                                                                  DenHistory.Context = Dbx
+                                                                  If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                                       DenHistory.Name = "التاريخ الطبي"
                                                                   Else
                                                                       DenHistory.Name = "Medical History"
                                                                   End If
-                                                                  DenHistory.Type = Generals.PXItem_Type.DentalHistory
+                                                                  DenHistory.OpsItemType = Generals.PXItem_Type.DentalHistory
                                                                   DenHistory.Id = -1
                                                                   .Add(DenHistory)
                                                               End If
@@ -328,24 +328,24 @@ Public Class PXVM
                                                               'labOrders
                                                               LabOrder = New PX_Order
                                                               With LabOrder
-                                                                  .Db = Dbx
+                                                                  .Context = Dbx
                                                                   LabOrder.laborder = New LabOrderManager
-                                                                  LabOrder.laborder.Db = Dbx
+                                                                  LabOrder.laborder.Context = Dbx
                                                                   ' The lab order manager is keyed by Peop_Id, not by
                                                                   ' the ppid used for the other sections.
                                                                   LabOrder.laborder.mDbOrderPatiantPersonID = SyncDataClass.Peop_Id(Person)
-                                                                  If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                                  If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                                       .Name = "طلبات مخابر"
                                                                   Else
                                                                       .Name = "Lab Orders"
                                                                   End If
                                                                   .Id = -1
-                                                                  .Type = Generals.PXItem_Type.LabOrders
+                                                                  .OpsItemType = Generals.PXItem_Type.LabOrders
                                                                   ' Orders and Count are set only when the manager
                                                                   ' produced a list; otherwise they keep their
                                                                   ' defaults.
                                                                   If LabOrder.laborder.mDbLaboratory IsNot Nothing Then
-                                                                      .Orders = LabOrder.laborder.mDbLaboratory
+                                                                      .Items = LabOrder.laborder.mDbLaboratory
                                                                       .Count = LabOrder.laborder.mDbLaboratory.Count
                                                                   End If
                                                               End With
@@ -420,34 +420,34 @@ Public Class PXVM
                                               DenHistory = New PX_DentalHistory
                                               Services = New PX_Services
                                               With Bias
-                                                  If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                  If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                       .Name = "حساب شخصي"
                                                   Else
                                                       .Name = "Personal Account"
                                                   End If
-                                                  .Type = Generals.PXItem_Type.Bias
+                                                  .OpsItemType = Generals.PXItem_Type.Bias
                                                   .Id = -1
                                                   Dim personalbases As List(Of DDB.Bias) = Dbx.Bias.Where(Function(x) x.PatiantsPersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)).OrderBy(Function(x) x.Idate).ToList()
-                                                  DenHistory.PxBiases = New ObservableCollection(Of DDB.Bias)(personalbases.Where(Function(x) x.ModeId = 101))
-                                                  Services.PxBiases = New ObservableCollection(Of DDB.Bias)(personalbases.Where(Function(x) x.ModeId = 999))
+                                                  DenHistory.Items = New ObservableCollection(Of DDB.Bias)(personalbases.Where(Function(x) x.Bias_Type = 101))
+                                                  Services.Items = New ObservableCollection(Of DDB.Bias)(personalbases.Where(Function(x) x.Bias_Type = 999))
                                                   ' Unlike LoadMetaData, this keeps service entries
-                                                  ' (ModeId 999) in Bias and applies no clinic type
+                                                  ' (Bias_Type 999) in Bias and applies no clinic type
                                                   ' filter. Except also returns each entry only once.
-                                                  Bias.PxBiases = New ObservableCollection(Of DDB.Bias)(personalbases.Except(DenHistory.PxBiases))
-                                                  DenHistory.Count = DenHistory.PxBiases.Count
-                                                  Services.Count = Services.PxBiases.Count
-                                                  Bias.Count = .PxBiases.Where(Function(x) x.BiasBaseId IsNot Nothing).Count()
+                                                  Bias.Items = New ObservableCollection(Of DDB.Bias)(personalbases.Except(DenHistory.Items))
+                                                  DenHistory.Count = DenHistory.Items.Count
+                                                  Services.Count = Services.Items.Count
+                                                  Bias.Count = .Items.Where(Function(x) x.BiasBaseId IsNot Nothing).Count()
                                               End With
                                               With Services
-                                                  .Db = Dbx
-                                                  If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                  .Context = Dbx
+                                                  If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                       .Name = "خدمات بالحساب"
                                                   Else
                                                       .Name = "Acc Services"
                                                   End If
                                                   .Id = -1
-                                                  .Type = Generals.PXItem_Type.Services
-                                                  .Count = .PxBiases.Count
+                                                  .OpsItemType = Generals.PXItem_Type.Services
+                                                  .Count = .Items.Count
                                               End With
                                               ' Assigns the field rather than Data, so no change
                                               ' notification for Data is raised.
@@ -455,15 +455,15 @@ Public Class PXVM
                                               With _data
                                                   TreatmentPlan = New PX_TreatmentPlans
                                                   With TreatmentPlan
-                                                      If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                      If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                           .Name = "خطط العلاج"
                                                       Else
                                                           .Name = "Treatment Plans"
                                                       End If
                                                       .Id = -1
-                                                      .Type = Generals.PXItem_Type.TreatmentPlans
-                                                      .PXItemsSource = New ObservableCollection(Of DDB.TreatmentPlan)((From x In Dbx.TreatmentPlans Where x.PatiantsPersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
-                                                      .Count = .PXItemsSource.Count
+                                                      .OpsItemType = Generals.PXItem_Type.TreatmentPlans
+                                                      .Items = New ObservableCollection(Of DDB.TreatmentPlan)((From x In Dbx.TreatmentPlans Where x.PatiantsPersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
+                                                      .Count = .Items.Count
                                                   End With
                                                   .Add(TreatmentPlan)
                                                   .Add(Bias)
@@ -471,44 +471,44 @@ Public Class PXVM
                                                   'Appointments
                                                   Apps = New PX_Appointments
                                                   With Apps
-                                                      If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                      If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                           .Name = "المواعيد"
                                                       Else
                                                           .Name = "Appointments"
                                                       End If
                                                       .Id = -1
-                                                      .Type = Generals.PXItem_Type.Appointments
-                                                      .apps = New ObservableCollection(Of DDB.DatabaseAppointments)((From x In Dbx.DatabaseAppointments Where x.PatiantsPersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
-                                                      .Count = .apps.Count
+                                                      .OpsItemType = Generals.PXItem_Type.Appointments
+                                                      .Items = New ObservableCollection(Of DDB.DatabaseAppointments)((From x In Dbx.DatabaseAppointments Where x.PatiantsPersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
+                                                      .Count = .Items.Count
                                                   End With
                                                   .Add(Apps)
 
                                                   'Pics
                                                   Pic = New PX_Pics
                                                   With Pic
-                                                      If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                      If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                           .Name = "صور"
                                                       Else
                                                           .Name = "Pictures"
                                                       End If
                                                       .Id = -1
-                                                      .Type = Generals.PXItem_Type.Pictures
-                                                      .ItemsSource = New ObservableCollection(Of DDB.Pic)((From x In Dbx.Pics Where x.PersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
-                                                      .Count = .ItemsSource.Count
+                                                      .OpsItemType = Generals.PXItem_Type.Pictures
+                                                      .Items = New ObservableCollection(Of DDB.Pic)((From x In Dbx.Pics Where x.PersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
+                                                      .Count = .Items.Count
                                                   End With
                                                   .Add(Pic)
 
                                                   'Prescriptions
                                                   Pers = New PX_Prescriptions
                                                   With Pers
-                                                      If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                      If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                           .Name = "الأدوية"
                                                       Else
                                                           .Name = "Prescriptions"
                                                       End If
                                                       .Id = -1
-                                                      .Type = Generals.PXItem_Type.Prescriptions
-                                                      .Items = New ObservableCollection(Of DDB.Pers)((From x In Dbx.Pers Where x.PX_id = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
+                                                      .OpsItemType = Generals.PXItem_Type.Prescriptions
+                                                      .Items = New ObservableCollection(Of DDB.Pers)((From x In Dbx.Prescriptions Where x.PX_id = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
                                                       .Count = .Items.Count
                                                   End With
                                                   .Add(Pers)
@@ -516,24 +516,24 @@ Public Class PXVM
                                                   'History
                                                   History = New PX_History
                                                   With History
-                                                      If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                      If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                           .Name = "التاريخ"
                                                       Else
                                                           .Name = "History"
                                                       End If
                                                       .Id = -1
-                                                      .Type = Generals.PXItem_Type.History
-                                                      .ItemsSource = New ObservableCollection(Of DDB.PPLDetail)((From x In Dbx.PPLDetails Where x.PeoplePersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
-                                                      .Count = .Itms.Count
+                                                      .OpsItemType = Generals.PXItem_Type.History
+                                                      .Items = New ObservableCollection(Of DDB.PPLDetail)((From x In Dbx.PPLDetails Where x.PeoplePersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)))
+                                                      .Count = .Items.Count
                                                   End With
                                                   .Add(History)
 
-                                                  If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                                                  If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                       DenHistory.Name = "التاريخ الطبي"
                                                   Else
                                                       DenHistory.Name = "Medical History"
                                                   End If
-                                                  DenHistory.Type = Generals.PXItem_Type.DentalHistory
+                                                  DenHistory.OpsItemType = Generals.PXItem_Type.DentalHistory
                                                   DenHistory.Id = -1
                                                   .Add(DenHistory)
                                               End With
@@ -552,10 +552,10 @@ Public Class PXVM
     End Function
 
     ''' <summary>
-    ''' Splits the patient's account entries, sorted by Idate: ModeId 101 goes to DenHistory, ModeId
+    ''' Splits the patient's account entries, sorted by Idate: Bias_Type 101 goes to DenHistory, Bias_Type
     ''' 999 to Services and the rest to Bias. Those three keep only entries of the current clinic
-    ''' type (Generals.WTI()), while BiasBase keeps every clinic type. Example: same-type entries
-    ''' with ModeId 101, 999 and 5, plus one ModeId 5 entry of another type, give DenHistory 1,
+    ''' type (Generals.CurrentUserClinicType), while BiasBase keeps every clinic type. Example: same-type entries
+    ''' with Bias_Type 101, 999 and 5, plus one Bias_Type 5 entry of another type, give DenHistory 1,
     ''' Services 1, Bias 1 and BiasBase 2 entries.
     ''' </summary>
     Private Sub LoadMetaData()
@@ -568,47 +568,47 @@ Public Class PXVM
             Services = New PX_Services
 
             With Services
-                .Db = Dbx
-                If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                .Context = Dbx
+                If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                     .Name = "خدمات بالحساب"
                 Else
                     .Name = "Acc Services"
                 End If
                 .Id = -1
-                .Type = Generals.PXItem_Type.Services
+                .OpsItemType = Generals.PXItem_Type.Services
             End With
 
             With Bias
-                .Db = Dbx
-                If Generals.ProgLang = Generals.ProgramLanguage.Arabic Then
+                .Context = Dbx
+                If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                     .Name = "حساب شخصي"
                 Else
                     .Name = "Personal Account"
                 End If
-                .Type = Generals.PXItem_Type.Bias
+                .OpsItemType = Generals.PXItem_Type.Bias
                 .Id = -1
 
                 Dim personalbases As ObservableCollection(Of DDB.Bias) = New ObservableCollection(Of DDB.Bias)(Dbx.Bias.Where(Function(x) x.PatiantsPersonId = ppid And (x.Deleted = False Or x.Deleted Is Nothing)).OrderBy(Function(x) x.Idate).ToList())
                 Dim pxbiases As New List(Of DDB.Bias)
 
-                Dim rslt = From personalbase In personalbases Where personalbase.ClinicType = Generals.WTI() And personalbase.PatiantsPersonId = ppid And (Not personalbase.Deleted OrElse personalbase.Deleted Is Nothing)
+                Dim rslt = From personalbase In personalbases Where personalbase.ClinicType = Generals.CurrentUserClinicType And personalbase.PatiantsPersonId = ppid And (Not personalbase.Deleted OrElse personalbase.Deleted Is Nothing)
                 pxbiases = rslt.OrderBy(Function(x) x.Idate).ToList()
 
-                DenHistory.PxBiases = New ObservableCollection(Of DDB.Bias)(pxbiases.Where(Function(x) x.ModeId = 101))
-                Services.PxBiases = New ObservableCollection(Of DDB.Bias)(pxbiases.Where(Function(x) x.ModeId = 999))
-                ' Built from the unfiltered list, so ModeId 101 or 999 entries of another clinic
+                DenHistory.Items = New ObservableCollection(Of DDB.Bias)(pxbiases.Where(Function(x) x.Bias_Type = 101))
+                Services.Items = New ObservableCollection(Of DDB.Bias)(pxbiases.Where(Function(x) x.Bias_Type = 999))
+                ' Built from the unfiltered list, so Bias_Type 101 or 999 entries of another clinic
                 ' type stay in BiasBase.
-                BiasBase.PxBiases = New ObservableCollection(Of DDB.Bias)(personalbases.Except(DenHistory.PxBiases).Except(Services.PxBiases))
+                BiasBase.Items = New ObservableCollection(Of DDB.Bias)(personalbases.Except(DenHistory.Items).Except(Services.Items))
                 ' Only entries with a BiasBaseId are counted, so Count can be lower than the list
                 ' size; DenHistory and Services count every entry.
-                BiasBase.Count = BiasBase.PxBiases.Where(Function(x) x.BiasBaseId IsNot Nothing).Count()
+                BiasBase.Count = BiasBase.Items.Where(Function(x) x.BiasBaseId IsNot Nothing).Count()
 
-                .PxBiases = New ObservableCollection(Of DDB.Bias)(pxbiases.Except(DenHistory.PxBiases).Except(Services.PxBiases))
-                .Count = .PxBiases.Where(Function(x) x.BiasBaseId IsNot Nothing).Count()
+                .Items = New ObservableCollection(Of DDB.Bias)(pxbiases.Except(DenHistory.Items).Except(Services.Items))
+                .Count = .Items.Where(Function(x) x.BiasBaseId IsNot Nothing).Count()
                 .BiasBase = BiasBase
 
-                DenHistory.Count = DenHistory.PxBiases.Count
-                Services.Count = Services.PxBiases.Count
+                DenHistory.Count = DenHistory.Items.Count
+                Services.Count = Services.Items.Count
             End With
 
             ' Set only at the end, so an exception above leaves it False and the next load repeats
@@ -618,8 +618,8 @@ Public Class PXVM
     End Sub
 
     ''' <summary>
-    ''' Handler for RefreshPxFromOutside. Notifications are ignored until IsLoaded is True, which
-    ''' this class never sets itself. They are also ignored unless PxPayId equals this patient's
+    ''' Handler for SyncData.NewSyncObjReceived. Notifications are ignored until IsLoaded is True, which
+    ''' this class never sets itself. They are also ignored unless misc2 (the patient) equals this patient's
     ''' Pxpeople_Id.
     ''' </summary>
     Public Sub Process_RefreshRelay(sender As Object, e As EventArgs)
@@ -629,10 +629,10 @@ Public Class PXVM
             If ic Is Nothing Then
                 Exit Sub
             End If
-            If IsNothing(ic.PxPayId) Then
+            If IsNothing(ic.misc2) Then
                 Exit Sub
             End If
-            If CInt(ic.PxPayId) <> SyncDataClass.Pxpeople_Id(Person) Then
+            If CInt(ic.misc2) <> SyncDataClass.Pxpeople_Id(Person) Then
                 Exit Sub
             End If
 
@@ -688,11 +688,11 @@ Public Class PXVM
 
 
     ''' <summary>
-    ''' Applies one sync notification to the loaded lists. A Status of Nothing or nonzero means
-    ''' pending; a notification already at 0 is only marked 2. After a handled pass Status becomes
-    ''' 0, and an exception leaves Status unchanged. IG picks the list (19 treatment plans, 4
+    ''' Applies one sync notification to the loaded lists. A ProcessResult (status) of Nothing or nonzero means
+    ''' pending; a notification already at 0 is only marked 2. After a handled pass it becomes
+    ''' 0, and an exception leaves it unchanged. nFile picks the list (19 treatment plans, 4
     ''' account entries, 6 appointments, 16 pictures, 14 prescriptions, 27 history, 7 lab orders, 22
-    ''' payments). UpdateType 1 fetches and adds the row, 2 reloads the held copy and 3 removes it
+    ''' payments). The_CRUD_Method 1 fetches and adds the row, 2 reloads the held copy and 3 removes it
     ''' from the list.
     ''' </summary>
     Private Sub ProcessRefresh(sender As Object, e As EventArgs)
@@ -703,17 +703,17 @@ Public Class PXVM
                 Exit Sub
             End If
 
-            If ic.Status Is Nothing OrElse ic.Status <> 0 Then
+            If ic.ProcessResult Is Nothing OrElse ic.ProcessResult <> 0 Then
                 ' This uses the field, so no IsBusy change notification is raised. The field is
                 ' the same one behind IsBusy, so when a caller has left IsBusy True, this pass
                 ' logs code 168 and returns without touching Status.
                 If Not _isBusy Then
                     _isBusy = True
-                    If ic.Gen_Id > 0 Then
-                        Dim id As Integer? = ic.Gen_Id
-                        If ic.IG = 19 Then
-                            Dim one As DDB.TreatmentPlan = (From x In _treatmentPlan.PXItemsSource Where x.Id = id).FirstOrDefault()
-                            If ic.UpdateType = 1 Then
+                    If ic.nRow > 0 Then
+                        Dim id As Integer? = ic.nRow
+                        If ic.nFile = 19 Then
+                            Dim one As DDB.TreatmentPlan = (From x In _treatmentPlan.Items Where x.Id = id).FirstOrDefault()
+                            If ic.The_CRUD_Method = 1 Then
                                 Dim loaded As DDB.TreatmentPlan = Dbx.TreatmentPlans.AsNoTracking().Where(Function(x) x.Id = id).FirstOrDefault()
                                 If loaded IsNot Nothing Then
                                     ' The row is read untracked and then attached, so the context
@@ -721,120 +721,120 @@ Public Class PXVM
                                     ' with the same key is already tracked; that lands in the
                                     ' Catch and is logged as 175.
                                     Dbx.TreatmentPlans.Attach(loaded)
-                                    _treatmentPlan.PXItemsSource.Add(loaded)
+                                    _treatmentPlan.Items.Add(loaded)
                                 End If
-                            ElseIf ic.UpdateType = 2 Then
+                            ElseIf ic.The_CRUD_Method = 2 Then
                                 If one IsNot Nothing Then
                                     Dbx.Entry(one).Reload()
                                 End If
-                            ElseIf ic.UpdateType = 3 AndAlso one IsNot Nothing Then
-                                _treatmentPlan.PXItemsSource.Remove(one)
+                            ElseIf ic.The_CRUD_Method = 3 AndAlso one IsNot Nothing Then
+                                _treatmentPlan.Items.Remove(one)
                             End If
-                        ElseIf ic.IG = 4 Then
-                            Dim one As DDB.Bias = (From x In Bias.PxBiases Where x.Id = id).FirstOrDefault()
-                            If ic.UpdateType = 1 Then
+                        ElseIf ic.nFile = 4 Then
+                            Dim one As DDB.Bias = (From x In Bias.Items Where x.Id = id).FirstOrDefault()
+                            If ic.The_CRUD_Method = 1 Then
                                 Dim loaded As DDB.Bias = Dbx.Bias.AsNoTracking().Where(Function(x) x.Id = id).FirstOrDefault()
                                 If loaded IsNot Nothing Then
                                     Dbx.Bias.Attach(loaded)
-                                    ' ModeId 101 entries go to DenHistory, matching the split made
+                                    ' Bias_Type 101 entries go to DenHistory, matching the split made
                                     ' at load time.
-                                    If loaded.ModeId = 101 Then
-                                        _denHistory.PxBiases.Add(loaded)
+                                    If loaded.Bias_Type = 101 Then
+                                        _denHistory.Items.Add(loaded)
                                     Else
-                                        _bias.PxBiases.Add(loaded)
+                                        _bias.Items.Add(loaded)
                                     End If
                                 End If
-                            ElseIf ic.UpdateType = 2 Then
+                            ElseIf ic.The_CRUD_Method = 2 Then
                                 If one IsNot Nothing Then
                                     Dbx.Entry(one).Reload()
                                 End If
-                            ElseIf ic.UpdateType = 3 AndAlso one IsNot Nothing Then
-                                _bias.PxBiases.Remove(one)
+                            ElseIf ic.The_CRUD_Method = 3 AndAlso one IsNot Nothing Then
+                                _bias.Items.Remove(one)
                             End If
 
                             ' This is raised after every account-entry notification, whatever the
                             ' UpdateType, with Nothing as sender.
                             RaiseEvent ReloadTm(Nothing, EventArgs.Empty)
 
-                        ElseIf ic.IG = 6 Then
-                            Dim one As DDB.DatabaseAppointments = (From x In _databaseAppointments.apps Where x.Id = id).FirstOrDefault()
-                            If ic.UpdateType = 1 Then
+                        ElseIf ic.nFile = 6 Then
+                            Dim one As DDB.DatabaseAppointments = (From x In _databaseAppointments.Items Where x.Id = id).FirstOrDefault()
+                            If ic.The_CRUD_Method = 1 Then
                                 Dim loaded As DDB.DatabaseAppointments = Dbx.DatabaseAppointments.AsNoTracking().Where(Function(x) x.Id = id).FirstOrDefault()
                                 If loaded IsNot Nothing Then
                                     Dbx.DatabaseAppointments.Attach(loaded)
-                                    _databaseAppointments.apps.Add(loaded)
+                                    _databaseAppointments.Items.Add(loaded)
                                 End If
-                            ElseIf ic.UpdateType = 2 Then
+                            ElseIf ic.The_CRUD_Method = 2 Then
                                 If one IsNot Nothing Then
                                     Dbx.Entry(one).Reload()
                                 End If
-                            ElseIf ic.UpdateType = 3 AndAlso one IsNot Nothing Then
-                                _databaseAppointments.apps.Remove(one)
+                            ElseIf ic.The_CRUD_Method = 3 AndAlso one IsNot Nothing Then
+                                _databaseAppointments.Items.Remove(one)
                             End If
-                        ElseIf ic.IG = 16 Then
-                            Dim one As DDB.Pic = (From x In _pic.ItemsSource Where x.Id = id).FirstOrDefault()
-                            If ic.UpdateType = 1 Then
+                        ElseIf ic.nFile = 16 Then
+                            Dim one As DDB.Pic = (From x In _pic.Items Where x.Id = id).FirstOrDefault()
+                            If ic.The_CRUD_Method = 1 Then
                                 Dim loaded As DDB.Pic = Dbx.Pics.AsNoTracking().Where(Function(x) x.Id = id).FirstOrDefault()
                                 If loaded IsNot Nothing Then
                                     Dbx.Pics.Attach(loaded)
-                                    _pic.ItemsSource.Add(loaded)
+                                    _pic.Items.Add(loaded)
                                 End If
-                            ElseIf ic.UpdateType = 2 Then
+                            ElseIf ic.The_CRUD_Method = 2 Then
                                 If one IsNot Nothing Then
                                     Dbx.Entry(one).Reload()
                                 End If
-                            ElseIf ic.UpdateType = 3 AndAlso one IsNot Nothing Then
-                                _pic.ItemsSource.Remove(one)
+                            ElseIf ic.The_CRUD_Method = 3 AndAlso one IsNot Nothing Then
+                                _pic.Items.Remove(one)
                             End If
-                        ElseIf ic.IG = 14 Then
+                        ElseIf ic.nFile = 14 Then
                             Dim one As DDB.Pers = (From x In _pers.Items Where x.Id = id).FirstOrDefault()
-                            If ic.UpdateType = 1 Then
-                                Dim loaded As DDB.Pers = Dbx.Pers.AsNoTracking().Where(Function(x) x.Id = id).FirstOrDefault()
+                            If ic.The_CRUD_Method = 1 Then
+                                Dim loaded As DDB.Pers = Dbx.Prescriptions.AsNoTracking().Where(Function(x) x.Id = id).FirstOrDefault()
                                 If loaded IsNot Nothing Then
-                                    Dbx.Pers.Attach(loaded)
+                                    Dbx.Prescriptions.Attach(loaded)
                                     _pers.Items.Add(loaded)
                                 End If
-                            ElseIf ic.UpdateType = 2 Then
+                            ElseIf ic.The_CRUD_Method = 2 Then
                                 If one IsNot Nothing Then
                                     Dbx.Entry(one).Reload()
                                 End If
-                            ElseIf ic.UpdateType = 3 AndAlso one IsNot Nothing Then
+                            ElseIf ic.The_CRUD_Method = 3 AndAlso one IsNot Nothing Then
                                 _pers.Items.Remove(one)
                             End If
-                        ElseIf ic.IG = 27 Then
-                            Dim one As DDB.PPLDetail = (From x In _history.Itms Where x.Id = id).FirstOrDefault()
-                            If ic.UpdateType = 1 Then
+                        ElseIf ic.nFile = 27 Then
+                            Dim one As DDB.PPLDetail = (From x In _history.Items Where x.Id = id).FirstOrDefault()
+                            If ic.The_CRUD_Method = 1 Then
                                 Dim loaded As DDB.PPLDetail = Dbx.PPLDetails.AsNoTracking().Where(Function(x) x.Id = id).FirstOrDefault()
                                 If loaded IsNot Nothing Then
                                     Dbx.PPLDetails.Attach(loaded)
-                                    _history.Itms.Add(loaded)
+                                    _history.Items.Add(loaded)
                                 End If
-                            ElseIf ic.UpdateType = 2 Then
+                            ElseIf ic.The_CRUD_Method = 2 Then
                                 If one IsNot Nothing Then
                                     Dbx.Entry(one).Reload()
                                 End If
-                            ElseIf ic.UpdateType = 3 AndAlso one IsNot Nothing Then
-                                _history.Itms.Remove(one)
+                            ElseIf ic.The_CRUD_Method = 3 AndAlso one IsNot Nothing Then
+                                _history.Items.Remove(one)
                             End If
-                        ElseIf ic.IG = 7 Then
-                            Dim one As DDB.LabOrder = (From x In _labOrder.Orders Where x.Id = id).FirstOrDefault()
-                            If ic.UpdateType = 1 Then
+                        ElseIf ic.nFile = 7 Then
+                            Dim one As DDB.LabOrder = (From x In _labOrder.Items Where x.Id = id).FirstOrDefault()
+                            If ic.The_CRUD_Method = 1 Then
                                 Dim loaded As DDB.LabOrder = Dbx.LabOrders.AsNoTracking().Where(Function(x) x.Id = id).FirstOrDefault()
                                 If loaded IsNot Nothing Then
                                     Dbx.LabOrders.Attach(loaded)
-                                    _labOrder.Orders.Add(loaded)
+                                    _labOrder.Items.Add(loaded)
                                 End If
-                            ElseIf ic.UpdateType = 2 Then
+                            ElseIf ic.The_CRUD_Method = 2 Then
                                 If one IsNot Nothing Then
                                     Dbx.Entry(one).Reload()
                                 End If
-                            ElseIf ic.UpdateType = 3 AndAlso one IsNot Nothing Then
-                                _labOrder.Orders.Remove(one)
+                            ElseIf ic.The_CRUD_Method = 3 AndAlso one IsNot Nothing Then
+                                _labOrder.Items.Remove(one)
                             End If
-                        ElseIf ic.IG = 22 Then
+                        ElseIf ic.nFile = 22 Then
                             ' Payments are keyed by buulshitID, not Id.
                             Dim payment As TreatPayment = (From x In _treatmentPayments Where x.buulshitID = id).FirstOrDefault()
-                            If ic.UpdateType = 1 Then
+                            If ic.The_CRUD_Method = 1 Then
                                 Dim loaded As TreatPayment = Dbx.Finances.OfType(Of TreatPayment)().AsNoTracking().Where(Function(x) x.buulshitID = id).FirstOrDefault()
                                 If loaded IsNot Nothing Then
                                     Dbx.Finances.Attach(loaded)
@@ -844,14 +844,14 @@ Public Class PXVM
                                     _treatmentPayments.Add(loaded)
                                     Dim trans As List(Of TrtTransaction) = Dbx.TrtTransactions.AsNoTracking().Where(Function(x) x.PxpayId = loaded.buulshitID And (x.Deleted = False Or x.Deleted Is Nothing)).ToList()
                                     If trans.Count > 0 Then
-                                        _trtTransactions.AddRange(trans)
+                                        trans.ForEach(AddressOf _trtTransactions.Add)
                                     End If
                                 End If
-                            ElseIf ic.UpdateType = 2 Then
+                            ElseIf ic.The_CRUD_Method = 2 Then
                                 If payment IsNot Nothing Then
                                     Dbx.Entry(payment).Reload()
                                 End If
-                            ElseIf ic.UpdateType = 3 AndAlso payment IsNot Nothing Then
+                            ElseIf ic.The_CRUD_Method = 3 AndAlso payment IsNot Nothing Then
                                 ' Transactions belong to a payment when PxpayId equals its
                                 ' buulshitID. Removing them and the payment fires the
                                 ' CollectionChanged handlers below, which do the soft delete.
@@ -868,12 +868,12 @@ Public Class PXVM
                     End If
                     ' Cleared before Status is set, so the next notification can be processed.
                     _isBusy = False
-                    ic.Status = 0
+                    ic.ProcessResult = 0
                 Else
                     SyncDataClass.AddSystemLog(168, "PxVM.cs/ProcessRefresh Function busy", "")
                 End If
             Else
-                ic.Status = 2
+                ic.ProcessResult = 2
             End If
         Catch ex As Exception
             _isBusy = False
@@ -905,11 +905,10 @@ Public Class PXVM
             Dim acs As New Accounting
             ' BiasBase is built only by LoadMetaData. Until that has run, it is the instance from
             ' the field initializer.
-            acs.Bias = BiasBase.PxBiases
-            acs.Services = Services.PxBiases
-            acs.Payments = TreatmentPayments
-            acs.Transactions = TrtTransactions
-            acs.ppl_id = SyncDataClass.Pxpeople_Id(Person)
+            acs.BiasView = BiasBase.Items
+            acs.Services = Services.Items
+            acs.Treatpayments = TreatmentPayments
+            acs.TrtrTransactions = TrtTransactions
 
             Dim pxstats = ITMS.SyncDataClass.CalculatePxStats(acs, SyncDataClass.Peop_Id(Person))
 
@@ -1067,7 +1066,7 @@ Public Class PXVM
     End Property
 
     ''' <summary>
-    ''' Fills SelectedTreatPlanItems with the Bias entries whose TreatmentPlansId equals trtplan,
+    ''' Fills SelectedTreatPlanItems with the Bias entries whose TrtPlanID equals trtplan,
     ''' keeping Bias order. Ids of 0 or less are ignored, and the flag blocks re-entry while the
     ''' list is rebuilt. Clear and each Add raise their own collection change notifications.
     ''' </summary>
@@ -1077,8 +1076,8 @@ Public Class PXVM
             _busyLoadingTrtPlanBasedBbs = True
 
             SelectedTreatPlanItems.Clear()
-            For Each LocalPxBs In Bias.PxBiases
-                If LocalPxBs.TreatmentPlansId IsNot Nothing AndAlso LocalPxBs.TreatmentPlansId = trtplan Then
+            For Each LocalPxBs In Bias.Items
+                If LocalPxBs.TrtPlanID IsNot Nothing AndAlso LocalPxBs.TrtPlanID = trtplan Then
                     SelectedTreatPlanItems.Add(LocalPxBs)
                 End If
             Next
@@ -1146,6 +1145,7 @@ Public Class PXVM
         Set(value As DDB.People)
             Me._px = value
             NotifyPropertyChanged("Person")
+            RaiseEvent CurrentPxChange(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -1167,7 +1167,7 @@ Public Class PXVM
     ''' <summary>
     ''' Add: a buulshitID of 0 marks a payment not yet in the database. It is flagged Updated with
     ''' TimeStamp 1, then added and saved at once; nothing is stored when Dbx is Nothing. Remove:
-    ''' with ToBeDeleted, DeleteDate is stamped, the change is saved and a Deleted payment log is
+    ''' with ToBeDeleted, it is marked Deleted with Deleted_Date, the change is saved and a Deleted payment log is
     ''' written with buulshitID and FinLogId. Otherwise only Deleted is set, and it reaches the
     ''' database at the next SaveChanges. Replace and Reset do nothing.
     ''' </summary>
@@ -1187,7 +1187,8 @@ Public Class PXVM
             Case NotifyCollectionChangedAction.Remove
                 For Each i As TreatPayment In e.OldItems
                     If i.ToBeDeleted = True Then
-                        i.DeleteDate = Date.Now
+                        i.Deleted = True
+                        i.Deleted_Date = Date.Now
                         Dbx.SaveChanges()
                         ITMS.SyncDataClass.AddTrtPayLog(Generals.Commando.Payments, 22, i.buulshitID, Generals.UpdateType.Deleted, CStr(i.FinLogId), 0)
                     Else
@@ -1201,15 +1202,15 @@ Public Class PXVM
 
 
     ''' <summary>
-    ''' Add: a transaction with Cunklas 0 is added to the context but not saved; it is written at
-    ''' the next SaveChanges. Remove: the transaction is flagged Deleted with a DeleteDate and stays
+    ''' Add: a transaction with Id 0 is added to the context but not saved; it is written at
+    ''' the next SaveChanges. Remove: the transaction is flagged Deleted with a Deleted_Date and stays
     ''' in the context.
     ''' </summary>
     Private Sub TrtTransactions_CollectionChanged(ByVal sender As Object, ByVal e As NotifyCollectionChangedEventArgs) Handles _trtTransactions.CollectionChanged
         Select Case e.Action
             Case NotifyCollectionChangedAction.Add
                 For Each i As TrtTransaction In e.NewItems
-                    If i.Cunklas = 0 Then
+                    If i.Id = 0 Then
                         If Dbx IsNot Nothing Then
                             Dbx.TrtTransactions.Add(i)
                         End If
@@ -1218,7 +1219,7 @@ Public Class PXVM
             Case NotifyCollectionChangedAction.Remove
                 For Each i As TrtTransaction In e.OldItems
                     i.Deleted = True
-                    i.DeleteDate = Date.Now
+                    i.Deleted_Date = Date.Now
                 Next
 
         End Select

@@ -46,12 +46,12 @@ Public NotInheritable Class PrintExtensions
             grid.RowHeight = sourceGrid.RowHeight
             grid.ShowColumnHeaders = sourceGrid.ShowColumnHeaders
             grid.Items.Clear()
-            For Each col In sourceGrid.Columns.OfType(Of GridViewColumn)()
+            For Each col In sourceGrid.Columns.OfType(Of Telerik.Windows.Controls.XamlOnly.GridViewColumn)()
                 ' Columns whose header is "NoPrint" stay on screen but are left out of the
                 ' printout.
                 If col.Header <> "NoPrint" Then
                     ' Each column type needs a parameterless constructor for this copy.
-                    Dim nc = DirectCast(Activator.CreateInstance(col.GetType()), GridViewColumn)
+                    Dim nc = DirectCast(Activator.CreateInstance(col.GetType()), Telerik.Windows.Controls.XamlOnly.GridViewColumn)
                     nc.CopyPropertiesFrom(col)
                     grid.Columns.Add(nc)
                 End If
@@ -180,8 +180,8 @@ Public NotInheritable Class PrintExtensions
             .ShowColumnHeaders = source.ShowColumnHeaders
         }
         grid.Items.Clear()
-        For Each col In source.Columns.OfType(Of GridViewColumn)()
-            Dim nc = DirectCast(Activator.CreateInstance(col.GetType()), GridViewColumn)
+        For Each col In source.Columns.OfType(Of Telerik.Windows.Controls.XamlOnly.GridViewColumn)()
+            Dim nc = DirectCast(Activator.CreateInstance(col.GetType()), Telerik.Windows.Controls.XamlOnly.GridViewColumn)
             nc.CopyPropertiesFrom(col)
             grid.Columns.Add(nc)
         Next

@@ -1,4 +1,4 @@
-Imports System.Data.Objects
+Imports System.Data.Entity.Core.Objects
 
 ''' <summary>
 ''' Serves both as one feedback message row and as an IObjectSet over an in-memory HashSet. Changes

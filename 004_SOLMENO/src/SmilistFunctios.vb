@@ -11,7 +11,7 @@ Public Class SmilistFunctios
     ''' Returns False only when the insert throws. It also returns True when offline, even though
     ''' nothing was sent.
     ''' </summary>
-    Public Function SendSmile(mMsg As String, mType As Integer) As Boolean
+    Public Function SendCustomerServiceMassage(mMsg As String, mType As Integer) As Boolean
 
         ' The clinic id sent as @smclincid is 1 for primary care centers and 2 for every other
         ' clinic type.

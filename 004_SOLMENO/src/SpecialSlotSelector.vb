@@ -18,7 +18,7 @@ Public Class SpecialSlotSelector
     Public Property ReadOnlyStyle As Style
     Public Property NonWorkingHourStyle As Style
     ''' <summary>
-    ''' HDID values 1 to 5 pick the matching style property, and a property left unset yields
+    ''' SlotType values 1 to 5 pick the matching style property, and a property left unset yields
     ''' Nothing rather than the base style. Other ids and items that are not SpecialSlot get the
     ''' base selector's style.
     ''' </summary>
@@ -26,7 +26,7 @@ Public Class SpecialSlotSelector
 
         Dim slot As SpecialSlot = TryCast(item, SpecialSlot)
         If slot IsNot Nothing Then
-            Select Case slot.HDID
+            Select Case slot.SlotType
                 Case 1
                     Return ChristmasStyle
                 Case 2

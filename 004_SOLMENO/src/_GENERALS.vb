@@ -46,29 +46,30 @@ Public Class PX_Pics
                         If ITMX.GlobalID.HasValue Then
                             ' The code 16 is used for both add and delete of a Pic, so the two
                             ' must stay equal.
-                            SyncDat.New_UpDates(Commando.DataSync, 16, ITMX.ID, UpdateType.Add_, CStr(ITMX.GlobalID.Value), 0)
+                            Call New SyncData().Command(Commando.DataSync, 16, ITMX.ID, UpdateType.Add_, CStr(ITMX.GlobalID.Value), 0)
                         Else
                             ' Without a GlobalID the add is still queued, with an empty string
                             ' in its place.
-                            SyncDat.New_UpDates(Commando.DataSync, 16, ITMX.ID, UpdateType.Add_, "", 0)
+                            Call New SyncData().Command(Commando.DataSync, 16, ITMX.ID, UpdateType.Add_, "", 0)
                         End If
                     End If
                 Next
             Case NotifyCollectionChangedAction.Remove
                 For Each ITMX As Pic In e.OldItems
-                    ' A deletable picture is only stamped with DeletedAt and saved, so the row
-                    ' stays in the table. A picture that can't be deleted only gets RowStatus
-                    ' set, and nothing is saved or queued.
+                    ' A deletable picture is marked Deleted with its date and saved, so the row
+                    ' stays in the table. A picture that can't be deleted is only marked Deleted
+                    ' in memory, and nothing is saved or queued.
                     If ITMX.CanDelete Then
-                        ITMX.DeletedAt = Now
+                        ITMX.Deleted = True
+                        ITMX.Deleted_Date = Now
                         Me.Context.SaveChanges()
                         If ITMX.GlobalID.HasValue Then
-                            SyncDat.New_UpDates(Commando.DataSync, 16, ITMX.ID, UpdateType.Delite, CStr(ITMX.GlobalID.Value), 0)
+                            Call New SyncData().Command(Commando.DataSync, 16, ITMX.ID, UpdateType.Delite, CStr(ITMX.GlobalID.Value), 0)
                         Else
-                            SyncDat.New_UpDates(Commando.DataSync, 16, ITMX.ID, UpdateType.Delite, "", 0)
+                            Call New SyncData().Command(Commando.DataSync, 16, ITMX.ID, UpdateType.Delite, "", 0)
                         End If
                     Else
-                        ITMX.RowStatus = True
+                        ITMX.Deleted = True
                     End If
                 Next
 
@@ -113,24 +114,25 @@ Public Class PX_Prescriptions
             Case NotifyCollectionChangedAction.Add
                 For Each ITMX As Pers In e.NewItems
                     If ITMX.ID = 0 Then
-                        Dim ITMR = Me.Context.Pers.Add(ITMX)
+                        Dim ITMR = Me.Context.Prescriptions.Add(ITMX)
                         Me.Context.SaveChanges()
                         ' GlobalID is nullable, so a missing value makes this test Nothing,
                         ' which If treats as False. Such prescriptions are saved but never
                         ' queued for sync.
                         If ITMX.GlobalID > 0 Then
-                            SyncDat.New_UpDates(Commando.DataSync, 14, ITMX.ID, UpdateType.Add_, CStr(ITMX.GlobalID.Value), 0)
+                            Call New SyncData().Command(Commando.DataSync, 14, ITMX.ID, UpdateType.Add_, CStr(ITMX.GlobalID.Value), 0)
                         End If
                     End If
                 Next
             Case NotifyCollectionChangedAction.Remove
                 For Each ITMX As Pers In e.OldItems
                     If ITMX.CanDelete Then
-                        ITMX.DeletedAt = Now
+                        ITMX.Deleted = True
+                        ITMX.Deleted_Date = Now
                         Me.Context.SaveChanges()
-                        SyncDat.New_UpDates(Commando.DataSync, 14, ITMX.ID, UpdateType.Delite, CStr(ITMX.GlobalID.Value), 0)
+                        Call New SyncData().Command(Commando.DataSync, 14, ITMX.ID, UpdateType.Delite, CStr(ITMX.GlobalID.Value), 0)
                     Else
-                        ITMX.RowStatus = True
+                        ITMX.Deleted = True
                     End If
                 Next
         End Select
@@ -152,8 +154,8 @@ Public Class PX_Prescriptions
                 For Each ITMX As Pers_Item In e.OldItems
                     ' Removed items are marked but not saved or queued, so the marks persist
                     ' only if the context is saved later.
-                    ITMX.RowStatus = True
-                    ITMX.DeletedAt = Now
+                    ITMX.Deleted = True
+                    ITMX.Deleted_Date = Now
                 Next
         End Select
     End Sub
@@ -182,19 +184,20 @@ Public Class PX_TreatmentPlans
             Case NotifyCollectionChangedAction.Add
                 For Each ITMX As TreatmentPlan In e.NewItems
                     If ITMX.ID = 0 Then
-                        Dim ITMR = Me.Context.TreatmentPlan.Add(ITMX)
+                        Dim ITMR = Me.Context.TreatmentPlans.Add(ITMX)
                         Me.Context.SaveChanges()
-                        SyncDat.New_UpDates(Commando.DataSync, 19, ITMX.ID, UpdateType.Add_, CStr(ITMX.GlobalID.Value), 0)
+                        Call New SyncData().Command(Commando.DataSync, 19, ITMX.ID, UpdateType.Add_, CStr(ITMX.GlobalID.Value), 0)
                     End If
                 Next
             Case NotifyCollectionChangedAction.Remove
                 For Each ITMX As TreatmentPlan In e.OldItems
                     If ITMX.CanDelete Then
-                        ITMX.DeletedAt = Now
+                        ITMX.Deleted = True
+                        ITMX.Deleted_Date = Now
                         Me.Context.SaveChanges()
-                        SyncDat.New_UpDates(Commando.DataSync, 19, ITMX.ID, UpdateType.Delite, CStr(ITMX.GlobalID.Value), 0)
+                        Call New SyncData().Command(Commando.DataSync, 19, ITMX.ID, UpdateType.Delite, CStr(ITMX.GlobalID.Value), 0)
                     Else
-                        ITMX.RowStatus = True
+                        ITMX.Deleted = True
                     End If
                 Next
 
@@ -210,11 +213,11 @@ Public Class MedicalHistoryItemTemplateSelector
 
     Public Overrides Function SelectTemplate(ByVal item As Object, ByVal container As DependencyObject) As DataTemplate
 
-        If TypeOf (item) Is MH Then
+        If TypeOf (item) Is Bias Then
 
-            ' An MH item uses the appointment template only when OpsItemType is 101. Every
-            ' other MH uses MedicalHistoryBias.
-            If CType(item, MH).OpsItemType = 101 Then
+            ' A Bias uses the appointment template only when its Bias_Type is 101. Every
+            ' other Bias uses MedicalHistoryBias.
+            If CType(item, Bias).Bias_Type = 101 Then
                 Return MedicalHistoryAppointment
             Else
                 Return MedicalHistoryBias
@@ -224,11 +227,11 @@ Public Class MedicalHistoryItemTemplateSelector
             Return MedicalHistoryPrescription
         ElseIf TypeOf (item) Is Pic Then
             Return MedicalHistoryPics
-        ElseIf TypeOf (item) Is PXOPSITEM Then
+        ElseIf TypeOf (item) Is PXItem Then
             Return MedicalHistoryPXOPSITEM
         ElseIf TypeOf (item) Is TreatmentPlan Then
             Return MedicalHistoryPlanTemplate
-        ElseIf TypeOf (item) Is Lab Then
+        ElseIf TypeOf (item) Is LabOrder Then
             Return LabOrderTemplate
         End If
 
@@ -244,7 +247,7 @@ Public Class MedicalHistoryItemTemplateSelector
     Public Property MedicalHistoryPrescription As DataTemplate
     Public Property MedicalHistoryPics As DataTemplate
     ''' <summary>
-    ''' This one is hierarchical so that a PXOPSITEM entry can show its child items.
+    ''' This one is hierarchical so that a PXItem entry can show its child items.
     ''' </summary>
     Public Property MedicalHistoryPXOPSITEM As HierarchicalDataTemplate
 
@@ -299,6 +302,8 @@ Public Class PXItem
     Private _Name As String
     Private _Status As Integer
     Private _Count As Integer
+    ''' <summary>The item's id; -1 for the sections PXVM builds.</summary>
+    Public Property Id As Integer
 
     Private _Context As DDB1Entities
 

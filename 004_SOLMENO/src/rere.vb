@@ -1,6 +1,6 @@
 Imports System.Windows
 Public Class rere
-  Private ReadOnly mFolderBrowserDialog As New Forms.FolderBrowserDialog
+  Private mFolderBrowserDialog As Forms.FolderBrowserDialog
   Private ReadOnly mSUtil As New DDB.SDB_utl
   Private mwriter As IO.StreamWriter
   Private Shared ERR_BASE As Integer = 5000
@@ -293,7 +293,7 @@ Public Class rere
 
       End Try
     End If
-    Return CInt(b)
+    Return If(b, 1, 0)
   End Function
   Public Function RestoreInvoices(ByVal BakPDFFolder As String) As Boolean
     Dim b As Boolean = False
@@ -319,6 +319,7 @@ Public Class rere
 
   Public Function ChooseFolder() As String
     Dim defaultpath As String = ""
+    If mFolderBrowserDialog Is Nothing Then mFolderBrowserDialog = New Forms.FolderBrowserDialog
     A.BCV.S(mFolderBrowserDialog, True)
     A.NCV.S(mFolderBrowserDialog, A.DVI.S(18296))
     If A.TCV.S(mFolderBrowserDialog) = Forms.DialogResult.OK Then
@@ -545,5 +546,33 @@ Public Class rere
 
     End If
     Return rb
+  End Function
+
+  ' The names LawBk (008) and M.2 (005) call.
+  Public Function MakeBackup() As String
+    Return CreateBackupSP()
+  End Function
+  Public Function RestoreLastBackup() As Boolean
+    Return RestorBackupSP()
+  End Function
+  Public Function RestoreFromFile(ByVal backupFileName As String) As Boolean
+    Return RestorBackupFile(backupFileName)
+  End Function
+  Public Function RestoreWithPrompt() As Integer
+    Return RestoreAllFile()
+  End Function
+  Public Function GetChangesList() As ArrayList
+    Return BackupAllFile()
+  End Function
+  Public Function GetBackupName() As String
+    Return getFileName(DDB.Generals.BkDir2)
+  End Function
+  Public Function SaveBackup(ByVal backupFileName As String) As Boolean
+    Return BackupToFileName(backupFileName, A.DVI.S(17548))
+  End Function
+  Public Function CopyFile(ByVal dir As String, ByVal fileName As String) As String
+    Dim f As String = IO.Path.Combine(dir, IO.Path.GetFileName(fileName))
+    IO.File.Copy(fileName, f, True)
+    Return f
   End Function
 End Class

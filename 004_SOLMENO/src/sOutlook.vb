@@ -13,68 +13,68 @@ Partial Public Class sOutlook
     Private WithEvents SyncWorker As New BackgroundWorker
     Public Function SendMailByPeriod(trgt As Integer, Optional ByVal Multi As Boolean = False) As Boolean
         Dim period As Integer = 0
-        Dim unit As String = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Hours
+        Dim unit As String = [CONST].Hours
         Dim rslt As Boolean = False
         ' Nothing and -1 both mean one day ahead. Codes outside -1 to 15 leave period at 0, so
         ' nothing is sent, the option error is logged and False is returned.
-        If IsNothing(_currClinic.Cln_Send_Appointment_Remind) Then
+        If IsNothing(_currClinic.Email_Reminder) Then
             period = 1
-            unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Days
+            unit = [CONST].Days
         Else
             ' Each code maps to a fixed lead time. Example: code 4 gives 2 hours, code 12 gives 4
             ' days.
-            Select Case _currClinic.Cln_Send_Appointment_Remind
+            Select Case _currClinic.Email_Reminder
                 Case -1
                     period = 1
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Days
+                    unit = [CONST].Days
                 Case 0
                     period = 15
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Minutes
+                    unit = [CONST].Minutes
                 Case 1
                     period = 30
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Minutes
+                    unit = [CONST].Minutes
                 Case 2
                     period = 45
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Minutes
+                    unit = [CONST].Minutes
                 Case 3
                     period = 1
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Hours
+                    unit = [CONST].Hours
                 Case 4
                     period = 2
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Hours
+                    unit = [CONST].Hours
                 Case 5
                     period = 3
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Hours
+                    unit = [CONST].Hours
                 Case 6
                     period = 6
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Hours
+                    unit = [CONST].Hours
                 Case 7
                     period = 8
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Hours
+                    unit = [CONST].Hours
                 Case 8
                     period = 12
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Hours
+                    unit = [CONST].Hours
                 Case 9
                     period = 1
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Days
+                    unit = [CONST].Days
                 Case 10
                     period = 2
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Days
+                    unit = [CONST].Days
                 Case 11
                     period = 3
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Days
+                    unit = [CONST].Days
                 Case 12
                     period = 4
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Days
+                    unit = [CONST].Days
                 Case 13
                     period = 5
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Days
+                    unit = [CONST].Days
                 Case 14
                     period = 6
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Days
+                    unit = [CONST].Days
                 Case 15
                     period = 7
-                    unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Days
+                    unit = [CONST].Days
             End Select
         End If
 
@@ -92,41 +92,40 @@ Partial Public Class sOutlook
         Dim ApList As List(Of DatabaseAppointments) = Nothing
         Try
             Dim AllAppointments As AppointmentsV = GetAllAppointments()
-            If Unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Minutes Then
+            If Unit = [CONST].Minutes Then
                 Dim ap_minute As Date = Now.AddMinutes(period)
                 ' Minutes are matched on date and hour only, so every lead time in minutes selects
                 ' all appointments in the hour that contains Now plus the period. Example: at
                 ' 09:50 with 15 minutes the target is 10:05, so appointments from 10:00 to 10:59
                 ' are selected.
-                ApList = AllAppointments.ListAppointments.Where(Function(ap) GetStart(ap).Date = ap_minute.Date AndAlso GetStart(ap).Hour = ap_minute.Hour AndAlso (ap.Is_Canceled Is Nothing OrElse Not ap.Is_Canceled)).Select(Function(ap) ap).ToList
-            ElseIf Unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Hours Then
+                ApList = AllAppointments.ListAppointments.Where(Function(ap) GetStart(ap).Date = ap_minute.Date AndAlso GetStart(ap).Hour = ap_minute.Hour AndAlso (ap.Deleted Is Nothing OrElse Not ap.Deleted)).Select(Function(ap) ap).ToList
+            ElseIf Unit = [CONST].Hours Then
                 Dim ap_hour As Date = Now.AddHours(period)
                 ' This uses the same hour match as minutes. Example: at 14:20 with 2 hours,
                 ' appointments starting from 16:00 to 16:59 that day are selected.
-                ApList = AllAppointments.ListAppointments.Where(Function(ap) GetStart(ap).Date = ap_hour.Date AndAlso GetStart(ap).Hour = ap_hour.Hour AndAlso (ap.Is_Canceled Is Nothing OrElse Not ap.Is_Canceled)).Select(Function(ap) ap).ToList
-            ElseIf Unit = Prilefen.Valmetec.Managment.DENT2.Resources.CONST.Days Then
+                ApList = AllAppointments.ListAppointments.Where(Function(ap) GetStart(ap).Date = ap_hour.Date AndAlso GetStart(ap).Hour = ap_hour.Hour AndAlso (ap.Deleted Is Nothing OrElse Not ap.Deleted)).Select(Function(ap) ap).ToList
+            ElseIf Unit = [CONST].Days Then
                 ap_day = Date.Now.AddDays(period)
                 ' Days compare the calendar date alone, so a one-day lead time selects every
                 ' appointment tomorrow whatever its time.
-                ApList = AllAppointments.ListAppointments.Where(Function(ap) GetStart(ap).Date = ap_day.Date AndAlso (ap.Is_Canceled Is Nothing OrElse Not ap.Is_Canceled)).Select(Function(ap) ap).ToList
+                ApList = AllAppointments.ListAppointments.Where(Function(ap) GetStart(ap).Date = ap_day.Date AndAlso (ap.Deleted Is Nothing OrElse Not ap.Deleted)).Select(Function(ap) ap).ToList
             End If
             If Not IsNothing(ApList) Then
 
                 'Chnage appointment to send = true
-                Dim dbsavechanges As SyncData = NewChangesSet()
                 For Each Ap In ApList
                     ' Nothing and False both mean no reminder has gone out yet. Multi resends even
                     ' to appointments already marked.
-                    If Not Ap.Send_Sms_Reminder_Yet Or IsNothing(Ap.Send_Sms_Reminder_Yet) Or Multi Then
+                    If Not Ap.A_pvt_SMS Or IsNothing(Ap.A_pvt_SMS) Or Multi Then
                         'sync mail with outllok
-                        If SendMail(Ap, any, Multi) Then
+                        If SendMail(New ReminderAppointment(Ap), any, Multi) Then
                             ' This is set only after a send counted as successful, which includes
                             ' patients with no usable address. Appointments whose send failed stay
                             ' unmarked.
-                            Ap.Send_Sms_Reminder_Yet = True
+                            Ap.A_pvt_SMS = True
                             error_append = True
                             'Track Appointment modification
-                            RecordChanges(dbsavechanges, Commando.Update_Send_Reminder, 6, SyncConvertor.ConvertToAppointmentV(Ap), UpdateType.Updated, "", 0)
+                            Call New SyncData().Command(Commando.Update_Send_Reminder, 6, Ap.Id, UpdateType.Updated, "", 0)
                         End If
                     End If
                 Next
@@ -147,8 +146,8 @@ Partial Public Class sOutlook
     Public Function SendMail(CurrAppointment As Object, Target As Integer, Optional ByVal Multi As Boolean = False) As Boolean
         Dim rslt As Boolean = False
         Dim send_from As String = ""
-        If Not IsNothing(_currClinic.Cln_Email_Address) Then
-            send_from = _currClinic.Cln_Email_Address
+        If Not IsNothing(_currClinic.ClinicMail) Then
+            send_from = _currClinic.ClinicMail
         End If
         '---------------------------------------------------------
         Dim All_Times As String = CurrAppointment.AP_Times
@@ -204,7 +203,7 @@ Partial Public Class sOutlook
         If OutlookisInstalled() Then
             ' Without a clinic the answer is False, even when Outlook is installed.
             If _currClinic IsNot Nothing Then
-                rslt = _currClinic.Cln_Use_Outlook
+                rslt = _currClinic.OutlookInterop
             End If
         End If
         Return rslt
@@ -256,7 +255,7 @@ Partial Public Class sOutlook
                 Appointment = appOutlook.Session.Application.CreateItem(OlItemType.olAppointmentItem)
                 Dim acccount As Account = GetClinicMail()
                 If Not IsNothing(acccount) Then
-                    If Valid_email_address(recipientEmail) Then
+                    If IsValidEmail(recipientEmail) Then
                         'Create Requested Attendee for an appointment
                         Appointment.SendUsingAccount = acccount
                         reqAttendee = Appointment.Recipients.Add(recipientEmail)
@@ -354,7 +353,7 @@ Partial Public Class sOutlook
             rslt = patientMail
             ' An invalid address is logged and returned as empty, which SendMail treats like a
             ' missing address.
-            If Not Valid_email_address(rslt) Then
+            If Not IsValidEmail(rslt) Then
                 LOG_Error(ERR_Patient_email_invalid, rslt & [CONST]._has_an_invalid_email)
                 rslt = ""
             End If
@@ -399,7 +398,7 @@ Partial Public Class sOutlook
             For Each acc As Account In clinicAccounts
                 ' The first account whose SMTP address equals the clinic's Outlook address is
                 ' used. With no match or no clinic, the result is Nothing.
-                If acc.SmtpAddress = _currClinic.Cln_Outlook_Address Then
+                If acc.SmtpAddress = _currClinic.OclinicE Then
                     account_select = acc
                     Exit For
                 End If
@@ -418,7 +417,7 @@ Partial Public Class sOutlook
     End Function
     Public Sub syncApp()
         Dim exeption As Boolean = True
-        If CheckNetworkConnection() = NetworkStatus.Online Then
+        If GetNetworkStatus() = NetworkStatus.Online Then
             Dim dtFrom As Date = Date.Now.AddDays(-2)
             ' Only appointments starting after two days ago are synced. Older ones are never
             ' touched here.
@@ -442,8 +441,8 @@ Partial Public Class sOutlook
                             End With
                             ' These are read after Save, because the id and modify time come from
                             ' the saved item.
-                            ap.Id_Out_Look_Ap = GetGlobalAppointmentId(OutLookAppointmentItem)
-                            ap.date_out_look_Ap = GetApModify(OutLookAppointmentItem)
+                            ap.olEntryId = GetGlobalAppointmentId(OutLookAppointmentItem)
+                            ap.lastModified = GetApModify(OutLookAppointmentItem)
                             If OutLookAppointmentItem IsNot Nothing Then
                                 Marshal.ReleaseComObject(OutLookAppointmentItem)
                             End If
@@ -452,15 +451,15 @@ Partial Public Class sOutlook
                             If Not IsNothing(OutLookAppointmentItem) Then
                                 ' An Outlook modify time newer than the stored one pulls Outlook
                                 ' values into the record. An older one pushes the record into
-                                ' Outlook. When date_out_look_Ap is Nothing, both comparisons give
+                                ' Outlook. When lastModified is Nothing, both comparisons give
                                 ' Nothing, so the third branch handles it.
-                                If GetApModify(OutLookAppointmentItem) > ap.date_out_look_Ap Then
-                                    ap.Time_Mofied_Ap = GetApBody(OutLookAppointmentItem)
-                                    ap.Date_Modify = GetStart(OutLookAppointmentItem)
-                                    ap.Modify_Ap_Notes = GetCategories(OutLookAppointmentItem)
-                                    ap.Nt_sub_writer = GetSubject(OutLookAppointmentItem)
-                                    ap.date_out_look_Ap = GetApModify(OutLookAppointmentItem)
-                                ElseIf GetApModify(OutLookAppointmentItem) < ap.date_out_look_Ap Then
+                                If GetApModify(OutLookAppointmentItem) > ap.lastModified Then
+                                    ap.Body = GetApBody(OutLookAppointmentItem)
+                                    ap.Start = GetStart(OutLookAppointmentItem)
+                                    ap.Category = GetCategories(OutLookAppointmentItem)
+                                    ap.Subject = GetSubject(OutLookAppointmentItem)
+                                    ap.lastModified = GetApModify(OutLookAppointmentItem)
+                                ElseIf GetApModify(OutLookAppointmentItem) < ap.lastModified Then
                                     With OutLookAppointmentItem
                                         .Subject = GetSubject(ap)
                                         .Start = GetStart(ap)
@@ -468,8 +467,8 @@ Partial Public Class sOutlook
                                         .Location = GetLocation(ap)
                                         .Save()
                                     End With
-                                    ap.date_out_look_Ap = GetApModify(OutLookAppointmentItem)
-                                ElseIf ap.date_out_look_Ap Is Nothing Then
+                                    ap.lastModified = GetApModify(OutLookAppointmentItem)
+                                ElseIf ap.lastModified Is Nothing Then
                                     With OutLookAppointmentItem
                                         .Subject = GetSubject(ap)
                                         .Start = GetStart(ap)
@@ -477,7 +476,7 @@ Partial Public Class sOutlook
                                         .Location = GetLocation(ap)
                                         .Save()
                                     End With
-                                    ap.date_out_look_Ap = GetApModify(OutLookAppointmentItem)
+                                    ap.lastModified = GetApModify(OutLookAppointmentItem)
                                 Else
                                     ' Equal times mean nothing changed. Once any item is equal,
                                     ' the 535 log at the end is skipped.
@@ -506,10 +505,10 @@ Partial Public Class sOutlook
         End If
     End Sub
     Public Sub OutLookSyncContact()
-        If (Not IsNothing(_currClinic)) AndAlso CheckNetworkConnection() = NetworkStatus.Online Then
+        If (Not IsNothing(_currClinic)) AndAlso GetNetworkStatus() = NetworkStatus.Online Then
             If OutlookIsReady Then
                 ' Nothing and False both mean the patient has not been exported yet.
-                Dim lPeople As List(Of People) = GetPatientList.Where(Function(p) Not p.ISSendToContact Or p.ISSendToContact Is Nothing).Select(Function(p) p).ToList
+                Dim lPeople As List(Of OutlookPatient) = GetPatientList.Where(Function(p) Not p.ISSendToContact Or p.ISSendToContact Is Nothing).Select(Function(p) p).ToList
                 If Not IsNothing(lPeople) Then
                     If lPeople.Count > 0 Then
                         Dim AppOutlook As Outlook.Application = New Outlook.Application
@@ -520,13 +519,13 @@ Partial Public Class sOutlook
                             For Each patient In lPeople
                                 If Not patient.Pat_firstname Is Nothing Then
                                     If Not patient.Pat_lastname Is Nothing Then
-                                        fn = TrimE(patient.Pat_firstname)
-                                        If oList.IndexOf(fn) = -1 Then
+                                        fn = Trim(patient.Pat_firstname)
+                                        If Not oList.Cast(Of ContactItem)().Any(Function(c) c.FirstName = fn) Then
                                             'create new contact Item
                                             Dim objContactItem As Outlook.ContactItem = AppOutlook.CreateItem(OlItemType.olContactItem)
                                             objContactItem.FirstName = patient.Pat_firstname
                                             objContactItem.LastName = patient.Pat_lastname
-                                            objContactItem.MobileTelephoneNumber = ToInteger(patient.Pat_Mobile)
+                                            objContactItem.MobileTelephoneNumber = patient.Pat_Mobile
                                             objContactItem.HomeTelephoneNumber = patient.Pat_Phone
                                             objContactItem.HomeAddress = patient.Pat_Adress
                                             objContactItem.Email1Address = patient.Pat_Email
@@ -557,6 +556,7 @@ Partial Public Class sOutlook
         For Each nsr In LIST_OF_AP
             If db.Entry(nsr).State = EntityState.Modified Then
                 LOG_ErrorHide(608)
+                db.SaveChanges()
                 Exit For
             End If
         Next
@@ -569,7 +569,7 @@ Partial Public Class sOutlook
     End Sub
     Public Sub Sync_Appointments_Contacts()
         ' When offline, no sync is started.
-        If Not CheckNetworkConnection() = NetworkStatus.Online Then Return
+        If Not GetNetworkStatus() = NetworkStatus.Online Then Return
         If Not SyncWorker.IsBusy Then
             SyncWorker.RunWorkerAsync()
         End If
@@ -602,10 +602,10 @@ Partial Public Class sOutlook
         If _currClinic IsNot Nothing Then
             Dim syncOutlook As sOutlook = New sOutlook
             ' Appointments sync before contacts, and each runs only when its clinic flag is set.
-            If (OutlookFlag(_currClinic)) Then
+            If (_currClinic.OsyncApp) Then
                 syncOutlook.syncApp()
             End If
-            If (MultiMailFlag(_currClinic)) Then
+            If (_currClinic.OsyncContacts) Then
                 syncOutlook.OutLookSyncContact()
             End If
         End If

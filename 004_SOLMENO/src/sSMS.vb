@@ -9,7 +9,14 @@ Partial Public Class sSMS
     Dim jw_IsExpired As Boolean = False
 
     Public Shared Event AlertMsg(txt As String)
-    ReadOnly DBL As New DDB.AppointmentsV
+    Private _dbl As DDB.AppointmentsV
+    ''' <summary>The appointments, made on first use.</summary>
+    Private ReadOnly Property DBL As DDB.AppointmentsV
+        Get
+            If _dbl Is Nothing Then _dbl = New DDB.AppointmentsV
+            Return _dbl
+        End Get
+    End Property
     Dim errorLocation As Integer = 34000
 
     Dim isUnicode As Boolean = True
@@ -54,7 +61,7 @@ Partial Public Class sSMS
         Dim strResult As String = CStr(0)
         Dim result As Integer = 0
 
-        If Connection.NetworkStatus = DDB.Generals.NetworkStatus.Connected Then
+        If Connection.NetworkStatus = DDB.Generals.NetworkStatus.InternetAvailable Then
 
             CheckAuthType()
 
@@ -110,7 +117,7 @@ Partial Public Class sSMS
         mobileNo = GetMobileNo(mobilenumber)
 
         If SMS_Active() Then
-            Dim ReqURl As String = "http://www.smsapril.com/API/sendsms.php?username=" & QueryValue(jw_user_name) & "&password=" & QueryValue(jw_user_pass) & "&numbers=" & QueryValue(mobileNo) & "&message=" & QueryValue(CStr(Message)) & "&sender=" & "Prilefen&unicode=E&return=json"
+            Dim ReqURl As String = Connection.SystemInfo.GatewayUrl & "/API/sendsms.php?username=" & QueryValue(jw_user_name) & "&password=" & QueryValue(jw_user_pass) & "&numbers=" & QueryValue(mobileNo) & "&message=" & QueryValue(CStr(Message)) & "&sender=" & "Prilefen&unicode=E&return=json"
 
             Dim webClient As New System.Net.WebClient
 
@@ -139,8 +146,6 @@ Partial Public Class sSMS
             textMobile = str
         ElseIf str.StartsWith("9") Then
             textMobile = str.Substring(1)
-        ElseIf str.Substring(0, 2) = "05" Then
-            textMobile = str.Substring(2)
         ElseIf str.StartsWith("05") Then
             textMobile = "00966" & str.Substring(1)
         Else
@@ -152,7 +157,7 @@ Partial Public Class sSMS
     Private Function jw_Balance(ByVal str1 As String, ByVal str2 As String) As String
 
         Dim response As String = ""
-        Dim sendURL As String = "https://www.jameelonweb.net/API/sendsms.php?username=" & QueryValue(str1) & "&password=" & QueryValue(str2)
+        Dim sendURL As String = Connection.SystemInfo.GatewayUrl & "/API/sendsms.php?username=" & QueryValue(str1) & "&password=" & QueryValue(str2)
 
         Try
             response = New System.Net.WebClient().DownloadString(sendURL)
@@ -212,7 +217,7 @@ Partial Public Class sSMS
         Else
             Dim jw_BaseUrl As String = ""
             Dim jw_fullUrl As String = ""
-            jw_BaseUrl = "https://jameelonweb.net/gateway_api/gateway_api.php?method=getpoints&"
+            jw_BaseUrl = Connection.SystemInfo.GatewayUrl & "/gateway_api/gateway_api.php?method=getpoints&"
             jw_fullUrl = jw_BaseUrl + "user=" + QueryValue(jw_user_name) + "&pass=" + QueryValue(jw_user_pass)
 
             Try
@@ -244,7 +249,7 @@ Partial Public Class sSMS
         Dim splitted As String
         Dim seperator As Char = ","c
 
-        Dim jw_BaseUrl = "https://www.jameelonweb.net/gateway_api/gateway_api.php?method="
+        Dim jw_BaseUrl = Connection.SystemInfo.GatewayUrl & "/gateway_api/gateway_api.php?method="
 
         Dim jw_fullUrl As String = jw_BaseUrl + "" + QueryValue(name) + "&user=" + QueryValue(jw_user_name) + "&pass=" + QueryValue(jw_user_pass)
 
@@ -271,7 +276,7 @@ Partial Public Class sSMS
 
         Dim Returnmessage As String = ""
 
-        Dim jw_BaseUrl As String = "https://www.jameelonweb.net/gateway_api/gateway_api.php?method=sendmessage"
+        Dim jw_BaseUrl As String = Connection.SystemInfo.GatewayUrl & "/gateway_api/gateway_api.php?method=sendmessage"
 
         isUnicode = ConatinArabicString(Message)
         isEng = Not isUnicode
@@ -291,9 +296,9 @@ Partial Public Class sSMS
 
         Try
             Dim jw_request As Net.HttpWebRequest = Net.WebRequest.Create(jw_BaseUrl)
-            jw_request.Method = ""
+            jw_request.Method = "POST"
             Dim byteArray As Byte() = Encoding.UTF8.GetBytes(jw_postData)
-            jw_request.ContentType = ""
+            jw_request.ContentType = "application/x-www-form-urlencoded"
             jw_request.ContentLength = byteArray.Length
             Dim dataStream As System.IO.Stream = jw_request.GetRequestStream()
             dataStream.Write(byteArray, 0, byteArray.Length)
@@ -418,9 +423,9 @@ Partial Public Class sSMS
     End Function
 
     Public Function dooSendMessage(ByVal username As String, ByVal password As String, ByVal msg As String, ByVal sender As String, ByVal numbers As String) As String
-        Dim request As Net.HttpWebRequest = Net.WebRequest.Create("")
-        request.Method = ""
-        request.ContentType = ""
+        Dim request As Net.HttpWebRequest = Net.WebRequest.Create(Connection.SystemInfo.GatewayUrl)
+        request.Method = "POST"
+        request.ContentType = "application/x-www-form-urlencoded"
         Dim postData As String = "" & QueryValue(username) & "&pass=" & QueryValue(password) & "" & QueryValue(numbers) & "&sender=" & QueryValue(sender) & "" & QueryValue(msg) & ""
         request.ContentLength = postData.Length
         Dim writer As New System.IO.StreamWriter(request.GetRequestStream(), Encoding.ASCII)
@@ -465,9 +470,9 @@ Partial Public Class sSMS
     End Function
 
     Private Function doo_GetBalance(ByVal userName As String, ByVal password As String) As Object
-        Dim request As Net.HttpWebRequest = Net.WebRequest.Create("")
-        request.Method = ""
-        request.ContentType = ""
+        Dim request As Net.HttpWebRequest = Net.WebRequest.Create(Connection.SystemInfo.GatewayUrl)
+        request.Method = "POST"
+        request.ContentType = "application/x-www-form-urlencoded"
         Dim postData As String = "" & QueryValue(userName) & "&pass=" & QueryValue(password)
         request.ContentLength = postData.Length
         Dim writer As New System.IO.StreamWriter(request.GetRequestStream(), Encoding.ASCII)
@@ -520,9 +525,9 @@ Partial Public Class sSMS
 
     Private Function doo_SenderRequest(ByVal requestType As Integer, ByVal userName As String, ByVal password As String, ByVal sender As String) As Object
         Dim postData As String = ""
-        Dim request As Net.HttpWebRequest = Net.WebRequest.Create("")
-        request.Method = ""
-        request.ContentType = ""
+        Dim request As Net.HttpWebRequest = Net.WebRequest.Create(Connection.SystemInfo.GatewayUrl)
+        request.Method = "POST"
+        request.ContentType = "application/x-www-form-urlencoded"
         If requestType = 1 Then
             postData = "" & QueryValue(userName) & "&pass=" & QueryValue(password) & "&sender=" & QueryValue(sender) & ""
         Else
@@ -715,12 +720,12 @@ Partial Public Class sSMS
                 Dim ind1 As Integer = CStr(CurrAppointment.App_Time.Trim).IndexOf(",") + 1
                 Dim TimeText2 As String = CStr(CurrAppointment.App_Time).Substring(ind1)
 
-                Dim mobileNum As Integer = 0
+                Dim mobileNum As String = "0"
 
                 If Target = 1 Then
 
                     If String.IsNullOrEmpty(CurrAppointment.Physician_Mobile) Then
-                        mobileNum = 0
+                        mobileNum = "0"
                     Else
                         mobileNum = CurrAppointment.Physician_Mobile
 
@@ -761,8 +766,26 @@ Partial Public Class sSMS
 
     Public Shared Function findMobilePatiant(ByVal pId As Integer) As String
         Dim res = String.Empty
-        Dim temp_res = Connection.People_Info.allPeople.Where(Function(ww) ww.PO_Numeric = pId).Select(Function(ee) ee.PA_Mobile).FirstOrDefault
+        Dim temp_res = Generals.db.People.Where(Function(ww) ww.PersonId = pId).Select(Function(ee) ee.cell1).FirstOrDefault
         If temp_res IsNot Nothing Then res = temp_res
         Return res
+    End Function
+
+    ' The members 008's smsMessage calls, and the SMS switch of the settings.
+    Private Shared _instance As sSMS
+    Public Shared Function GetInstance() As sSMS
+        If _instance Is Nothing Then _instance = New sSMS
+        Return _instance
+    End Function
+    Public ReadOnly Property IsReady As Boolean
+        Get
+            Return SMS_Active()
+        End Get
+    End Property
+    Public Function Send(ByVal message As String, ByVal mobileNumbers As String) As Boolean
+        Return CBool(SendMessage(message, mobileNumbers))
+    End Function
+    Private Shared Function SMS_Active() As Boolean
+        Return Generals.Settings.SMSInterop
     End Function
 End Class

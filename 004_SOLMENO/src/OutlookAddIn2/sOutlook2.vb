@@ -91,7 +91,7 @@ Public Class sOutlook2
             End If
         Next
         ' The message also appears when the count is zero.
-        MsgBox("Found " & count & " matches for last name " & findLastName & ".", MsgBoxStyle.OkOnly, Title)
+        MsgBox("Found " & count & " matches for last name " & findLastName & ".", MsgBoxStyle.OkOnly)
     End Sub
 End Class
 End Namespace

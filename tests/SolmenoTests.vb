@@ -1,0 +1,174 @@
+Imports System.IO
+Imports System.Net
+Imports DDB
+
+' The tests set Generals' shared state (db, Settings, folders, IPMask): they run apart from other classes that do.
+<Collection("Generals state")>
+Public Class SolmenoTests
+    ''' <summary>A main context whose Workers are a list in memory, so the payment spread runs without a database.</summary>
+    Private Class WorkersDb
+        Inherits DDB1Entities
+        Private ReadOnly _workers As New ListSet(Of Worker)(New List(Of Worker))
+        Public Sub New()
+            MyBase.New("Data Source=none")
+        End Sub
+        Public Overrides Property Workers As System.Data.Entity.DbSet(Of Worker)
+            Get
+                Return _workers
+            End Get
+            Set(value As System.Data.Entity.DbSet(Of Worker))
+            End Set
+        End Property
+    End Class
+
+    Private Class ListSet(Of T As Class)
+        Inherits System.Data.Entity.DbSet(Of T)
+        Implements IQueryable(Of T)
+        Private ReadOnly _q As IQueryable(Of T)
+        Public Sub New(items As List(Of T))
+            _q = items.AsQueryable()
+        End Sub
+        Private ReadOnly Property ElementType As Type Implements IQueryable.ElementType
+            Get
+                Return _q.ElementType
+            End Get
+        End Property
+        Private ReadOnly Property Expression As System.Linq.Expressions.Expression Implements IQueryable.Expression
+            Get
+                Return _q.Expression
+            End Get
+        End Property
+        Private ReadOnly Property Provider As IQueryProvider Implements IQueryable.Provider
+            Get
+                Return _q.Provider
+            End Get
+        End Property
+        Private Function GetEnumeratorOfT() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
+            Return _q.GetEnumerator()
+        End Function
+        Private Function GetEnumeratorPlain() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return _q.GetEnumerator()
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub PaymentSettlesTheSmallestChargesFirstAndPaysTheNextInPart()
+        Dim saved As DDB1Entities = Generals.db
+        Generals.db = New WorkersDb()
+        Dim biases As New List(Of Bias) From {New Bias With {.Id = 1}, New Bias With {.Id = 2}}
+        Dim big As New TrtTransaction With {.ToPay = 100D, .TrtID = 1, .TrtSpcl = 0D, .PrinmoPat = 0D}
+        Dim small As New TrtTransaction With {.ToPay = 50D, .TrtID = 2, .TrtSpcl = 0D, .PrinmoPat = 0D}
+        Dim unpaid As New TrtTransaction With {.ToPay = 500D, .TrtID = 1, .TrtSpcl = 0D, .PrinmoPat = 0D}
+        Dim payment As New TreatPayment With {.buulshitID = 9}
+
+        Dim paid = New SOLMENO.AccountingPayment().DistributePayment(120D, biases, {big, unpaid, small}, payment).Result
+        Generals.db = saved
+
+        Assert.Equal({small, big}, paid)
+        Assert.Equal(50D, small.PayMol)
+        Assert.Equal(70D, big.PayMol)
+        Assert.Equal(9, big.PxpayId)
+        Assert.Equal(0D, unpaid.PayMol)
+        Assert.Null(unpaid.PxpayId)
+    End Sub
+
+    <Fact>
+    Public Sub NewPictureIsCopiedIntoAGalleryThatIsMadeOnDemand()
+        Dim root As String = Path.Combine(Path.GetTempPath(), "solmeno-" & Guid.NewGuid().ToString("N"))
+        Dim source As String = Path.Combine(root, "In", "Xray1.jpg")
+        Directory.CreateDirectory(Path.GetDirectoryName(source))
+        File.WriteAllText(source, "image")
+        Generals.MyDir = root
+        Generals.dgPics = Path.Combine(root, "Gallery")
+        Try
+            Dim pics = CType(New SOLMENO.FilesHelper().AddNewPic(source, False, 7), List(Of Pic))
+
+            Dim copy As String = Path.Combine(root, "Gallery", "Xray1.jpg")
+            Assert.Equal("image", File.ReadAllText(copy))
+            Dim pic As Pic = Assert.Single(pics)
+            Assert.Equal(copy.ToLower().Replace(root.ToLower(), ""), pic.PPath)
+            Assert.Equal("Xray1", pic.Picname)
+            Assert.Equal(7, pic.PersonId)
+        Finally
+            Directory.Delete(root, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CleanUpKeepsTheTenNewestBackupsAndAllRecentOnes()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "solmeno-bk-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        For i As Integer = 1 To 12
+            Dim f As String = Path.Combine(dir, "old" & i & ".bak")
+            File.WriteAllText(f, "")
+            File.SetCreationTime(f, Date.Now.AddDays(-20 - i))
+        Next
+        For i As Integer = 1 To 2
+            File.WriteAllText(Path.Combine(dir, "new" & i & ".bak"), "")
+        Next
+        Generals.BkDir1 = dir
+        Try
+            Call New SOLMENO.rere().DeleteOldFiles()
+
+            Dim left = Directory.GetFiles(dir).Select(Function(f) Path.GetFileNameWithoutExtension(f)).OrderBy(Function(n) n).ToList()
+            Assert.Equal({"new1", "new2", "old1", "old2", "old3", "old4", "old5", "old6", "old7", "old8"}, left)
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CopyFilePutsTheFileIntoTheFolderUnderItsName()
+        Dim root As String = Path.Combine(Path.GetTempPath(), "solmeno-cp-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(root, "bk"))
+        Dim log As String = Path.Combine(root, "errors.log")
+        File.WriteAllText(log, "new")
+        File.WriteAllText(Path.Combine(root, "bk", "errors.log"), "old")
+        Try
+            Dim copy As String = New SOLMENO.rere().CopyFile(Path.Combine(root, "bk"), log)
+            Assert.Equal(Path.Combine(root, "bk", "errors.log"), copy)
+            Assert.Equal("new", File.ReadAllText(copy))
+        Finally
+            Directory.Delete(root, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AppointmentSmsGoesToTheSaudiNumberWithTheDateText()
+        Dim port As Integer
+        Using probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+            probe.Start()
+            port = CType(probe.LocalEndpoint, IPEndPoint).Port
+        End Using
+        Using gateway As New HttpListener()
+            gateway.Prefixes.Add("http://localhost:" & port & "/")
+            gateway.Start()
+            Dim received = gateway.GetContextAsync().ContinueWith(
+                Function(t)
+                    Dim q = t.Result.Request.QueryString
+                    t.Result.Response.Close()
+                    Return q
+                End Function)
+            Dim saved As S1 = Generals.Settings
+            Dim stations As List(Of String) = Generals.IPMask
+            Generals.IPMask = New List(Of String)
+            Generals.Settings = New S1 With {.SMSInterop = True, .smsUrl = "http://localhost:" & port, .misc1 = "jameelonweb", .smsUsername = "clinic"}
+            Try
+                Dim start As New Date(2026, 3, 2, 9, 30, 0)
+                Dim ap As New DatabaseAppointments With {.Id = 5, .Start = start, .End = start.AddMinutes(30), .Patiant = New Patiants With {.cell1 = "0501234567"}}
+                Dim row As New SOLMENO.ReminderAppointment(ap)
+
+                Dim sent As Boolean = New SOLMENO.sSMS().Init_SMS_Message(row, 0)
+
+                Dim q = received.Result
+                Assert.Equal("00966501234567", q("numbers"))
+                Assert.Contains(row.App_Date & "," & start.ToString("dddd"), q("message"))
+                Assert.True(sent)
+                Assert.Equal(True, ap.A_pvt_SMS)
+            Finally
+                Generals.Settings = saved
+                Generals.IPMask = stations
+            End Try
+        End Using
+    End Sub
+End Class
