@@ -124,6 +124,13 @@ Namespace Telerik.Windows.Controls
 
         Public Property CloseButtonVisibility As Visibility = Visibility.Collapsed
 
+        ''' <summary>Vertical when the tabs stand on the left or the right.</summary>
+        Public ReadOnly Property Orientation As Orientation
+            Get
+                Return If(TabStripPlacement = Dock.Left OrElse TabStripPlacement = Dock.Right, Orientation.Vertical, Orientation.Horizontal)
+            End Get
+        End Property
+
         Protected Overrides Sub OnSelectionChanged(e As SelectionChangedEventArgs)
             If TypeOf e Is RadSelectionChangedEventArgs Then
                 MyBase.OnSelectionChanged(e)
@@ -305,6 +312,17 @@ Namespace Telerik.Windows.Controls
         Public Property Culture As CultureInfo
         Public Property WatermarkContent As Object
         Public Property Header As Object
+
+        Public ReadOnly Property IsEmpty As Boolean
+            Get
+                Return Not SelectedDate.HasValue
+            End Get
+        End Property
+
+        ''' <summary>Opens the drop-down calendar.</summary>
+        Public Sub Show()
+            IsDropDownOpen = True
+        End Sub
 
         Public Event SelectionChanged As SelectionChangedEventHandler
 

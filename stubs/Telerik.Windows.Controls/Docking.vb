@@ -89,6 +89,11 @@ Namespace Telerik.Windows.Controls
 
         Public Sub MakeDockable()
         End Sub
+
+        ''' <summary>Takes the pane out of its pane group.</summary>
+        Public Sub RemoveFromParent()
+            ItemsControl.ItemsControlFromItemContainer(Me)?.Items.Remove(Me)
+        End Sub
     End Class
 
 End Namespace

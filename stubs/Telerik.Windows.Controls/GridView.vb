@@ -111,12 +111,17 @@ Namespace Telerik.Windows.Controls.GridView
         Inherits DataGrid
 
         Private _reverting As Boolean
+        Private _mirroring As Boolean
         Private _showColumnHeaders As Boolean = True
         Private _rowIndicatorVisibility As Visibility = Visibility.Visible
 
         Public Sub New()
             AddHandler FilterDescriptors.CollectionChanged, Sub() ApplyFilters()
+            AddHandler SelectedItems.CollectionChanged, Sub() SelectFromList()
         End Sub
+
+        ''' <summary>The selected rows as Telerik gives them; adding or removing here selects or unselects rows.</summary>
+        Public Shadows ReadOnly Property SelectedItems As New ObservableCollection(Of Object)
 
         Public ReadOnly Property FilterDescriptors As New FilterDescriptorCollection()
         Public ReadOnly Property SortDescriptors As New DescriptorCollection()
@@ -217,16 +222,46 @@ Namespace Telerik.Windows.Controls.GridView
                     SelectedItem = If(e.RemovedItems.Count > 0, e.RemovedItems(0), Nothing)
                 Else
                     For Each added In e.AddedItems
-                        SelectedItems.Remove(added)
+                        MyBase.SelectedItems.Remove(added)
                     Next
                     For Each removed In e.RemovedItems
-                        SelectedItems.Add(removed)
+                        MyBase.SelectedItems.Add(removed)
                     Next
                 End If
                 _reverting = False
                 Return
             End If
+            If Not _mirroring Then MirrorSelection()
             MyBase.OnSelectionChanged(If(TryCast(e, SelectionChangeEventArgs), New SelectionChangeEventArgs(e.RoutedEvent, e.RemovedItems, e.AddedItems)))
+        End Sub
+
+        Private Sub SelectFromList()
+            If _mirroring Then Return
+            Dim wanted = SelectedItems.ToList()
+            _mirroring = True
+            If SelectionMode = DataGridSelectionMode.Single Then
+                SelectedItem = wanted.LastOrDefault()
+            Else
+                MyBase.SelectedItems.Clear()
+                For Each item In wanted
+                    MyBase.SelectedItems.Add(item)
+                Next
+            End If
+            _mirroring = False
+            MirrorSelection()
+        End Sub
+
+        ' Makes SelectedItems hold what the grid really has selected.
+        Private Sub MirrorSelection()
+            _mirroring = True
+            Dim selected = MyBase.SelectedItems.Cast(Of Object)().ToList()
+            For Each item In SelectedItems.Except(selected).ToList()
+                SelectedItems.Remove(item)
+            Next
+            For Each item In selected.Except(SelectedItems).ToList()
+                SelectedItems.Add(item)
+            Next
+            _mirroring = False
         End Sub
 
         Protected Overrides Sub OnCellEditEnding(e As DataGridCellEditEndingEventArgs)
@@ -347,8 +382,9 @@ Namespace Telerik.Windows.Controls
     End Class
 
     Public Class GridViewDeletingEventArgs
-        Inherits EventArgs
+        Inherits Telerik.Windows.RadRoutedEventArgs
         Public Sub New(items As IEnumerable(Of Object))
+            MyBase.New(Nothing, Nothing)
             Me.Items = items
         End Sub
         Public ReadOnly Property Items As IEnumerable(Of Object)

@@ -129,6 +129,29 @@ Namespace Telerik.Windows.Media.Imaging.FormatProviders
         Function Import(stream As Stream) As RadBitmap
     End Interface
 
+    Public NotInheritable Class ImageFormatProvidersManager
+        Private Sub New()
+        End Sub
+
+        ''' <summary>The provider for an image file extension (".png", "jpg", ...); Nothing for an extension it does not read.</summary>
+        Public Shared Function GetFormatProviderByExtension(extension As String) As IImageFormatProvider
+            Select Case If(extension, "").TrimStart("."c).ToLowerInvariant()
+                Case "png", "jpg", "jpeg", "bmp", "gif", "tif", "tiff", "ico", "wdp"
+                    Return New DecoderProvider()
+            End Select
+            Return Nothing
+        End Function
+
+        ''' <summary>Decodes the first frame of the stream with the WPF decoder its content names.</summary>
+        Private Class DecoderProvider
+            Implements IImageFormatProvider
+
+            Public Function Import(stream As Stream) As RadBitmap Implements IImageFormatProvider.Import
+                Return New RadBitmap(BitmapDecoder.Create(stream, BitmapCreateOptions.None, BitmapCacheOption.OnLoad).Frames(0))
+            End Function
+        End Class
+    End Class
+
 End Namespace
 
 Namespace Telerik.Windows.Media.Imaging.Tools
@@ -257,10 +280,16 @@ Namespace Telerik.Windows.Controls.ConversationalUI
 
     Public Class MessageResultEventArgs
         Inherits EventArgs
-        Public Sub New(result As Object)
+        Public Sub New(message As MessageBase, result As Object, type As String)
+            Me.Message = message
             Me.Result = result
+            Me.Type = type
         End Sub
+        Public ReadOnly Property Message As MessageBase
         Public ReadOnly Property Result As Object
+        Public ReadOnly Property Type As String
+        Public Property CloseMessage As Boolean
+        Public Property Handled As Boolean
     End Class
 
     Public Class SuggestedActionsEventArgs

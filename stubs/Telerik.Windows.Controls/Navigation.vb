@@ -34,6 +34,9 @@ Namespace Telerik.Windows.Controls
         Public Event ItemDoubleClick As EventHandler(Of RadRoutedEventArgs)
         Public Event ItemPrepared As EventHandler(Of RadTreeViewItemPreparedEventArgs)
 
+        ''' <summary>When set, expanding an item that has no children yet raises LoadOnDemand.</summary>
+        Public Property IsLoadOnDemandEnabled As Boolean
+
         ''' <summary>The selected item; set it to select the item's container, or to Nothing to clear the selection.</summary>
         Public Shadows Property SelectedItem As Object
             Get
@@ -47,16 +50,18 @@ Namespace Telerik.Windows.Controls
         End Property
 
         ''' <summary>The selected items (this stand-in selects one at a time).</summary>
-        Public ReadOnly Property SelectedItems As IList
-            Get
-                Return If(MyBase.SelectedItem Is Nothing, New List(Of Object), New List(Of Object) From {MyBase.SelectedItem})
-            End Get
-        End Property
+        Public ReadOnly Property SelectedItems As New ObservableCollection(Of Object)
+
+        Protected Overrides Sub OnSelectedItemChanged(e As RoutedPropertyChangedEventArgs(Of Object))
+            SelectedItems.Clear()
+            If e.NewValue IsNot Nothing Then SelectedItems.Add(e.NewValue)
+            MyBase.OnSelectedItemChanged(e)
+        End Sub
 
         Private Sub OnItemExpanded(sender As Object, e As RoutedEventArgs)
             RaiseEvent Expanded(Me, New RadRoutedEventArgs(e.RoutedEvent, e.OriginalSource))
             Dim item = TryCast(e.OriginalSource, TreeViewItem)
-            If item IsNot Nothing AndAlso Not item.HasItems Then RaiseEvent LoadOnDemand(Me, New RadRoutedEventArgs(e.RoutedEvent, item))
+            If IsLoadOnDemandEnabled AndAlso item IsNot Nothing AndAlso Not item.HasItems Then RaiseEvent LoadOnDemand(Me, New RadRoutedEventArgs(e.RoutedEvent, item))
         End Sub
 
         Private Sub OnItemDoubleClick(sender As Object, e As MouseButtonEventArgs)

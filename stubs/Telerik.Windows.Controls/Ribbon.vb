@@ -1,4 +1,5 @@
 ' Stands in for Telerik UI for WPF ribbon (RadRibbonWindow, RadRibbonView, tabs, groups, buttons, backstage).
+Imports System.Windows.Controls.Primitives
 Imports System.Windows.Input
 
 Namespace Telerik.Windows.Controls
@@ -7,10 +8,36 @@ Namespace Telerik.Windows.Controls
         Inherits Window
     End Class
 
+    ''' <summary>Ribbon tabs; the backstage opens in a popup below them while IsBackstageOpen is set.</summary>
     Public Class RadRibbonView
         Inherits TabControl
+
+        Private ReadOnly _backstage As New Popup With {.StaysOpen = False, .Placement = PlacementMode.Bottom}
+
+        Public Sub New()
+            _backstage.PlacementTarget = Me
+            _backstage.SetBinding(FrameworkElement.DataContextProperty, New System.Windows.Data.Binding("DataContext") With {.Source = Me})
+        End Sub
+
         Public Property IsMinimized As Boolean
+
+        Public Property Backstage As RadRibbonBackstage
+            Get
+                Return TryCast(_backstage.Child, RadRibbonBackstage)
+            End Get
+            Set(value As RadRibbonBackstage)
+                _backstage.Child = value
+            End Set
+        End Property
+
         Public Property IsBackstageOpen As Boolean
+            Get
+                Return _backstage.IsOpen
+            End Get
+            Set(value As Boolean)
+                _backstage.IsOpen = value
+            End Set
+        End Property
     End Class
 
     Public Class RadRibbonTab

@@ -170,11 +170,11 @@ Namespace Telerik.Windows.Controls
     End Class
 
     ''' <summary>
-    ''' A plain schedule control: it lists the appointments source by subject, keeps the settings it is
-    ''' given, and adds or removes appointments in that source. Laying out days and times is not rebuilt.
+    ''' A plain schedule control: it lists the appointments source by subject, selects one, keeps the settings
+    ''' it is given, and adds or removes appointments in that source. Laying out days and times is not rebuilt.
     ''' </summary>
     Public Class RadScheduleView
-        Inherits ItemsControl
+        Inherits ListBox
 
         Public Shared ReadOnly AppointmentsSourceProperty As DependencyProperty = DependencyProperty.Register("AppointmentsSource", GetType(IEnumerable), GetType(RadScheduleView),
             New PropertyMetadata(Nothing, Sub(d, e) CType(d, ItemsControl).ItemsSource = CType(e.NewValue, IEnumerable)))
@@ -202,6 +202,15 @@ Namespace Telerik.Windows.Controls
         Public ReadOnly Property IsLoading As Boolean
         Public ReadOnly Property IsActiveDateBusy As Boolean
         Public ReadOnly Property IsViewInEditMode As Boolean
+
+        Public Property SelectedAppointment As IAppointment
+            Get
+                Return TryCast(SelectedItem, IAppointment)
+            End Get
+            Set(value As IAppointment)
+                SelectedItem = value
+            End Set
+        End Property
 
         Public ReadOnly Property Appointments As IEnumerable(Of IAppointment)
             Get

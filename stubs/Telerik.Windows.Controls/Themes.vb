@@ -107,6 +107,11 @@ Namespace Telerik.Windows.Controls
                 .SizeToContent = SizeToContent.WidthAndHeight, .WindowStartupLocation = WindowStartupLocation.CenterScreen, .Topmost = True, .ShowInTaskbar = False}
             _window.Show()
         End Sub
+
+        Public Shared Sub Close()
+            _window?.Close()
+            _window = Nothing
+        End Sub
     End Class
 
 End Namespace
