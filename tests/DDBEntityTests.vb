@@ -1,22 +1,20 @@
 Imports System.Data.Entity
 Imports System.Data.Entity.Infrastructure
+Imports System.Reflection
 Imports DDB
 
 Public Class DDBEntityTests
-    ''' <summary>Lets Entity Framework build the model without asking a server for its version.</summary>
-    Private Class SqlServer2008Token
-        Implements IManifestTokenResolver
-        Public Function ResolveManifestToken(connection As System.Data.Common.DbConnection) As String Implements IManifestTokenResolver.ResolveManifestToken
-            Return "2008"
-        End Function
-    End Class
-
     <Fact>
     Public Sub ClinicContextMapsKeysAndInheritanceOntoTheEntityTables()
-        AddHandler DbConfiguration.Loaded, Sub(s, e) e.ReplaceService(Of IManifestTokenResolver)(Function(r, k) New SqlServer2008Token())
+        ' The context's own model, built for SQL Server 2008 without asking a server for its version.
+        Dim mb As New DbModelBuilder()
+        For Each p In GetType(DDB1Entities).GetProperties()
+            If p.PropertyType.IsGenericType AndAlso p.PropertyType.GetGenericTypeDefinition() Is GetType(DbSet(Of )) Then mb.RegisterEntityType(p.PropertyType.GetGenericArguments()(0))
+        Next
+        GetType(DDB1Entities).GetMethod("OnModelCreating", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(New DDB1Entities("Data Source=(none)"), {mb})
         Dim edmx As New Text.StringBuilder
-        Using ctx As New DDB1Entities("Data Source=(none)"), w = Xml.XmlWriter.Create(edmx)
-            EdmxWriter.WriteEdmx(ctx, w)
+        Using w = Xml.XmlWriter.Create(edmx)
+            EdmxWriter.WriteEdmx(mb.Build(New DbProviderInfo("System.Data.SqlClient", "2008")), w)
         End Using
         Dim x = edmx.ToString()
         Dim store = x.Substring(x.IndexOf("<StorageModels>"))

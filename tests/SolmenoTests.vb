@@ -6,6 +6,7 @@ Imports DDB
 <Collection("Generals state")>
 Public Class SolmenoTests
     ''' <summary>A main context whose Workers are a list in memory, so the payment spread runs without a database.</summary>
+    <System.Data.Entity.DbConfigurationType(GetType(DDBDbConfiguration))>
     Private Class WorkersDb
         Inherits DDB1Entities
         Private ReadOnly _workers As New ListSet(Of Worker)(New List(Of Worker))
