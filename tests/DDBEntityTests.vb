@@ -7,11 +7,12 @@ Public Class DDBEntityTests
     <Fact>
     Public Sub ClinicContextMapsKeysAndInheritanceOntoTheEntityTables()
         ' The context's own model, built for SQL Server 2008 without asking a server for its version.
+        Dim ctx As New DDB1Entities("Data Source=(none)")
         Dim mb As New DbModelBuilder()
         For Each p In GetType(DDB1Entities).GetProperties()
             If p.PropertyType.IsGenericType AndAlso p.PropertyType.GetGenericTypeDefinition() Is GetType(DbSet(Of )) Then mb.RegisterEntityType(p.PropertyType.GetGenericArguments()(0))
         Next
-        GetType(DDB1Entities).GetMethod("OnModelCreating", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(New DDB1Entities("Data Source=(none)"), {mb})
+        GetType(DDB1Entities).GetMethod("OnModelCreating", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctx, {mb})
         Dim edmx As New Text.StringBuilder
         Using w = Xml.XmlWriter.Create(edmx)
             EdmxWriter.WriteEdmx(mb.Build(New DbProviderInfo("System.Data.SqlClient", "2008")), w)
