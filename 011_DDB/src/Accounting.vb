@@ -1224,7 +1224,7 @@ Partial Public Class Accounting
         Generals.VatExcloded = VatExcludedList.ToArray
         If Generals.VatExcloded IsNot Nothing Then
             For Each ExcItem In Generals.VatExcloded
-                Dim ExcID As Integer = CInt(ExcItem.Substring(0, ExcItem.IndexOf("")))
+                Dim ExcID As Integer = CInt(ExcItem.Substring(0, ExcItem.IndexOf(":")))
                 If InsComp = ExcID Then
                     VatIncluded = False
                     Exit For

@@ -502,4 +502,11 @@ Public Class Bias
             Deleted_Date = value
         End Set
     End Property
+    Public Property Isfullmouth As Nullable(Of Boolean)
+    Public Property FullTooth As Nullable(Of Boolean)
+    Public Property ToothNumberint As Nullable(Of Integer)
+    Public Property FinalPercentage As Nullable(Of Decimal)
+    Public Property BiasPercentage As Nullable(Of Decimal)
+    Public Property FinalFees As Nullable(Of Decimal)
+    Public Property BiasAmount As Nullable(Of Decimal)
 End Class

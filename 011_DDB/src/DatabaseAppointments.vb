@@ -526,4 +526,5 @@ Public Class DatabaseAppointments
             Deleted_Date = value
         End Set
     End Property
+    Public Property Password As Integer?
 End Class

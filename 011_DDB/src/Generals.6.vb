@@ -415,6 +415,8 @@ Partial Public Class Generals
         Accountant = 3
         Nurse = 4
         Management = 5
+        Worker = 6
+        Semaphore = 7
     End Enum
     Enum People_Ptype
         Person = 0

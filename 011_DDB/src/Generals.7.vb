@@ -384,8 +384,12 @@ Partial Public Class Generals
             Return CurrentUserId
         End Get
     End Property
-    ''' <summary>The VAT-exempt codes, comma separated; set from the clinic settings.</summary>
-    Public Shared CodeFpaExempted As Object
+    ''' <summary>The VAT-exempt entries of the clinic settings ("id: name", comma separated; the settings screen writes them).</summary>
+    Public Shared ReadOnly Property CodeFpaExempted As Object
+        Get
+            Return Settings?.VatExclude
+        End Get
+    End Property
     ''' <summary>The AppView client window, whose own context SaveAppViewClientWin saves.</summary>
     Public Shared AppViewClientWin As Object
     ''' <summary>This machine's disk number, as the log server knows it.</summary>

@@ -24,4 +24,6 @@ Partial Public Class InvoiceDesign
             Return InvoiceElement
         End Get
     End Property
+    Public Property Copies As Nullable(Of Integer)
+    Public Property Scale As Nullable(Of Double)
 End Class

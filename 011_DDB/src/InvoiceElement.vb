@@ -19,4 +19,6 @@ Partial Public Class InvoiceElement
     <ForeignKey("InvoiceDesignId")>
     Public Overridable Property InvoiceDesign As InvoiceDesign
 
+    Public Property XPos As Nullable(Of Double)
+    Public Property YPos As Nullable(Of Double)
 End Class

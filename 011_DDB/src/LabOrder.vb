@@ -73,4 +73,8 @@ Public Class LabOrder
         End Set
     End Property
     Public Property Ordered As Integer?
+    Public Property PaymentStatus As Integer?
+    Public Property IsCollected As Boolean?
+    Public Property OrderTotal As Decimal?
+    Public Property ParentOrderId As Integer?
 End Class

@@ -22,4 +22,8 @@ Public Class LabPayment
             Return LabOrderId
         End Get
     End Property
+    Public Property PaymentStatus As Integer?
+    Public Property PaymentTypeID As Integer?
+    Public Property PaidTypeSelected As Integer?
+    Public Property AlertOnly As Boolean?
 End Class

@@ -97,4 +97,6 @@ Public Class MAT
             MinQ = value
         End Set
     End Property
+    Public Property LabID As Nullable(Of Integer)
+    Public Property LastQuantity As Nullable(Of Integer)
 End Class

@@ -145,4 +145,8 @@ Partial Public Class OrderItem
         End Set
     End Property
     Public Property IsUsed As Boolean?
+    Public Property LabID As Integer?
+    Public Property PatientID As Integer?
+    Public Property Presciptiondate As Nullable(Of Date)
+    Public Property Cost As Decimal?
 End Class

@@ -57,4 +57,6 @@ Partial Public Class Patiants
     Public Property AddDate As Nullable(Of Date)
     Public Property BirthDate As Nullable(Of Date)
     Public Property Actor As String
+    Public Property FileState As Nullable(Of Integer)
+    Public Property PxAccepted As Nullable(Of Integer)
 End Class

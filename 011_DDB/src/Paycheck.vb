@@ -17,4 +17,7 @@ Partial Public Class Paycheck
     ''' </summary>
     Public Overridable Property Worker As Worker
 
+    Public Property SalaryType As Nullable(Of Integer)
+    Public Property Period As String
+    Public Property UsedPercentage As Nullable(Of Decimal)
 End Class

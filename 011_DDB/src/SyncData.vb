@@ -21,7 +21,7 @@ Public Class SyncData
                 Dim L As New Text.StringBuilder
                 Dim lID = L.Append(commando & vbTab)
                 Dim fileID = L.Append(nFile & vbTab)
-                Dim rowTokenID = L.Append(If(rowid Is Nothing, vbTab, CStr(rowid)) & vbTab)
+                Dim rowTokenID = L.Append(If(rowid Is Nothing, "", CStr(rowid)) & vbTab)
                 Dim updatetypeID = L.Append(updateType & vbTab)
                 Dim songID = L.Append(song & vbTab)
                 Dim audienceID = L.Append(audience & vbTab)

@@ -73,4 +73,14 @@ Public Class TreatPayment
     Public Property TreatmentsCount As Nullable(Of Integer)
     Public Property Updated As Nullable(Of Boolean)
     Public Property ToBeDeleted As Nullable(Of Boolean)
+    Public Property IsCash As Nullable(Of Boolean)
+    Public Property AmountPaidByIns As Nullable(Of Decimal)
+    Public Property InsurenceCoveredAmount As Nullable(Of Decimal)
+    Public Property CreditAmount As Nullable(Of Decimal)
+    Public Property TotalFund As Nullable(Of Decimal)
+    Public Property TotalCash As Nullable(Of Decimal)
+    Public Property AttachmentPath As String
+    Public Property ClinicID As Nullable(Of Integer)
+    Public Property RoomId As Nullable(Of Integer)
+    Public Property IsCanceled As Nullable(Of Boolean)
 End Class

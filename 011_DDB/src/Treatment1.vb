@@ -90,4 +90,6 @@ Public Class Treatment1
     Public Property UsageCount As Nullable(Of Int32)
     Public Property IsMultiUnit As Nullable(Of Boolean)
     Public Property LanguageId As Nullable(Of Int32)
+    Public Property TreatmentTypeNumberCode As Nullable(Of Int32)
+    Public Property IsTrading As Nullable(Of Boolean)
 End Class

@@ -173,4 +173,9 @@ Public Class TrtTransaction
             Deleted_Date = value
         End Set
     End Property
+    Public Property FundActualyPaid As Nullable(Of Decimal)
+    Public Property InsuranceActualyPaid As Nullable(Of Decimal)
+    Public Property CreditAmount As Nullable(Of Decimal)
+    Public Property Completed As Nullable(Of Integer)
+    Public Property InsuranceId As Nullable(Of Integer)
 End Class

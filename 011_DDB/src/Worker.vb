@@ -151,6 +151,13 @@ Public Class Worker
         End Set
     End Property
 
+    ''' <summary>True for the signed-in worker.</summary>
+    Public ReadOnly Property IsCurrentUser As Boolean
+        Get
+            Return PersonId = Generals.CurrentUserId
+        End Get
+    End Property
+
     ''' <summary>
     ''' Copies the picture at path into the pictures folder and makes it the worker's photo;
     ''' Nothing clears the photo.
@@ -164,10 +171,15 @@ Public Class Worker
             PhotoURI = target
         End If
     End Sub
+
     Public ReadOnly Property StateN As Integer?
         Get
             Return Active
         End Get
     End Property
 #End Region
+    Public Property NetIncome As Decimal?
+    Public Property ShareType As Integer?
+    Public Property ClinicID As Integer?
+    Public Property SpecializationId As Integer?
 End Class

@@ -25,7 +25,23 @@ Public Module SyncManager
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Receives what SyncData.Command broadcasts (tab-separated: commando, table, row id, update type, song,
+    ''' audience, sender id, session), makes each an IC and hands it to SyncData on the UI thread.
+    ''' </summary>
     Private Sub ListenForSyncMessages(ByVal message As String)
+        Dim ep As New System.Net.IPEndPoint(System.Net.IPAddress.Any, 0)
+        Do While Running
+            Try
+                Dim f = System.Text.Encoding.UTF8.GetString(udpServer.Receive(ep)).Split(CChar(vbTab))
+                If f.Length < 8 Then Continue Do
+                Dim ic As New IC With {.SongStatus = CInt(Val(f(0))), .nFile = CInt(Val(f(1))), .nRow = CInt(Val(f(2))), .The_CRUD_Method = CInt(Val(f(3))),
+                    .Song = f(4), .audience = CInt(Val(f(5))), .Singer = CInt(Val(f(6))), .St = f(7), .MessTime = Now}
+                Application.Current?.Dispatcher.Invoke(Sub() SyncData.Commands_interpreter(ic))
+            Catch ex As Exception
+                If Running Then SaveToLog(5560, ex.Message, NameOf(ListenForSyncMessages))
+            End Try
+        Loop
     End Sub
 
     Public Sub StopUdpSyncListener()
