@@ -78,18 +78,18 @@ Partial Public Class Application
         ls = Get_Registry_String(Generals.mRelaise, Get_String(12026))
         Try
             If Not String.IsNullOrEmpty(ls) Then
-                Generals.Language = CInt(ls)
+                Generals.CurrentLang = CInt(ls)
             Else
                 If String.IsNullOrEmpty(My.Settings.Language) Then
-                    Generals.Language = Generals.ProgramLanguage.ru_RU
+                    Generals.CurrentLang = Generals.ProgramLanguage.ru_RU
                 Else
-                    Generals.Language = CInt(My.Settings.Language)
+                    Generals.CurrentLang = CInt(My.Settings.Language)
                 End If
-                Set_Registry_String(Generals.mRelaise, Get_String(12026), CStr(CInt(Generals.Language)))
+                Set_Registry_String(Generals.mRelaise, Get_String(12026), CStr(CInt(Generals.CurrentLang)))
             End If
             ' it_JUV is always replaced with ru_RU, whichever source supplied it.
-            If Generals.Language = Generals.ProgramLanguage.it_JUV Then
-                Generals.Language = Generals.ProgramLanguage.ru_RU
+            If Generals.CurrentLang = Generals.ProgramLanguage.it_JUV Then
+                Generals.CurrentLang = Generals.ProgramLanguage.ru_RU
             End If
         Catch ex As Exception
         End Try
@@ -256,7 +256,7 @@ Partial Public Class Application
             Catch fileEx As Exception
             End Try
             If ex.Message.Contains(Get_String(13837)) Then
-                MsgBox(String.Concat(Get_String(13938), fileName), vbOKOnly, Version)
+                MsgBox(String.Concat(Get_String(13938), fileName), vbOKOnly, Info.Version.ToString())
             End If
             If TryCast(ex.InnerException, SqlException) IsNot Nothing Then
                 Dim sqlEx As SqlException = CType(ex.InnerException, SqlException)
@@ -267,6 +267,9 @@ Partial Public Class Application
             End If
         End If
     End Sub
+    Public Shared ReadOnly Property StartupPath As String = AppContext.BaseDirectory
+    ''' <summary>The program that started this one (its parent process), when it still runs.</summary>
+    Friend ReadOnly Property ParentProgram As ParentProcess = New ParentProcess()
     Friend ReadOnly Property Info() As Microsoft.VisualBasic.ApplicationServices.AssemblyInfo
         <DebuggerHidden()>
         Get
@@ -294,7 +297,7 @@ Partial Public Class Application
         If Not RadSplashScreenManager.IsActive Then
             RadSplashScreenManager.Show(Of Splash)()
         End If
-        ShowRadSplashScreen(If(Generals.Language = Generals.ProgramLanguage.ru_RU, Get_String(15755), Get_String(15784)))
+        ShowRadSplashScreen(If(Generals.CurrentLang = Generals.ProgramLanguage.ru_RU, Get_String(15755), Get_String(15784)))
         Set_Registry_String(Generals.mRelaise, Get_String(14299), Get_String(3433))
         CloseSplash()
         IniateLog()
@@ -305,7 +308,7 @@ Partial Public Class Application
             Generals.ClinicType = ClinicType
         End If
         NewDynClinicSet = Get_String(15807) & CStr(NewDynClinic) & Get_String(15807)
-        Dim StartWindow As MainWindow
+        Dim StartWindow As M
         StartWindow = LoadSplashScreen()
         ShowCurentScreen(Me, StartWindow)
         ' If the connection fails, the application shuts down even though the main window is
@@ -315,4 +318,25 @@ Partial Public Class Application
             My.Application.Shutdown()
         End If
     End Sub
+End Class
+Public Class ParentProcess
+    Private ReadOnly Parent As Process = FindParent()
+    Private Shared Function FindParent() As Process
+        Try
+            Dim q As New System.Management.ManagementObjectSearcher("SELECT ParentProcessId FROM Win32_Process WHERE ProcessId=" & Environment.ProcessId)
+            Return Process.GetProcessById(CInt(q.Get().Cast(Of System.Management.ManagementObject)().First()("ParentProcessId")))
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
+    Public ReadOnly Property CanExecute As Boolean
+        Get
+            Return Parent IsNot Nothing AndAlso Not Parent.HasExited
+        End Get
+    End Property
+    Public ReadOnly Property IsVisible As Boolean
+        Get
+            Return CanExecute AndAlso Parent.MainWindowHandle <> IntPtr.Zero
+        End Get
+    End Property
 End Class

@@ -81,7 +81,7 @@ Partial Public Class M
 
     Private Sub CheckDBtable()
         Dim mresult As MessageBoxResult = MessageBox.Show("Une mise à jour est requise pour la base de données." & vbNewLine & "Voulez vous continuer?", "Nouvelle version de base de données", MessageBoxButton.YesNo, MessageBoxImage.Question)
-        If mresult = Windows.MessageBoxResult.Yes Then
+        If mresult = MessageBoxResult.Yes Then
             Application.Current.Shutdown()
         End If
     End Sub
@@ -101,7 +101,7 @@ Partial Public Class M
         Catch ex As Exception
             SystemError()
         End Try
-        MainWin.Close()
+        Close()
     End Sub
 
 #End Region
@@ -113,7 +113,7 @@ Partial Public Class M
     ''' </summary>
     Public Sub ShowUpgradeCard()
         ' The dialog result is not checked, so the refresh runs however the card was closed.
-        Dim re As Boolean? = New UpgradeBackgroundCard().ShowDialog()
+        Dim re As Boolean? = New ToolItem.UpgradeCard().ShowDialog()
         RefreshAfterUpgrade(True, 69)
     End Sub
 
@@ -129,45 +129,6 @@ Partial Public Class M
 
 #Region "Messages"
 
-    Private Sub NewMessageReceivedHandle(sender As Object, e As EventArgs)
-        If sender IsNot Nothing Then
-            ' Nothing is filtered out above. Any other sender that is not a boxed Guid makes this
-            ' cast throw.
-            Dim senderguid = CType(sender, Guid)
-            Dim sender_worker As Worker = Generals.worker_list.Where(Function(x) x.GUID = senderguid).FirstOrDefault
-
-            ' Only state 1 leads to an announcement, and any other state is ignored. An unknown
-            ' sender also skips the state change and the count.
-            If GetMessage(senderguid) = 1 Then
-                If sender_worker IsNot Nothing Then
-                    Dim pinterc As ToolItem.PaneIntercome = PanesDocking.ChildrenOfType(Of ToolItem.PaneIntercome)().Where(Function(x) x Is IntercomeL).FirstOrDefault()
-                    ' The announcement shows only when the intercom pane is absent or not active.
-                    ' If the pane is active, the sender's state is not changed here, so the same
-                    ' message is checked again on the next event.
-                    If pinterc Is Nothing Or (pinterc IsNot Nothing AndAlso Not pinterc.IsActive) Then
-                        If CurrentLanguage = 0 Then
-                            Dim an = New Announcement
-                            an.Title = STR(949) & sender_worker.NAME
-                            an.Content = LatestLine
-                            DisplayAnnouncement(an)
-                        Else
-                            Dim an = New Announcement
-                            an.Title = STR(996) & sender_worker.NAME
-                            an.Content = LatestLine
-                            DisplayAnnouncement(an)
-                        End If
-                        ToolItem.PaneIntercome.NewMessages = 1
-                        ' Moving the sender to state 2 after announcing stops a later event for
-                        ' that sender from showing a second announcement or counting the message
-                        ' twice, because state 2 does nothing.
-                        SetMessage(senderguid, 2)
-                        sender_worker.MessageCount += 1
-                    End If
-                End If
-            ElseIf GetMessage(senderguid) = 2 Then
-            End If
-        End If
-    End Sub
 
 #End Region
 
@@ -282,30 +243,6 @@ Partial Public Class M
 
 #Region "Sleeping PC handles"
 
-    Private Sub ResetImports()
-        Dim current_associated_groups As Integer = 0
-        Dim results As Integer = 0
-        Dim biases As Integer = 0
-        Dim maladies As Integer = 0
-        Try
-            ' When FaultCondition is true, counts come from the in-memory lists, and biases and
-            ' maladies are logged as 0.
-            If Not FaultCondition(db) Then
-                current_associated_groups = TotalPatients
-                results = TotalWorkers()
-                biases = db.Biases.Count
-                maladies = db.Illness.Count
-            Else
-                current_associated_groups = LCPC(AffectedGroups)
-                results = LCWW(WorkerList)
-
-            End If
-        Catch ex As Exception
-            REPORT(355, ex.Message, "")
-            SystemError()
-        End Try
-        REPORT(590, STR(1158) & current_associated_groups & STR(1175) & results & STR(1192) & biases & STR(1207) & maladies & STR(1218) & CurrentAct.HaveDays, "")
-    End Sub
 
 #End Region
 
@@ -314,7 +251,7 @@ Partial Public Class M
     Private Sub HideAllPanes()
         ' Every pane in MainDocking is hidden. Selecting IntroTab afterwards leaves the ribbon on
         ' a tab.
-        For Each pane As RadPane In MainDocking.ChildrenOfType(Of RadPane)()
+        For Each pane As RadPane In RadDocking.ChildrenOfType(Of RadPane)()
             pane.IsHidden = True
         Next
         IntroTab.IsSelected = True
@@ -342,14 +279,14 @@ Partial Public Class M
 
         ' The intro tab and panes are disabled and collapsed, which leaves the activation controls
         ' as the only enabled path.
-        Intro.Visibility = Windows.Visibility.Collapsed
-        IntroPanes.Visibility = Windows.Visibility.Collapsed
+        Intro.Visibility = Visibility.Collapsed
+        IntroPanes.Visibility = Visibility.Collapsed
         Tabpanel0.IsEnabled = False
         IntroTab.IsEnabled = False
 
         ActivateAct.IsEnabled = True
         DeactivateAct.IsEnabled = True
-        ActivationMessage.Visibility = Windows.Visibility.Visible
+        ActivationMessage.Visibility = Visibility.Visible
 
         Generals._isActivationMode = True
 

@@ -23,10 +23,10 @@ Partial Public Class M
     Private Async Sub ActivationTimer_Tick(sender As Object, e As EventArgs)
         ' A check only starts when fully online and no activation is already running, so
         ' overlapping ticks do not start a second one.
-        If Generals.CurrentNetworkStatus = Generals.NetworkStatus.Online AndAlso Not Generals.GetActivationIsBusy Then
+        If CurrentNetworkStatus = Generals.NetworkStatus.Online AndAlso Not Generals.GetActivationIsBusy Then
             Dim stage As Integer = 0
             Dim activated As Boolean = False
-            If Generals.ActivationCheckDue() Then
+            If ActivationCheckDue() Then
                 Try
                     ActivationWaitWnd.Show()
                     ' Stage goes into the log: 0 means before the check, 1 during it, 2 while
@@ -41,7 +41,7 @@ Partial Public Class M
                         ActivationWaitWnd.Hide()
                     End If
                 Catch ex As Exception
-                    Generals.WriteLog(1450, "" & ex.Message & "" & stage.ToString(), "")
+                    WriteToDebug2(1450, "" & ex.Message & "" & stage.ToString(), "")
                 Finally
                     ' The wait window is hidden after a failure or an exception, and left shown
                     ' after a successful activation.
@@ -57,7 +57,7 @@ Partial Public Class M
         If Not Generals.GetActivationIsBusy Then
             Dim licence As Mouse1 = Generals.Mouse
             ActivationCheckWnd.Show()
-            If Not Generals.NeedRestart And Generals.IsActivationRequired() Then
+            If Not Generals.NeedRestart And IsActivationRequired() Then
                 If Not Await licence.CheckActivationAsync(True) Then
                     ActivationCheckWnd.Hide()
                 End If
@@ -73,15 +73,15 @@ Partial Public Class M
         ' Disabled while the check is awaited, so the button cannot start a second check on top of
         ' this one.
         NetworkStatusBtn.IsEnabled = False
-        Dim result As (Boolean, Boolean) = Await Generals.CheckNetworkAsync()
+        Dim result As (Boolean, Boolean) = Await CheckNetworkAsync()
         ' Internet reachability (Item2) takes priority, so reaching the internet means Online
         ' whatever Item1 says; Item1 alone gives LocalOnly.
         If result.Item2 Then
-            Generals.CurrentNetworkStatus = Generals.NetworkStatus.Online
+            CurrentNetworkStatus = Generals.NetworkStatus.Online
         ElseIf result.Item1 Then
-            Generals.CurrentNetworkStatus = Generals.NetworkStatus.LocalOnly
+            CurrentNetworkStatus = Generals.NetworkStatus.LocalOnly
         Else
-            Generals.CurrentNetworkStatus = Generals.NetworkStatus.Offline
+            CurrentNetworkStatus = Generals.NetworkStatus.Offline
         End If
         NetworkStatusBtn.IsEnabled = True
     End Sub

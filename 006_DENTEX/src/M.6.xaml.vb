@@ -35,7 +35,7 @@ Partial Public Class M
                 End If
 
                 If System.Windows.Input.Keyboard.IsKeyDown(System.Windows.Input.Key.F11) Then
-                    App.ChangeWindowSizeState(Me)
+                    ChangeWindowSizeState(Me)
                 Else
                     ' P, C, V, W and H compare e.Key, so they fire only when that key raised the
                     ' event. O, Z, T, G, M, C, S and Space use IsKeyDown, so they fire whenever
@@ -187,7 +187,7 @@ Partial Public Class M
         If Not ShutDownRequested AndAlso _cntct AndAlso Not NeedRestartWithError AndAlso Not NeedRestart Then
             Dim watch As Stopwatch = Stopwatch.StartNew()
             Try
-                If ProgramLanguage = ProgramLanguage.Arabe Then
+                If CurrentLanguage = ProgramLanguage.Arabe Then
                     ApplyLanguage(ArabicResources)
                 End If
                 Me.LoadInterface()
@@ -243,64 +243,7 @@ Partial Public Class M
         End Try
     End Sub
 
-    ''' <summary>
-    ''' The Running state keeps a second call from showing the dialogs again while the first is
-    ''' still awaiting.
-    ''' </summary>
-    Private Async Sub DialoaderEngine()
-        ' This line is logged on every call, even when the dialogs are already running.
-        AppNotification.AddToLogicinThread(LogicLine(IIf(ProgramLanguage = ProgramLanguage.Arabe, "محاورة العرض", "Software Ready")))
-        Select Case AppNotification.DialoaderStates
-            Case DialoaderStates.Running
-                Exit Select
-            Case Else
-                AppNotification.DialoaderStates = DialoaderStates.Running
-                If VoiceEnabled Then
-                    AppNotification.AddToLogicinThread(LogicLine(IIf(ProgramLanguage = ProgramLanguage.Arabe, "محاورة العرض", "Voiced Presentation")))
-                End If
 
-                ' The dialogs are awaited one after another in this order. Each Shown flag keeps
-                ' its dialog from appearing again once it returns True.
-                If Not AppNotification.InfinityShown Then
-                    AppNotification.InfinityShown = Await LoadViewerInfinityNotification()
-                End If
 
-                If Not AppNotification.CommercialShown Then
-                    AppNotification.CommercialShown = Await LoadViewerCommercialNotification()
-                End If
 
-                If Not AppNotification.GeneralShown Then
-                    AppNotification.GeneralShown = Await LoadViewerGeneral()
-                End If
-
-                ' Finished is set only after all three loaders return.
-                AppNotification.DialoaderStates = DialoaderStates.Finished
-        End Select
-    End Sub
-
-    Private Async Function LoadTreatmentNamesAsync() As Task(Of Boolean)
-        ' The reload runs on a pool thread so that the UI thread stays responsive. An exception
-        ' reaches the caller through the awaited task, and the function returns True only when it
-        ' succeeds.
-        Return Await Task.Run(Function()
-                                  TreatmentNames.Reload()
-                                  DataCollections.TreatmentNameView = TreatmentNames.CreateView()
-                                  Return True
-                              End Function)
-    End Function
-
-    Private Async Function LoadInfectedItemsAsync() As Task(Of Boolean)
-        Return Await Task.Run(Function()
-                                  InfectedItems.Reload(True)
-                                  DataCollections.InfectedItemsView = InfectedItems.CreateView()
-                                  Return True
-                              End Function)
-    End Function
-
-    Private Async Function LoadActsAsync() As Task(Of Boolean)
-        Return Await Task.Run(Function()
-                                  ActsSource.Reload()
-                                  Return True
-                              End Function)
-    End Function
 End Class

@@ -29,7 +29,7 @@ Partial Public Class M
     Private Sub RadRibbonButton3_Click(sender As Object, e As RoutedEventArgs)
         ' Only one payroll pane is kept. An existing one, even if hidden, is shown and
         ' activated instead of adding another.
-        Dim loops As IEnumerable(Of PanePaychecks) = RaDockingAccm.ChildrenOfType(Of PanePaychecks)()
+        Dim loops As IEnumerable(Of PanePaychecks) = RadDocking.ChildrenOfType(Of PanePaychecks)()
 
         Dim cu As PanePaychecks = loops.FirstOrDefault()
         If cu IsNot Nothing Then
@@ -37,7 +37,7 @@ Partial Public Class M
             cu.IsActive = True
         Else
             Dim lodpsnew As PanePaychecks = New PanePaychecks()
-            Dim xddd As Integer = RaPaneGroup.Items.Add(lodpsnew)
+            Dim xddd As Integer = Docgroup.Items.Add(lodpsnew)
         End If
 
     End Sub
@@ -46,11 +46,11 @@ Partial Public Class M
     ' open pane for files browsing
     Private Sub CreateFileScustManger(sender As Object, e As RoutedEventArgs, docto As PaneFiles)
         docto.DataContext = FilesData
-        Dim lodpsnews As Integer = RaPaneGroup.Items.Add(docto)
+        Dim lodpsnews As Integer = Docgroup.Items.Add(docto)
     End Sub
 
     Private Sub RadRibbonButton00_Click(sender As Object, e As RoutedEventArgs)
-        Dim loops As IEnumerable(Of PaneUsers) = RaDockingAccm.ChildrenOfType(Of PaneUsers)()
+        Dim loops As IEnumerable(Of PaneUsers) = RadDocking.ChildrenOfType(Of PaneUsers)()
 
         Dim cu As PaneUsers = loops.FirstOrDefault()
         If cu IsNot Nothing Then
@@ -58,14 +58,14 @@ Partial Public Class M
             cu.IsActive = True
         Else
             Dim lodpsnew As PaneUsers = New PaneUsers()
-            Dim xddd As Integer = RaPaneGroup.Items.Add(lodpsnew)
+            Dim xddd As Integer = Docgroup.Items.Add(lodpsnew)
         End If
 
     End Sub
 
 
     Private Sub RadRibbonButton01_Click(sender As Object, e As RoutedEventArgs)
-        Dim loops As IEnumerable(Of PaneLog) = RaDockingAccm.ChildrenOfType(Of PaneLog)()
+        Dim loops As IEnumerable(Of PaneLog) = RadDocking.ChildrenOfType(Of PaneLog)()
 
         Dim cu As PaneLog = loops.FirstOrDefault()
         If cu IsNot Nothing Then
@@ -73,7 +73,7 @@ Partial Public Class M
             cu.IsActive = True
         Else
             Dim lodpsnew As PaneLog = New PaneLog()
-            Dim xddd As Integer = RaPaneGroup.Items.Add(lodpsnew)
+            Dim xddd As Integer = Docgroup.Items.Add(lodpsnew)
         End If
 
     End Sub
@@ -81,27 +81,27 @@ Partial Public Class M
 
     Private Sub publicbtn_Click(sender As Object, e As RoutedEventArgs)
 
-        Dim loops As IEnumerable(Of PaneReport) = RaDockingAccm.ChildrenOfType(Of PaneReport)()
+        Dim loops As IEnumerable(Of PaneReport) = RadDocking.ChildrenOfType(Of PaneReport)()
         Dim cu As PaneReport = loops.FirstOrDefault()
         If cu IsNot Nothing Then
             cu.IsHidden = False
             cu.IsActive = True
         Else
             Dim lodpsnew As PaneReport = New PaneReport()
-            Dim xddd As Integer = RaPaneGroup.Items.Add(lodpsnew)
+            Dim xddd As Integer = Docgroup.Items.Add(lodpsnew)
         End If
 
     End Sub
 
     Private Sub partners_Click(sender As Object, e As RoutedEventArgs)
-        Dim loops As IEnumerable(Of PaneStorage) = RaDockingAccm.ChildrenOfType(Of PaneStorage)()
+        Dim loops As IEnumerable(Of PaneStorage) = RadDocking.ChildrenOfType(Of PaneStorage)()
         Dim cu As PaneStorage = loops.FirstOrDefault()
         If cu IsNot Nothing Then
             cu.IsHidden = False
             cu.IsActive = True
         Else
             Dim lodnew As PaneStorage = New PaneStorage()
-            Dim xddd As Integer = RaPaneGroup.Items.Add(lodnew)
+            Dim xddd As Integer = Docgroup.Items.Add(lodnew)
         End If
     End Sub
 
@@ -112,7 +112,7 @@ Partial Public Class M
     Private Sub LoadSched()
         ' The schedule pane is bound to the shared Schedule object, so all views edit the same
         ' appointment collection.
-        Dim loops As PaneSched = RaDockingAccm.ChildrenOfType(Of PaneSched)().FirstOrDefault()
+        Dim loops As PaneSched = RadDocking.ChildrenOfType(Of PaneSched)().FirstOrDefault()
         If Not loops Is Nothing Then
             loops.IsHidden = False
             loops.IsActive = True
@@ -120,7 +120,7 @@ Partial Public Class M
 
             Dim codoop As PaneSched = New PaneSched() With {.DataContext = Schedule}
 
-            Dim xddd As Integer = RaPaneGroup.Items.Add(codoop)
+            Dim xddd As Integer = Docgroup.Items.Add(codoop)
         End If
     End Sub
 
@@ -243,11 +243,11 @@ Partial Public Class M
         Pane = New PaneHolder With {
             .NewPpL = NewPat,
             .DataContext = andeOnloop,
-            .Header = 2794.InterfaceText() & andeOnloop.ph_no.ToString(),
+            .Header = 2794.InterfaceText() & andeOnloop.PersonId.ToString(),
             .FlowDirection = If(CurrentLanguage = ProgramLanguage.Arabic, System.Windows.FlowDirection.RightToLeft, System.Windows.FlowDirection.LeftToRight)}
         parou.AddItem(Pane, DockPosition.Top)
         Dim xddd As Integer = Radner.Items.Add(parou)
-        Dim xdd As Integer = RaSplitContainer.Items.Add(Radner)
+        Dim xdd As Integer = Ctr.Items.Add(Radner)
 
         FloatExpand(Pane)
 
@@ -350,7 +350,7 @@ Partial Public Class M
 
                     ' Intercom panes are matched by reference to the worker object, giving one
                     ' pane per worker.
-                    Dim loppn As PaneIntercome = RaPaneGroup.ChildrenOfType(Of PaneIntercome)().Where(Function(pan As PaneIntercome) pan.DataContext Is fullpat).FirstOrDefault()
+                    Dim loppn As PaneIntercome = Docgroup.ChildrenOfType(Of PaneIntercome)().Where(Function(pan As PaneIntercome) pan.DataContext Is fullpat).FirstOrDefault()
 
                     If loppn Is Nothing Then
 
@@ -360,7 +360,7 @@ Partial Public Class M
 
                         Dim Edddifnew As New PaneIntercome With {.DataContext = fullpat, .LoginUser = organe}
 
-                        Dim xd As Integer = RaPaneGroup.Items.Add(Edddifnew)
+                        Dim xd As Integer = Docgroup.Items.Add(Edddifnew)
                         Return
                     End If
 
@@ -391,7 +391,7 @@ Partial Public Class M
 
         If PaneReplik Is Nothing = False Then
 
-            loogvtoech = RaDockingAccm.ChildrenOfType(Of RadPane)()
+            loogvtoech = RadDocking.ChildrenOfType(Of RadPane)()
 
             If TryCast(PaneReplik, Patiants) IsNot Nothing Then
                 OpenPersonPane(PaneReplik)
@@ -450,7 +450,7 @@ Partial Public Class M
 
                 ' OrgnizStructure and OrnRol items fall through and open nothing.
                 If TryCast(PaneReplik, OrnRol) Is Nothing Then
-                    If TryCast(PaneReplik, Employee) IsNot Nothing Then
+                    If TryCast(PaneReplik, Worker) IsNot Nothing Then
                         OpenPersonPane(PaneReplik)
                     End If
                 End If
@@ -461,14 +461,14 @@ Partial Public Class M
     End Sub
 
     Private Sub OpenPersonPane(person As Object)
-        Dim holders As List(Of Object) = (From sd As Object In RaDockingAccm.ChildrenOfType(Of RadPane)()
+        Dim holders As List(Of Object) = (From sd As Object In RadDocking.ChildrenOfType(Of RadPane)()
                                           Where TypeOf sd Is PaneHolder
                                           Select sd).ToList()
 
         For Each holder As PaneHolder In holders
             ' Only an inactive matching pane ends the method. A matching pane that is already
             ' active does not stop it, so OpenPption runs afterwards.
-            If holder.Header = 2794.InterfaceText() & CStr(person.ph_no) Then
+            If holder.Header = 2794.InterfaceText() & CStr(person.PersonId) Then
                 If Not holder.IsActive Then
                     holder.IsActive = True
                     Return
@@ -605,7 +605,7 @@ Partial Public Class M
                         End If
                         e.DragVisual = XaggedControl
 
-                    ElseIf TryCast(isos, Employee) IsNot Nothing Then
+                    ElseIf TryCast(isos, Worker) IsNot Nothing Then
 
                         Dim dragc = New TreeViewDragCue With {.DragTooltipContentTemplate = TryCast(Me.Resources(3158.InterfaceText()), DataTemplate)}
 
@@ -652,7 +652,7 @@ Partial Public Class M
         APP = CType(CType(sender, Button).DataContext, DatabaseAppointments)
 
         Dim props As DialogParameters = New DialogParameters()
-        props.Content = String.Format(3216.InterfaceText(), APP.Note, 3279.InterfaceText())
+        props.Content = String.Format(3216.InterfaceText(), APP.Body, 3279.InterfaceText())
         props.Closed = New EventHandler(Of WindowClosedEventArgs)(AddressOf OnAppointDeleted)
         props.DefaultPromptResultValue = 2
         RadWindow.Confirm(props)
@@ -664,7 +664,7 @@ Partial Public Class M
         ' Only an explicit confirmation removes the appointment. Cancelling or closing the
         ' dialog leaves the schedule untouched.
         If e.DialogResult = True Then
-            Dim oksffsd As Boolean = Schedule.Appointments.Remove(APP)
+            Dim oksffsd As Boolean = Schedule.DbAppointments.Remove(APP)
         End If
 
     End Sub

@@ -69,6 +69,7 @@ Partial Public Class Splash
 
         ' This call is required by the designer.
         InitializeComponent()
+        Current = Me
 
         ' Add any initialization after the InitializeComponent() call.
         Dim SkinclinichNamee As String = RegistryOpreation.ReadLVL1Param(BaseUtils.ParamsEnumLvel1.SkinClinic.ToString)
@@ -76,14 +77,14 @@ Partial Public Class Splash
         ' elements and keeps the default SkinName.
         If SkinclinichNamee = SplachSkinNames.Dentex.ToString Then
             SkinName = SplachSkinNames.Dentex.ToString
-            Me.mgrid.Visibility = Windows.Visibility.Collapsed
+            Me.mgrid.Visibility = Visibility.Collapsed
         ElseIf SkinclinichNamee = SplachSkinNames.Prilefen.ToString Then
             SkinName = SplachSkinNames.Prilefen.ToString
-            Me.Dentexlogotext.Visibility = Windows.Visibility.Collapsed
+            Me.Dentexlogotext.Visibility = Visibility.Collapsed
 
         Else
-            Me.mgrid.Visibility = Windows.Visibility.Collapsed
-            Me.Dentexlogotext.Visibility = Windows.Visibility.Collapsed
+            Me.mgrid.Visibility = Visibility.Collapsed
+            Me.Dentexlogotext.Visibility = Visibility.Collapsed
 
         End If
         ' Regpath must be set before ReadKey, which opens it. For example, with the Dentex skin
@@ -108,6 +109,8 @@ Partial Public Class Splash
 
     End Sub
 
+    ''' <summary>The splash on screen; Application's splash helpers write its status line.</summary>
+    Friend Shared Current As Splash
     Private WithEvents Followtimer As DispatcherTimer = New DispatcherTimer With {.Interval = TimeSpan.FromSeconds(1)}
     Dim FooterStr As String = ""
     Dim versionStr As String = ""
@@ -140,7 +143,7 @@ Partial Public Class Splash
     Private Sub Splash_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         ' Clearing first makes the reassignment a real content change for the transition control.
         Me.MainTransistion.Content = Nothing
-        Me.SplashGrid.Visibility = Windows.Visibility.Visible
+        Me.SplashGrid.Visibility = Visibility.Visible
         Me.MainTransistion.Content = Me.SplashGrid
         ' The constructor has already finished building FooterStr by the time Loaded runs.
         Me.VersionText.Text = FooterStr

@@ -21,7 +21,7 @@ Public Class Startup
         AddHandler TimerWReceiveBackage.Tick, AddressOf TimerWReceiveBackage_Tick
     End Sub
 
-    Public Async Function Start(MainWin As MainWindow) As Task(Of Boolean)
+    Public Async Function Start(MainWin As M) As Task(Of Boolean)
         Dim StepNo As Integer = 0
         Dim Result As Boolean = False
         Dim Watch As Stopwatch = Stopwatch.StartNew
@@ -215,7 +215,7 @@ Public Class Startup
 
     Private Function CheckDBISRunnig() As Boolean
         Dim Cs As CNT = GetCnt()
-        Dim connection As Data.SqlClient.SqlConnection = New Data.SqlClient.SqlConnection(AddConnectionStringPassword(Cs, LoadResString(9887)))
+        Dim connection As System.Data.SqlClient.SqlConnection = New System.Data.SqlClient.SqlConnection(AddConnectionStringPassword(Cs, LoadResString(9887)))
         Try
             connection.Open()
             Return True
@@ -244,8 +244,8 @@ Public Class Startup
                 TerminateApplication(249 + TimeOutLimit, LoadResString(9941), "")
             End If
         Else
-            PortNumber = CInt(ExedCompileText(LoadResString(9984), LoadResString(10011)))
-            SocketNO = CInt(ExedCompileText(LoadResString(10020), LoadResString(10049)))
+            PortNumber = CInt(CompileAllLines(LoadResString(9984), LoadResString(10011)))
+            SocketNO = CInt(CompileAllLines(LoadResString(10020), LoadResString(10049)))
         End If
     End Sub
 

@@ -43,6 +43,20 @@ Partial Public Class DMF
         AddHandler MH.DataReloaded, AddressOf DMF_Loaded
     End Sub
 
+    ''' <summary>Runs on Loaded and on each MH reload: binds the charts and lists to the patient and
+    ''' attaches ShowDiag to both charts once.</summary>
+    Private Sub DMF_Loaded(ByVal sender As Object, ByVal e As EventArgs)
+        If TypeOf DataContext IsNot PXVM Then Return
+        LoadDefaults()
+        TM2.CurrentPatient = PXOPSDATA
+        BiasListBox.ItemsSource = PXOPSDATA.PatientChart.Bias
+        GallaryListBox.ItemsSource = PXOPSDATA.Pic.Items.Where(Function(p) Not p.Deleted.GetValueOrDefault).Select(Function(p) New NotesHelper.imgtoPassOut(p)).ToList
+        RemoveHandler TM1.DiagnosisRequested, AddressOf ShowDiag
+        RemoveHandler TM2.DiagnosisRequested, AddressOf ShowDiag
+        AddHandler TM1.DiagnosisRequested, AddressOf ShowDiag
+        AddHandler TM2.DiagnosisRequested, AddressOf ShowDiag
+    End Sub
+
     Private Sub DMF_Unloaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
         ' Both detaches must stay balanced with wherever ShowDiag is attached. Otherwise an
         ' unloaded screen still reacts to diagnosis requests.
@@ -61,10 +75,10 @@ Partial Public Class DMF
         VisibleColumnIndex = PXOPSDATA.PDXNC
         TM1.PatientId = VisibleColumnIndex
         TM1.TrtPlan = Nothing
-        TM2.Bias = PXOPSDATA.PatientChart.Bias
-        TM2.Teeth = PXOPSDATA.Profile.Teeth
+        TM2.BiasCollection = PXOPSDATA.PatientChart.Bias
+        TM2.DHBiasCollection = PXOPSDATA.DenHistory.Items
         TM2.PatientId = VisibleColumnIndex
-        TM2.RefreshChart()
+        TM2.ClearBiasAndReBuild()
     End Sub
 #End Region
 
@@ -153,7 +167,7 @@ Partial Public Class DMF
             If ticket.DialogResult = True Then
                 Localize(283)
                 TM1.TrtPlan = Nothing
-                TM2.RefreshChart()
+                TM2.ClearBiasAndReBuild()
                 PXOPSDATA.PatientChart.Reload()
             End If
             ticket.Close()
@@ -224,7 +238,7 @@ Partial Public Class DMF
         TM1.TrtPlan = Nothing
     End Sub
     Private Sub ToothChartToggle_Checked(ByVal sender As System.Object, ByVal e As RoutedEventArgs) Handles ToothChartToggle.Checked
-        TM2.ShowToolbar()
+        TM2.ShowTMP()
         If DDB.Generals.CurrentLanguage = DDB.Generals.ProgramLanguage.English Then
             ToothChartToggle.Content = ""
         Else
@@ -233,7 +247,7 @@ Partial Public Class DMF
     End Sub
 
     Private Sub ToothChartToggle_Unchecked(sender As Object, e As RoutedEventArgs) Handles ToothChartToggle.Unchecked
-        TM2.HideToolbar()
+        TM2.ShowTM()
         If DDB.Generals.CurrentLanguage = DDB.Generals.ProgramLanguage.English Then
             ToothChartToggle.Content = ""
         Else
@@ -286,12 +300,12 @@ Partial Public Class DMF
     Public Sub OpsmanagerViewToggle(ByVal sender As Object, ByVal e As EventArgs)
         If sender IsNot Nothing Then
             If TryCast(sender.DataContext, PXItem) IsNot Nothing Then
-                If CType(sender.DataContext, PXItem).ItemType = DDB.Generals.PXItem_Type.History Then
+                If CType(sender.DataContext, PXItem).OpsItemType = DDB.Generals.PXItem_Type.History Then
                     DentalHistoryToggle.IsChecked = True
                     MToggleBtn.IsChecked = True
-                ElseIf CType(sender.DataContext, PXItem).ItemType = DDB.Generals.PXItem_Type.Treatment Then
+                ElseIf CType(sender.DataContext, PXItem).OpsItemType = DDB.Generals.PXItem_Type.Bias Then
                     MToggleBtn.IsChecked = True
-                ElseIf CType(sender.DataContext, PXItem).ItemType = DDB.Generals.PXItem_Type.TreatmentPlan Then
+                ElseIf CType(sender.DataContext, PXItem).OpsItemType = DDB.Generals.PXItem_Type.TreatmentPlan Then
                     TreatPlanToggle.IsChecked = True
                     If Not MToggleBtn.IsChecked Then MToggleBtn.IsChecked = True
                 End If
@@ -301,7 +315,7 @@ Partial Public Class DMF
             If InitialObject Is Nothing Then
                 InitialObject = OPSTransitionControl.Content
             End If
-            OPSTransitionControl.Content = New DiagnosisView
+            OPSTransitionControl.Content = New DiagTreatControl
             DiagToggleBtn.Content = ""
             Return
         End If
@@ -346,11 +360,11 @@ Partial Public Class DMF
         If TryCast(sender, Telerik.Windows.Controls.RadCarousel) IsNot Nothing Then
             If CType(sender, Telerik.Windows.Controls.RadCarousel).SelectedItem IsNot Nothing Then
                 Dim item As PXItem = CType(CType(sender, Telerik.Windows.Controls.RadCarousel).SelectedItem, PXItem)
-                If item.ItemType = DDB.Generals.PXItem_Type.Treatment Then
+                If item.OpsItemType = DDB.Generals.PXItem_Type.Bias Then
                     CurrentViewToggle.IsChecked = True
-                ElseIf item.ItemType = DDB.Generals.PXItem_Type.History Then
+                ElseIf item.OpsItemType = DDB.Generals.PXItem_Type.History Then
                     DentalHistoryToggle.IsChecked = True
-                ElseIf item.ItemType = DDB.Generals.PXItem_Type.TreatmentPlan Then
+                ElseIf item.OpsItemType = DDB.Generals.PXItem_Type.TreatmentPlan Then
                     TreatPlanToggle.IsChecked = True
                 End If
             End If
@@ -363,23 +377,34 @@ Partial Public Class DMF
     End Sub
 
     Private Sub ViewToggle_Checked(ByVal sender As System.Object, ByVal e As RoutedEventArgs)
-        TM2.RefreshChart()
+        TM2.ClearBiasAndReBuild()
     End Sub
 
     Private Sub ViewToggle_UnChecked(ByVal sender As System.Object, ByVal e As RoutedEventArgs)
         TM1.TrtPlan = Nothing
     End Sub
 
+    ''' <summary>A temporary (new, unsaved) plan is shown faded, with the no-plans notice.</summary>
+    Private Sub PXZ(isTemp As Boolean)
+        TM1.Opacity = If(isTemp, 0.2, 1)
+        NoPlansFlag.Visibility = If(isTemp, Visibility.Visible, Visibility.Collapsed)
+    End Sub
+
+    ''' <summary>Writes the patient's pending changes (PPane calls it when the dental tab is left).</summary>
+    Public Sub SaveData(sender As Object, e As EventArgs)
+        If PXOPSDATA IsNot Nothing Then PXOPSDATA.DB.SaveChanges()
+    End Sub
+
     Private Sub ReloadChart()
         If TM1.SelectedMode = TmAdv.ChartMode.Treatment Then
             TM1.TrtPlan = Nothing
-            TM2.RefreshChart()
+            TM2.ClearBiasAndReBuild()
         ElseIf TM1.SelectedMode = TmAdv.ChartMode.Planning Then
             TM1.TrtPlan = TM1.TrtPlan
-            TM2.RefreshChart()
+            TM2.ClearBiasAndReBuild()
         ElseIf TM1.SelectedMode = TmAdv.ChartMode.History Then
             TM1.TrtPlan = Nothing
-            TM2.RefreshChart()
+            TM2.ClearBiasAndReBuild()
         End If
     End Sub
 
@@ -442,7 +467,7 @@ Partial Public Class DMF
 
             ' The last plan in the collection is treated as the current one. With none, the chart
             ' is faded and given a new, empty plan.
-            Dim lastplan = PXOPSDATA.Patient.TreatmentPlans.LastOrDefault
+            Dim lastplan = PXOPSDATA.TreatmentPlans.Items.LastOrDefault
             If lastplan IsNot Nothing Then
                 SyncChart(False, lastplan)
             Else
@@ -460,7 +485,7 @@ Partial Public Class DMF
     Private Sub ChartTransistion_TransitionStatusChanged(sender As Object, e As Telerik.Windows.Controls.TransitionControl.TransitionStatusChangedEventArgs) Handles ChartTransistion.TransitionStatusChanged
         If e.NewStatus = Telerik.Windows.Controls.TransitionControl.TransitionStatus.Completed Then
             If TreatPlanToggle.IsChecked Then
-                If PXOPSDATA.Patient.TreatmentPlans.LastOrDefault Is Nothing Then
+                If PXOPSDATA.TreatmentPlans.Items.LastOrDefault Is Nothing Then
                     NoPlansFlag.Visibility = Visibility.Visible
                     MToggleBtn.IsChecked = True
                 End If
@@ -556,7 +581,7 @@ Partial Public Class DMF
         ' With prescriptions, the report is loaded for this patient. Without any, the bound print
         ' panel stays up for 3 seconds to show its notice and then closes itself.
         If PXOPSDATA.PxPrescription.Count > 0 Then
-            reportviewer1.GetPresc(Nothing, Nothing, PXOPSDATA.PDXNC, Nothing)
+            reportviewer1.GetPresc(Nothing, Nothing, PXOPSDATA.Patient, Nothing)
             Return
         End If
         Await Task.Delay(3000)

@@ -39,7 +39,7 @@ Public Class DiagTreatControl
                         retainer.BeforeContentText = String.Empty
                         retainer.AfterContentText = String.Empty
                         retainer.Show()
-                        If Generals.ProgLanguage = Generals.ProgramLanguage.Arabic Then
+                        If Generals.CurrentLanguage = Generals.ProgramLanguage.Arabic Then
                             Generals.DragCueContent.FlowDirection = FlowDirection.RightToLeft
                         End If
                         e.Options.DragCue = Generals.DragCueContent
@@ -55,7 +55,7 @@ Public Class DiagTreatControl
                         retainer.BeforeContentText = String.Empty
                         retainer.AfterContentText = String.Empty
                         retainer.Show()
-                        If Generals.ProgLanguage = Generals.ProgramLanguage.Arabic Then
+                        If Generals.CurrentLanguage = Generals.ProgramLanguage.Arabic Then
                             Generals.DragCueContent.FlowDirection = FlowDirection.RightToLeft
                         End If
                         e.Options.DragCue = Generals.DragCueContent
@@ -88,8 +88,8 @@ Public Class DiagTreatControl
                                 ' missing code or name counts as no match. Union keeps an entry
                                 ' that matches both only once. The typed text itself is not
                                 ' converted.
-                                Me.ToolSetTree.ItemsSource = DataCollections.InfectedItemsView.Where(Function(xx) If(xx.CodeID1?.DiagCode Is Nothing, False, If(If(GV.QDToArabic(xx.CodeID1?.DiagCode)?.Contains(_searchtext), False), True, False))). _
-                                                                                               Union(DataCollections.InfectedItemsView.Where(Function(xx) If(xx.TeethGroup?.DiagName Is Nothing, False, If(If(GV.QDToArabic(xx.TeethGroup?.DiagName)?.Contains(_searchtext), False), True, False))))
+                                Me.ToolSetTree.ItemsSource = DataCollections.InfectedItemsView.Where(Function(xx) If(xx.InfectionCode Is Nothing, False, If(If(GV.QDToArabic(xx.InfectionCode)?.Contains(_searchtext), False), True, False))). _
+                                                                                               Union(DataCollections.InfectedItemsView.Where(Function(xx) If(xx.InfectionName Is Nothing, False, If(If(GV.QDToArabic(xx.InfectionName)?.Contains(_searchtext), False), True, False))))
                             End If
                             Dim _searchLen = QDToArabic(_searchtext)?.Length
                             ' An empty box brings back the whole view, not the subset the radio
@@ -105,8 +105,8 @@ Public Class DiagTreatControl
                         If DataCollections.TreatmentNameView.Count > 0 Then
                             Dim _searchtext As String = DirectCast(sender, TextBox).Text
                             If _searchtext <> String.Empty Then
-                                Me.ToolSetTree.ItemsSource = DataCollections.TreatmentNameView.Where(Function(xx) If(xx.CodeID2?.TreatCode Is Nothing, False, If(If(GV.QDToArabic(xx.CodeID2?.TreatCode)?.Contains(_searchtext), False), True, False))).
-                                                                   Union(DataCollections.TreatmentNameView.Where(Function(xx) If(xx.ServesName?.ServesDesc Is Nothing, False, If(If(GV.QDToArabic(xx.ServesName?.ServesDesc)?.Contains(_searchtext), False), True, False))))
+                                Me.ToolSetTree.ItemsSource = DataCollections.TreatmentNameView.Where(Function(xx) If(xx.iPro_ID Is Nothing, False, If(If(GV.QDToArabic(xx.iPro_ID)?.Contains(_searchtext), False), True, False))).
+                                                                   Union(DataCollections.TreatmentNameView.Where(Function(xx) If(xx.treatmentname Is Nothing, False, If(If(GV.QDToArabic(xx.treatmentname)?.Contains(_searchtext), False), True, False))))
                             End If
                             Dim _searchLen = QDToArabic(_searchtext)?.Length
                             If _searchLen = 0 Then
@@ -127,7 +127,7 @@ Public Class DiagTreatControl
             Me.ProcedureCodeTextBox.Text = String.Empty
             If DataCollections.TreatmentNameView IsNot Nothing Then
                 ' Only default treatments, highest level first.
-                Me.ToolSetTree.ItemsSource = DataCollections.TreatmentNameView.Where(Function(xx) xx.IsDefault = True).OrderByDescending(Function(xx) xx.TrtLevel)
+                Me.ToolSetTree.ItemsSource = DataCollections.TreatmentNameView.Where(Function(xx) xx.tVisible = True).OrderByDescending(Function(xx) xx.Counter)
             End If
             Dim fo As Boolean = Me.TrtBtn.IsChecked
         End If
@@ -137,11 +137,26 @@ Public Class DiagTreatControl
         If Me.IsLoaded Then
             Me.ProcedureCodeTextBox.Text = String.Empty
             If DataCollections.InfectedItemsView IsNot Nothing Then
-                ' Only diagnoses flagged IsAutoBlock are shown until a search replaces them.
-                Me.ToolSetTree.ItemsSource = DataCollections.InfectedItemsView.Where(Function(xx) xx.IsAutoBlock = True)
+                ' Only diagnoses flagged iVisible are shown until a search replaces them.
+                Me.ToolSetTree.ItemsSource = DataCollections.InfectedItemsView.Where(Function(xx) xx.iVisible = True)
             End If
             Dim mo As Boolean = Me.TrtBtn.IsChecked
         End If
     End Sub
 
+End Class
+
+''' <summary>The search of DiagTreatControl compares codes and names in the digits of the program's language.</summary>
+Public Module DigitText
+    ''' <summary>In Arabic the digits 0-9 become Arabic-Indic digits; otherwise the text is unchanged.</summary>
+    Public Function QDToArabic(text As String) As String
+        If text Is Nothing OrElse Generals.CurrentLanguage <> Generals.ProgramLanguage.Arabic Then Return text
+        Return New String(text.Select(Function(c) If(Char.IsDigit(c) AndAlso c <= "9"c, ChrW(&H660 + AscW(c) - AscW("0"c)), c)).ToArray())
+    End Function
+End Module
+
+Public Class GenericViewModels
+    Public Function QDToArabic(text As String) As String
+        Return DigitText.QDToArabic(text)
+    End Function
 End Class

@@ -17,6 +17,16 @@ Public Class GMF
         AddHandler Me.Loaded, AddressOf GMF_Loaded
     End Sub
 
+    ''' <summary>Takes the patient's view model from the DataContext: its last plan and its entry list.</summary>
+    Private Sub GMF_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs)
+        ActivPxTxOp = TryCast(DataContext, SOLMENO.PXVM)
+        If ActivPxTxOp Is Nothing Then Return
+        Dim plan = ActivPxTxOp.TreatmentPlans.Items.LastOrDefault
+        ActivPxPlvID = If(plan Is Nothing, 0, plan.Id)
+        Ltscrp = ActivPxTxOp.PatientChart.Bias
+        GBiasListBox.ItemsSource = Ltscrp
+    End Sub
+
     Private Sub GMF_Unloaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Unloaded
         ' Unchecking here raises GMToggleBtn_UnChecked, so leaving the screen also resets GMH to
         ' the tooth ticket index.
@@ -33,11 +43,11 @@ Public Class GMF
         GPicToggle.Text = ECA.DIC(8391)
         PrescriptionsToggle.Text = ECA.DIC(8414)
         GDentalHistoryToggle.Text = ECA.DIC(8441)
-        AddGBiasBtn.Text = ECA.DIC(8472)
-        AddProgressBtn.Text = ECA.DIC(8513)
-        AddGPlanBtn.Text = ECA.DIC(8540)
+        AddGBiasBtn.Texty = ECA.DIC(8472)
+        AddProgressBtn.Texty = ECA.DIC(8513)
+        AddGPlanBtn.Texty = ECA.DIC(8540)
         ProceduresBlock.Text = ECA.DIC(8575)
-        CreateMedicalReport.Text = ECA.DIC(8596)
+        CreateMedicalReport.Texty = ECA.DIC(8596)
     End Sub
     Private Sub AddGBiasBtn_Click(sender As Object, e As RoutedEventArgs) Handles AddGBiasBtn.Click
         Dim GBTM = New DDB.Bias
@@ -82,7 +92,7 @@ Public Class GMF
                     Dim CR = RadComboBox.DataContext.DorvalinId
                     ' FirstOrDefault leaves the box empty when no treatment matches the entry's
                     ' DorvalinId.
-                    RadComboBox.SelectedItem = (From S In DDB.DataCollections.TreatmentNameView Where S.LgCodeId = CR).FirstOrDefault
+                    RadComboBox.SelectedItem = (From S In DDB.DataCollections.TreatmentNameView Where S.Id = CR).FirstOrDefault
                 End If
             End If
         End If
@@ -100,7 +110,7 @@ Public Class GMF
             If RadComboBox.DataContext IsNot Nothing Then
                 If CType(RadComboBox.DataContext, DDB.Bias) IsNot Nothing Then
                     Dim DI = RadComboBox.DataContext.DiseaseId
-                    RadComboBox.SelectedItem = (From S In DDB.DataCollections.InfectedItemsView Where S.LgCodeId = DI).FirstOrDefault
+                    RadComboBox.SelectedItem = (From S In DDB.DataCollections.InfectedItemsView Where S.Id = DI).FirstOrDefault
                 End If
             End If
         End If
@@ -110,8 +120,8 @@ Public Class GMF
         If e.AddedItems.Count > 0 Then
             ' Only a change of treatment replaces the price with that treatment's Price1.
             ' Selecting the same treatment again keeps a hand-edited price.
-            If GDM.DorvalinId <> e.AddedItems(0).LgCodeId Then
-                GDM.DorvalinId = e.AddedItems(0).LgCodeId
+            If GDM.DorvalinId <> e.AddedItems(0).Id Then
+                GDM.DorvalinId = e.AddedItems(0).Id
                 GDM.Price = CType(e.AddedItems(0), DDB.Treatment1).Price1
                 GDM.CollapseComment(False)
             End If
@@ -121,7 +131,7 @@ Public Class GMF
         Dim GDM As DDB.Bias = TryCast(TryCast(sender, Telerik.Windows.Controls.RadAutoCompleteBox).DataContext, DDB.Bias)
         If e.AddedItems.Count > 0 Then
             ' The diagnosis is overwritten on every selection, and no price is touched.
-            GDM.DiseaseId = e.AddedItems(0).LgCodeId
+            GDM.DiseaseId = e.AddedItems(0).Id
         End If
     End Sub
     Private Sub RadComboBox_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs)
@@ -212,7 +222,7 @@ Public Class GMF
         GMH.SelectedIndex = enmGridIndex.toothticket
     End Sub
     Private Sub DeleteButton_Click(sender As Object, e As RoutedEventArgs)
-        Dim RCheck As Boolean = INFCT.RenovSPCBiasInterfection(APD.DB, ActivPxTxOp.DPIV.InfectionsView, TryCast(CType(sender, ToolItem.SButton).DataContext, DDB.Bias), False)
+        Dim RCheck As Boolean = INFCT.RenovSPCBiasInterfection(APD.DB, ActivPxTxOp.PatientChart.Bias, TryCast(CType(sender, ToolItem.SButton).DataContext, DDB.Bias), False)
     End Sub
     Private Sub StatusCombo_Loaded(sender As Object, e As RoutedEventArgs)
         Dim SCMBO As Object = CType(sender, Object)

@@ -22,6 +22,8 @@ Partial Public Class PPane
     ''' </summary>
     Private MyFnum As Integer
     Public NewPpl As Boolean = False
+    ''' <summary>The tab header (PaneHolder shows it).</summary>
+    Public Property Header As Object
     Private _px As People
     ''' <summary>
     ''' Stays True until the first Loaded pass has set the tab permissions again, so later loads of
@@ -71,10 +73,10 @@ Partial Public Class PPane
         ' header first and only then stamps the current user.
         StandardCalculations()
         ' Without FilesEditing all three tabs are disabled, whatever the other permissions allow.
-        If IsAdmin.User.IsAllow(Generals.PermissionType.FilesEditing) Then
-            DentalTab.IsEnabled = IsAdmin.User.IsAllow(Generals.PermissionType.FilesModification)
-            ClinicTab.IsEnabled = IsAdmin.User.IsAllow(Generals.PermissionType.FilesModification)
-            FinanTab.IsEnabled = IsAdmin.User.IsAllow(Generals.PermissionType.Financial)
+        If IsAdmin.User.IsAllow(PermissionType.FilesEditing) Then
+            DentalTab.IsEnabled = IsAdmin.User.IsAllow(PermissionType.FilesModification)
+            ClinicTab.IsEnabled = IsAdmin.User.IsAllow(PermissionType.FilesModification)
+            FinanTab.IsEnabled = IsAdmin.User.IsAllow(PermissionType.Financial)
         Else
             DentalTab.IsEnabled = False
             ClinicTab.IsEnabled = False
@@ -113,23 +115,23 @@ Partial Public Class PPane
                 ' only on its own permission, without the FilesEditing check.
                 If DontCalulate Then
                     UpdateLayout()
-                    FinanTab.IsEnabled = IsAdmin.User.IsAllow(Generals.PermissionType.Financial)
-                    DentalTab.IsEnabled = IsAdmin.User.IsAllow(Generals.PermissionType.FilesModification)
-                    ClinicTab.IsEnabled = IsAdmin.User.IsAllow(Generals.PermissionType.FilesModification)
+                    FinanTab.IsEnabled = IsAdmin.User.IsAllow(PermissionType.Financial)
+                    DentalTab.IsEnabled = IsAdmin.User.IsAllow(PermissionType.FilesModification)
+                    ClinicTab.IsEnabled = IsAdmin.User.IsAllow(PermissionType.FilesModification)
                     DontCalulate = False
                 End If
 
                 If Not NewPpl Then
                     rowindex = 2
-                    ModifyBtn.IsEnabled = IsAdmin.User.IsAllow(Generals.PermissionType.FilesEditing)
+                    ModifyBtn.IsEnabled = IsAdmin.User.IsAllow(PermissionType.FilesEditing)
                     SettingDf()
                     rowindex = 3
                     If Px.Deleted Then
-                        ' Relies on DeletedDate holding a value whenever Deleted is True.
+                        ' Relies on DateDeleted holding a value whenever Deleted is True.
                         ' Otherwise .Value throws, and the catch logs rowindex 3.
-                        Label337023599.Text = Label337023599.Text & Syrtext.Masksd(8951) & Px.DeletedDate.Value.ToShortDateString
+                        Label337023599.Text = Label337023599.Text & Syrtext.Masksd(8951) & Px.DateDeleted.Value.ToShortDateString
                     End If
-                    If Generals.IsFingerPrintIsEnabled Then
+                    If FingerPrint.IsEnabled Then
                         UserImageModified.IsEnabled = True
                     Else
                         UserImageModified.IsEnabled = False
@@ -141,14 +143,14 @@ Partial Public Class PPane
                         FCN.CurrentPxId = Px.PersonId
                         ' The instance is not kept. The Count check below relies on CountryList
                         ' being set by this point.
-                        If Generals.CountryList Is Nothing Then
+                        If SOLMENO.Countries.CountryList Is Nothing Then
                             Dim x As SOLMENO.Countries = New SOLMENO.Countries()
                         End If
-                        If Generals.CountryList.Count > 0 Then
+                        If SOLMENO.Countries.CountryList.Count > 0 Then
                             Dim pcCountry As String = ThisPcInfo.IP.Country
                             ' FirstOrDefault yields 0 when no English country name matches the
                             ' PC's IP country, so Nationality is left unchanged.
-                            Dim counth As Integer = CInt(Generals.CountryList.Where(Function(c) c.CountryEN = pcCountry).Select(Function(p) p.Id).FirstOrDefault())
+                            Dim counth As Integer = CInt(SOLMENO.Countries.CountryList.Where(Function(c) c.CountryEN = pcCountry).Select(Function(p) p.Id).FirstOrDefault())
 
                             If counth > 0 Then
                                 Px.Nationality = counth
@@ -156,7 +158,7 @@ Partial Public Class PPane
 
                         End If
                         rowindex = 5
-                        selectedPat.Enabled = 1
+                        selectedPat.Active = 1
                         ' A new patient starts with today as the birth date, so the age works out
                         ' to zero until edited.
                         selectedPat.BirthDate = Date.Now
@@ -180,7 +182,7 @@ Partial Public Class PPane
                 End If
                 ' There is no separator after the row index. For example, row 3 and id 42 give
                 ' "RowIndex=3Address:42 ;" followed by the message.
-                Generals.LogExeption(LogModId + 140, "RowIndex=" & rowindex.ToString & address & ex.Message & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""), "")
+                Generals.WriteErrorLog(LogModId + 140, "RowIndex=" & rowindex.ToString & address & ex.Message & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""), "")
             End Try
 
         End If
@@ -206,12 +208,12 @@ Partial Public Class PPane
     ''' </summary>
     Private Sub StandardCalculations()
         If Px.ModifiedBy.HasValue Then
-            Dim lastModification As People = New People With {.ModifiedBy = Px.ModifiedBy, .ModifiedDate = Px.ModifiedDate}
+            Dim lastModification As People = New People With {.ModifiedBy = Px.ModifiedBy, .PModifiedDate = Px.PModifiedDate}
             FileHeaderGridTablike.DataContext = lastModification
             ModificationBtn.DataContext = (From l In Synchronizer.Workers Where l.PersonId = Px.ModifiedBy).FirstOrDefault
         End If
         Px.ModifiedBy = Generals.CurrentUserId
-        Px.ModifiedDate = Date.Now
+        Px.PModifiedDate = Date.Now
     End Sub
 
     Private Sub ContentTabControl_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles ContentTabControl.SelectionChanged
@@ -221,12 +223,12 @@ Partial Public Class PPane
                 ' finance.
                 Select Case ContentTabControl.SelectedIndex
                     Case 1
-                        If IsAdmin.User.IsAllow(Generals.PermissionType.FilesModification) AndAlso DmFp Is Nothing Then
+                        If IsAdmin.User.IsAllow(PermissionType.FilesModification) AndAlso DmFp Is Nothing Then
                             DmFp = New DMF
                             DmfControl.Content = DmFp
                         End If
                     Case 2
-                        If IsAdmin.User.IsAllow(Generals.PermissionType.FilesModification) AndAlso GmFp Is Nothing Then
+                        If IsAdmin.User.IsAllow(PermissionType.FilesModification) AndAlso GmFp Is Nothing Then
                             GmFp = New GMF()
                             GmfControl.Content = GmFp
                         End If
@@ -243,7 +245,7 @@ Partial Public Class PPane
                 ' including reselecting tab 0. Moving between tabs 1 and 2 does not save.
                 If Not (ContentTabControl.SelectedIndex = 1) And Not (ContentTabControl.SelectedIndex = 2) AndAlso DmFp IsNot Nothing Then
                     DmFp.SaveData(Nothing, Nothing)
-                    DmFp.TeethChart.SelectedItem = Nothing
+                    DmFp.BiasListBox.SelectedItem = Nothing
                 End If
                 If ContentTabControl.SelectedIndex > 0 Then
                     ' An ActualWidth above zero means the button has been laid out. Leaving the
@@ -315,14 +317,14 @@ Partial Public Class PPane
                     Synchronizer.Workers.Add(DirectCast(Px, Worker))
                 End If
             End If
-            Dim LocComm As SyncData = GetLocalComm()
+            Dim LocComm As New SyncData()
             ' New records go out as Add. Existing ones go out as Replace, with the id they were
             ' loaded under as the text argument.
             If NewPpl Then
-                LocComm.Send(Generals.Commando.People, 2, Px.PersonId, Generals.UpdateType.Add, "", 0)
+                LocComm.Command(Generals.Commando.People, 2, Px.PersonId, Generals.UpdateType.Add, "", 0)
             Else
                 Nav(316)
-                LocComm.Send(Generals.Commando.People, 2, Px.PersonId, Generals.UpdateType.Replace, MyFnum.ToString, 0)
+                LocComm.Command(Generals.Commando.People, 2, Px.PersonId, Generals.UpdateType.Replace, MyFnum.ToString, 0)
             End If
             ' A person of a type not matched below is logged with an empty action.
             Dim maskuser As String = String.Empty
@@ -338,7 +340,7 @@ Partial Public Class PPane
                 maskuser = Syrtext.Masksd(9916)
             End If
             ' The entry is only added to the context here. Nothing in this method saves it.
-            Generals.db.LOGS.Add(New LOG With {.Actor = CStr(Generals.CurrentUserId), .Action = maskuser, .Recordid = CStr(Px.PersonId), .Date = Date.Now})
+            Generals.db.LOGS.Add(New LOG With {.Luser = CStr(Generals.CurrentUserId), .Laction = maskuser, .Ltarget = CStr(Px.PersonId), .Ldate = Date.Now})
             If TypeOf Px Is Patiants Then
                 CheckDuplicateNames(Px)
             End If
@@ -363,7 +365,7 @@ Partial Public Class PPane
                     Dim dialogResult As Boolean? = duplicates.ShowDialog()
                 End If
             Catch ex As Exception
-                Generals.LogExeption(302, Syrtext.Masksd(9961) & ex.Message, "")
+                Generals.WriteErrorLog(302, Syrtext.Masksd(9961) & ex.Message, "")
             End Try
         End If
     End Sub
@@ -488,7 +490,7 @@ Partial Public Class PPane
     ''' switch.
     ''' </summary>
     Public Sub PPantranslate()
-        Select Case Setting.Language
+        Select Case Generals.CurrentLanguage
             Case Generals.ProgramLanguage.English
                 ENTranslator()
             Case Generals.ProgramLanguage.French
@@ -804,7 +806,7 @@ Partial Public Class PPane
         Get
             Dim mxlpatfnum As Integer = 1
             Try
-                Dim maxPatFilenumb As String = (From f In Generals.db.Patient_REGT Where f.Deleted <> True OrElse f.Deleted = False AndAlso f.Ptype = 1 Order By f.PersonId Descending Select f.Abu).FirstOrDefault
+                Dim maxPatFilenumb As String = (From f In Generals.db.People Where f.Deleted <> True OrElse f.Deleted = False AndAlso f.Ptype = 1 Order By f.PersonId Descending Select f.Abu).FirstOrDefault
                 If maxPatFilenumb IsNot Nothing Then
                     If IsNumeric(maxPatFilenumb) Then
                         mxlpatfnum = CInt(maxPatFilenumb) + 1
@@ -812,7 +814,7 @@ Partial Public Class PPane
                 End If
 
             Catch ex As Exception
-                Generals.LogExeption(LogModId + 674, Syrtext.Masksd(13265) & ex.Message, "")
+                Generals.WriteErrorLog(LogModId + 674, Syrtext.Masksd(13265) & ex.Message, "")
             End Try
             Return mxlpatfnum
         End Get

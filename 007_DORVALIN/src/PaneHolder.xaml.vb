@@ -8,22 +8,29 @@ Imports System.Windows.Media.Effects
 Public Class PaneHolder
     Private IsClosingStarted As Boolean = False
     Public NewPpL As Boolean
+    ''' <summary>Shows the patient's card; the DataContext is the patient (People).</summary>
+    Public ReadOnly Property Presenter As New ContentControl
+
+    ''' <summary>Opens the pane for this person (005's main window calls it after NewPpL).</summary>
+    Public Sub NewPane(Pt As Object)
+        DataContext = Pt
+    End Sub
     Private Sub PaneHolder_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
         If Me.DataContext IsNot Nothing Then
-            If Me.DataContext.Presenter IsNot Nothing Then
+            If Me.Presenter IsNot Nothing Then
                 ' Releases each profile pane's data. Panes whose content has no data context are
                 ' skipped.
-                For Each PPanett As PPane In CType(Me.DataContext, DependencyObject).ChildrenOfType(Of PPane)()
-                    If PPanett.Content.DataContext IsNot Nothing Then PPanett.Content.DataContext.UnLoadObjects()
+                For Each PPanett As PPane In Me.Presenter.ChildrenOfType(Of PPane)()
+                    If PPanett.Content.DataContext IsNot Nothing Then PPanett.Content.DataContext.Dispose()
                 Next
             End If
-            Me.DataContext.Presenter.ClearValue(ContentControl.ContentProperty)
-            Me.DataContext.Presenter.ClearValue(ContentControl.ContentProperty)
+            Me.Presenter.ClearValue(ContentControl.ContentProperty)
+            Me.Presenter.ClearValue(ContentControl.ContentProperty)
         End If
     End Sub
 
     Private Sub RemovalAnimation_Completed(ByVal sender As Object, ByVal e As System.EventArgs)
-        Me.MainContent.Visibility = Windows.Visibility.Collapsed
+        Me.MainContent.Visibility = System.Windows.Visibility.Collapsed
     End Sub
     Private Sub DoubleAnimation_Completed(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Loaded can fire more than once, so this flag builds the profile pane only after the
@@ -31,13 +38,17 @@ Public Class PaneHolder
         If Not IsClosingStarted Then
             Dim NewPane As New PPane(Me.DataContext)
             NewPane.NewPpl = NewPpL
+            ' The card's tabs (DMF, GMF, Pxfinan) read the patient's view model from their DataContext.
+            Dim model As New SOLMENO.PXVM With {.Person = CType(Me.DataContext, People)}
+            NewPane.Content.DataContext = model
+            model.LoadAllData(Nothing)
             NewPane.Header = "" & CStr(Me.DataContext.Name)
             ' Arabic reads right to left, and every other language reads left to right.
-            NewPane.FlowDirection = If(ProgramLanguage = eAR, FlowDirection.RightToLeft, FlowDirection.LeftToRight)
+            NewPane.FlowDirection = If(CurrentLanguage = ProgramLanguage.Arabic, FlowDirection.RightToLeft, FlowDirection.LeftToRight)
             ' The tab header and tooltip bind to Presenter.Content.Header, so this assignment
             ' shows the title.
-            Me.DataContext.Presenter.Content = NewPane
-            Me.Style = CType(Me.FindResource(""), Style)
+            Me.Presenter.Content = NewPane
+            Me.Style = CType(Me.TryFindResource(""), Style)
             IsClosingStarted = True
         End If
     End Sub

@@ -37,13 +37,13 @@ Partial Public Class Pxfinan
             ' time.
             If Not _startFillData Then
                 PPantranslate()
-                Addpxpaybutton.IsEnabled = Interfaces.CurrentUser.Rights.AddPayment
+                Addpxpaybutton.IsEnabled = ToolItem.CurrentUserRights.CanCreatePayment
                 ' With payment deletion switched off in settings, the button is hidden for
                 ' everyone. Otherwise it is shown and enabled by the user's DeletePayment right.
                 If Not CBool(DDB.Generals.Settings.PaymentDeletion) Then
-                    RemovePxpayButton.Visibility = Windows.Visibility.Collapsed
+                    RemovePxpayButton.Visibility = System.Windows.Visibility.Collapsed
                 Else
-                    RemovePxpayButton.IsEnabled = Interfaces.CurrentUser.Rights.DeletePayment
+                    RemovePxpayButton.IsEnabled = ToolItem.CurrentUserRights.CanModifyPayment
                 End If
                 ReFresh_Counter()
 
@@ -65,15 +65,24 @@ Partial Public Class Pxfinan
             ' This is added on every Loaded and removed on every Unloaded, so each load/unload
             ' cycle keeps one subscription. Moving either line leaves a duplicate or a missing
             ' subscription.
-            AddHandler BBiasGrid.Calc_Data_Stage, AddressOf PPanCalcStats
+            AddHandler BBiasGrid.Recalc_Event, AddressOf PPanCalcStats
 
         End If
     End Sub
+    ''' <summary>A payment dropped on DropGrid while the tab shows a patient (no account loaded) opens
+    ''' in PXPay for editing, for that patient, as a double click on the grid does.</summary>
+    Private Sub patientacc_Grid_OnElementDrop(sender As Object, e As Telerik.Windows.DragDrop.DragEventArgs)
+        Dim payment = TryCast(e.Data.GetData(GetType(DDB.TreatPayment)), DDB.TreatPayment)
+        If payment Is Nothing OrElse Not ToolItem.CurrentUserRights.CanModifyPayment Then Return
+        Dim win As New ToolItem.PXPay With {.Patient = CType(DataContext, DDB.Patiants), .DataContext = payment, .LoadingData = DDB.Generals.PaymentStatus.Editing_Payment}
+        If win.ShowDialog() = True Then MSGB.OkDialog(2330)
+    End Sub
+
     Private Sub Financial_File_UnLoaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Unloaded
         If DataContext Is Nothing Then DragDropManager.RemoveDropHandler(DropGrid, New Telerik.Windows.DragDrop.DragEventHandler(AddressOf patientacc_Grid_OnElementDrop))
         ' AddressOf builds a new delegate, but it equals the one added because it targets the same
         ' method on the same instance, so the removal matches.
-        RemoveHandler BBiasGrid.Calc_Data_Stage, AddressOf PPanCalcStats
+        RemoveHandler BBiasGrid.Recalc_Event, AddressOf PPanCalcStats
 
     End Sub
 
@@ -83,7 +92,7 @@ Partial Public Class Pxfinan
     ''' does nothing.
     ''' </summary>
     Public Sub ReFresh_Counter()
-        If OthersGrid.Visibility = Windows.Visibility.Visible Then
+        If OthersGrid.Visibility = System.Windows.Visibility.Visible Then
             If OthersGrid.IsEnabled Then
                 CType(OthersGrid.DataContext, SOLMENO.BiasVM).BiasAccount = Nothing
             End If
@@ -102,22 +111,22 @@ Partial Public Class Pxfinan
     Private Async Sub RefreshData(ByVal Navigating As Boolean)
 
         If Not Navigating Then
-            noapptextblock.Visibility = Windows.Visibility.Collapsed
+            noapptextblock.Visibility = System.Windows.Visibility.Collapsed
             Pxopsdata = CType(DataContext, SOLMENO.PXVM)
             PxAccountGrid.IsHitTestVisible = True
             PxAccountGrid.Tag = Nothing
             PxAccountGrid.Margin = New Thickness(0, -36, 0, 0)
-            OthersGrid.Visibility = Windows.Visibility.Collapsed
+            OthersGrid.Visibility = System.Windows.Visibility.Collapsed
             OthersGrid.DataContext = Nothing
         Else
-            LoadingControl.Visibility = Windows.Visibility.Visible
+            LoadingControl.Visibility = System.Windows.Visibility.Visible
             Pxopsdata = New SOLMENO.PXVM()
             ' The two fills run one after the other. The grid gets the view model only once both
             ' are done, so it never binds to a half-filled model.
             Dim _i As Boolean = Await Pxopsdata.FillData(0)
             Dim _j As Boolean = Await Pxopsdata.FillData(3)
             PxAccountGrid.DataContext = Pxopsdata
-            LoadingControl.Visibility = Windows.Visibility.Collapsed
+            LoadingControl.Visibility = System.Windows.Visibility.Collapsed
         End If
 
     End Sub
@@ -292,17 +301,17 @@ Partial Public Class Pxfinan
         ' A Nothing result ends here, before anything is saved.
         If NewPayment Is Nothing Then Exit Sub
 
-        ' Saving comes before the sync task because the task is handed NewPayment.PayId, and
+        ' Saving comes before the sync task because the task is handed NewPayment.buulshitID, and
         ' Entity Framework fills store-generated keys on SaveChanges.
         Pxopsdata.Entities.SaveChanges()
         Dim syncTask As New DDB.SyncData()
         ' PatientId.Value throws when the payment has no patient id, so a payment created here
         ' must carry one.
-        syncTask.CreateTask(DDB.Generals.Commando.Payment, 22, NewPayment.PayId, DDB.Generals.UpdateType.Insert, CStr(NewPayment.PatientId.Value), 0)
+        syncTask.Command(DDB.Generals.Commando.Payment, 22, NewPayment.buulshitID, DDB.Generals.UpdateType.Insert, CStr(NewPayment.PatiantsPersonId.Value), 0)
 
         ' A payment without a positive PayId stops here, so the grid refresh and both invoice
         ' steps are skipped.
-        If NewPayment.PayId <= 0 Then Exit Sub
+        If NewPayment.buulshitID <= 0 Then Exit Sub
 
         PPxPayGrid.Items.Refresh()
         ' Filters are cleared so the new payment is not hidden by a filter the user had set.
@@ -322,7 +331,7 @@ Partial Public Class Pxfinan
         ' All three conditions must hold. No is the default answer, and the message box always
         ' uses right-to-left reading order.
         If PPxPayGrid.SelectedItem IsNot Nothing AndAlso
-           Interfaces.CurrentUser.Rights.DeletePayment AndAlso
+           ToolItem.CurrentUserRights.CanModifyPayment AndAlso
            MessageBox.Show(MSGB.Localize(ProfilerLanguages.PXFinancialLanguage.String1158), MSGB.Localize(ProfilerLanguages.PXFinancialLanguage.String14893), MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No, MessageBoxOptions.RtlReading) = MessageBoxResult.Yes Then
 
             ' The selection is copied so the loop below does not walk SelectedItems while removing
@@ -434,7 +443,7 @@ Partial Public Class Pxfinan
     Private Sub trtPayGridview_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs) Handles PPxPayGrid.MouseDoubleClick
         Try
 
-            If Interfaces.CurrentUser.Rights.EditPayment Then
+            If ToolItem.CurrentUserRights.CanModifyPayment Then
 
                 ' Only a RadGridView sender works. The cast throws otherwise, and the outer
                 ' handler reports it.
@@ -450,7 +459,7 @@ Partial Public Class Pxfinan
                             .DataContext = SelectedTreatPayment,
                             .PayBias = Pxopsdata.BiasAccount.Bias_Data.Where(Function(b) b.Status < 4 OrElse b.Status Is Nothing).AsEnumerable(),
                             .PayWorker = Pxopsdata.Services.PaymentService,
-                            .LoadingData = DDB.Generals.PaymentStatus.Edit,
+                            .LoadingData = DDB.Generals.PaymentStatus.Editing_Payment,
                             .BindedCollection = Pxopsdata.Treatment_Data.ToList()
                         }
 
@@ -552,7 +561,7 @@ Partial Public Class Pxfinan
 
     ''' <summary>
     ''' Despite its name, this handles MouseDoubleClick. PxToToggle runs for any selected item, but
-    ''' only a DDB.Appointment reloads the account.
+    ''' only a DDB.DatabaseAppointments reloads the account.
     ''' </summary>
     Private Sub ActivePXListBox_SelectionChanged(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles ActivePxListBox.MouseDoubleClick
 
@@ -562,14 +571,14 @@ Partial Public Class Pxfinan
 
             VBoxOpen.PxToToggle(ActivePx)
 
-            If TryCast(ActivePx, DDB.Appointment) IsNot Nothing Then
+            If TryCast(ActivePx, DDB.DatabaseAppointments) IsNot Nothing Then
 
 
                 RefreshData(True)
                 ' RefreshData is an Async Sub, so it returns at its first Await. These two lines
                 ' therefore run while the new account is still loading, not after it.
                 PxAccountGrid.IsHitTestVisible = True
-                noapptextblock.Visibility = Windows.Visibility.Collapsed
+                noapptextblock.Visibility = System.Windows.Visibility.Collapsed
             End If
         End If
 
@@ -580,12 +589,12 @@ Partial Public Class Pxfinan
 
             Dim bs As DDB.Bias = CType(BBiasGrid.SelectedItem, DDB.Bias)
             Dim biasId As Integer = bs.BiasId
-            Dim transactions As New ObservableCollection(Of DDB.TrtTransaction)(Pxopsdata.Treatment_Data.Where(Function(a) a.BiasId = biasId))
+            Dim transactions As New ObservableCollection(Of DDB.TrtTransaction)(Pxopsdata.Treatment_Data.Where(Function(a) a.TBiasId = biasId))
             ' This is a join, not a filter. A payment whose PayId matches the ProcedurePayId of
             ' two transactions in this bias is listed twice; for example, payment 7 linked to
             ' transactions 11 and 12 gives two rows. The query is deferred, so the grid evaluates
             ' it against the collections as they are when it enumerates.
-            Dim q = From a In transactions Join b In Pxopsdata.TreatPayment_Data On a.ProcedurePayId Equals b.PayId Select b
+            Dim q = From a In transactions Join b In Pxopsdata.TreatPayment_Data On a.PxpayId Equals b.buulshitID Select b
             PPxPayGrid.SelectedItem = Nothing
             PPxPayGrid.ItemsSource = q
         End If
@@ -662,14 +671,14 @@ Partial Public Class Pxfinan
             Dim report1 As Telerik.Reporting.Report
             ' PatientId holds the payment's PayId. That one value is passed as the report's PayId
             ' and as its integer parameter.
-            Dim PatientId As Integer = treatPayment.PayId
+            Dim PatientId As Integer = treatPayment.buulshitID
             Dim Faycil As String = ""
 
             progress = 3
 
             report1 = New pxInvoice() With {
                 .PayId = PatientId,
-                .Residual = CDbl(treatPayment.Residual)
+                .Residual = CDbl(treatPayment.Remaining)
             }
 
             Dim factory1 As ReportParameter = report1.ReportParameters.Add(ProfilerLanguages.PXFinancialLanguage.String8143, ReportParameterType.[Integer], PatientId)
@@ -710,7 +719,7 @@ Partial Public Class Pxfinan
 
                     ' This needs PatientId to have a value, or Value throws and the catch reports
                     ' progress 7.
-                    MSGB.OkDialog(Path.GetFileName(filepath) & ProfilerLanguages.PXFinancialLanguage.String8199, treatPayment.PatientId.Value)
+                    MSGB.OkDialog(Path.GetFileName(filepath) & ProfilerLanguages.PXFinancialLanguage.String8199, treatPayment.PatiantsPersonId.Value)
 
                 Else
 

@@ -9,7 +9,7 @@ Partial Public Class TM
 
 #Region " Member Properties "
     Private _px_id As Integer
-    Public Property px_id As Integer
+    Public Property PatientId As Integer
         Get
             Return _px_id
         End Get
@@ -33,7 +33,7 @@ Partial Public Class TM
     Public EditingModeG As Boolean = False
 
     Event Reload_Handlar As EventHandler
-    Event ShowDiagControl_Handlar As EventHandler
+    Public Event DiagnosisRequested As EventHandler
 
     Private showBias As Boolean = True
     Private showDHBias As Boolean = True
@@ -92,13 +92,13 @@ Partial Public Class TM
                             bias.isDisable = False
                             Dim tt_id As Integer = bias.Treatment1_ID
                             DDB.Generals.db.logs.Add(New DDB.LOG With {
-                                .UserID = DDB.Generals.CurrentUser_ID,
-                                .Description = Translate("Active_Bias_deactivated_from_treatment_1"),
-                                .patientID = DDB.Generals.CurrentUser_ID,
-                                .CreateDate = Date.Now})
+                                .Luser = CStr(DDB.Generals.CurrentUserId),
+                                .Laction = Translate("Active_Bias_deactivated_from_treatment_1"),
+                                .Ltarget = CStr(PatientId),
+                                .Ldate = Date.Now})
                         End If
                     Next
-                    DDB.Generals.SaveData(174)
+                    DDB.Generals.db.SaveChanges(174)
 
                     ' Rebuild after saving so the map stops drawing the entries just deactivated.
                     ClearBiasAndReBuild()
@@ -120,21 +120,21 @@ Partial Public Class TM
                             bias.isDisable = False
                             Dim tt_id As Integer = bias.Treatment1_ID
                             DDB.Generals.db.logs.Add(New DDB.LOG With {
-                                .UserID = DDB.Generals.CurrentUser_ID,
-                                .Description = Translate("Active_Bias_deactivated_from_treatment_1"),
-                                .patientID = DDB.Generals.CurrentUser_ID,
-                                .CreateDate = Date.Now})
+                                .Luser = CStr(DDB.Generals.CurrentUserId),
+                                .Laction = Translate("Active_Bias_deactivated_from_treatment_1"),
+                                .Ltarget = CStr(PatientId),
+                                .Ldate = Date.Now})
                         End If
                     Next
 
-                    DDB.Generals.SaveData(134)
+                    DDB.Generals.db.SaveChanges(134)
 
                     ClearBiasAndReBuild()
                 End If
             End If
 
         Catch ex As Exception
-            ErrorLog(142, "Remove_All_Bias_Click", "")
+            DDB.Generals.WriteErrorLog(142, "Remove_All_Bias_Click", "")
 
         End Try
     End Sub
@@ -176,7 +176,7 @@ Partial Public Class TM
             newBias.Pos = tooth
             newBias.Pos_tag = Me.pc_ORTHO
             newBias.created_Date = Date.Now
-            newBias.TM_Owner = DDB.Generals.CurrentUser_ID
+            newBias.TM_Owner = DDB.Generals.CurrentUserId
             ' An empty PosString creates a DH entry with no marker. It goes to DHBiasCollection
             ' only in editing mode with no plan loaded, and to BiasCollection otherwise.
             If PosString = "" Then
@@ -275,7 +275,7 @@ Partial Public Class TM
                         ' SaveData won't persist the edits, though its property values are not
                         ' reverted.
                         If T0.EditingMode = True Then
-                            DDB.Generals.SaveData(279)
+                            DDB.Generals.db.SaveChanges(279)
                             ClearBiasAndReBuild()
                         ElseIf activeTooth.DataContext IsNot Nothing Then
                             DDB.Generals.db.Entry(activeTooth.DataContext).State = EntityState.Unchanged
@@ -287,7 +287,7 @@ Partial Public Class TM
             Else
                 ' With no entry for this layer, the host is asked to show the diagnosis control
                 ' instead of a ticket.
-                RaiseEvent ShowDiagControl_Handlar(sender, e)
+                RaiseEvent DiagnosisRequested(sender, e)
             End If
         End If
 

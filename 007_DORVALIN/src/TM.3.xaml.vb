@@ -15,7 +15,7 @@ Partial Public Class TM
     Dim curPosY As Double
     Dim curposX As Double
     Private ReadOnly ChartBias As ArrayList
-    Private subtotal1 As Boolean
+    Private subtotal1 As Boolean = True
 
     ''' <summary>
     ''' Each label maps to a fixed ChartBias entry, so ChartBias needs entries 0 through 31. Each
@@ -88,7 +88,7 @@ Partial Public Class TM
 
 
     Private Sub RadMenuItem_ClearState(sender As Object, e As Telerik.Windows.RadRoutedEventArgs)
-        ClearTreatmentState()
+        Remove_All_Bias_Click()
     End Sub
 
     Private Sub treatappoint_Click_automatic(sender As Object, e As Telerik.Windows.RadRoutedEventArgs)
@@ -112,13 +112,13 @@ Partial Public Class TM
             ' Exit For stops after the first element of type "t", so only that element and its
             ' pictures are marked.
             For Each Bias In ChartElements.Where(Function(c) c.Type.ToLower() = "t").Select(Function(b) b)
-                Bias.Priority = True
-                For Each picture In CurrentPatient.Pictures.Where(Function(p) p.bias = Bias.Type).Select(Function(p) p).ToList()
-                    picture.Priority = True
-                    picture.PriorityCreateDateTime = Now()
+                Bias.IsReved = True
+                For Each picture In CurrentPatient.Pic.Items.Where(Function(p) p.BiasId = Bias.Id).Select(Function(p) p).ToList()
+                    picture.ShowOpted = True
+                    picture.ModifiedDate = Now()
                 Next
-                Bias.Priority = True
-                Bias.PriorityCreateDate = Now()
+                Bias.IsReved = True
+                Bias.OptDate = Now()
                 Exit For
             Next
             SaveCurrentPatientAsync()
@@ -131,7 +131,7 @@ Partial Public Class TM
             Statistics(368)
         Else
             ' When neither treatment is active, a FromRes(1204) bias is added at position 0,0.
-            Dim diagBIAS = AddBias(FromRes(1204), 0, 0, 0)
+            Dim diagBIAS = create_new_bias(FromRes(1204), 0, 0, 0)
         End If
     End Sub
 
@@ -148,17 +148,17 @@ Partial Public Class TM
                 subtotal1 = False
                 openedParentMenu.Items.Clear()
                 For Each DT In DiagTypes
-                    Dim Listofdiaggrops = (From dg In DataCollections.InfectedItemsView Where dg.i = DT.i Select dg.n, dg.v).ToList()
+                    Dim Listofdiaggrops = (From dg In DataCollections.InfectedItemsView Where dg.InfectionTypes1Id = DT.Id Select dg.InfectionName, dg.Id).ToList()
                     Dim SubParentItem = New RadMenuItem()
-                    SubParentItem.Header = DT.n
+                    SubParentItem.Header = DT.InfecTypename
 
                     For Each Diagnosis In Listofdiaggrops
                         Dim SubItem = New RadMenuItem()
-                        SubItem.Header = Diagnosis.n
+                        SubItem.Header = Diagnosis.InfectionName
                         ' DiagItemsClick removes exactly one leading character and parses the
                         ' rest. So the FromRes(1319) prefix must be one character long, or the
                         ' value will not parse back.
-                        SubItem.Name = FromRes(1319) & Diagnosis.v.ToString()
+                        SubItem.Name = FromRes(1319) & Diagnosis.Id.ToString()
                         AddHandler SubItem.Click, AddressOf DiagItemsClick
                         SubParentItem.Items.Add(SubItem)
                     Next
@@ -183,7 +183,7 @@ Partial Public Class TM
         Dim index = CInt(TryCast(e.OriginalSource, RadMenuItem).Name.Remove(0, 1))
         ' The position is the screen point recorded on the last mouse down. Drops use the drop
         ' point instead.
-        Dim BiasItem = AddBias(GetDiagType(index), curposX, curPosY, 0)
+        Dim BiasItem = create_new_bias(GetDiagType(index), curposX, curPosY, 0)
 
     End Sub
 
@@ -210,7 +210,7 @@ Partial Public Class TM
                             ' The first drop turns Nothing into 0, and later drops count up: 0, 1,
                             ' 2.
                             ThisDiagnosis.RepeatCount = If(ThisDiagnosis.RepeatCount Is Nothing, 0, ThisDiagnosis.RepeatCount + 1)
-                            Dim Liasion = AddBias(GetDiagType(ThisDiagnosis.V), CType(e.Options.DropPoint, Point).X, CType(e.Options.DropPoint, Point).Y, 0)
+                            Dim Liasion = create_new_bias(GetDiagType(ThisDiagnosis.Id), CType(e.Options.DropPoint, Point).X, CType(e.Options.DropPoint, Point).Y, 0)
 
                         End If
                     End If
@@ -233,12 +233,12 @@ Partial Public Class TM
                                 Dim BiasType = GetChartBiasType(diagBIAS)
                                 Dim index = 0
                                 ' An existing element of the same chart type is reused, choosing
-                                ' the highest Index. A new bias is added only when none exists.
-                                Dim originalBias = ChartElements.Where(Function(c) c.Type = BiasType).OrderByDescending(Function(p) p.Index).FirstOrDefault()
+                                ' the highest Id. A new bias is added only when none exists.
+                                Dim originalBias = ChartElements.Where(Function(c) c.Type = BiasType).OrderByDescending(Function(p) p.Id).FirstOrDefault()
                                 If originalBias Is Nothing Then
                                     ' With index fixed at 0, the new bias is always built from
                                     ' ChartBias(0).
-                                    LiasonBiasAndTreatment(ThisTreatment, AddBias(ChartBias(index), CType(e.Options.DropPoint, Point).X, CType(e.Options.DropPoint, Point).Y, ReturnIndex(ThisTreatment)))
+                                    LiasonBiasAndTreatment(ThisTreatment, create_new_bias(ChartBias(index), CType(e.Options.DropPoint, Point).X, CType(e.Options.DropPoint, Point).Y, ReturnIndex(ThisTreatment)))
                                 Else
                                     LiasonBiasAndTreatment(ThisTreatment, originalBias)
                                 End If
@@ -254,7 +254,7 @@ Partial Public Class TM
     Private Sub setchartbiaslanguage()
 
         ' Languages other than these four leave the labels as they are.
-        Select Case GlobalLanguage
+        Select Case Generals.CurrentLanguage
             Case Generals.ProgramLanguage.English
                 EnglishbiasesValues()
                 Return

@@ -16,18 +16,6 @@ Partial Public Class TM
     Dim orgwidth As Double
     Dim orgheight As Double
 
-    Friend WithEvents T01_2 As Path
-    Friend WithEvents T01_3 As Path
-    Friend WithEvents T01_4 As Path
-    Friend WithEvents T02_2 As Path
-    Friend WithEvents T02_3 As Path
-    Friend WithEvents T02_4 As Path
-    Friend WithEvents T03_2 As Path
-    Friend WithEvents T03_3 As Path
-    Friend WithEvents T03_4 As Path
-    Friend WithEvents T04_2 As Path
-    Friend WithEvents T04_3 As Path
-    Friend WithEvents T04_4 As Path
 #End Region
 
 #Region "Sytem"
@@ -42,7 +30,7 @@ Partial Public Class TM
         ToolTipService.SetToolTip(btn_tmaph_reset, "reset_tt")
         ToolTipService.SetToolTip(btn_tmaph_xray, "xray_tt")
 
-        For Each mi As RadMenuItem In GetLogicalChildrenCollection(ToothMapContextMenu)
+        For Each mi As RadMenuItem In ToothMapContextMenu.Items
             If mi.Header = "T01" Then
                 mi.Header = "Q1_tooltarget"
             End If
@@ -96,7 +84,7 @@ Partial Public Class TM
         ToolTipService.SetToolTip(btn_tmaph_reset, "reset_tt")
         ToolTipService.SetToolTip(btn_tmaph_xray, "xray_tt")
 
-        For Each mi As RadMenuItem In GetLogicalChildrenCollection(ToothMapContextMenu)
+        For Each mi As RadMenuItem In ToothMapContextMenu.Items
             If mi.Header = "T01" Then
                 mi.Header = "Q1_tooltarget"
             End If
@@ -149,7 +137,7 @@ Partial Public Class TM
         ToolTipService.SetToolTip(btn_tmaph_reset, "reset_tt")
         ToolTipService.SetToolTip(btn_tmaph_xray, "xray_tt")
 
-        For Each mi As RadMenuItem In GetLogicalChildrenCollection(ToothMapContextMenu)
+        For Each mi As RadMenuItem In ToothMapContextMenu.Items
             If mi.Header = "T01" Then
                 mi.Header = "Q1_tooltarget"
             End If
@@ -198,13 +186,13 @@ Partial Public Class TM
 #Region "toggle"
     Sub Bind_Label(ByVal t As Bias, Optional ByVal color As Integer = 0)
         Dim tooth_number As String = T2M(t.TOOTHID)
-        ' Only teeth numbered up to 32 have a label canvas.
+        ' Only teeth numbered up to 32 have a label.
         If FTT(tooth_number) <= 32 Then
-            ' The label canvas is named "Lbl" plus the converted number, so if FTurAsArr yields 20
-            ' the canvas looked up is Lbl48.
-            Dim cvt As String = "Lbl" & CStr(MT2TH(FTurAsArr(tooth_number)))
-            CType(FindName(cvt), Canvas).Background = Brushes.Transparent
-            CType(FindName(cvt), Canvas).Cursor = Cursors.Hand
+            ' The label is named "lbl" plus the converted number, so if FTurAsArr yields 20
+            ' the label looked up is lbl48.
+            Dim cvt As String = "lbl" & CStr(MT2TH(FTurAsArr(tooth_number)))
+            CType(FindName(cvt), Control).Background = Brushes.Transparent
+            CType(FindName(cvt), Control).Cursor = Cursors.Hand
         End If
 
     End Sub
@@ -213,7 +201,8 @@ Partial Public Class TM
     ''' Restores full opacity on the tooth block and image and detaches any record from path
     ''' suffixes 1 to 6; names that are not found are skipped.
     ''' </summary>
-    Private Sub ToggleSelection(ByVal t As Integer)
+    Private Sub ToggleSelection(ByVal n As Integer)
+        Dim t As String = Format(n, "00")
         Dim blk As Canvas = TryCast(FindName("Blk" & t), Canvas)
         If blk IsNot Nothing Then
             blk.Opacity = 1
@@ -223,7 +212,7 @@ Partial Public Class TM
             img.Opacity = 1
         End If
         For i As Integer = 1 To 6
-            Dim hit As Path = TryCast(FindName("T" & t & i.ToString), Path)
+            Dim hit As Path = TryCast(FindName("T" & t & "_" & i.ToString), Path)
             If hit IsNot Nothing Then
                 hit.DataContext = Nothing
             End If
@@ -316,7 +305,7 @@ Partial Public Class TM
     Private Sub ToothMapping(ByVal e As Bias)
         Dim theTooth As String = T2M(e.TOOTHID)
         ' Element names use a two-digit tooth, so "5" becomes "05" and surface paths are looked up
-        ' as "T051", "T052" and so on.
+        ' as "T05_1", "T05_2" and so on.
         If theTooth.Length = 1 Then
             theTooth = "0" & theTooth
         End If
@@ -372,7 +361,7 @@ Partial Public Class TM
                     For i As Integer = 0 To 6
                         If ar(i) IsNot Nothing Then
                             If ar(i) = True Then
-                                Dim hit As Path = TryCast(FindName("T" & theTooth & Trim((i + 1).ToString)), Path)
+                                Dim hit As Path = TryCast(FindName("T" & theTooth & "_" & Trim((i + 1).ToString)), Path)
                                 If hit IsNot Nothing Then
                                     hit.DataContext = e
                                 End If
@@ -390,7 +379,7 @@ Partial Public Class TM
                     ' A full-tooth treatment marks all seven paths, root canal and the acr path
                     ' included, whatever the individual flags say.
                     For j As Integer = 1 To 7
-                        Dim hit As Path = TryCast(FindName("T" & theTooth & j.ToString), Path)
+                        Dim hit As Path = TryCast(FindName("T" & theTooth & "_" & j.ToString), Path)
                         If hit IsNot Nothing Then
                             hit.DataContext = e
                         End If
@@ -402,7 +391,7 @@ Partial Public Class TM
                 ' no-code branch above.
                 For k As Integer = 0 To 6
                     If ar(k) IsNot Nothing Then
-                        Dim hit As Path = TryCast(FindName("T" & theTooth & Trim((k + 1).ToString)), Path)
+                        Dim hit As Path = TryCast(FindName("T" & theTooth & "_" & Trim((k + 1).ToString)), Path)
                         If hit IsNot Nothing Then
                             hit.DataContext = e
                         End If

@@ -25,7 +25,7 @@ Partial Public Class TmAdv
     Dim _isupdating As Boolean = True
     Dim _pxid As Integer
 
-    Public Property PxId As Integer
+    Public Property PatientId As Integer
         Get
             Return _pxid
         End Get
@@ -35,9 +35,9 @@ Partial Public Class TmAdv
         End Set
     End Property
 
-    Public Event ReloadHandlar As EventHandler
-    Public Event ShowDiagControlHandlar As EventHandler
-    Public Event SelectBias As EventHandler
+    Public Event BiasAdded As EventHandler
+    Public Event DiagnosisRequested As EventHandler
+    Public Event BiasSelectionChanged As EventHandler
 
 
     Dim cnvs As New Canvas
@@ -64,7 +64,7 @@ Partial Public Class TmAdv
             ''1.. TO GET LIST OF ALL TREATMENT LIST WRT CASE_ID AND MODE & PROGRESS NOTE ENTRY 
             ''2... GET UnscheduleDate for all treatments
             RefreshData()
-            SetDentalTrtPlan()
+            SetDentalTrtPlan(PxsDiagornosis)
 
             RefreshChart(Nothing)
             _handlarsset = False
@@ -87,7 +87,7 @@ Partial Public Class TmAdv
         ' biases. mode is a local copy, so SelectedMode is not changed here.
         If TrtPlan IsNot Nothing Then
             mode = ChartMode.Planning
-            TrtPlanid = TrtPlan.TreatmentPlanId
+            TrtPlanid = TrtPlan.Id
             Me.TrtPlan = TrtPlan
             TreatmentName.Visibility = Visibility.Hidden
             ModeLabel.Text = DDB.EnumFunctions.GetStringValue(TrtPlan.Status)
@@ -316,7 +316,7 @@ Partial Public Class TmAdv
         Catch ex As Exception
 
             ' Error codes are offset from the base, so this one is 210 + 32000 = 32210.
-            DDB.MessageHandler.RegisterMessage(210 + _LowerrangeErrorCode, "Failed To Update Tooth Chart Bias (" & ex.Message & ")", "")
+            DDB.Generals.WriteErrorLog(210 + _LowerrangeErrorCode, "Failed To Update Tooth Chart Bias (" & ex.Message & ")", "")
         End Try
     End Sub
 
@@ -346,7 +346,7 @@ Partial Public Class TmAdv
 
         Catch ex As Exception
             ' Reported as 266 + 32000 = 32266.
-            DDB.MessageHandler.RegisterMessage(266 + _LowerrangeErrorCode, ex.Message, "")
+            DDB.Generals.WriteErrorLog(266 + _LowerrangeErrorCode, ex.Message, "")
         End Try
     End Sub
 

@@ -61,13 +61,13 @@ Partial Public Class TmAdv
                 ' Plan and patient IDs are copied only when positive; zero or less leaves the
                 ' record's defaults.
                 If TrtPlanid > 0 Then BILBILA.TrtPlanId = CInt(TrtPlanid)
-                Dim curPatId As Integer = GetTempKey(Patid)
+                Dim curPatId As Integer = PatientId
                 If curPatId > 0 Then BILBILA.PatientId = curPatId
                 BILBILA.FingersCount = 0
                 BILBILA.ZoneItem = ToolType
-                BILBILA.ZoneNo = CInt(Patid)
-                BILBILA.Createdate = ContTime.ModernDateTime
-                BILBILA.AddedBy = DDB.Generals.CurUserID
+                BILBILA.ZoneNo = PatientId
+                BILBILA.Createdate = Date.Now
+                BILBILA.AddedBy = DDB.Generals.CurrentUserId
                 ' Temporary records get ToothNo -1 and pass through CleanBitings before
                 ' insert.
                 If Itm = TempGe36 Then
@@ -79,9 +79,9 @@ Partial Public Class TmAdv
                     ' TrtPlan is the very ActivePln object.
                     If SelectedMode = ChartMode.History And TrtPlan Is ActivePln Then
                         BILBILA.PlnStages = 101
-                        Call DORVALIN.InsTempGo(ActPatient, BILBILA)
+                        Call DORVALIN.InsTempGo(PxsDiagornosis, BILBILA)
                     Else
-                        Call DORVALIN.InsTempGo(History_excutedtreat, BILBILA)
+                        Call DORVALIN.InsTempGo(PxoBilist, BILBILA)
                     End If
 
                 ElseIf Itm = TStTemp Then
@@ -126,7 +126,7 @@ Partial Public Class TmAdv
         Return DDB.Generals.CurrentPatientModel
     End Function
 
-    Private Sub SetTretSt(ett As Treatment1, tm As Bias)
+    Private Sub addTreatment(ett As Treatment1, tm As Bias)
         If tm Is Nothing Then Exit Sub
 
 
@@ -146,8 +146,7 @@ Partial Public Class TmAdv
 
         tm.SectionID = ett.sectionID
         tm.FingersCount = sectionCount
-        ' tm.Zone must be loaded; if Zone is Nothing this line throws.
-        tm.Zone.ZoneNo = 1
+        tm.ZoneNo = 1
         tm.isactive = True
         ' Same rule as in SetToothState: stage 101 is set only in History mode when TrtPlan is
         ' the ActivePln object itself.
@@ -162,10 +161,11 @@ Partial Public Class TmAdv
             End If
         End If
         ' Saved before Send, so the ID and amount sent match what the context just wrote.
-        Dim CatchErr As Integer = DataModel.Patientcontext.SaveChanges()
-        SyncService.Current.Send(DDB.Generals.Commando.UpdateEntity, 4, tm.ID, DDB.Generals.UpdateType.Chairside,
+        Dim CatchErr As Integer = Pxopsviewmodel.DB.SaveChanges()
+        _mCommandos.Command(DDB.Generals.Commando.UpdateEntity, 4, tm.ID, DDB.Generals.UpdateType.Chairside,
             GetDecimalNumber(tm.ToolAmount), 0)
         RaiseEvent ToothClick(Nothing, EventArgs.Empty)
+        RaiseEvent BiasAdded(Me, EventArgs.Empty)
     End Sub
 
     ''' <summary>
@@ -241,13 +241,13 @@ Partial Public Class TmAdv
             ' Only an opacity of exactly 0.1 gives the cannot-create caption; any other value
             ' gives the open caption.
             If Map.Opacity = 0.1 Then
-                If ProgLang = ProgramLanguage.Hebrew Then
+                If CurrentLanguage = ProgramLanguage.Hebrew Then
                     TmRad.DataContext = "לא ניתן ליצור דף טיפול חדש "
                 Else
                     TmRad.DataContext = "Do Not Create Treatment Page"
                 End If
             Else
-                If ProgLang = ProgramLanguage.Hebrew Then
+                If CurrentLanguage = ProgramLanguage.Hebrew Then
                     TmRad.DataContext = "צפייה בדפי מטופל"
                 Else
                     TmRad.DataContext = "Open Treatment Pages"
@@ -261,6 +261,7 @@ Partial Public Class TmAdv
     ''' This Event Handels Left click On Tooth
     ''' </summary>
     Private Sub TMGrid_LeftClick(sender As Object, e As RoutedEventArgs)
+        If TypeOf TryCast(e.OriginalSource, FrameworkElement)?.DataContext Is Bias Then RaiseEvent BiasSelectionChanged(e.OriginalSource, e)
         If TryCast(e.OriginalSource, Path) Is Nothing Then
             Exit Sub
         End If
@@ -272,7 +273,7 @@ Partial Public Class TmAdv
             Exit Sub
         End If
         ' A tagged canvas opens the ticket for its records. An untagged one is left to the
-        ' owner through ToothSelected.
+        ' owner through ToothSelected and DiagnosisRequested.
         If Map.Tag IsNot Nothing Then
             ' CurrentPatientModel is passed in, so the canvas's own list is used only when
             ' that model is Nothing.
@@ -280,6 +281,7 @@ Partial Public Class TmAdv
 
         Else
             RaiseEvent ToothSelected(sender, e)
+            RaiseEvent DiagnosisRequested(sender, e)
         End If
     End Sub
 
@@ -327,13 +329,13 @@ Partial Public Class TmAdv
                     Dim ticketResult As Boolean? = SelectedTicket.ShowDialog()
                     ' A deletion reopens the active plan, then saves and sends the update.
                     If SelectedTicket.IsDelete Then
-                        RadTreatmentplan.Opengalaxytrtpelan(Me, ActivePln)
-                        Dim CatchErr As Integer = DataModel.Patientcontext.SaveChanges()
-                        SyncService.Current.Send(DDB.Generals.Commando.UpdateEntity, 4, EN.ID, DDB.Generals.UpdateType.Bias, GetDecimalNumber(EN.ToolAmount), 0)
+                        RefreshChart(ActivePln)
+                        Dim CatchErr As Integer = Pxopsviewmodel.DB.SaveChanges()
+                        _mCommandos.Command(DDB.Generals.Commando.UpdateEntity, 4, EN.ID, DDB.Generals.UpdateType.Bias, GetDecimalNumber(EN.ToolAmount), 0)
                     ElseIf EN IsNot Nothing Then
                         ' Setting the entry to Unchanged makes a later SaveChanges skip edits
                         ' left on EN. The values held in memory are not reverted.
-                        DataModel.Patientcontext.Entry(EN).State = EntityState.Unchanged
+                        Pxopsviewmodel.DB.Entry(EN).State = EntityState.Unchanged
                     End If
                     SelectedTicket.Finals()
                     Return True
@@ -355,7 +357,7 @@ Partial Public Class TmAdv
             ' bind Sections.
             radContextMenu.ItemsSource = parentTag
         End If
-        If ProgLang = ProgramLanguage.Hebrew Then
+        If CurrentLanguage = ProgramLanguage.Hebrew Then
             DirectCast(sender, RadContextMenu).FlowDirection = FlowDirection.RightToLeft
         Else
             DirectCast(sender, RadContextMenu).FlowDirection = FlowDirection.LeftToRight

@@ -42,9 +42,8 @@ Partial Public Class TmAdv
     Inherits UserControl
     Implements INotifyPropertyChanged
 
-    Private Gen_CustomInfecItemsButtom As Boolean
-    Private Gen_CustomTreatmentItems As Boolean
-    Private rgContextMenu As RadContextMenu
+    Private Gen_CustomInfecItemsButtom As Boolean = True
+    Private Gen_CustomTreatmentItems As Boolean = True
 
     Private Sub MissingTooth_Click(sender As Object, e As Telerik.Windows.RadRoutedEventArgs)
         rgContextMenu.IsOpen = False
@@ -52,7 +51,7 @@ Partial Public Class TmAdv
             Dim index1 As Integer = CInt(CDbl(Mid(_lastDroppedItem.Name, 2, 2)))
             For Each bias1 As Bias In (From it In BiasCollection Where CInt(it.ToothNum) = index1 Select it)
                 Dim biasAction = bias1.ActionNum
-                Dim piccl As List(Of Pic) = (From it In PicDB.DentalPics Where it.ActionNum = biasAction Select it).ToList()
+                Dim piccl As List(Of Pic) = (From it In Pxopsviewmodel.DB.Pics Where it.ActionNum = biasAction Select it).ToList()
                 For Each pic As Pic In piccl
                     pic.ShowOpted = True
                     pic.ModifiedDate = Date.Now()
@@ -75,7 +74,7 @@ Partial Public Class TmAdv
                 Exit Sub
             End If
             DataCollections.ToothGrid.SelectedIndex = -1
-            _mCommandos.UpdateBiasFromClient(Generals.Commando.UpdateBias, 4, BiasItem.ActionNum, Generals.UpdateType.Add, CStr(BiasItem.Type), 0)
+            _mCommandos.Command(Generals.Commando.UpdateBias, 4, BiasItem.ActionNum, Generals.UpdateType.Add, CStr(BiasItem.Type), 0)
         End If
 
 
@@ -87,7 +86,7 @@ Partial Public Class TmAdv
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(e))
     End Sub
     ' Propriété Dépendance liée
-    Public Shared ReadOnly TreatmentPlansy As DependencyProperty
+    Public Shared ReadOnly TreatmentPlansy As DependencyProperty = DependencyProperty.Register("TreatmentPlans", GetType(ObservableCollection(Of TreatmentPlan)), GetType(TmAdv))
 
     Public Property TreatmentPlans() As ObservableCollection(Of TreatmentPlan)
         Get
@@ -99,7 +98,7 @@ Partial Public Class TmAdv
         End Set
     End Property
     ' Propriété Dépendance liée
-    Public Shared ReadOnly BiasPxopsiteMy As DependencyProperty
+    Public Shared ReadOnly BiasPxopsiteMy As DependencyProperty = DependencyProperty.Register("BiasPxopsitem", GetType(PXItem), GetType(TmAdv))
     Public Property BiasPxopsitem() As PXItem
         Get
             Return CType(GetValue(BiasPxopsiteMy), PXItem)
@@ -110,7 +109,7 @@ Partial Public Class TmAdv
         End Set
     End Property
     ' Propriété Dépendance liée
-    Public Shared ReadOnly BiasCollectiony As DependencyProperty
+    Public Shared ReadOnly BiasCollectiony As DependencyProperty = DependencyProperty.Register("BiasCollection", GetType(ObservableCollection(Of Bias)), GetType(TmAdv))
     Public Property BiasCollection() As ObservableCollection(Of Bias)
         Get
             Return CType(GetValue(BiasCollectiony), ObservableCollection(Of Bias))
@@ -121,7 +120,7 @@ Partial Public Class TmAdv
         End Set
     End Property
     ' Propriété Dépendance liée
-    Public Shared ReadOnly DhBiasCollectiony As DependencyProperty
+    Public Shared ReadOnly DhBiasCollectiony As DependencyProperty = DependencyProperty.Register("DhBiasCollection", GetType(ObservableCollection(Of Bias)), GetType(TmAdv))
     Public Property DhBiasCollection() As ObservableCollection(Of Bias)
         Get
             Return CType(GetValue(DhBiasCollectiony), ObservableCollection(Of Bias))
@@ -135,16 +134,16 @@ Partial Public Class TmAdv
         Dim selectedMenuItem = TryCast(sender, RadMenuItem)
 
         If selectedMenuItem IsNot Nothing Then
-            Dim repcatid = mRelaise.GetValuesOfTekFiels("Id")
-            Dim flistname = mRelaise.GetValuesOfTekFiels("MisTName")
-            Dim reptypeid = mRelaise.GetValuesOfTekFiels("InfTypeId")
+            Dim repcatid = mRelaise.ReadValue("Id")
+            Dim flistname = mRelaise.ReadValue("MisTName")
+            Dim reptypeid = mRelaise.ReadValue("InfTypeId")
             If flistname = String.Empty Or reptypeid = String.Empty Or repcatid = String.Empty Then
-                flistname = mRelaise.GetValuesOfTekFiels("MisTName")
-                reptypeid = mRelaise.GetValuesOfTekFiels("InfTypeId")
-                repcatid = mRelaise.GetValuesOfTekFiels("Id")
+                flistname = mRelaise.ReadValue("MisTName")
+                reptypeid = mRelaise.ReadValue("InfTypeId")
+                repcatid = mRelaise.ReadValue("Id")
 
             End If
-            Dim Rptypslist = (From it In InfectedTypesView Where
+            Dim Rptypslist = (From it In Generals.dbs.InfectionTypes1.ToList() Where
                                   it.Id = reptypeid).ToList
             If Gen_CustomInfecItemsButtom Then
 
@@ -153,13 +152,13 @@ Partial Public Class TmAdv
                 For Each Rptype In Rptypslist
                     Dim RptypeId = Rptype.Id
                     Dim InfeItemslist = (From it In InfectedItemsView Where
-                                             it.InfTypeId = RptypeId Order By CInt(it.Id) Select it.Id, it.ItName).ToList
+                                             it.InfectionTypes1Id = RptypeId Order By CInt(it.Id) Select it.Id, it.InfectionName).ToList
                     Dim tmRptypeItem As New RadMenuItem With {
-                        .Header = Rptype.TypeName
+                        .Header = Rptype.InfecTypename
                     }
                     For Each ReportItems In InfeItemslist
                         Dim ReportItmItem As New RadMenuItem With {
-                            .Header = ReportItems.ItName,
+                            .Header = ReportItems.InfectionName,
                             .Name = VEH.S(1319) & ReportItems.Id.ToString()
                         }
                         AddHandler ReportItmItem.Click, AddressOf DiagItemsClick
@@ -175,7 +174,7 @@ Partial Public Class TmAdv
         Dim selectedMenuItem = TryCast(sender, RadMenuItem)
 
         If selectedMenuItem IsNot Nothing Then
-            Dim Rptypslist = TreatTypeView.ToList()
+            Dim Rptypslist = Generals.dbs.TreatTypes1.ToList()
 
             If Gen_CustomTreatmentItems Then
 
@@ -183,15 +182,15 @@ Partial Public Class TmAdv
 
                 selectedMenuItem.Items.Clear()
                 For Each Rptype In Rptypslist
-                    Dim RptypeId = Rptype.Typename
+                    Dim RptypeId = Rptype.Id
                     Dim Treatitemslist = (From it In TreatmentNameView Where
-                                             it.TreatType = RptypeId Order By CInt(it.Id) Select it.Id, it.Name).ToList()
+                                             it.TreatType1Id = RptypeId Order By CInt(it.Id) Select it.Id, it.treatmentname).ToList()
                     Dim tmRptypeItem As New RadMenuItem With {
-                        .Header = Rptype.Typename
+                        .Header = Rptype.TTname
                     }
                     For Each Treatitems In Treatitemslist
                         Dim ReportItmItem As New RadMenuItem With {
-                            .Header = Treatitems.Name,
+                            .Header = Treatitems.treatmentname,
                             .Name = VEH.S(1111) & Treatitems.Id.ToString()
                         }
                         AddHandler ReportItmItem.Click, AddressOf TrtItemsClick
@@ -218,7 +217,7 @@ Partial Public Class TmAdv
         Dim bias1 = addBias(CStr(Repitmid), yOffset, xOffset, 0, False)
         If bias1 IsNot Nothing Then
             Thread.Sleep(429)
-            _mCommandos.UpdateBiasFromClient(Generals.Commando.UpdateBias, 4, bias1.ActionNum, Generals.UpdateType.Add, CStr(bias1.Type), 0)
+            _mCommandos.Command(Generals.Commando.UpdateBias, 4, bias1.ActionNum, Generals.UpdateType.Add, CStr(bias1.Type), 0)
         End If
 
 
@@ -235,7 +234,7 @@ Partial Public Class TmAdv
     End Sub
     Private Sub UserControl_DropQuery(sender As Object, e As DragDropQueryEventArgs)
         If e.Options.DragCue IsNot Nothing Then
-            CType(e.Options.DragCue, TreeViewDragCue).IsDropPossible = True
+            CType(e.Options.DragCue, Telerik.Windows.Controls.TreeView.TreeViewDragCue).IsDropPossible = True
             e.QueryResult = True
             e.Handled = True
         End If
@@ -262,7 +261,7 @@ Partial Public Class TmAdv
                         Dim nBias As Bias = addBias(CStr(droppedFood.BiasTypeNum), e.Options.CurrentDragPoint.Y, e.Options.CurrentDragPoint.X, 0, CType(droppedFood.IsDh, Boolean))
                         If nBias IsNot Nothing Then
                             Thread.Sleep(429)
-                            _mCommandos.UpdateBiasFromClient(Generals.Commando.UpdateBias, 4, nBias.ActionNum, Generals.UpdateType.Add, CStr(nBias.Type), 0)
+                            _mCommandos.Command(Generals.Commando.UpdateBias, 4, nBias.ActionNum, Generals.UpdateType.Add, CStr(nBias.Type), 0)
 
                         End If
                     End If
@@ -306,7 +305,7 @@ Partial Public Class TmAdv
     End Sub
 
     Private Sub SetHeader()
-        Select Case mRelaise.Settings.ProgramLanguage
+        Select Case CInt(CurrentLanguage)
             Case 0
                 SetLangValues()
             Case 1

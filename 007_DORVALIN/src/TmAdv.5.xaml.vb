@@ -6,7 +6,7 @@ Imports System.Math
 
 Partial Public Class TmAdv
     Inherits System.Windows.Controls.UserControl
-    Implements System.ComponentModel.INotifyPropertyChanged, System.Windows.Markup.IComponentConnector, System.Windows.Markup.IStyleConnector
+    Implements System.ComponentModel.INotifyPropertyChanged, System.Windows.Markup.IComponentConnector
 
     ''' <summary>
     ''' Turns a chart position (1 to 32) into a two-digit tooth number whose tens digit is the
@@ -82,10 +82,10 @@ Partial Public Class TmAdv
                 Return 27
             Case 8
                 Return 28
-            ' Any position outside 1 to 32, such as 0 or 33, falls through to bsl instead of a
+            ' Any position outside 1 to 32, such as 0 or 33, falls through to Nothing instead of a
             ' tooth number.
             Case Else
-                Return bsl
+                Return Nothing
         End Select
     End Function
 

@@ -20,7 +20,15 @@ Public Class ToothTicket
     Dim ToothCanvas As New System.Windows.Controls.Canvas
     Dim _tmadv As TmAdv
     Dim OnLoad As Boolean = False
-    Dim HintLabel As New Telerik.Windows.Controls.Label
+    Dim HintLabel As New Telerik.Windows.Controls.XamlOnly.Label
+    ''' <summary>What the charts hand in and read back: the surface layer (TM), the tooth (TmAdv), the
+    ''' finding to edit (TmAdv; the others set it as DataContext), and the outcome flags.</summary>
+    Public T_layer As String
+    Public ToothNumber As String
+    Public tickret As Bias
+    Public EditingMode As Boolean
+    Public NoRed As Boolean
+    Public IsDelete As Boolean
 
     Public Sub New()
         InitializeComponent()
@@ -49,9 +57,23 @@ Public Class ToothTicket
         End Set
     End Property
 
+    ''' <summary>Binds the finding handed in (tickret, else the DataContext) and fills the lists.</summary>
+    Private Sub Window_Loaded(sender As Object, e As RoutedEventArgs)
+        _sBias = If(tickret, TryCast(DataContext, Bias))
+        If _sBias Is Nothing Then Return
+        FillInfections()
+        FillTreatments()
+        LoadBias()
+    End Sub
+
+    ''' <summary>Called by TmAdv once the dialog is over.</summary>
+    Public Sub Finals()
+        Close()
+    End Sub
+
     Private Sub LoadBias()
-        ' Only workers with WorkerType 1 are offered as doctors.
-        DoctorsCombo.ItemsSource = DataCollections.Current.WorkersView.Where(Function(w) w.WorkerType = 1)
+        ' Only workers with WorkerTypeN 1 are offered as doctors.
+        DoctorsCombo.ItemsSource = DataCollections.docs.Where(Function(w) w.WorkerTypeN = 1)
         Me.DataContext = CsHelper.BiasView(_sBias)
         Dim DiscPercent As Decimal = CsHelper.Instance.DiscountPercOfBias(_sBias, _iDS)
         Dim TxtAmount As Decimal? = CsHelper.MoneyAmountOfBias(_sBias)
@@ -128,13 +150,14 @@ Public Class ToothTicket
         ' A discount equal to the cost (100%) is accepted. Only a larger value is refused, and the
         ' dialog stays open.
         If txtblkDiscounVal.Value > _sBias.COST Then
-            If lang = ProgramLanguage.English Then
+            If CurrentLanguage = ProgramLanguage.English Then
                 MsgErr(3536)
             Else
                 MsgErr(3613)
             End If
             Return
         End If
+        EditingMode = True
         DialogResult = True
         Close()
     End Sub
@@ -189,7 +212,7 @@ Public Class ToothTicket
     ''' InitialEn does not set them.
     ''' </summary>
     Private Sub Initial()
-        Select Case lang
+        Select Case CurrentLanguage
             Case ProgramLanguage.English
                 InitialEn()
             Case ProgramLanguage.Arabic

@@ -7,6 +7,10 @@ Public Class AddnewMaterialWindow
     Inherits RadWindow
 
     Dim customer As DDB.MAT
+    ''' <summary>
+    ''' The material to edit; the caller sets it before ShowDialog.
+    ''' </summary>
+    Public Property CurrentSelectedMaterail As DDB.MAT
 
     Public Sub New()
         InitializeComponent()
@@ -14,17 +18,17 @@ Public Class AddnewMaterialWindow
     End Sub
 
     Private Sub AddnewMaterialWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
-        customer = GetCurrentCustmer(GetCurrentWin(Me))
+        customer = CurrentSelectedMaterail
 
         ChangeLanguage()
 
 
         ' The items are anonymous objects, so any binding must use the Name and ID properties.
-        RadComboBox1.ItemsSource = Labs.GetAllLabsNames(BaseWindows.DefaultIDnew).Select(Function(lab) New With {.Name = lab.LabName, .ID = lab.ID}).ToList()
+        RadComboBox1.ItemsSource = Generals.db.People.OfType(Of Labs)().ToList().Select(Function(lab) New With {.Name = lab.Lname, .ID = lab.PersonId}).ToList()
 
         ' A positive MaxQ for this material locks the supplies, price, unit and default-lab
         ' fields, so those values cannot be changed here.
-        If MaxQ(customer) > 0 Then
+        If customer IsNot Nothing AndAlso customer.MaxQ > 0 Then
             SuppliesBlock.IsEnabled = False
             DefPriceBox.IsEnabled = False
             UnitCombo.IsEnabled = False
@@ -38,16 +42,16 @@ Public Class AddnewMaterialWindow
     Private Sub RadButton1_Click(sender As Object, e As RoutedEventArgs) Handles RadButton1.Click
 
         ' The dialog confirms only when the price is above zero and a unit is selected (index -1
-        ' means none). Because this uses And, not AndAlso, DoubleChecker always runs.
-        If DoubleChecker(DefPriceBox.Text) > 0 And CInt(UnitCombo.SelectedIndex) > -1 Then
+        ' means none). Because this uses And, not AndAlso, both tests always run.
+        If Val(DefPriceBox.Text) > 0 And CInt(UnitCombo.SelectedIndex) > -1 Then
             Me.DialogResult = True
             Me.Close()
         Else
             If DDB.Generals.CurrentLanguage = DDB.Generals.ProgramLanguage.Arabic Then
-                MessageWindow.MessageWindowShow(AR(7))
+                MessageBox.Show(AR(7))
 
             Else
-                MessageWindow.MessageWindowShow(EN(7))
+                MessageBox.Show(EN(7))
 
             End If
         End If
@@ -81,23 +85,23 @@ Public Class AddnewMaterialWindow
 
     Friend Sub Leftside()
         Me.FlowDirection = FlowDirection.LeftToRight
-        Me.Header = DDB.EN(58)
+        Me.Header = EN(58)
 
-        LangCHoose(MatnameLabel, EN(MaterialNamez))
+        MatnameLabel.Content = EN(45)
 
-        LangCHoose(MatUnitLabel, EN(Unitypez))
+        MatUnitLabel.Content = EN(46)
 
-        LangCHoose(MaxUnitLabel, EN(47))
-        LangCHoose(MinUnitLabel, EN(48))
+        MaxUnitLabel.Content = EN(47)
+        MinUnitLabel.Content = EN(48)
 
-        LangCHoose(MaxQLabel, EN(49))
-        LangCHoose(MinQLabel, EN(50))
+        MaxQLabel.Content = EN(49)
+        MinQLabel.Content = EN(50)
 
-        LangCHoose(DefPriceLabel, EN(51))
-        LangCHoose(DefLabLabel, EN(52))
+        DefPriceLabel.Content = EN(51)
+        DefLabLabel.Content = EN(52)
 
-        RamakTextblock(SuppliesBlock, EN(53))
-        RamakTextblock(Ta3eedatBlock, EN(54))
+        SuppliesBlock.Text = EN(53)
+        Ta3eedatBlock.Text = EN(54)
 
     End Sub
 

@@ -16,11 +16,11 @@ Partial Public Class SS
     Private Sub BGWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BGWorker.DoWork
         ' This runs on the worker thread. The result is either the taxation list or the
         ' disconnected message.
-        If Conn.CanConnectToServer Then
-            Dim lst As ArrayList = ModMain.GetTaxations
+        If GetNetworkStatus() = NetworkStatus.Online Then
+            Dim lst As New ArrayList(Generals.db.Settings2.Select(Function(s) s.sTaxPercent).Distinct().ToList())
             e.Result = lst
         Else
-            e.Result = NetDisconnectedMsg
+            e.Result = GetLangText("NoInternetConnection")
         End If
 
     End Sub
@@ -31,13 +31,13 @@ Partial Public Class SS
         ' Reading e.Result when DoWork threw raises an exception, so e.Error has to be checked
         ' first.
         If e.Error IsNot Nothing Then
-            ShowError(1241, Langs.LoadingSettingsError + ": " + e.Error.Message, "")
+            ShowError(1241, GetLangText("LoadingSettingsError") + ": " + e.Error.Message, "")
         ElseIf e.Result IsNot Nothing Then
-            TaxationCombo.ItemsSource = CType(e.Result, IEnumerable)
-            If Not String.IsNullOrEmpty(MySetting.TaxationName) Then
+            RadComboBox6tax.ItemsSource = CType(e.Result, IEnumerable)
+            If Not String.IsNullOrEmpty(CStr(Generals.Settings.sTaxPercent)) Then
                 Dim i As Integer
-                i = e.Result.IndexOf(MySetting.Taxation)
-                If i > -1 Then TaxationCombo.SelectedIndex = i
+                i = e.Result.IndexOf(Generals.Settings.sTaxPercent)
+                If i > -1 Then RadComboBox6tax.SelectedIndex = i
             End If
         End If
 
@@ -48,9 +48,9 @@ Partial Public Class SS
         ' RunWorkerAsync throws if the worker is already running, so a second request is ignored.
         If Not BGWorker.IsBusy Then
             If CurrentLanguage = ProgramLanguage.Azeri Then
-                TaxationCombo.Text = "..."
+                RadComboBox6tax.Text = "..."
             Else
-                TaxationCombo.Text = "..."
+                RadComboBox6tax.Text = "..."
             End If
             BGWorker.RunWorkerAsync()
         End If
@@ -62,13 +62,15 @@ Partial Public Class SS
     End Sub
     Private Sub RmoveAppTypeBtn_Click(sender As Object, e As System.Windows.RoutedEventArgs)
         If appTypeCombo.SelectedItem IsNot Nothing Then
-            Dim result As Boolean = MyDb.MyssQuery.RemoveAppointmentType(appTypeCombo.SelectedItem)
+            Dim result As Boolean = Generals.db.AppCats.Remove(appTypeCombo.SelectedItem) IsNot Nothing
+            SaveSetting(1330)
+            appTypeCombo.ItemsSource = Generals.db.AppCats.Local
         End If
     End Sub
     Private Sub ComboUrl_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs)
-        If Not MainSetting.SystemOpen Then
+        If Not _selfUpdate Then
             Dim URLString As String = CStr(ComboUrl.SelectedItem)
-            MySetting.URL = URLString
+            Generals.Settings.smsUrl = URLString
             SaveSetting(1342)
         End If
     End Sub
@@ -93,12 +95,12 @@ Partial Public Class SS
                 Dim idx3 As Integer = ComboUrl.Items.Add("https://server3.example")
             End If
 
-            If Not MySetting.SystemOpen Then
-                If MySetting.URL Is Nothing Then
+            If EnableSMSEditingButton.IsChecked Then
+                If Generals.Settings.smsUrl Is Nothing Then
                     ComboUrl.SelectedIndex = -1
                 Else
                     ' If the stored URL is not one of the entries, no item becomes selected.
-                    ComboUrl.SelectedItem = MySetting.URL
+                    ComboUrl.SelectedItem = Generals.Settings.smsUrl
                 End If
 
             Else
@@ -113,9 +115,9 @@ Partial Public Class SS
     Private Sub btnSMSTest_Click(sender As Object, e As System.Windows.RoutedEventArgs)
         ' Only the latest test result is shown.
         SmsTempList.Items.Clear()
-        If CurrentNetworkStatus = NetworkStatus.Online Then
+        If GetNetworkStatus() = NetworkStatus.Online Then
             If Not String.IsNullOrEmpty(txtMobileNumber.Text) Then
-                Dim id As Integer = SmsTempList.Items.Add(Langs.TestMsgFor + " " + txtMobileNumber.Text)
+                Dim id As Integer = SmsTempList.Items.Add(GetLangText("TestMsgFor") + " " + txtMobileNumber.Text)
             Else
                 Dim id As Integer = SmsTempList.Items.Add(GetLangText("NoInternetConnection"))
             End If
@@ -134,9 +136,8 @@ Partial Public Class SS
     Private Sub txtPassword2_PasswordChanged(sender As Object, e As System.Windows.RoutedEventArgs)
         If Not String.IsNullOrEmpty(txtPassword2.Password) Then
             If txtPassword1.Password = txtPassword2.Password Then
-                ' Takes 15 characters of EncryptionKey starting at position 3. Decrypting needs
-                ' the same slice.
-                MySetting.SMSEmailPass = StrEH.Encrypt(txtPassword1.Password, Mid(EncryptionKey, 3, 15), "")
+                ' Stored as typed: SOLMENO's SMS sender reads it from the settings row.
+                Generals.Settings.smsPassword = txtPassword1.Password
                 SaveSetting(1373)
             End If
         Else
@@ -149,7 +150,7 @@ Partial Public Class SS
     Private Sub txtPassword2_LostFocus(sender As Object, e As System.Windows.RoutedEventArgs)
         If Not String.IsNullOrEmpty(txtPassword1.Password) Then
             If txtPassword1.Password <> txtPassword2.Password Then
-                InfoBox(Langs.talk_PasswordNotMatch)
+                ShowMessage(GetLangText("talk_PasswordNotMatch"))
             End If
         Else
             Exit Sub
@@ -157,10 +158,10 @@ Partial Public Class SS
     End Sub
 
     Private Sub btnSelectSickHeiderImage_Click(sender As Object, e As System.Windows.RoutedEventArgs)
-        ' The chosen path is stored in MySetting, so nothing can be done without it.
-        If MySetting Is Nothing Then Exit Sub
+        ' The chosen path is stored in the settings row, so nothing can be done without it.
+        If Generals.Settings Is Nothing Then Exit Sub
         Dim dialog As New OpenFileDialog
-        dialog.Title = Langs.SelectPictureForHeader
+        dialog.Title = GetLangText("SelectPictureForHeader")
         dialog.Multiselect = False
         dialog.CheckFileExists = False
         ' ShowDialog returns a nullable Boolean, and a cancelled dialog counts as False.
@@ -182,9 +183,9 @@ Partial Public Class SS
 
                     Else
                         If CurrentLanguage = ProgramLanguage.Azeri Then
-                            InfoBox("Sekil Qovluqu giris emeliyyatindan sonra secile biler")
+                            ShowMessage("Sekil Qovluqu giris emeliyyatindan sonra secile biler")
                         Else
-                            InfoBox("Папка Фотографий можно выбрать после ввода операции")
+                            ShowMessage("Папка Фотографий можно выбрать после ввода операции")
                         End If
 
                     End If
@@ -192,7 +193,7 @@ Partial Public Class SS
                     If fileName.Length > 0 Then
                         ' Stores the path with MyDir removed. When the picture folder is missing,
                         ' the original path is kept.
-                        MySetting.m_img = Replace(FromThisPath, MyDir, "")
+                        Generals.Settings.SickLeavesReportHeider = Replace(FromThisPath, MyDir, "")
                     End If
                 Next
                 SaveSetting(1413)
@@ -205,7 +206,7 @@ Partial Public Class SS
     End Sub
 
     Private Sub btnDeleteSickHeiderImage_Click(sender As Object, e As System.Windows.RoutedEventArgs)
-        MySetting.m_img = String.Empty
+        Generals.Settings.SickLeavesReportHeider = String.Empty
         SaveSetting(1422)
     End Sub
 
@@ -214,10 +215,10 @@ Partial Public Class SS
     End Sub
 
     Private Sub btnStoptax_Click(sender As Object, e As System.Windows.RoutedEventArgs)
-        Dim blk As Boolean = TaxationList.Items.IsEmpty
-        TaxDatePicker.SelectedDate = Nothing
-        chkTaxActive.IsChecked = False
-        chkTaxIncluded.IsChecked = False
+        Dim blk As Boolean = ExcludeListBox.Items.IsEmpty
+        STaxDateStartDatePicker.SelectedDate = Nothing
+        VATregNoCheckBox.IsChecked = False
+        VATDisplayCheckBox.IsChecked = False
         TaxRateTxt.Text = String.Empty
         SaveSetting(1433)
     End Sub
@@ -228,7 +229,7 @@ Partial Public Class SS
         Try
 
             ' Makes sure VatExcloded is not Nothing before Contains is called on it.
-            If String.IsNullOrEmpty(MySetting.VatExcloded) Then MySetting.VatExcloded = ""
+            If String.IsNullOrEmpty(Generals.Settings.VatExclude) Then Generals.Settings.VatExclude = ""
 
             If NationalityCombo.SelectedIndex > -1 Then
                 str = 1
@@ -240,10 +241,10 @@ Partial Public Class SS
                 Dim ca As Country = CType(NationalityCombo.Items.CurrentItem, Country)
                 str = 3
                 ' Entry format is "Id: Name". For example, Id 5 and Name X give "5: X".
-                Dim item As String = CType(ca.Id.Value, String) + ": " + CType(ca.Name, String)
+                Dim item As String = CType(ca.Id, String) + ": " + CType(ca.Name, String)
 
                 str = 4
-                If Not MySetting.VatExcloded.Contains(item) Then
+                If Not Generals.Settings.VatExclude.Contains(item) Then
 
                     str = 5
 
@@ -255,7 +256,7 @@ Partial Public Class SS
 
                 str = 7
             Else
-                InfoBox(GetLangText("MustSelectItem"))
+                ShowMessage(GetLangText("MustSelectItem"))
 
 
             End If
@@ -269,13 +270,13 @@ Partial Public Class SS
     ''' </summary>
     Private Sub ExcludedCrossempties()
         Try
-            MySetting.VatExcloded = ""
+            Generals.Settings.VatExclude = ""
             If ExcludeListBox.Items.Count > 0 Then
                 For Each cInc As Object In ExcludeListBox.Items
-                    If String.IsNullOrEmpty(MySetting.VatExcloded) Then
-                        MySetting.VatExcloded = CStr(cInc.ToString())
+                    If String.IsNullOrEmpty(Generals.Settings.VatExclude) Then
+                        Generals.Settings.VatExclude = CStr(cInc.ToString())
                     Else
-                        MySetting.VatExcloded = CStr(MySetting.VatExcloded + (", " + cInc.ToString()))
+                        Generals.Settings.VatExclude = CStr(Generals.Settings.VatExclude + (", " + cInc.ToString()))
 
                     End If
                 Next
@@ -338,12 +339,13 @@ Partial Public Class SS
         Try
 
 
-            Dim result As String = SelectFolderNew(Langs.SelectBackupFolder)
+            Dim result As String = New rere().ChooseFolder()
 
 
             ' An empty result means no folder was chosen, and the old path is kept.
             If Not String.IsNullOrEmpty(result) Then
-                BackUpPath.Text = result
+                textBlockBackupPath.Text = result
+                Generals.Settings.BackupPath = result
                 SaveSetting(1798)
             End If
 
@@ -355,9 +357,54 @@ Partial Public Class SS
     ''' Clears both the text box and the stored setting before saving.
     ''' </summary>
     Private Sub btnDeleteBakDir_Click(sender As Object, e As System.Windows.RoutedEventArgs)
-        BackUpPath.Text = ""
-        MySetting.BackUpPath = ""
+        textBlockBackupPath.Text = ""
+        Generals.Settings.BackupPath = ""
         SaveSetting(1816)
+    End Sub
+
+    ''' <summary>
+    ''' The screen edits the clinic's settings row (Generals.Settings) through its bindings. The row joins the main context
+    ''' here, so SaveSetting and the backstage's save on unload store it.
+    ''' </summary>
+    Private Sub SS_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+        If Generals.db Is Nothing Then Exit Sub
+        ' The stored row, when there is one, replaces the defaults that Generals.Settings starts with.
+        If Generals.Settings.Id = 0 Then Generals.Settings = If(Generals.db.Settings2.FirstOrDefault(), Generals.Settings)
+        Dim row As S1 = Generals.Settings
+        If Generals.db.Entry(row).State = System.Data.Entity.EntityState.Detached Then
+            If row.Id = 0 Then
+                Generals.db.Settings2.Add(row)
+            Else
+                Generals.db.Settings2.Attach(row)
+                Generals.db.Entry(row).State = System.Data.Entity.EntityState.Modified
+            End If
+        End If
+        _selfUpdate = True
+        DataContext = row
+        textBlockBackupPath.Text = row.BackupPath
+        Dim countryList As New Countries
+        NationalityCombo.ItemsSource = Countries.CountryList
+        appTypeCombo.ItemsSource = Generals.db.AppCats.ToList()
+        DeleteSelectedItes()
+        N()
+        _selfUpdate = False
+    End Sub
+
+    ''' <summary>The excluded nationalities as stored: "Id: Name" items joined by ", ".</summary>
+    Private ReadOnly Property VatExcludedItems As String()
+        Get
+            If String.IsNullOrEmpty(Generals.Settings.VatExclude) Then Return Nothing
+            Return Generals.Settings.VatExclude.Split(New String() {", "}, StringSplitOptions.None)
+        End Get
+    End Property
+
+    ''' <summary>Stores the settings row; n marks the calling step in the error shown when saving fails.</summary>
+    Private Sub SaveSetting(n As Integer)
+        Try
+            Generals.db.SaveChanges()
+        Catch ex As Exception
+            ShowError(n, ex.Message, "SaveSetting")
+        End Try
     End Sub
 
 

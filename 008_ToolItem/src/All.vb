@@ -71,6 +71,7 @@ Public Class AdaptiveCard
 
     Public Property Body As List(Of AdaptiveElement)
 
+    <Newtonsoft.Json.JsonProperty("type")>
     Public Property TType As String
 
 End Class

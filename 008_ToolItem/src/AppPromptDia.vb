@@ -40,7 +40,7 @@ Public Class AppPromptDia
     End Sub
     Private Sub LoadLanguage()
         ' A language outside these four leaves the labels unchanged.
-        Select Case ProgramLanguage
+        Select Case Generals.CurrentLanguage
             Case Generals.ProgramLanguage.English
                 LoadEnglish()
             Case Generals.ProgramLanguage.Arabic

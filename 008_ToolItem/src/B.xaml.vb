@@ -43,7 +43,7 @@ Partial Public Class B
             DDB.Generals.NewBilly = False
         Else
             ' Only language 0 gets the English title; every other language gets the Hebrew one.
-            If Generals.ProgramLanguage = 0 Then
+            If Generals.CurrentLanguage = 0 Then
                 CSwin.SetWinLang(Me, "enter payment details")
             Else
                 CSwin.SetWinLang(Me, "מלא פרטי תשלום")
@@ -100,7 +100,7 @@ Partial Public Class B
     ''' A language not listed here leaves the labels and the OK button without text.
     ''' </summary>
     Private Sub SetLanguage()
-        Select Case Generals.ProgramLanguage
+        Select Case Generals.CurrentLanguage
             Case Generals.ProgramLanguage.English
                 Language_E()
             Case Generals.ProgramLanguage.Hebrew

@@ -25,16 +25,16 @@ Public Class BackStage
         End If
     End Sub
     Private Sub SettingsBtn_Click(sender As Object, e As RoutedEventArgs)
-        ' FrmSettings is created only on the first selection and reused afterwards.
+        ' The settings screen (SS) is created only on the first selection and reused afterwards.
         If Me.SettingsGrid.Children.Count = 0 Then
-            Dim o As Integer = Me.SettingsGrid.Children.Add(New FrmSettings)
+            Dim o As Integer = Me.SettingsGrid.Children.Add(New SS)
         End If
     End Sub
     Private Sub backup_Click(sender As Object, e As RadRoutedEventArgs)
         Dim bk As LawBk = New LawBk
         ' Any non-zero language forces left-to-right. Language 0 keeps the dialog's own direction.
-        If Generals.AppSetting.ProgramLanguage > 0 Then
-            bk.FlowDirection = Windows.FlowDirection.LeftToRight
+        If Generals.CurrentLanguage > 0 Then
+            bk.FlowDirection = System.Windows.FlowDirection.LeftToRight
         End If
         ' ShowDialog blocks, so the flag covers exactly the time the dialog is open.
         Generals.Inhibit_Data_Refresh = True
@@ -46,6 +46,15 @@ Public Class BackStage
         End If
     End Sub
     Private Sub UpadateBtn_Click(sender As Object, e As RoutedEventArgs)
+    End Sub
+    ''' <summary>
+    ''' Downloads the newer files from the update server, if it offers any; the program then
+    ''' restarts when the backstage closes, to install them.
+    ''' </summary>
+    Private Async Sub CheckForUpdate_Click(sender As Object, e As RoutedEventArgs) Handles CheckForUpdate.Click
+        Dim updater As New UpdateSoftware
+        updater.Initialize()
+        If Await updater.DownloadUpdateAsync() <> "" Then Generals.NeedRestart = True
     End Sub
 
     Private Sub ExitBtn_Click(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
@@ -68,11 +77,11 @@ Public Class BackStage
     ''' An unmatched language leaves the XAML English labels.
     ''' </summary>
     Private Sub SetLanguageUI()
-        If Generals.AppSetting.ProgramLanguage = Generals.ProgramLanguage.Ar Then
+        If Generals.CurrentLanguage = Generals.ProgramLanguage.Ar Then
             SetLanguageUIAR()
-        ElseIf Generals.AppSetting.ProgramLanguage = Generals.ProgramLanguage.Fr Then
+        ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.Fr Then
             SetLanguageUIFR()
-        ElseIf Generals.AppSetting.ProgramLanguage = Generals.ProgramLanguage.En Then
+        ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.En Then
             SetLanguageUIEN()
         End If
     End Sub

@@ -13,17 +13,44 @@ Imports ToolItem.Classes
 Imports DDB.DialCenter
 Imports TeleChat
 Imports Telerik.Windows.Controls.ConversationalUI
-Imports Action = System.Action
 Imports System.ComponentModel
 Imports System.Runtime.CompilerServices
 Imports DDB.Generals
 Imports T1T.BN
 
-Partial Public Class CoreAudiView : Inherits Telerik.Windows.Controls.RadPane
+Partial Public Class PaneIntercome : Inherits Telerik.Windows.Controls.RadPane
     Dim waterMarkTextBox As RadWatermarkTextBox
 
     Public Property CurrentUser As DDB.Worker
     Public Property Audi As DDB.Worker
+    ''' <summary>The signed-in worker (the callers' name for CurrentUser).</summary>
+    Public Property LoginUser As DDB.Worker
+        Get
+            Return CurrentUser
+        End Get
+        Set(value As DDB.Worker)
+            CurrentUser = value
+        End Set
+    End Property
+    ''' <summary>The colleague this pane talks to: the Worker the pane was opened on.</summary>
+    Public ReadOnly Property WorkerLink As DDB.Worker
+        Get
+            Return TryCast(If(Audi, DataContext), DDB.Worker)
+        End Get
+    End Property
+    Public ReadOnly Property Wguid As Guid
+        Get
+            Return If(WorkerLink Is Nothing, Guid.Empty, WorkerLink.GUID)
+        End Get
+    End Property
+    ''' <summary>Set when a message arrived while no intercom pane was active.</summary>
+    Public Shared Property NewMessages As Integer
+    ''' <summary>The colleague's record in the caller's worker list.</summary>
+    Public Property CW As Object
+    ''' <summary>Opens the pane on a colleague (a Worker).</summary>
+    Public Sub NewPane(colleague As Object)
+        DataContext = colleague
+    End Sub
 #Region "InitilizeComponents"
 
     Public Sub New()
@@ -49,7 +76,7 @@ Partial Public Class CoreAudiView : Inherits Telerik.Windows.Controls.RadPane
         End If
         ' Audi must be read from DataContext before this line replaces it; AudienceStack keeps the
         ' Worker because it was given its own DataContext first.
-        DataContext = New ChatSession(Audi, CurrentUser)
+        DataContext = New HealthCareViewModel(Audi, CurrentUser)
 
     End Sub
 

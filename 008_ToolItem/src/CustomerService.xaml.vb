@@ -26,14 +26,14 @@ Public Class CustomerService
         If Typeo = True Then
             ' Compared against the raw number, not the ProgramLanguage values used by
             ' ChangeLanguage.
-            If EnvironmentSettings.Language = 0 Then
+            If Generals.CurrentLanguage = 0 Then
                 Me.ServiceTypeLebel.Content = "إرسال رسالة إلى شركة النظام"
             Else
                 Me.ServiceTypeLebel.Content = "Send a message to the prilefen company"
             End If
 
         Else
-            If EnvironmentSettings.Language = 0 Then
+            If Generals.CurrentLanguage = 0 Then
                 Me.ServiceTypeLebel.Content = "تواصل مع الدعم"
             Else
                 Me.ServiceTypeLebel.Content = "Contact support"
@@ -79,7 +79,7 @@ Public Class CustomerService
     ''' Any language value outside these four cases leaves FlowDirection and the labels unset.
     ''' </summary>
     Private Sub ChangeLanguage()
-        Select Case EnvironmentSettings.Language
+        Select Case Generals.CurrentLanguage
             Case ProgramLanguage.Arabic
                 LoadArabicLanguage()
             Case ProgramLanguage.English

@@ -51,6 +51,50 @@ Partial Public Class InvoiceDesigner
     ''' Rebuilds the canvas from ListView, the elements of the current design; the designId argument
     ''' is not read. If DesignView has not been built yet, the parameterless overload is run first.
     ''' </summary>
+    ''' <summary>
+    ''' The cue of the drag in progress; the drop handler updates it.
+    ''' </summary>
+    Private CurrentDragCue As Object
+
+    ''' <summary>
+    ''' Lists the saved designs and takes the elements of the current one.
+    ''' </summary>
+    Private Sub LoadDesign()
+        DesignCVS = New CollectionViewSource With {.Source = Generals.db.InvoiceDesigns.ToList()}
+        DesignView = CType(DesignCVS.View, ListCollectionView)
+        Me.DocumentsDesignsList.ItemsSource = DesignView
+        Dim design As DDB.InvoiceDesign = TryCast(DesignView.CurrentItem, DDB.InvoiceDesign)
+        ListElmentsCVS = New CollectionViewSource With {.Source = If(design Is Nothing, New ObservableCollection(Of DDB.InvoiceElement), design.InvoiceElement)}
+        ListView = CType(ListElmentsCVS.View, ListCollectionView)
+    End Sub
+
+    ''' <summary>
+    ''' Sizes the canvas to the current design's width and height, where it has them.
+    ''' </summary>
+    Private Sub LoadDefaultSettings()
+        Dim design As DDB.InvoiceDesign = TryCast(DesignView.CurrentItem, DDB.InvoiceDesign)
+        If design Is Nothing Then Return
+        If design.DWidth.HasValue Then Me.DesignerCanvas.Width = design.DWidth.Value
+        If design.DHeight.HasValue Then Me.DesignerCanvas.Height = design.DHeight.Value
+    End Sub
+
+    ''' <summary>
+    ''' Prints the element on one page of the given orientation and paper size.
+    ''' </summary>
+    Private Sub ShowPrintPanel(element As Visual, orientation As PageOrientation, size As PageMediaSizeName)
+        Dim dialog As New PrintDialog()
+        dialog.PrintTicket.PageOrientation = orientation
+        dialog.PrintTicket.PageMediaSize = New PageMediaSize(size)
+        If dialog.ShowDialog() = True Then dialog.PrintVisual(element, Title)
+    End Sub
+
+    ''' <summary>
+    ''' Closing the designer keeps the changes made to the designs.
+    ''' </summary>
+    Private Sub RadWindow_PreviewClosed(sender As Object, e As WindowPreviewClosedEventArgs)
+        SaveDbChanges()
+    End Sub
+
     Private Sub LoadDesign(ByVal designId As Integer)
         If DesignView Is Nothing Then
             LoadDesign()
@@ -64,7 +108,7 @@ Partial Public Class InvoiceDesigner
 
                     If ListView IsNot Nothing Then
                         For Each F As DDB.InvoiceElement In ListView
-                            Dim elementName As String = F.Name
+                            Dim elementName As String = F.ElementName
                             Dim ssd As New ContentControl With {.Content = F, .ContentTemplate = CType(Me.Resources(""), DataTemplate)}
                             ' Each stored element is matched to an entry in ElemntsList by name.
                             ' Elements with no matching entry are skipped, so they never appear on
@@ -205,7 +249,7 @@ Partial Public Class InvoiceDesigner
                                     tBlock.IsEnabled = False
 
                                     ssd.Content = tBlock
-                                    itmm.Name = elementName
+                                    itmm.ElementName = elementName
 
                                 End If
 
@@ -265,14 +309,14 @@ Partial Public Class InvoiceDesigner
             If DesignView IsNot Nothing AndAlso DesignView.Count > 0 Then
                 ' Continues only when the click came from this button itself.
                 If e.OriginalSource IsNot Me.SetInvoiceBluePrintBtn Then Exit Sub
-                Dim employees = ShowEmployees(Now, "", True, 0)
+                Dim employees = Generals.db.Workers.ToList()
                 If employees Is Nothing Then Exit Sub
                 ' Only the first employee returned is used.
                 For Each employee In employees
                     If Not DesignView.Count > 0 Then
                         Exit For
                     End If
-                    CType(DesignView.CurrentItem, DDB.InvoiceDesign).BluePrint = CStr(CallByName(employee, "", CallType.Get))
+                    CType(DesignView.CurrentItem, DDB.InvoiceDesign).BluePrintPath = CStr(CallByName(employee, "", CallType.Get))
                     Exit For
                 Next
 
@@ -280,12 +324,12 @@ Partial Public Class InvoiceDesigner
                 SaveDbChanges()
                 ListElmentsCVS.View.Refresh()
             Else
-                MessageBoxShow("")
+                MessageBox.Show("")
             End If
 
         Catch ex As Exception
             ' Any failure is shown as error 54644 instead of being thrown.
-            ShowErrorMessage(54644, "" & GetExpMessage(ex), "")
+            ShowError(54644, ex.Message, "")
         End Try
 
     End Sub
@@ -309,7 +353,7 @@ Partial Public Class InvoiceDesigner
     Private Sub AddNewDocumentDesign_Click(sender As Object, e As RoutedEventArgs) Handles AddNewDocumentDesign.Click
         If DesignView IsNot Nothing Then
 
-            Dim newDesign As New DDB.InvoiceDesign With {.Width = 14, .Height = 20.5, .Copies = 1, .Name = "" & CStr(DesignView.Count), .Orientation = 0, .Scale = 1}
+            Dim newDesign As New DDB.InvoiceDesign With {.DWidth = 14, .DHeight = 20.5, .Copies = 1, .DocumentName = "" & CStr(DesignView.Count), .Drotation = 0, .Scale = 1}
 
             DesignView.AddNewItem(newDesign)
             ' The design goes into both the view and the database set before saving.
@@ -365,7 +409,7 @@ Partial Public Class InvoiceDesigner
 
         If DesignView.CurrentItem IsNot Nothing Then
 
-            CType(DesignView.CurrentItem, DDB.InvoiceDesign).BluePrint = String.Empty
+            CType(DesignView.CurrentItem, DDB.InvoiceDesign).BluePrintPath = String.Empty
             ListElmentsCVS.View.Refresh()
         End If
 
@@ -417,7 +461,7 @@ Partial Public Class InvoiceDesigner
                     For Each design As DDB.InvoiceDesign In DesignView
                         If design IsNot DesignView.CurrentItem Then
 
-                            design.IsDefault = False
+                            design.DefaultDesign = False
 
                         End If
                     Next
@@ -449,10 +493,8 @@ Partial Public Class InvoiceDesigner
     ''' </summary>
 
     Friend Sub InvDesFranslate()
-        TitleGenerator(Me, "")
+        Header = ""
 
-        dr(rbu(Me), "")
-        dr(sbu(Me), "")
     End Sub
 
     ''' <summary>
@@ -460,10 +502,8 @@ Partial Public Class InvoiceDesigner
     ''' </summary>
 
     Friend Sub InvDesARranslate()
-        TitleGenerator(Me, "")
+        Header = ""
 
-        dr(rbu(Me), "")
-        dr(sbu(Me), "")
     End Sub
 
     ''' <summary>
@@ -471,8 +511,6 @@ Partial Public Class InvoiceDesigner
     ''' </summary>
     Friend Sub InvDesranslate()
 
-        dr(rbu(Me), "")
-        dr(sbu(Me), "")
     End Sub
 
     ''' <summary>
@@ -481,8 +519,6 @@ Partial Public Class InvoiceDesigner
 
     Friend Sub InvDesTraslate()
 
-        dr(rbu(Me), "")
-        dr(sbu(Me), "")
     End Sub
 
 
@@ -494,15 +530,15 @@ Partial Public Class InvoiceDesigner
                 ' selected, stores 0. The angle is saved at once.
                 Select Case Me.AngleComboBox.SelectedIndex
                     Case 0
-                        design.Angle = 0
+                        design.Dangle = 0
                     Case 1
-                        design.Angle = 90
+                        design.Dangle = 90
                     Case 2
-                        design.Angle = 180
+                        design.Dangle = 180
                     Case 3
-                        design.Angle = 270
+                        design.Dangle = 270
                     Case Else
-                        design.Angle = 0
+                        design.Dangle = 0
                 End Select
                 SaveDbChanges()
 

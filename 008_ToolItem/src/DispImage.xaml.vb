@@ -15,13 +15,31 @@ Partial Public Class DispImage
             m_path = value
         End Set
     End Property
+    Public Property ImagePath() As String
+        Get
+            Return FilePath
+        End Get
+        Set(value As String)
+            FilePath = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Sets the file that the viewer opens when it loads.
+    ''' </summary>
+    Public Sub Init(path As String)
+        FilePath = path
+    End Sub
+    Public Sub LoadImage(path As String)
+        FilePath = path
+    End Sub
 
     ''' <summary>
     ''' LocalizationManager.Manager is a static setting, so it affects every Telerik control created
     ''' afterwards, including the editor built by InitializeComponent.
     ''' </summary>
     Sub New()
-        If Generals.ProgramLanguage = 0 Then
+        If Generals.CurrentLanguage = 0 Then
             LocalizationManager.Manager = New CustomLocalizationManager()
         End If
         ' This call is required by the designer.
@@ -34,9 +52,9 @@ Partial Public Class DispImage
         If ofd.ShowDialog() Then
             ' The format provider is chosen by the file name's extension, not by the file's
             ' content.
-            Dim ext As String = Generals.extention(ofd.SafeFileName)
+            Dim ext As String = Path.GetExtension(ofd.SafeFileName)
             Dim stream As Stream = ofd.OpenFile()
-            Dim formatProvider As Telerik.Windows.Media.Imaging.FormatProviders.IImageFormatProvider = Generals.GetFormatProvider(ext)
+            Dim formatProvider As Telerik.Windows.Media.Imaging.FormatProviders.IImageFormatProvider = Telerik.Windows.Media.Imaging.FormatProviders.ImageFormatProvidersManager.GetFormatProviderByExtension(ext)
 
             ' With no provider for the extension, the editor keeps its current image.
             If formatProvider Is Nothing Then
@@ -54,7 +72,7 @@ Partial Public Class DispImage
     Private Sub DispImage_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         ' A null or empty FilePath leaves the editor empty until Open is used.
         If Not String.IsNullOrEmpty(FilePath) Then
-            Dim ext As String = Generals.extention(FilePath)
+            Dim ext As String = Path.GetExtension(FilePath)
             Dim strFile As FileStream = File.OpenRead(FilePath)
             Try
                 Dim stream As New MemoryStream()
@@ -63,7 +81,7 @@ Partial Public Class DispImage
                 stream.SetLength(strFile.Length)
                 ' CInt throws OverflowException for files longer than Integer.MaxValue bytes.
                 Dim bytesread As Integer = strFile.Read(stream.GetBuffer(), 0, CInt(strFile.Length))
-                Dim formatProvider As Telerik.Windows.Media.Imaging.FormatProviders.IImageFormatProvider = Generals.GetFormatProvider(ext)
+                Dim formatProvider As Telerik.Windows.Media.Imaging.FormatProviders.IImageFormatProvider = Telerik.Windows.Media.Imaging.FormatProviders.ImageFormatProvidersManager.GetFormatProviderByExtension(ext)
                 If formatProvider Is Nothing Then
                     Dim errorMessage As New StringBuilder()
                     errorMessage.Append("The extension """).Append(ext).Append(""" is not a registered extension of any member of the FormatProviderCatalog."" and it will not be open.")

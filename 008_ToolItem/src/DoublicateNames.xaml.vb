@@ -13,7 +13,7 @@ Public Class DoublicateNames
 
     End Sub
     Private ListNamet As Object
-    Public Property ListName() As Object
+    Public Property PxList() As Object
         Get
             Return ListNamet
         End Get
@@ -24,12 +24,12 @@ Public Class DoublicateNames
 
     Dim infoView As System.Windows.Data.CollectionViewSource
     ''' <summary>
-    ''' ListName is read once here, so it must be set before the window loads; later assignments to
+    ''' PxList is read once here, so it must be set before the window loads; later assignments to
     ''' it do not reach the list.
     ''' </summary>
     Private Sub DoublicateNames_Loaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Loaded
         infoView = CType(Me.Resources("itemListViewSource"), CollectionViewSource)
-        infoView.Source = ListName
+        infoView.Source = PxList
     End Sub
 
  

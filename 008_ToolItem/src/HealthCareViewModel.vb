@@ -111,11 +111,11 @@ Public Class HealthCareViewModel
     ''' </summary>
     Sub New(_Audience As DDB.Worker, _CurrentUser As DDB.Worker)
         If _CurrentUser IsNot Nothing Then
-            AddHandler DDB.Generals.NewIC, New EventHandler(AddressOf DDB_NewIC)
+            AddHandler DDB.SyncData.NewMessageReceived, New EventHandler(AddressOf DDB_NewIC)
             Audience = _Audience
             CurrentUser = _CurrentUser
-            botName = DDB.fn.cname(Audience)
-            clientName = DDB.fn.cname(CurrentUser)
+            botName = Audience.name
+            clientName = CurrentUser.name
             ' The name plus three spaces becomes the typing indicator text.
             audiencename = botName & "   "
             Dim Photo As New BitmapImage()
@@ -181,8 +181,8 @@ Public Class HealthCareViewModel
     Private Sub OnMessageSubmitted(text As String)
     End Sub
     ''' <summary>
-    ''' Handler for the shared NewIC event; the sender carries the IC. It reacts only to rows whose
-    ''' Singer is the current user and whose audience is this panel's Audience. Cns 2 is a typing
+    ''' Handler for SyncData's shared NewMessageReceived event; the sender carries the IC. It reacts
+    ''' only to rows whose Singer is the current user and whose audience is this panel's Audience. Cns 2 is a typing
     ''' signal: a non-empty Message shows the indicator and an empty one hides it. Cns 1 is a
     ''' message to append.
     ''' </summary>
@@ -416,22 +416,22 @@ Public Class HealthCareViewModel
 #Region "AdaptiveCard"
     Private Sub AddAdaptiveCard(ByVal attachment As Attachment)
         Dim settings = New JsonSerializerSettings()
-        settings.Converters.Add(New RowSettingsConverter())
+        settings.Converters.Add(New JsonAdaptiveElementToObjectConverter())
         Dim card = JsonConvert.DeserializeObject(Of AdaptiveCard)(attachment.Content.ToString(), settings)
-        If card.type = "AdaptiveCard" Then
+        If card.TType = "AdaptiveCard" Then
             ' Body must have at least 8 elements. Element 0 supplies the image URL and elements 1
             ' to 7 supply text. For example, Body(1) "Dr" and Body(2) "Lee" give the title "Dr
             ' Lee".
-            Dim sub1 As String = card.Body(1).Text & " " & card.Body(2).Text
-            Dim sub2 As String = card.Body(3).Text & " " & card.Body(4).Text
+            Dim sub1 As String = CType(card.Body(1), AdaptiveTextBlock).Text & " " & CType(card.Body(2), AdaptiveTextBlock).Text
+            Dim sub2 As String = CType(card.Body(3), AdaptiveTextBlock).Text & " " & CType(card.Body(4), AdaptiveTextBlock).Text
             Dim sb As StringBuilder = New StringBuilder()
-            sb.Append(card.Body(5).Text)
+            sb.Append(CType(card.Body(5), AdaptiveTextBlock).Text)
             ' A run of 40 dashes separates Body(5) from the joined text of Body(6) and Body(7),
             ' which are concatenated with no space.
             sb.Append(New String("-"c, 40))
-            sb.Append(card.Body(6).Text & "" & card.Body(7).Text)
+            sb.Append(CType(card.Body(6), AdaptiveTextBlock).Text & "" & CType(card.Body(7), AdaptiveTextBlock).Text)
             Dim Message = New ImageCardMessage(BotAuthor, Date.MinValue) With {.PreviewImage = New BitmapImage(New Uri("", UriKind.RelativeOrAbsolute)), .Title = sub1, .Subtitle = sub2, .Text = sb.ToString()}
-            Task.Run(Sub() Message.PreviewImage = GetImage(card.Body(0).Url.ToString()))
+            Task.Run(Sub() Message.PreviewImage = GetImage(CType(card.Body(0), AdaptiveImage).Url.ToString()))
             Me.Items.Add(Message)
         End If
     End Sub

@@ -37,4 +37,19 @@ Public Class HelpViewerWindow
         Me.Content = MainFrame
     End Sub
 
+    ''' <summary>
+    ''' Shows an XPS help file (for example "Help.xps") in a document viewer.
+    ''' </summary>
+    Public Sub LoadFileToDocViewer(filePath As String)
+        Dim xps As New System.Windows.Xps.Packaging.XpsDocument(System.IO.Path.GetFullPath(filePath), System.IO.FileAccess.Read)
+        Me.Content = New DocumentViewer With {.Document = xps.GetFixedDocumentSequence()}
+    End Sub
+
+    ''' <summary>
+    ''' The Help folder beside the program.
+    ''' </summary>
+    Private Shared Function GetHelpLocation() As String
+        Return System.IO.Path.Combine(AppContext.BaseDirectory, "Help") & System.IO.Path.DirectorySeparatorChar
+    End Function
+
 End Class

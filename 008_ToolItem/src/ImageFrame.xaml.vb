@@ -7,7 +7,7 @@ Imports Telerik.Windows.Controls
 Public Class ImageFrame
 
 
-    Private Sub magnifyImageBtn_Click(sender As Object, e As Windows.RoutedEventArgs)
+    Private Sub magnifyImageBtn_Click(sender As Object, e As RoutedEventArgs)
         ' A new Image is needed: ImageToShow already belongs to ImageGrid, and an element can have
         ' only one parent.
         Dim img As New Image
@@ -18,7 +18,7 @@ Public Class ImageFrame
         imageWindow.ShowDialog()
     End Sub
 
-    Private Sub SelectImageBtn_Click(sender As Object, e As Windows.RoutedEventArgs)
+    Private Sub SelectImageBtn_Click(sender As Object, e As RoutedEventArgs)
 
     End Sub
 End Class

@@ -10,7 +10,7 @@ Partial Public Class Invoice
     Inherits Window
 
 
-    Property Payments As List(Of TrtTransaction)
+    Property Trx As List(Of TrtTransaction)
     Property req As Integer
     Private Pts As TreatPayment
     Private TransactionsCollection As CollectionViewSource
@@ -24,12 +24,12 @@ Partial Public Class Invoice
     Public Editing As Boolean = True
     Private TemplChange As String = ""
     Private ClinicIdd As Integer = 0
-    Public Property BiasesCollection As IEnumerable(Of Bias)
+    Public Property CoveredItems As IEnumerable(Of Bias)
         Get
-            Return _BiasesCollection
+            Return _CoveredItems
         End Get
         Set(value As IEnumerable(Of Bias))
-            _BiasesCollection = value
+            _CoveredItems = value
         End Set
     End Property
 
@@ -42,9 +42,9 @@ Partial Public Class Invoice
         ' This sets the doctor label before any language relabelling, which may overwrite it.
         DoctorName.Content = Descipline.lblDoctor
     End Sub
-    Private _BiasesCollection As IEnumerable(Of Bias)
+    Private _CoveredItems As IEnumerable(Of Bias)
     Private Sub Invoice_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
-        ConfidentialityApplySettings()
+        CheckOption()
 
         ' DataContext must already be a TreatPayment. ClinicID.Value throws when ClinicID has no
         ' value.
@@ -55,6 +55,30 @@ Partial Public Class Invoice
         ClinicIdd = CType(DataContext, TreatPayment).ClinicID.Value
     End Sub
 
+
+    ''' <summary>
+    ''' The clinic's doctors (workers) that the invoice header names.
+    ''' </summary>
+    Private ReadOnly Property CLINIC_DOCTORS As List(Of Worker)
+        Get
+            Return Generals.db.Workers.ToList()
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The QR text of a payment: clinic, VAT registration, payment date and amount, one per line.
+    ''' </summary>
+    Private Shared Function QrCoding(pay As TreatPayment) As String
+        Return String.Join(vbLf, Generals.Settings.clinicn, Generals.Settings.VATtoInvoice, pay.Fdate, pay.Amount)
+    End Function
+
+    ''' <summary>
+    ''' Prints the chosen layout (PrintGrid, the invoice grid until a design tab is chosen).
+    ''' </summary>
+    Private Sub ApplyPrintBtn_Click(sender As Object, e As RoutedEventArgs)
+        Dim dialog As New PrintDialog()
+        If dialog.ShowDialog() = True Then dialog.PrintVisual(If(PrintGrid, InvoiceGrid), Title)
+    End Sub
 
     Private Sub GenerateBarcodeButtonClick(sender As Object, e As RoutedEventArgs)
     End Sub
@@ -68,7 +92,7 @@ Partial Public Class Invoice
 
         Dim X As String = String.Empty
         Try
-            X = QrCoding.GenString(pas, Pts)
+            X = QrCoding(Pts)
             QRCode2.Visibility = Visibility.Visible
 
 
@@ -102,7 +126,7 @@ Partial Public Class Invoice
     ''' Languages not listed keep the XAML texts and the window's right-to-left direction.
     ''' </summary>
     Private Sub CheckOption()
-        Select Case MultiLanguage.ProgramLanguage
+        Select Case Generals.CurrentLanguage
             Case Generals.ProgramLanguage.Arabic
                 ArabicReports()
             Case Generals.ProgramLanguage.English
@@ -216,7 +240,7 @@ Partial Public Class Invoice
     End Sub
     Private Sub PreviewBtn_Click(sender As Object, e As RoutedEventArgs) Handles PreviewBtn.Click
 
-        PreviewInvoiceColumns(Me)
+        ApplyPrintBtn_Click(sender, e)
 
     End Sub
 
@@ -227,7 +251,7 @@ Partial Public Class Invoice
         If TItems.InsuranceId.HasValue Then
             Dim ValId As Integer = TItems.InsuranceId.Value
             'Get the bias which maybe be not the selected invoice because of item templating proccess
-            Dim CurrentBias As Bias = If(BiasesCollection IsNot Nothing, BiasesCollection.Where(Function(b) b.Id = ValId).Select(Function(b) b).FirstOrDefault(), Generals.db.Bias.Where(Function(c) c.Id = ValId).Select(Function(d) d).FirstOrDefault())
+            Dim CurrentBias As Bias = If(CoveredItems IsNot Nothing, CoveredItems.Where(Function(b) b.Id = ValId).Select(Function(b) b).FirstOrDefault(), Generals.db.Bias.Where(Function(c) c.Id = ValId).Select(Function(d) d).FirstOrDefault())
 
             ' The children are typed Object, so UpdateBiasInfo is late-bound. CurrentBias is
             ' Nothing when no bias has this Id, and each child must accept that.
@@ -266,11 +290,11 @@ Partial Public Class Invoice
 
 
     ''' <summary>
-    ''' The grid gets the list reference held at load time. Assigning Payments later does not rebind
+    ''' The grid gets the list reference held at load time. Assigning Trx later does not rebind
     ''' grids that have already loaded.
     ''' </summary>
     Private Sub TransactionContext_Loaded(sender As Object, e As RoutedEventArgs)
-        CType(sender, Telerik.Windows.Controls.RadGridView).DataContext = Payments
+        CType(sender, Telerik.Windows.Controls.RadGridView).DataContext = Trx
     End Sub
 
 
@@ -300,9 +324,9 @@ Partial Public Class Invoice
                     ' An element with no matching list item still gets a ContentControl, which
                     ' then shows the InvoiceElement itself as content.
                     For Each TemplateElement As InvoiceElement In TempInvoiceElements
-                        Dim ElementName As String = TemplateElement.Name
+                        Dim ElementName As String = TemplateElement.ElementName
                         ' FindResource throws when the key is missing from MainWindow's resources.
-                        Dim ic As New ContentControl() With {.Content = TemplateElement, .Style = CType(MainWindow.FindResource("ResizeDecoratorContentControl"), Style)}
+                        Dim ic As New ContentControl() With {.Content = TemplateElement, .Style = CType(Application.Current.MainWindow.FindResource("ResizeDecoratorContentControl"), Style)}
 
                         ' Item lookup depends on XAML child order in InvoiceDocument. Children(1)
                         ' must stay the RadListBox and Children(0) the DesignerCanvas. The Name
@@ -315,7 +339,7 @@ Partial Public Class Invoice
                             ' in. The grid, TextBlock and barcode branches put the list's own
                             ' instance into the ContentControl rather than a new one.
                             If TypeOf value Is Label Then
-                                Dim ElementLabel As New Telerik.Windows.Controls.Label With {.Content = value.Content, .IsHitTestVisible = False, .Foreground = clsclinic.ForeColor}
+                                Dim ElementLabel As New Label With {.Content = value.Content, .IsHitTestVisible = False, .Foreground = Brushes.Black}
                                 ElementLabel.FlowDirection = FlowDirection.RightToLeft
                                 ElementLabel.Content = CType(value, Label).Content
                                 ic.Content = ElementLabel
@@ -341,7 +365,7 @@ Partial Public Class Invoice
                         End If
 
 
-                        ic.ContextMenu = CType(MainWindow.FindResource("ElementContext"), ContextMenu)
+                        ic.ContextMenu = CType(Application.Current.MainWindow.FindResource("ElementContext"), ContextMenu)
                         Dim mybool As Integer = CType(InvoiceDocument.Children(0), Canvas).Children.Add(ic)
                     Next
 
@@ -357,27 +381,27 @@ Partial Public Class Invoice
         lastinvoice = True
     End Sub
     Private Sub VatRegNum_Loaded(sender As Object, e As RoutedEventArgs)
-        CType(sender, TextBlock).Text = DataFiles.ConfClinic._VatRegNum
+        CType(sender, TextBlock).Text = Generals.Settings.VATtoInvoice
     End Sub
 
     Private Sub TST_Loaded(sender As Object, e As RoutedEventArgs) Handles TST.Loaded
-        CType(sender, Telerik.Windows.Controls.RadGridView).DataContext = Payments
+        CType(sender, Telerik.Windows.Controls.RadGridView).DataContext = Trx
     End Sub
 
     Private Sub ClinicName_Loaded(sender As Object, e As RoutedEventArgs) Handles CN.Loaded
-        CType(sender, TextBlock).Text = DataFiles.ConfClinic._Name
+        CType(sender, TextBlock).Text = Generals.Settings.clinicn
     End Sub
 
     Private Sub clinicad_Loaded(sender As Object, e As RoutedEventArgs) Handles CA.Loaded
-        CType(sender, TextBlock).Text = DataFiles.ConfClinic._Adress
+        CType(sender, TextBlock).Text = Generals.Settings.clinicad
     End Sub
 
     Private Sub clinicph_Loaded(sender As Object, e As RoutedEventArgs) Handles CPH.Loaded
-        CType(sender, TextBlock).Text = DataFiles.ConfClinic._phoneNumb
+        CType(sender, TextBlock).Text = Generals.Settings.clinicph
     End Sub
 
     Private Sub clinicwww_Loaded(sender As Object, e As RoutedEventArgs) Handles CWb.Loaded
-        CType(sender, TextBlock).Text = DataFiles.ConfClinic._Website
+        CType(sender, TextBlock).Text = Generals.Settings.clinicwww
     End Sub
 
     Private Sub PayType_Loaded(sender As Object, e As RoutedEventArgs) Handles PyT.Loaded

@@ -50,12 +50,12 @@ Partial Public Class LabScriptingGrid
             Case MessageBoxResult.Yes
                 ' The clicked button's Tag holds the order key; if no order matches it, nothing is
                 ' deleted.
-                Dim LabOrder As LabOrder = DDB.LabOrder.GetLabOrder(CType(e.Source, RadButton).Tag)
+                Dim LabOrder As LabOrder = Generals.db.LabOrders.Find(CInt(CType(e.Source, RadButton).Tag))
                 If LabOrder IsNot Nothing Then
                     ' The grid's own Tag picks the LabsV record that is passed with the order to
                     ' the delete.
                     Dim _LabsV As LabsV = DDB.LabsV.GetLabsV(Me.Tag)
-                    LabOrder.DeleteLabOrder(_LabsV, LabOrder)
+                    Call New Classes.SharedFunctions().RemoveSelectedLabOrder(_LabsV, LabOrder)
                 End If
         End Select
     End Sub

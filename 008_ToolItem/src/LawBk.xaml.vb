@@ -66,7 +66,7 @@ Public Class LawBk
         Dim orderedFileList = filesList.OrderByDescending(Function(file) file.CreationTime)
 
         ' Every non-English language shares the second header text.
-        If ProgramLanguage = ProgramLanguage.English_ Then
+        If CurrentLanguage = ProgramLanguage.English_ Then
             Dim headerIndex As Integer = lstbxCurrentChanges.Items.Add(ExL8(38722))
         Else
             Dim headerIndex As Integer = lstbxCurrentChanges.Items.Add(ExL8(38755))
@@ -307,7 +307,7 @@ Public Class LawBk
 
         With _Msg_Remot
 
-            If ProgramLanguage = ProgramLanguage.English_ Then
+            If CurrentLanguage = ProgramLanguage.English_ Then
 
                 .MsgLabel = ExL8(39054)
                 .MsgText = ExL8(39065)
@@ -352,7 +352,7 @@ Public Class LawBk
                         Dim result As MessageBoxResult
                         ' Only these four languages set texts. Any other language shows the prompt
                         ' with empty texts.
-                        Select Case ProgramLanguage
+                        Select Case CurrentLanguage
 
                             Case ProgramLanguage.English_
                                 Msg_1st = ExL8(39398)
@@ -389,7 +389,7 @@ Public Class LawBk
 
             ElseIf TryCast(e.OriginalSource, RadListBox) Is Me.lstbxCurrentChanges Then
                 Dim Msg_1st As String = ""
-                Select Case ProgramLanguage
+                Select Case CurrentLanguage
                     Case ProgramLanguage.English_
                         Msg_1st = ExL8(39776)
                     Case ProgramLanguage.Arabic_
@@ -430,7 +430,7 @@ Public Class LawBk
 
             Dim _Msg As New Msg
 
-            If ProgramLanguage = ProgramLanguage.English_ Then
+            If CurrentLanguage = ProgramLanguage.English_ Then
                 _Msg.MsgLabel = ExL8(45827)
                 _Msg.MsgText = ExL8(45842)
 
@@ -531,7 +531,7 @@ Public Class LawBk
     ''' other language keeps the XAML texts.
     ''' </summary>
     Private Sub LoadLanguage()
-        Select Case ProgramLanguage
+        Select Case CurrentLanguage
             Case ProgramLanguage.English_
                 LoadPartLanguage_2()
 

@@ -9,7 +9,7 @@ Imports Telerik.Windows.Controls.Charting
 Imports System.Data.Entity
 Imports DDB
 
-Partial Public Class Stats
+Partial Public Class PaneStat
     Inherits RadPane
 
     Public Property finstat As FinanceV
@@ -28,6 +28,9 @@ Partial Public Class Stats
     ''' workers.
     ''' </summary>
     Private Sub PaneStat_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+        ' The callers give no view model; the figures then come from the pane's own.
+        If DataContext Is Nothing Then DataContext = New FinanceV
+        finstat = CType(DataContext, FinanceV)
         updateContent()
         TabItem1.DataContext = TabItemListSelector.GetTabItem(Generals.GetTabItemText(Me))
         Dim Is_All_Validated_Calculated As Boolean = PX_Is_All_Validated_Calculated
@@ -328,13 +331,13 @@ Partial Public Class Stats
         Dim TrtTransactions = Generals.db.TrtTransactions.
             Where(Function(x) x.Deleted = False Or x.Deleted Is Nothing).ToObservableCollection
 
-        ' Payments, transactions, accounts and biases are handed to Accounting once, before the
-        ' per-patient loop.
+        ' Payments, transactions and biases are handed to Accounting once, before the per-patient
+        ' loop.
         Dim Account = New Accounting With {
-            .BiasList = Biasque,
-            .Accounts = Generals.db.Accounts.ToObservableCollection,
-            .TreatmentPayments = trtPayments,
-            .TrtTransactions = TrtTransactions
+            .BiasView = Biasque,
+            .Services = Biasque,
+            .Treatpayments = trtPayments,
+            .TrtrTransactions = TrtTransactions
         }
 
         Dim TheTotalPatientsCount As Integer = Generals.db.Patientset.OfType(Of Patiants).Count
@@ -349,8 +352,8 @@ Partial Public Class Stats
             ' Only patients with Ptype 1 are repaired. ToList reads them all first, so no query
             ' stays open on the shared context while each patient is processed.
             For Each Patient In Generals.db.Patientset.OfType(Of Patiants).Where(Function(y) y.Ptype = 1).ToList
-                Account.Addpatients(Patient)
-                Dim uuii = Account.RepaireTreatTransaction(Patient)
+                Account.CalcThispxNum(Patient)
+                Account.ValidateTreatpayments(Patient.ID)
 
                 tocounter += 1
                 PartentCounter += 1

@@ -21,7 +21,7 @@ Partial Public Class MedicalHistoryDetail
             Direction()
 
         Catch ex As Exception
-            DDB.ErrorPrecessor.ShowError(16, "" & ex.Message, "")
+            ShowError(16, "" & ex.Message, "")
 
         End Try
     End Sub
@@ -30,7 +30,7 @@ Partial Public Class MedicalHistoryDetail
 
         ' A language with no matching case keeps the XAML defaults: left-to-right, with "OK" and
         ' "Cancel".
-        Select Case DDB.Generals.ProgramLanguage
+        Select Case DDB.Generals.CurrentLanguage
 
             Case DDB.Generals.ProgramLanguage.Hebrew
 
@@ -98,6 +98,31 @@ Partial Public Class MedicalHistoryDetail
     End Sub
 
 
+
+    ''' <summary>
+    ''' The dialog's answer from the last Save: True when the record was kept.
+    ''' </summary>
+    Public Property Visible As Boolean?
+
+    ''' <summary>
+    ''' Shows the dialog for the PPLDetail in DataContext. OK writes the title and text into it and
+    ''' adds a new record to the database (the caller saves). Returns the answer, also kept in
+    ''' Visible.
+    ''' </summary>
+    Public Function Save() As Boolean?
+        Visible = ShowDialog()
+        Dim rec As PPLDetail = TryCast(DataContext, PPLDetail)
+        If Visible = True AndAlso rec IsNot Nothing Then
+            rec.Dtitle = HistoryTitleTextBox.Text
+            rec.Content = HistoryDiscTextBox.Text
+            If rec.Id = 0 Then Generals.db.PPLDetails.Add(rec)
+        End If
+        Return Visible
+    End Function
+
+    Public Sub ShowModeNoPopup()
+        Save()
+    End Sub
 
     Private Sub RadButton1_Click(sender As Object, e As RoutedEventArgs) Handles RadButton1.Click
 

@@ -40,7 +40,9 @@ Partial Public Class MedicalHistory
         ' Tag must be set before Loaded; without it _PP stays Nothing and adding or removing
         ' entries cannot reach the list.
         If Me.Tag IsNot Nothing Then
-            _PP = PPLDetail.GetPPLDETAILS(Me.Tag)
+            Dim personId As Integer = CInt(Me.Tag)
+            _PP = New ObservableCollection(Of PPLDetail)(Generals.db.PPLDetails.Where(Function(p) p.PeoplePersonId = personId AndAlso Not (p.Deleted = True)).ToList())
+            HistoryDataGrid.ItemsSource = _PP
         End If
         Translate()
     End Sub
@@ -53,7 +55,7 @@ Partial Public Class MedicalHistory
     ''' </summary>
     Private Sub Translate()
         ' Unlike the lab grid, this runs on every Loaded, not just the first.
-        If CurrentLanguage <> DDB.Generals.ProgramLanguage.ENG Then TranslateRefresh()
+        If CurrentLanguage <> DDB.Generals.ProgramLanguage.English Then TranslateRefresh()
     End Sub
     ''' <summary>
     ''' Translates the <see cref="MedicalHistory"/> control into the desired language.
@@ -95,26 +97,26 @@ Partial Public Class MedicalHistory
             Else
                 ' The entry is flagged and stamped before it leaves the list, so the removed item
                 ' carries the removal flag and time.
-                selectedPPL.RemoveFromList = True
+                selectedPPL.Deleted = True
                 selectedPPL.ModifiedDate = Date.Now
                 Dim rtr As Boolean = _PP.Remove(selectedPPL)
             End If
         Catch ex As Exception
             ' Failures are reported with code 33 and not rethrown.
-            devMsg(33, ex.Message, "")
+            ShowError(33, ex.Message, "")
         End Try
     End Sub
 
     Private Sub AddNewRow()
         Inhibit_Data_Refresh = True
 
-        Dim HistoryPPItem As PPLDetail = CreateNewPPLDetail()
+        Dim HistoryPPItem As New PPLDetail()
 
         With HistoryPPItem
-            .ID = PXIIIID
+            .PeoplePersonId = PXIIIID
             ' The worker is filled in only for user type 1; other users leave it as created.
-            If Generals.XLoggedUserType = 1 Then
-                .Worker = Generals.Worker.ID
+            If CInt(CurrentUserType) = 1 Then
+                .ModifiedPersonId = Generals.CurrentUserId
             End If
             .ModifiedDate = Date.Now()
 
@@ -123,7 +125,7 @@ Partial Public Class MedicalHistory
         Dim ld As New MedicalHistoryDetail
         ' The record is copied from the new item and saved. The item joins the list only when the
         ' saved record's Visible is True; False or Nothing skips it.
-        UpdateEntity(ld, HistoryPPItem)
+        ld.DataContext = HistoryPPItem
         Dim res As Boolean? = ld.Save()
         Inhibit_Data_Refresh = True
         Dim vres As Boolean? = ld.Visible

@@ -100,7 +100,7 @@ Partial Public Class PaneLog
         dateActivity = Now.Date
         SaveDateAsync = dateActivity.AddDays(-425)
 
-        NoOfDeleted = DTE.DoSql("Delete From LOG Where Ldate < ", False)
+        NoOfDeleted = DTE.DoSql("Delete From LOG Where Ldate < @p0", False, SaveDateAsync)
 
     End Sub
 

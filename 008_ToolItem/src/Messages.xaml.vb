@@ -6,6 +6,41 @@ Public Class Msg
     Public Property MessageC As String = String.Empty
     Public Property TitleC As String = String.Empty
 #End Region
+    ''' <summary>
+    ''' The names other callers use for the message text and the title.
+    ''' </summary>
+    Public Property Message As String
+        Get
+            Return MessageC
+        End Get
+        Set(value As String)
+            MessageC = value
+        End Set
+    End Property
+    Public Property msg As String
+        Get
+            Return MessageC
+        End Get
+        Set(value As String)
+            MessageC = value
+        End Set
+    End Property
+    Public Property MsgText As String
+        Get
+            Return MessageC
+        End Get
+        Set(value As String)
+            MessageC = value
+        End Set
+    End Property
+    Public Property MsgLabel As String
+        Get
+            Return TitleC
+        End Get
+        Set(value As String)
+            TitleC = value
+        End Set
+    End Property
 
     Public Sub New()
         ' This call is required by the designer.
@@ -22,7 +57,7 @@ Public Class Msg
         DialogResult = False
     End Sub
     Private Sub msg_Loaded(sender As Object, e As RoutedEventArgs) Handles MyClass.Loaded
-        If I_Know.LineOrder > Generals.ProgramLanguage.Arabic Then
+        If Generals.CurrentLanguage > Generals.ProgramLanguage.Arabic Then
             OkayBtn.Content = "موافق"
             CancelBtn.Content = "إلغاء"
             ' Is compares references, so the placeholder applies only while the property still

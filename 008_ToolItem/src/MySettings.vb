@@ -1,5 +1,7 @@
 Imports System.Configuration
 
+Namespace My
+
 <Global.System.Runtime.CompilerServices.CompilerGenerated(), _
  Global.System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Editors.SettingsDesigner.SettingsSingleFileGenerator", "16.10.0.0"), _
  Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
@@ -62,4 +64,47 @@ Partial Friend NotInheritable Class MySettings
             Me("cnt") = value
         End Set
     End Property
+    <Global.System.Configuration.UserScopedSettingAttribute(), _
+     Global.System.Configuration.DefaultSettingValueAttribute("0")> _
+    Public Property LastImageNumber() As Integer
+        Get
+            Return CType(Me("LastImageNumber"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            Me("LastImageNumber") = value
+        End Set
+    End Property
+
+    <Global.System.Configuration.UserScopedSettingAttribute(), _
+     Global.System.Configuration.DefaultSettingValueAttribute("0")> _
+    Public Property ShowGrupExpired() As Integer
+        Get
+            Return CType(Me("ShowGrupExpired"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            Me("ShowGrupExpired") = value
+        End Set
+    End Property
+
+    <Global.System.Configuration.UserScopedSettingAttribute(), _
+     Global.System.Configuration.DefaultSettingValueAttribute("0")> _
+    Public Property Language() As Integer
+        Get
+            Return CType(Me("Language"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            Me("Language") = value
+        End Set
+    End Property
 End Class
+
+<Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+Friend Module MySettingsProperty
+    <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")> _
+    Friend ReadOnly Property Settings() As Global.ToolItem.My.MySettings
+        Get
+            Return Global.ToolItem.My.MySettings.Default
+        End Get
+    End Property
+End Module
+End Namespace

@@ -14,13 +14,20 @@ Public Class NeedRestartWindow
     Public LineOrder As Integer = 0
 #End Region
 
+    ''' <summary>
+    ''' Shows the window modally and returns its answer.
+    ''' </summary>
+    Public Function Ask0010() As Boolean?
+        Return ShowDialog()
+    End Function
+
     Private Sub NeedRestartWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles MyClass.Loaded
         If involuntary = True Then
             CancelBtn.Visibility = Visibility.Collapsed
             CanClose = False
             Generals.NeedRestart = True
         End If
-        If I_Know.LineOrder > Generals.ProgramLanguage.Arabic Then
+        If Generals.CurrentLanguage > Generals.ProgramLanguage.Arabic Then
             FlowDirection = FlowDirection.LeftToRight
             headerblock.Text = "سيتم إعادة تشغيل النظام"
             Label1.Text = "سيتم إعادة تشغيل النظام خلال"
@@ -37,10 +44,10 @@ Public Class NeedRestartWindow
     ''' of the listed values.
     ''' </summary>
     Private Sub z_Tick(sender As Object, e As EventArgs) Handles timer.Tick
-        I_Send.SendBox(38529, "Please Restart Jalrovik System for Latest Changes to Take Effect in... " & LineOrder.ToString(), "")
+        Generals.CFLOG_EVENTS_DB(38529, "Please Restart Jalrovik System for Latest Changes to Take Effect in... " & LineOrder.ToString(), "")
         ' From "10", five ticks reach "6" and call I_Exit.Exit. From "20", five ticks reach "16".
         ' The OK button unlocks on the first tick.
-        If I_Know.LineOrder = 0 Then
+        If Generals.CurrentLanguage = 0 Then
             If CountDownLabel.Text = "10" Then
                 CountDownLabel.Text = "9"
                 OkayBtn.IsEnabled = True
@@ -52,7 +59,7 @@ Public Class NeedRestartWindow
                 CountDownLabel.Text = "6"
             ElseIf CountDownLabel.Text = "6" Then
                 timer.Stop()
-                I_Exit.Exit(True, 41)
+                Generals.Restart_Request(True, 41)
             End If
         Else
             If CountDownLabel.Text = "20" Then
@@ -66,13 +73,13 @@ Public Class NeedRestartWindow
                 CountDownLabel.Text = "16"
             ElseIf CountDownLabel.Text = "16" Then
                 timer.Stop()
-                I_Exit.Exit(True, 55)
+                Generals.Restart_Request(True, 55)
             End If
         End If
     End Sub
     Private Sub OkayBtn_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles OkayBtn.Click
         timer.Stop()
-        I_Exit.Exit(True, 62)
+        Generals.Restart_Request(True, 62)
     End Sub
 
     Private Sub NeedRestartWindow_Closed(sender As Object, e As Telerik.Windows.Controls.WindowClosedEventArgs) Handles MyClass.Closed

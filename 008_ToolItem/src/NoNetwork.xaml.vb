@@ -1,6 +1,6 @@
 Public Class NoNetwork
     Private Sub NoNetwork_LostTouchCapture(sender As Object, e As TouchEventArgs) Handles Me.LostTouchCapture
-        If DDB.Generals.Language Then
+        If DDB.Generals.CurrentLanguage Then
             Me.FlowDirection = FlowDirection.LeftToRight
             conntext.Text = "Prilefen Dentex Network Setting"
             btnRestart.Content = "Restart " & DDB.Generals.AppTitle

@@ -10,35 +10,35 @@ Public Class OItem
 
     Private Sub Window_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         DOC()
-        Dim users = ToolQuery.LinqQuery("SELECT * FROM WORKERS", ToolQuery.UpdateDB.Factory).Select(Function(user) New Tuple(Of String, Integer)(user.Worker_Name, user.Worker_ID)).ToList()
+        Dim users = Generals.db.Workers.ToList().Select(Function(user) New Tuple(Of String, Integer)(user.name, user.PersonId)).ToList()
         ' Only workers of type 2 or 3 are offered in the employee combo.
-        Dim users2 = ToolQuery.LinqQuery("SELECT * FROM WORKERS", ToolQuery.UpdateDB.Factory).Where(Function(user) user.Worker_Type = 2 OrElse user.Worker_Type = 3).ToList()
+        Dim users2 = Generals.db.Workers.ToList().Where(Function(user) user.AccType = 2 OrElse user.AccType = 3).ToList()
         ToolQuery.ConvertToRadComboBox(RadComboBox3, users2)
         ' A logged-in worker gets their own worker ID passed in; other users pick the employee by
         ' hand.
-        If ToolEnvironment.LoggedInUser = DDB.Generals.UserType.WorkersUser Then
-            chooseuserNative(ToolMethods.GetAncestor(Of RadWindow)(Me), ToolEnvironment.LoggedInWorker.WorkerID_)
+        If CurrentUserType = DDB.Generals.UserType.Doctor Then
+            RadComboBox3.SelectedValue = Generals.CurrentUserId
         End If
     End Sub
 
     Private Sub RadButton2_Click(sender As Object, e As RoutedEventArgs) Handles RadButton2.Click
-        ToolMethods.SetDant3yehaddedd(Me, False)
-        ToolMethods.CloseWindow(Me)
+        DialogResult = False
+        Close()
     End Sub
 
     Private Sub RadButton1_Click(sender As Object, e As RoutedEventArgs) Handles RadButton1.Click
         ' Save passes True and cancel passes False. The flag is set before the window closes.
-        ToolMethods.SetDant3yehaddedd(Me, True)
-        ToolMethods.CloseWindow(Me)
+        DialogResult = True
+        Close()
     End Sub
     Private Sub DOC()
         ' Any other language keeps the Arabic text from the XAML.
-        Select Case ToolEnvironment.ProgramLanguage
-            Case DDB.Generals.ProgramLanguage.Arabic_Language
+        Select Case Generals.CurrentLanguage
+            Case DDB.Generals.ProgramLanguage.Arabic
                 DOC_AR()
-            Case DDB.Generals.ProgramLanguage.English_Language
+            Case DDB.Generals.ProgramLanguage.English
                 DOC_EN()
-            Case DDB.Generals.ProgramLanguage.France_Language
+            Case DDB.Generals.ProgramLanguage.French
                 DOC_FR()
         End Select
     End Sub
@@ -87,21 +87,21 @@ Public Class OItem
                     ' The combo's DataContext is the OrderItem being edited, so all the writes
                     ' below go to that item.
                     Dim ii As DDB.OrderItem = mat.DataContext
-                    If myo.Mat_Price IsNot Nothing Then
+                    If myo.DefPrice IsNot Nothing Then
                         ' CInt rounds half to even, so a price of 2.5 becomes 2 and 3.5 becomes 4.
                         ' A material with no price sets 0.
-                        ToolMethods.SetBindingRadButtonValue(ii, CInt(myo.Mat_Price))
+                        ii.UnitPrice = CInt(myo.DefPrice)
                     Else
-                        ToolMethods.SetBindingRadButtonValue(ii, 0)
+                        ii.UnitPrice = 0
                     End If
-                    ToolMethods.SettoRadNumericmat(ii, myo.COG_Price)
-                    Dim onuse = ToolMethods.GetBindingRadToggleValue(ii)
+                    ii.Cost = myo.DefaultUnitCost
+                    Dim onuse = If(ii.CheckedOut = True, 1, 0)
                     ' A toggle value of 1 links the item to this order's LAB_O_ID; any other value
                     ' clears the link. thislaborder must be set before a material is picked.
                     If onuse = 1 Then
-                        ToolMethods.setmattlabid(ii, thislaborder.LAB_O_ID)
+                        ii.LabID = thislaborder.Id
                     Else
-                        ToolMethods.setmattlabid(ii, Nothing)
+                        ii.LabID = Nothing
                     End If
 
                 End If
@@ -114,4 +114,22 @@ Public Class OItem
         ' from it when the combo loads.
         ToolQuery.ConvertToRadComboBox(sender, matsource)
     End Sub
+
+    ''' <summary>
+    ''' The entity the dialog edits: it becomes the DataContext the fields bind to, and the Tag the
+    ''' caller reads back.
+    ''' </summary>
+    Public Sub CopyProperties(entity As Object)
+        DataContext = entity
+        Tag = entity
+    End Sub
+
+    ''' <summary>
+    ''' True once the dialog was confirmed.
+    ''' </summary>
+    Public ReadOnly Property DataChanged As Boolean
+        Get
+            Return DialogResult = True
+        End Get
+    End Property
 End Class

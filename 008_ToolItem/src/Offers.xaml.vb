@@ -24,7 +24,7 @@ Partial Public Class Offers
             Me.reRegisterBtnBlock2.Text = ""
         Else
             Me.lblDiscount.Visibility = Windows.Visibility.Collapsed
-            If ProgramLanguage = ProgramLanguage.Arabic Then
+            If Generals.CurrentLanguage = ProgramLanguage.Arabic Then
                 Me.reRegisterBtnBlock2.Text = "خصم " & "  %" & "20"
             Else
                 Me.reRegisterBtnBlock2.Text = "20% Discount"
@@ -53,7 +53,7 @@ Partial Public Class Offers
     ''' FlowDirection unchanged.
     ''' </summary>
     Private Sub GetMainBlocksLang()
-        Select Case ProgramLanguage
+        Select Case Generals.CurrentLanguage
             Case ProgramLanguage.Arabic
                 GetArabic()
                 Exit Select
@@ -306,7 +306,7 @@ Partial Public Class Offers
     Private Function LoadEnglishSeachRedlist() As List(Of ActivityEn)
         Dim ActivityEnList = New List(Of ActivityEn)()
 
-        If ProgramLanguage = ProgramLanguage.Arabic Then
+        If Generals.CurrentLanguage = ProgramLanguage.Arabic Then
 
             Dim searctActivity1 = New ActivityEn With {.ActivityID = 1, .ActivityName = "ICD 10 إمكانية البحث عن كودات الأمراض"}
             Dim searctActivity2 = New ActivityEn With {.ActivityID = 2, .ActivityName = "CDT إمكانية بسهولة البحث عن كودات العلاجات"}
@@ -334,7 +334,7 @@ Partial Public Class Offers
     Private Function LoadEnglishEl3jadaRedlist() As List(Of ActivityEn)
         Dim ActivityEnList = New List(Of ActivityEn)()
 
-        If ProgramLanguage = ProgramLanguage.Arabic Then
+        If Generals.CurrentLanguage = ProgramLanguage.Arabic Then
 
             Dim El3jada1 = New ActivityEn With {.ActivityID = 1, .ActivityName = "تحديثات كودات الأمراض"}
             Dim El3jada2 = New ActivityEn With {.ActivityID = 2, .ActivityName = "تحديثات كودات العلاجات"}
@@ -366,7 +366,7 @@ Partial Public Class Offers
 
         Dim ActivityEnList = New List(Of ActivityEn)()
 
-        If ProgramLanguage = ProgramLanguage.Arabic Then
+        If Generals.CurrentLanguage = ProgramLanguage.Arabic Then
 
             Dim Gguidance1 = New ActivityEn With {.ActivityID = 1, .ActivityName = "كيفية استخدام البرنامج الصحيح"}
             Dim Gguidance2 = New ActivityEn With {.ActivityID = 2, .ActivityName = "كيفية إضافة الأدوية الخاصة بك إلى مكتبة الأدوية"}
@@ -404,7 +404,7 @@ Partial Public Class Offers
     ''' the other languages. Used by the offer item template and the six button headings.
     ''' </summary>
     Private Sub TextBlock_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs)
-        Select Case ProgramLanguage
+        Select Case Generals.CurrentLanguage
             Case ProgramLanguage.Arabic
                 CType(sender, TextBlock).FlowDirection = FlowDirection.LeftToRight
                 Exit Select
@@ -431,7 +431,7 @@ Partial Public Class Offers
     ''' tree, not later changes.
     ''' </summary>
     Private Sub Run_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs)
-        If ProgramLanguage = ProgramLanguage.Arabic Then
+        If Generals.CurrentLanguage = ProgramLanguage.Arabic Then
             CType(sender, Run).Text = "شرح البرنامج"
         Else
             CType(sender, Run).Text = "Support Package"
@@ -442,7 +442,7 @@ Partial Public Class Offers
     ''' Same rule as Run_Loaded: Arabic text for Arabic, English for every other language.
     ''' </summary>
     Private Sub UpdatesBlock_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs)
-        If ProgramLanguage = ProgramLanguage.Arabic Then
+        If Generals.CurrentLanguage = ProgramLanguage.Arabic Then
             CType(sender, TextBlock).Text = "تحديثات البرنامح"
         Else
             CType(sender, TextBlock).Text = "Software Update"

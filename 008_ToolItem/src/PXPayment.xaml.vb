@@ -11,23 +11,23 @@ Imports Telerik.Windows
 Imports Telerik.Windows.Controls
 
 
-Partial Public Class PXPayment
+Partial Public Class PXPay
     Inherits Telerik.Windows.Controls.RadWindow
 
 #Region "Privates"
-    Public Property TransactionList As New List(Of TrtTransaction)
+    Public Property BindedCollection As New List(Of TrtTransaction)
 
     Private ReadOnly InsuranceTrxs As New List(Of TrtTransaction)()
 
     Private CashTrxs As New List(Of TrtTransaction)()
 
-    Public Property BiasesCollection As IEnumerable(Of Bias)
+    Public Property PayBias As IEnumerable(Of Bias)
 
-    Public Property ServicesCollection As ObservableCollection(Of Bias)
+    Public Property PayWorker As ObservableCollection(Of Bias)
 
     Private MyPayment As TreatPayment
 
-    Public Property editing As Generals.PaymentStatus = Generals.PaymentStatus.Editing
+    Public Property LoadingData As Generals.PaymentStatus = Generals.PaymentStatus.New_Payment
 
     Private IntialDue As Decimal = 0
 
@@ -39,25 +39,25 @@ Partial Public Class PXPayment
 #Region "Public property and variable"
 
     ''' <summary>
-    ''' This backs SpecificPX. When it is set, the patient combo is locked to that patient.
+    ''' This backs Patient. When it is set, the patient combo is locked to that patient.
     ''' </summary>
-    Public Shared ReadOnly SpecificPXProperty As _
-      DependencyProperty = DependencyProperty.Register("SpecificPX",
+    Public Shared ReadOnly PatientProperty As _
+      DependencyProperty = DependencyProperty.Register("Patient",
       GetType(Patiants),
-      GetType(PXPayment),
+      GetType(PXPay),
       New PropertyMetadata(Nothing))
 
     Public Sub New()
         InitializeComponent()
     End Sub
 
-    Public Property SpecificPX As Patiants
+    Public Property Patient As Patiants
         Get
-            Return CType(GetValue(SpecificPXProperty), Patiants)
+            Return CType(GetValue(PatientProperty), Patiants)
         End Get
         Set(ByVal value As Patiants)
 
-            SetValue(SpecificPXProperty, value)
+            SetValue(PatientProperty, value)
 
         End Set
     End Property
@@ -73,22 +73,22 @@ Partial Public Class PXPayment
 
             UpdateTextBoxes()
 
-            If SpecificPX IsNot Nothing Then
+            If Patient IsNot Nothing Then
                 Me.PatComboBox.IsEnabled = False
             End If
 
             Me.EditingBlockGrid.DataContext = MyPayment
 
             LoadPatWorkersList()
-            ' Editing is the default, so a caller that never sets editing opens a new payment.
-            If editing = Generals.PaymentStatus.Editing Then ' if this is New Payment
+            ' Editing is the default, so a caller that never sets LoadingData opens a new payment.
+            If LoadingData = Generals.PaymentStatus.New_Payment Then ' if this is New Payment
 
                 ' A doctor creating a payment is recorded as its worker.
                 If CurrentUserType = Generals.UserType.Doctor Then
-                    MyPayment.WorkerId = CurrentUserId
+                    MyPayment.recievedby = CurrentUserId
                 End If
                 If Generals.db IsNot Nothing Then
-                    MyPayment.AppointmentId = GetDefaultAppointment(1).Id
+                    MyPayment.payappointment = GetDefaultAppointment(1).Id
                 End If
 
                 Me.AmountTextBox.Focus()
@@ -114,14 +114,14 @@ Partial Public Class PXPayment
 
     Private Sub LoadPatWorkersList()
 
-        Me.PatComboBox.Items.Add(SpecificPX)
-        Me.PatComboBox.SelectedItem = SpecificPX
+        Me.PatComboBox.Items.Add(Patient)
+        Me.PatComboBox.SelectedItem = Patient
 
-        ' A worker with IsDeleted unset counts as active.
-        Dim activeWorkers As IEnumerable(Of Worker) = CachedData.Workers.Where(Function(x) Not x.IsDeleted OrElse x.IsDeleted Is Nothing)
+        ' A worker with Deleted unset counts as active.
+        Dim activeWorkers As IEnumerable(Of Worker) = Generals.db.Workers.Where(Function(x) Not x.Deleted OrElse x.Deleted Is Nothing)
         ' Only JobType 1 workers are listed. The row combo in DoxComboLoaded uses the same filter
         ' but also keeps deleted workers.
-        Me.DoctorsCombo.ItemsSource = activeWorkers.Where(Function(x) CBool(x.JobType = 1))
+        Me.DoctorsCombo.ItemsSource = activeWorkers.Where(Function(x) CBool(x.IsDoctor = 1))
 
     End Sub
 
@@ -137,24 +137,24 @@ Partial Public Class PXPayment
         Dim sumCash As Decimal = 0
         ' Only ticked rows (Done) are summed. Every grid item must be a TrtTransaction, or the
         ' cast throws.
-        Dim selectedTrxs As IEnumerable(Of TrtTransaction) = Me.TransGridView.Items.Cast(Of Object)().Select(Function(x) CType(x, TrtTransaction)).Where(Function(x) x.Done)
+        Dim selectedTrxs As IEnumerable(Of TrtTransaction) = Me.TransGridView.Items.Cast(Of Object)().Select(Function(x) CType(x, TrtTransaction)).Where(Function(x) x.TChecked)
         For Each trx As TrtTransaction In selectedTrxs
             ' For insurance (type 3) the due total sums CashActualyPaid; for every other type it
             ' sums NetValue. Null amounts count as 0.
-            If MyPayment.PaymentType = 3 Then
-                sumDue += trx.CashActualyPaid.GetValueOrDefault()
+            If MyPayment.payType = 3 Then
+                sumDue += trx.TPaid.GetValueOrDefault()
             Else
-                sumDue += trx.NetValue.GetValueOrDefault()
+                sumDue += trx.TValueNet.GetValueOrDefault()
             End If
-            sumCash += trx.CashActualyPaid.GetValueOrDefault()
+            sumCash += trx.TPaid.GetValueOrDefault()
             sumFund += trx.FundActualyPaid.GetValueOrDefault()
-            sumTVA += trx.TVA.GetValueOrDefault()
-            sumDiscount += trx.CashDiscount.GetValueOrDefault()
+            sumTVA += trx.Ttax.GetValueOrDefault()
+            sumDiscount += trx.TDiscount.GetValueOrDefault()
         Next
-        MyPayment.TotalTVA = sumTVA
+        MyPayment.FtaxValu = sumTVA
         MyPayment.TotalFund = sumFund
         MyPayment.TotalCash = sumCash
-        MyPayment.TotalNetValue = sumDue
+        MyPayment.FValueNet = sumDue
         Me.HeaderStack.DataContext = MyPayment
         ' IntialDue is the baseline for the overpayment check in UpdateOrInsertPayment and for the
         ' colouring in EnableOtherPayment.
@@ -163,7 +163,7 @@ Partial Public Class PXPayment
         ' The amount box is reset to the due total only when OnlyTotal is False and the payment is
         ' new. Read-only payments keep their stored amount.
         If Not OnlyTotal Then
-            If editing = Generals.PaymentStatus.Editing Then
+            If LoadingData = Generals.PaymentStatus.New_Payment Then
                 Me.AmountTextBox.Value = sumDue
             End If
         End If
@@ -176,10 +176,10 @@ Partial Public Class PXPayment
         InsuranceTrxs.Clear()
         Dim SelectedPat As Patiants = CType(PatComboBox.SelectedItem, Patiants)
         If SelectedPat IsNot Nothing Then
-            If editing = Generals.PaymentStatus.Editing Then
+            If LoadingData = Generals.PaymentStatus.New_Payment Then
                 LoadNewTransactions(SelectedPat)
                 CalculateAllTotals(False)
-            ElseIf editing = Generals.PaymentStatus.Viewing Then
+            ElseIf LoadingData = Generals.PaymentStatus.See_Payement Then
                 LoadPaymentTransactions(SelectedPat)
                 AdjustInsurancePayment()
             End If
@@ -191,11 +191,11 @@ Partial Public Class PXPayment
     End Function
 
     Private Sub LoadPaymentTransactions(ByVal pat As Patiants)
-        ' Transactions are read from TransactionList only while the grid is empty, filtered to
+        ' Transactions are read from BindedCollection only while the grid is empty, filtered to
         ' this payment's Id. Later calls refresh prices on the rows already shown.
         If Me.TransGridView.ItemsSource Is Nothing Then
-            If TransactionList.Count > 0 Then
-                CashTrxs = TransactionList.Where(Function(x) x.PaymentId = MyPayment.Id).ToList()
+            If BindedCollection.Count > 0 Then
+                CashTrxs = BindedCollection.Where(Function(x) x.PxpayId = MyPayment.Id).ToList()
                 If CashTrxs.Count > 0 Then
                     Me.TransGridView.ItemsSource = CashTrxs.AsEnumerable()
                 End If
@@ -206,7 +206,7 @@ Partial Public Class PXPayment
             For Each row As Object In CType(Me.TransGridView.ItemsSource, IEnumerable)
                 Dim feeId As Integer = CInt(row.TreatmentFee)
                 If Not IsNothing(feeId) Then
-                    Dim price As Decimal = BiasesCollection.Where(Function(x) x.Id = feeId).Select(Function(x) x.Price).FirstOrDefault()
+                    Dim price As Decimal = PayBias.Where(Function(x) x.Id = feeId).Select(Function(x) x.Price).FirstOrDefault()
                     ' A fee with no matching Bias, or with price 0, keeps the row's current price.
                     If price > 0 Then
                         row.Price = price
@@ -228,20 +228,20 @@ Partial Public Class PXPayment
         Me.CalculateAllTotals(True)
         ' ItemsSource must be a List(Of TrtTransaction) or Nothing. Any other collection type
         ' makes this cast throw.
-        Return Await accounting.DistributePayment(amount, Me.BiasesCollection, CType(Me.TransGridView.ItemsSource, List(Of TrtTransaction)), Me.MyPayment)
+        Return Await accounting.DistributePayment(amount, Me.PayBias, CType(Me.TransGridView.ItemsSource, List(Of TrtTransaction)), Me.MyPayment)
     End Function
 
     Private Sub LoadAppointments(ByVal pat As Patiants)
         ' Val turns a non-numeric PxAccepted into 0, which becomes the group id for the payer
         ' lookup.
         Dim groupId As Integer = CInt(Val(pat.PxAccepted))
-        Dim patId As Integer = pat.PatiantsPersonId
+        Dim patId As Integer = pat.PersonId
         Me.PaidByComboBox.Items.Clear()
-        Me.PaidByComboBox.Items.Add(SpecificPX)
+        Me.PaidByComboBox.Items.Add(Patient)
         ' Other members of the same group are offered as payers only when PXTRTGRP is above 0. The
         ' patient is always the first entry.
         If Generals.PXTRTGRP > 0 Then
-            Dim groupMembers As List(Of Patiants) = CachedData.Patients.Where(Function(x) x.PxAccepted = groupId AndAlso x.PatiantsPersonId <> patId).Select(Function(x) x).ToList()
+            Dim groupMembers As List(Of Patiants) = Generals.db.Patiants.Where(Function(x) x.PxAccepted = groupId AndAlso x.PersonId <> patId).Select(Function(x) x).ToList()
             If groupMembers IsNot Nothing Then
                 For Each member As Patiants In groupMembers
                     Me.PaidByComboBox.Items.Add(member)
@@ -262,7 +262,7 @@ Partial Public Class PXPayment
         If Me.IsLoaded Then
             If PatComboBox.SelectedIndex <> -1 Then
                 Dim SelectedPat As Patiants = CType(PatComboBox.SelectedItem, Patiants)
-                Dim patID As Integer = SelectedPat.PatiantsPersonId
+                Dim patID As Integer = SelectedPat.PersonId
                 Dim appId As Integer = CInt(Val(SelectedPat.PxAccepted))
                 If Not PatientSelected() Then
                     MessageBox.Show(GetTranslatedMessageLocalizedFrom("ErrorOccurred"))
@@ -281,7 +281,7 @@ Partial Public Class PXPayment
                     ' Only rows not yet completed (Completed 0 or Nothing) follow a change of
                     ' doctor.
                     If RowTransaction.Completed = 0 OrElse RowTransaction.Completed Is Nothing Then
-                        RowTransaction.WorkerId = MyPayment.WorkerId
+                        RowTransaction.WorkerN = MyPayment.recievedby
                     End If
                 Next
             End If
@@ -295,22 +295,22 @@ Partial Public Class PXPayment
             ' Done value. The IsMouseOver test makes only a direct click on this row's box
             ' redistribute the amount.
             If CType(sender, CheckBox).IsMouseOver AndAlso TrxChoosen IsNot Nothing Then
-                Dim feeId As Integer = TrxChoosen.TreatmentFee.GetValueOrDefault()
-                Dim chosenBias As Bias = Me.BiasesCollection.Where(Function(x) x.Id = feeId).Select(Function(x) x).FirstOrDefault()
+                Dim feeId As Integer = TrxChoosen.TBiasId.GetValueOrDefault()
+                Dim chosenBias As Bias = Me.PayBias.Where(Function(x) x.Id = feeId).Select(Function(x) x).FirstOrDefault()
                 If Not IsNothing(chosenBias) Then
-                    If chosenBias.InsurenceCovered Is Nothing OrElse chosenBias.InsurenceCovered = False Then
-                        If chosenBias.InsuranceTax > 0 Then
-                            ' This changes the shared Bias in BiasesCollection, so every later
+                    If chosenBias.InsuranceCovered Is Nothing OrElse chosenBias.InsuranceCovered = False Then
+                        If chosenBias.ins_VAT > 0 Then
+                            ' This changes the shared Bias in PayBias, so every later
                             ' lookup of this fee sees it as covered. It only flips an explicit
                             ' False; a Nothing value stays Nothing.
-                            If chosenBias.InsurenceCovered IsNot Nothing Then
-                                chosenBias.InsurenceCovered = True
+                            If chosenBias.InsuranceCovered IsNot Nothing Then
+                                chosenBias.InsuranceCovered = True
                             End If
                         End If
                     End If
                 End If
                 Me.CalculateAllTotals(False)
-                Me.TransactionList = Await Me.FromTransactionToPayment(Me.AmountTextBox.Value)
+                Me.BindedCollection = Await Me.FromTransactionToPayment(Me.AmountTextBox.Value)
             End If
         End If
     End Sub
@@ -320,7 +320,7 @@ Partial Public Class PXPayment
         ' row has a DataContext.
         If e.OriginalSource.DataContext IsNot Nothing AndAlso CType(sender, CheckBox).IsMouseOver Then
             Me.CalculateAllTotals(False)
-            Me.TransactionList = Await Me.FromTransactionToPayment(Me.AmountTextBox.Value)
+            Me.BindedCollection = Await Me.FromTransactionToPayment(Me.AmountTextBox.Value)
         End If
     End Sub
 
@@ -352,7 +352,7 @@ Partial Public Class PXPayment
 
     Private Sub DoxComboLoaded(sender As Object, e As RoutedEventArgs)
         Dim doxcombo As RadComboBox = CType(sender, RadComboBox)
-        doxcombo.ItemsSource = CachedData.Workers.Where(Function(x) x.JobType = 1).Select(Function(x) x).ToList()
+        doxcombo.ItemsSource = Generals.db.Workers.Where(Function(x) x.IsDoctor = 1).Select(Function(x) x).ToList()
     End Sub
 
 #Region "Buttons Actions"
@@ -377,10 +377,10 @@ Partial Public Class PXPayment
                 MyPayment.InsurenceCoveredAmount = MyPayment.CreditAmount.GetValueOrDefault() + MyPayment.AmountPaidByIns.GetValueOrDefault()
                 Dim TransactionsToPrint As New List(Of TrtTransaction)
                 Dim TempTrxs As New List(Of TrtTransaction)
-                ' A new payment previews the distributed TransactionList; a read-only one shows
+                ' A new payment previews the distributed BindedCollection; a read-only one shows
                 ' the grid rows as loaded.
-                If editing = Generals.PaymentStatus.Editing Then
-                    TempTrxs = Me.TransactionList
+                If LoadingData = Generals.PaymentStatus.New_Payment Then
+                    TempTrxs = Me.BindedCollection
                 Else
                     TempTrxs = CType(Me.TransGridView.ItemsSource, List(Of TrtTransaction))
                 End If
@@ -388,14 +388,14 @@ Partial Public Class PXPayment
                 For Each trx As TrtTransaction In TempTrxs
                     ' Or evaluates both sides. A row is printed if it is ticked, or if its
                     ' DeleteOrder is Nothing.
-                    If trx.Done Or trx.DeleteOrder Is Nothing Then
+                    If trx.TChecked Or trx.removed Is Nothing Then
                         ' The preview credit includes the insured part. For example, cash 60, fund
                         ' 30 and insurance 10 gives 100.
-                        trx.CreditAmount = trx.CashActualyPaid.GetValueOrDefault() + trx.FundActualyPaid.GetValueOrDefault() + trx.InsuranceActualyPaid.GetValueOrDefault()
+                        trx.CreditAmount = trx.TPaid.GetValueOrDefault() + trx.FundActualyPaid.GetValueOrDefault() + trx.InsuranceActualyPaid.GetValueOrDefault()
                         TransactionsToPrint.Add(trx)
                     End If
                 Next
-                Dim invoice As Invoice = New Invoice() With {.Trx = TransactionsToPrint, .DataContext = MyPayment, .Editing = CBool(editing), .CoveredItems = BiasesCollection}
+                Dim invoice As Invoice = New Invoice() With {.Trx = TransactionsToPrint, .DataContext = MyPayment, .Editing = CBool(LoadingData), .CoveredItems = PayBias}
 
                 invoice.ShowDialog()
             Else
@@ -415,23 +415,23 @@ Partial Public Class PXPayment
             Dim tempTransactions As New List(Of TrtTransaction)()
 
             Dim TempTrxs As New List(Of TrtTransaction)()
-            If editing = Generals.PaymentStatus.Editing Then
-                TempTrxs = Me.TransactionList
+            If LoadingData = Generals.PaymentStatus.New_Payment Then
+                TempTrxs = Me.BindedCollection
             Else
                 TempTrxs = CType(Me.TransGridView.ItemsSource, List(Of TrtTransaction))
             End If
 
             For Each trx As TrtTransaction In TempTrxs
-                If trx.Done Or trx.DeleteOrder Is Nothing Then
+                If trx.TChecked Or trx.removed Is Nothing Then
                     ' The printed credit leaves out InsuranceActualyPaid. The same row as above
                     ' (60, 30, 10) prints 90.
-                    trx.CreditAmount = trx.CashActualyPaid.GetValueOrDefault() + trx.FundActualyPaid.GetValueOrDefault()
+                    trx.CreditAmount = trx.TPaid.GetValueOrDefault() + trx.FundActualyPaid.GetValueOrDefault()
 
                     tempTransactions.Add(trx)
                 End If
             Next
 
-            Dim invoice As Invoice = New Invoice() With {.Trx = tempTransactions, .DataContext = MyPayment, .Editing = CBool(editing), .CoveredItems = BiasesCollection, .PrintMe = True}
+            Dim invoice As Invoice = New Invoice() With {.Trx = tempTransactions, .DataContext = MyPayment, .Editing = CBool(LoadingData), .CoveredItems = PayBias, .PrintMe = True}
 
             invoice.ShowDialog()
             ' UpdateOrInsertPayment is Async Sub, so control returns here as soon as it reaches
@@ -452,7 +452,7 @@ Partial Public Class PXPayment
     ''' insurance fields. Totals are recomputed because type 3 changes how the due amount is summed.
     ''' </summary>
     Private Sub InsuranceButton_Checked(sender As Object, e As RoutedEventArgs) Handles InsuranceButton.Checked
-        If editing = Generals.PaymentStatus.Editing Then
+        If LoadingData = Generals.PaymentStatus.New_Payment Then
             MyPayment.IsCash = False
         End If
 
@@ -466,7 +466,7 @@ Partial Public Class PXPayment
         Me.labelPaidBy.Text = TranslatePaidBy("تأمين")
 
         ' PaymentType must be set before CalculateAllTotals, which reads it.
-        MyPayment.PaymentType = 3
+        MyPayment.payType = 3
         FillCardInfo()
         CalculateAllTotals(False)
     End Sub
@@ -475,7 +475,7 @@ Partial Public Class PXPayment
     ''' Cash selects type 1 without recomputing totals or touching card data.
     ''' </summary>
     Private Sub CashButton_Checked(sender As Object, e As RoutedEventArgs) Handles CashButton.Checked
-        If editing = Generals.PaymentStatus.Editing Then
+        If LoadingData = Generals.PaymentStatus.New_Payment Then
             MyPayment.IsCash = True
         End If
 
@@ -494,7 +494,7 @@ Partial Public Class PXPayment
             Me.TransGridView.ItemsSource = Nothing
         End If
 
-        MyPayment.PaymentType = 1
+        MyPayment.payType = 1
 
     End Sub
 
@@ -503,7 +503,7 @@ Partial Public Class PXPayment
     ''' fields.
     ''' </summary>
     Private Sub VisaButton_Checked(sender As Object, e As RoutedEventArgs) Handles VisaButton.Checked
-        If editing = Generals.PaymentStatus.Editing Then
+        If LoadingData = Generals.PaymentStatus.New_Payment Then
             MyPayment.IsCash = True
         End If
         If CashTrxs.Count > 0 Then
@@ -516,7 +516,7 @@ Partial Public Class PXPayment
 
         Me.labelPaidBy.Text = TranslatePaidBy("المريض")
 
-        MyPayment.PaymentType = 2
+        MyPayment.payType = 2
         FillCardInfo()
     End Sub
 
@@ -548,16 +548,16 @@ Partial Public Class PXPayment
 
     ''' <summary>
     ''' Points the code cell at the Bias whose Id matches the row's fee. It falls back to the
-    ''' database when BiasesCollection is not set, and leaves the cell unbound to a fee when the row
+    ''' database when PayBias is not set, and leaves the cell unbound to a fee when the row
     ''' has none.
     ''' </summary>
     Private Sub INfStackLoaded(sender As Object, e As RoutedEventArgs)
         Dim CurrentTransaction As TrtTransaction = CType(CType(sender, StackPanel).DataContext, TrtTransaction)
-        If CurrentTransaction.TreatmentFee IsNot Nothing Then
-            Dim CurrentTXInternationalId As Integer = CurrentTransaction.TreatmentFee
+        If CurrentTransaction.TBiasId IsNot Nothing Then
+            Dim CurrentTXInternationalId As Integer = CurrentTransaction.TBiasId
             Dim chosenBias As Bias
-            If Me.BiasesCollection IsNot Nothing Then
-                chosenBias = Me.BiasesCollection.Where(Function(x) x.Id = CurrentTXInternationalId).Select(Function(x) x).FirstOrDefault()
+            If Me.PayBias IsNot Nothing Then
+                chosenBias = Me.PayBias.Where(Function(x) x.Id = CurrentTXInternationalId).Select(Function(x) x).FirstOrDefault()
             Else
                 chosenBias = Generals.db.Biases.Where(Function(x) x.Id = CurrentTXInternationalId).Select(Function(x) x).FirstOrDefault()
             End If
@@ -583,9 +583,9 @@ Partial Public Class PXPayment
     ''' On a new payment, a change of payment date is copied to every row's DateUpdated.
     ''' </summary>
     Private Sub RadDatePicker1_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles RadDatePicker1.SelectionChanged
-        If editing = Generals.PaymentStatus.Editing Then
+        If LoadingData = Generals.PaymentStatus.New_Payment Then
             For Each oTrx As TrtTransaction In Me.TransGridView.Items
-                oTrx.DateUpdated = MyPayment.DateCreated
+                oTrx.Tdate = MyPayment.Fdate
             Next
         End If
     End Sub
@@ -602,11 +602,11 @@ Partial Public Class PXPayment
             Me.CashButton.IsChecked = True
             Dim pat As Patiants = CType(Me.PatComboBox.SelectedItem, Patiants)
             ' Insurance is hidden when either the company or the plan id is missing or 0.
-            Dim noInsurance As Boolean = pat.InsuranceCompanyId.GetValueOrDefault() = 0 Or pat.TreatPlanId.GetValueOrDefault() = 0
+            Dim noInsurance As Boolean = pat.Ins_CompanyId.GetValueOrDefault() = 0 Or pat.Ins_PlanId.GetValueOrDefault() = 0
             Dim expired As Boolean
             ' A missing expiry date reads as Date.MinValue and is treated as never expired.
-            If pat.InsuranceExpiryDate.GetValueOrDefault() <> Date.MinValue Then
-                expired = pat.InsuranceExpiryDate.GetValueOrDefault() < Now
+            If pat.Ins_CardValidity.GetValueOrDefault() <> Date.MinValue Then
+                expired = pat.Ins_CardValidity.GetValueOrDefault() < Now
             Else
                 expired = False
             End If
@@ -614,7 +614,7 @@ Partial Public Class PXPayment
                 Me.InsuranceButton.Visibility = System.Windows.Visibility.Collapsed
                 Exit Sub
             End If
-            Dim planId As Integer = pat.TreatPlanId.GetValueOrDefault()
+            Dim planId As Integer = pat.Ins_PlanId.GetValueOrDefault()
             If Generals.db.TreatPlans.Where(Function(p) p.Id = planId).FirstOrDefault() IsNot Nothing Then
                 ' Any Contracts row with an EffectiveEndDate before now disables insurance. The
                 ' query is not filtered by the patient's plan.
@@ -635,26 +635,26 @@ Partial Public Class PXPayment
     ''' fields.
     ''' </summary>
     Private Sub ClearCardInfo()
-        If editing = Generals.PaymentStatus.Editing Then
+        If LoadingData = Generals.PaymentStatus.New_Payment Then
             With MyPayment
-                .ExpiryDate = Nothing
-                .CardNumber = Nothing
+                .CardExp = Nothing
+                .CardNum = Nothing
             End With
         End If
     End Sub
 
     Private Sub FillCardInfo()
-        If editing = Generals.PaymentStatus.Editing Then
+        If LoadingData = Generals.PaymentStatus.New_Payment Then
             With MyPayment
                 ' SelectedItem is accessed late-bound, so the selected item must expose the Visa
                 ' and insurance fields at run time.
                 If Me.PatComboBox.SelectedItem IsNot Nothing Then
                     If Me.VisaButton.IsChecked Then
-                        .ExpiryDate = CType(Me.PatComboBox.SelectedItem.VisaExpiryDate, Date?)
-                        .CardNumber = CStr(Me.PatComboBox.SelectedItem.VisaNumber)
+                        .CardExp = CType(Me.PatComboBox.SelectedItem.CreditCardExpDate, Date?)
+                        .CardNum = CStr(Me.PatComboBox.SelectedItem.CardNum)
                     Else
-                        .ExpiryDate = CType(Me.PatComboBox.SelectedItem.InsuranceExpiryDate, Date?)
-                        .CardNumber = CStr(Me.PatComboBox.SelectedItem.InsuranceNumber)
+                        .CardExp = CType(Me.PatComboBox.SelectedItem.Ins_CardValidity, Date?)
+                        .CardNum = CStr(Me.PatComboBox.SelectedItem.Ins_CardNum)
                     End If
                 End If
             End With
@@ -666,7 +666,7 @@ Partial Public Class PXPayment
     ''' type leaves no button checked.
     ''' </summary>
     Private Sub ShowPaymentType()
-        Dim paymentType As Integer? = MyPayment.PaymentType
+        Dim paymentType As Integer? = MyPayment.payType
         If paymentType = 1 Then
             Me.CashButton.IsChecked = True
             Me.VisaButton.Visibility = System.Windows.Visibility.Hidden
@@ -692,7 +692,7 @@ Partial Public Class PXPayment
     ''' </summary>
     Private Sub UpdateTextBoxes()
 
-        Select Case CurrentSPACLanguage
+        Select Case Generals.CurrentLanguage
 
             Case Generals.ProgramLanguage.Arabic
                 LoclaizeToArabic()
@@ -869,51 +869,51 @@ Partial Public Class PXPayment
         Dim result As String
         Select Case text
             Case "الصندوق"
-                If CurrentSPACLanguage = Generals.ProgramLanguage.English Then
+                If Generals.CurrentLanguage = Generals.ProgramLanguage.English Then
                     result = "Fund"
-                ElseIf CurrentSPACLanguage = Generals.ProgramLanguage.French Then
+                ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.French Then
                     result = "Caisse"
-                ElseIf CurrentSPACLanguage = Generals.ProgramLanguage.Swidish Then
+                ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.Swidish Then
                     result = "Kassa"
                 Else
                     result = text
                 End If
             Case "تأمين"
-                If CurrentSPACLanguage = Generals.ProgramLanguage.English Then
+                If Generals.CurrentLanguage = Generals.ProgramLanguage.English Then
                     result = "Insurance claim"
-                ElseIf CurrentSPACLanguage = Generals.ProgramLanguage.French Then
+                ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.French Then
                     result = "Insurance claim"
-                ElseIf CurrentSPACLanguage = Generals.ProgramLanguage.Swidish Then
+                ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.Swidish Then
                     result = "Insurance claim"
                 Else
                     result = text
                 End If
             Case "المريض"
-                If CurrentSPACLanguage = Generals.ProgramLanguage.English Then
+                If Generals.CurrentLanguage = Generals.ProgramLanguage.English Then
                     result = "Paid"
-                ElseIf CurrentSPACLanguage = Generals.ProgramLanguage.French Then
+                ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.French Then
                     result = "Paid"
-                ElseIf CurrentSPACLanguage = Generals.ProgramLanguage.Swidish Then
+                ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.Swidish Then
                     result = "Paid"
                 Else
                     result = text
                 End If
             Case "نقدي"
-                If CurrentSPACLanguage = Generals.ProgramLanguage.English Then
+                If Generals.CurrentLanguage = Generals.ProgramLanguage.English Then
                     result = "Paid"
-                ElseIf CurrentSPACLanguage = Generals.ProgramLanguage.French Then
+                ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.French Then
                     result = "Paid"
-                ElseIf CurrentSPACLanguage = Generals.ProgramLanguage.Swidish Then
+                ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.Swidish Then
                     result = "Paid"
                 Else
                     result = text
                 End If
             Case "التأمين"
-                If CurrentSPACLanguage = Generals.ProgramLanguage.English Then
+                If Generals.CurrentLanguage = Generals.ProgramLanguage.English Then
                     result = "Insurance claim"
-                ElseIf CurrentSPACLanguage = Generals.ProgramLanguage.French Then
+                ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.French Then
                     result = "Insurance claim"
-                ElseIf CurrentSPACLanguage = Generals.ProgramLanguage.Swidish Then
+                ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.Swidish Then
                     result = "Insurance claim"
                 Else
                     result = text
@@ -935,21 +935,21 @@ Partial Public Class PXPayment
     End Sub
 
     Private Async Sub UpdateOrInsertPayment()
-        If editing = Generals.PaymentStatus.Editing Then
+        If LoadingData = Generals.PaymentStatus.New_Payment Then
             Dim amount As Decimal? = Me.AmountTextBox.Value
             If amount > 0 Then
                 ' With no rows on an insurance payment, the amount is cleared to 0. That raises
                 ' ValueChanged and redistributes 0.
                 If Me.TransGridView.Items.Count = 0 Then
-                    If MyPayment.PaymentType = 3 Then
+                    If MyPayment.payType = 3 Then
                         Me.AmountTextBox.Value = 0
                     End If
                 Else
-                    Me.TransactionList = Await Me.FromTransactionToPayment(amount)
-                    ' The check runs after distribution, so TransactionList already holds the
+                    Me.BindedCollection = Await Me.FromTransactionToPayment(amount)
+                    ' The check runs after distribution, so BindedCollection already holds the
                     ' split of the rejected amount when the alert returns.
                     If Me.AmountTextBox.Value > IntialDue Then
-                        If CurrentSPACLanguage = Generals.ProgramLanguage.Arabic Then
+                        If Generals.CurrentLanguage = Generals.ProgramLanguage.Arabic Then
                             RadWindow.Alert("المبلغ المدفوع أكبر من المبلغ المستحق")
                         Else
                             RadWindow.Alert("The paid amount is greater than the amount due")
@@ -957,10 +957,10 @@ Partial Public Class PXPayment
                         Exit Sub
                     End If
                 End If
-                ' This test uses TransactionList, not the grid. On the path with no grid rows, it
+                ' This test uses BindedCollection, not the grid. On the path with no grid rows, it
                 ' sees whatever the last distribution left.
-                If Me.TransactionList.Where(Function(x) x.Done).Count() = 0 Then
-                    If CurrentSPACLanguage = Generals.ProgramLanguage.Arabic Then
+                If Me.BindedCollection.Where(Function(x) x.TChecked).Count() = 0 Then
+                    If Generals.CurrentLanguage = Generals.ProgramLanguage.Arabic Then
                         RadWindow.Alert("لم يتم اختيار أي عنصر")
                     Else
                         RadWindow.Alert("No item selected")
@@ -976,7 +976,7 @@ Partial Public Class PXPayment
             Else
                 MessageBox.Show(GetTranslatedMessageLocalizedFrom("WrongPaymntPrev"))
             End If
-        ElseIf editing = Generals.PaymentStatus.Viewing Then
+        ElseIf LoadingData = Generals.PaymentStatus.See_Payement Then
             ' For a stored payment, Save only opens the attachment file if it exists, then closes
             ' without a result.
             Try
@@ -1002,14 +1002,14 @@ Partial Public Class PXPayment
     End Function
 
     Private Sub AdjustInsurancePayment()
-        If MyPayment.PaymentType = 3 Then
-            MyPayment.TvaPercent = 0
+        If MyPayment.payType = 3 Then
+            MyPayment.FtaxPerc = 0
         End If
         ' Turns the insurer's gross amount into a net one. For example, 120 with TvaPercent 20
         ' gives 12000/120 = 100. For insurance payments TvaPercent was just set to 0, so the net
         ' equals the gross.
         Dim netAmount As Decimal? = MyPayment.AmountPaidByIns * 100D
-        Dim divisor As Decimal = 100 + MyPayment.TvaPercent.GetValueOrDefault()
+        Dim divisor As Decimal = 100 + MyPayment.FtaxPerc.GetValueOrDefault()
         netAmount = netAmount / divisor
         Dim roundedAmount As Decimal = Math.Round(CDec(netAmount))
         CalculateAllTotals(False)
@@ -1023,18 +1023,18 @@ Partial Public Class PXPayment
     ''' </summary>
     Private Async Sub AllCheckBox_Checked(sender As Object, e As RoutedEventArgs)
         For Each trx As TrtTransaction In Me.TransGridView.Items
-            trx.Done = True
+            trx.TChecked = True
         Next
         Me.CalculateAllTotals(False)
-        Me.TransactionList = Await Me.FromTransactionToPayment(Me.AmountTextBox.Value)
+        Me.BindedCollection = Await Me.FromTransactionToPayment(Me.AmountTextBox.Value)
     End Sub
 
     Private Async Sub AllCheckBox_Unchecked(sender As Object, e As RoutedEventArgs)
         For Each trx As TrtTransaction In Me.TransGridView.Items
-            trx.Done = False
+            trx.TChecked = False
         Next
         Me.CalculateAllTotals(False)
-        Me.TransactionList = Await Me.FromTransactionToPayment(Me.AmountTextBox.Value)
+        Me.BindedCollection = Await Me.FromTransactionToPayment(Me.AmountTextBox.Value)
     End Sub
 
     ''' <summary>
@@ -1043,7 +1043,7 @@ Partial Public Class PXPayment
     ''' </summary>
     Private Async Sub AmountTextBox_ValueChanged(sender As Object, e As Telerik.Windows.RadRoutedEventArgs) Handles AmountTextBox.ValueChanged
         Dim AmountTxtBox As RadMaskedCurrencyInput = CType(sender, RadMaskedCurrencyInput)
-        Me.TransactionList = Await Me.FromTransactionToPayment(AmountTxtBox.Value)
+        Me.BindedCollection = Await Me.FromTransactionToPayment(AmountTxtBox.Value)
         EnableOtherPayment()
     End Sub
 
@@ -1066,6 +1066,31 @@ Partial Public Class PXPayment
         Me.AddTransaction.IsEnabled = False
         Me.AmountTextBox.Foreground = Brushes.Red
     End Sub
+
+    ''' <summary>
+    ''' Puts the due total (the caption of ApplyDefaultPriceBtn) into the amount; ValueChanged
+    ''' then spreads it over the ticked rows.
+    ''' </summary>
+    Private Sub ApplyDefaultPriceBtn_Click(sender As Object, e As RoutedEventArgs)
+        Me.AmountTextBox.Value = IntialDue
+    End Sub
+
+    ''' <summary>
+    ''' A new payment lists the patient's transactions (BindedCollection) that are not paid yet.
+    ''' </summary>
+    Private Sub LoadNewTransactions(ByVal pat As Patiants)
+        CashTrxs = BindedCollection.Where(Function(x) Not x.isPaid = True).ToList()
+        Me.TransGridView.ItemsSource = CashTrxs
+    End Sub
+
+    ''' <summary>
+    ''' The patient's n-th latest appointment (1 = the last one), or an empty one (Id 0) when there
+    ''' is none.
+    ''' </summary>
+    Private Function GetDefaultAppointment(n As Integer) As DatabaseAppointments
+        Dim patId As Integer = Patient.PersonId
+        Return If(Generals.db.DatabaseAppointments.Where(Function(a) a.PatiantsPersonId = patId).OrderByDescending(Function(a) a.Start).Skip(n - 1).FirstOrDefault(), New DatabaseAppointments())
+    End Function
 
 #End Region
 

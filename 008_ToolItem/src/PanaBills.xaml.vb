@@ -20,6 +20,8 @@ Partial Public Class PaneBills
         ' FVM is read once, right after InitializeComponent, and is never reassigned. Unloaded
         ' disposes whatever DataContext holds at that moment, which matches FVM only while
         ' DataContext is unchanged.
+        ' The callers give no view model; the pane then keeps its own.
+        If DataContext Is Nothing Then DataContext = New FinanceV
         FVM = CType(DataContext, FinanceV)
 
     End Sub
@@ -77,7 +79,7 @@ Partial Public Class PaneBills
         ' to FVM.Bills.
         If BillFrame.DialogResult.HasValue AndAlso BillFrame.DialogResult.Value Then
             FVM.Bills.Add(NEWBILL)
-            Dim Bills = Await Generals.HelperService.LoadBills(FVM, 0)
+            FVM.FillAdapterbill()
         End If
 
     End Sub
@@ -143,7 +145,7 @@ Partial Public Class PaneBills
         End If
 
         BillsYearSelectorDropButton.Content = BillsYearDateSelectorGeneral.SelectedDate.Value.Year
-        BillsYearSelectorDropButton.IsDropDownOpen = False
+        BillsYearSelectorDropButton.IsOpen = False
 
     End Sub
 
@@ -220,7 +222,7 @@ Partial Public Class PaneBills
         Dim Res = BillFrame.ShowDialog()
         ' Bills are reloaded and event 182 is logged only when the dialog returns True.
         If BillFrame.DialogResult.Value Then
-            Dim Bills = Await Generals.HelperService.LoadBills(FVM, 0)
+            FVM.FillAdapterbill()
             VelmetixLogger(182)
         End If
 

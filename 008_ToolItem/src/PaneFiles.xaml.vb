@@ -10,6 +10,11 @@ Public Class PaneFiles
         InitializeComponent()
     End Sub
 
+    ''' <summary>Opens the pane on a patient's files: the pane's data is that patient's key.</summary>
+    Public Sub NewPane(patient As Object)
+        DataContext = patient
+    End Sub
+
 
     ''' <summary>
     ''' Runs on every Loaded of the header TextBlock; any language not matched below keeps the XAML

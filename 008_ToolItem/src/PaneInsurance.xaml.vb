@@ -24,7 +24,7 @@ Public Class PaneInsurance
         ' Sets translated labels before the views are filled; English leaves the text from the
         ' XAML.
         Controloptions()
-        CurrentContractGrid.Visibility = Windows.Visibility.Collapsed
+        CurrentContractGrid.Visibility = System.Windows.Visibility.Collapsed
         Populate_CollectionViews()
         ' With no companies the whole tab control stays disabled until AddCompany turns it back
         ' on.
@@ -151,7 +151,7 @@ Public Class PaneInsurance
                     ' ContractsView_CurrentChanged, which points the plan and coinsurance views at
                     ' this contract.
                     Dim fullyloadedcontract As Boolean = ContractsView.MoveCurrentTo(SelectedContract)
-                    CurrentContractGrid.Visibility = Windows.Visibility.Visible
+                    CurrentContractGrid.Visibility = System.Windows.Visibility.Visible
                     ' With a contract showing, the date pickers use the current culture; without a
                     ' contracts view they fall back to the invariant culture and the properties
                     ' grid is disabled.
@@ -166,7 +166,7 @@ Public Class PaneInsurance
             End Try
         Else
 
-            CurrentContractGrid.Visibility = Windows.Visibility.Collapsed
+            CurrentContractGrid.Visibility = System.Windows.Visibility.Collapsed
 
             ContractDateStart.Culture = CultureInfo.InvariantCulture
             ContractDateEnd.Culture = CultureInfo.InvariantCulture
@@ -237,7 +237,7 @@ Public Class PaneInsurance
                             ' Children are removed before their parents: coinsurance rows, then
                             ' their treatment plan, then the contract, and finally the company
                             ' from the view.
-                            For Each Val In Generals.db.Contract.Where(Function(s) s.companyPersonId = paramID).ToList
+                            For Each Val As Contract In Generals.db.Contract.Where(Function(s) s.companyPersonId = paramID).ToList
 
                                 Dim ContractVar As Integer = Val.ID
 

@@ -86,11 +86,11 @@ Public Class PaneLibrary
         End If
     End Sub
     Private Sub ChangeLanguage()
-        If Generals.ProgLanguage = Generals.ProgramLanguage.Arabe Then
+        If Generals.CurrentLanguage = Generals.ProgramLanguage.Arabe Then
             Change_Language()
-        ElseIf Generals.ProgLanguage = Generals.ProgramLanguage.Francais Then
+        ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.Francais Then
             Change_FrLanguage()
-        ElseIf Generals.ProgLanguage = Generals.ProgramLanguage.Anglais Then
+        ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.Anglais Then
             ChangeEnLanguage()
         End If
     End Sub
@@ -123,7 +123,7 @@ Public Class PaneLibrary
         Dim myield As MessageBoxResult
         If Not drg Is Nothing Then ' si l'element existe dans la liste
             DrugGridView.Items.Remove(drg) 'supprimer
-            Dim exists = Generals.dbs.Drugs.Contains(TryCast(drg, Drugs))
+            Dim exists = Generals.dbs.Drugs.Contains(TryCast(drg, Drug1))
             ' Clearing the box raises TextChanged, and Search then also sees empty text and clears
             ' the grid source.
             DrugSearchTextBox.Text = "" 'reinitialiser le champ de Search
@@ -136,7 +136,7 @@ Public Class PaneLibrary
     Private Sub DrugGridView_MouseDoubleClick(sender As Object, e As Input.MouseButtonEventArgs) Handles DrugGridView.MouseDoubleClick
         Dim Drug = DirectCast(sender, RadGridView).CurrentItem 'Recherché
         If Not Drug Is Nothing Then ' si l'element existe dans la liste
-            Dim nm As New AddDrug With {.Item = TryCast(Drug, Drugs)}
+            Dim nm As New AddDrug With {.Item = TryCast(Drug, Drug1)}
             nm.ShowDialog() 'Modifier
 
             Search()
@@ -167,8 +167,8 @@ Public Class PaneLibrary
 
         ' A type node loads its non-deleted infection types as children and empties the grid. An
         ' infection type node fills the grid with its items.
-        If TryCast(it.Tag, IcdType1) IsNot Nothing Then
-            Dim listicds = TryCast(it.Tag, IcdType1).ID
+        If TryCast(it.Tag, ICD_Dictionary1) IsNot Nothing Then
+            Dim listicds = TryCast(it.Tag, ICD_Dictionary1).ID
             ' WPF refuses to set ItemsSource while Items still holds entries, so the list is
             ' cleared first.
             it.Items.Clear()
@@ -189,8 +189,8 @@ Public Class PaneLibrary
         it = TryCast(e.OriginalSource, RadTreeViewItem)
         ' Expanding loads the same children as selecting does, so a node can be opened without
         ' selecting it.
-        If TryCast(it.Tag, IcdType1) IsNot Nothing Then
-            Dim listicdsType1 = TryCast(it.Tag, IcdType1).ID
+        If TryCast(it.Tag, ICD_Dictionary1) IsNot Nothing Then
+            Dim listicdsType1 = TryCast(it.Tag, ICD_Dictionary1).ID
             it.Items.Clear()
             Dim icdstype2 = (From c In Generals.dbs.InfectionTypes1
                        Where c.ICD_Dictionary1Id = listicdsType1 AndAlso c.DeleteMark = False).AsParallel
@@ -286,7 +286,7 @@ Public Class PaneLibrary
 
     Private Sub Contentbox_Loaded(sender As Object, e As RoutedEventArgs)
         Dim myelement = TryCast(sender, TextBlock)
-        If Generals.ProgLanguage = Generals.ProgramLanguage.Defaut Then
+        If Generals.CurrentLanguage = Generals.ProgramLanguage.Defaut Then
             myelement.Text = "Corbel"
         Else
             myelement.Text = "Dubai"

@@ -10,6 +10,17 @@ Imports Telerik.Windows.Controls
 Imports Telerik.Windows.Controls.GridView
 Partial Public Class PaneOther
     Inherits RadPane
+    ''' <summary>Set once the prescriptions tab has loaded its data.</summary>
+    Public Property IsLoadedPresp As Boolean
+    ''' <summary>Set once the outpatient (OPD) program has loaded.</summary>
+    Public Property IsLoadedProgramOPD As Boolean
+    ''' <summary>The clinic's sick leaves (the main context's rows; new ones are saved with the context).</summary>
+    Private ReadOnly Property LstSickLeave As ObservableCollection(Of DDB.SickLeave)
+        Get
+            DDB.Generals.db.SickLeaves.Load()
+            Return DDB.Generals.db.SickLeaves.Local
+        End Get
+    End Property
     Private Sub PaneOther_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         If Me.IsLoaded = True And IsLoadedPresp = False Then
             SelectLngText()
@@ -21,7 +32,7 @@ Partial Public Class PaneOther
     ''' If no language matches, the headers keep their XAML defaults.
     ''' </summary>
     Private Sub SelectLngText()
-        Select Case DDB.Generals.LngId
+        Select Case DDB.Generals.LangId
             Case DDB.Generals.ProgramLanguage.Albanian
                 SelectALBText()
             Case DDB.Generals.ProgramLanguage.English
@@ -60,7 +71,7 @@ Partial Public Class PaneOther
     Private Sub INIT_MODULES()
         ' When import access is denied, the grid is never bound and stays empty.
         If Not DDB.Generals.ImportDeniedAccess Then
-            SickLeaveGridView.ItemsSource = DDB.Generals.User.LstSickLeave
+            SickLeaveGridView.ItemsSource = LstSickLeave
         End If
     End Sub
     Private Sub SickLeaveGridView_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles SickLeaveGridView.MouseDoubleClick
@@ -72,7 +83,7 @@ Partial Public Class PaneOther
                 ' The dialog edits the row in place, so the edit is logged only when the entity
                 ' state shows an actual change after OK.
                 If EDM.GetEntityState(Ent:=CType(sender.SelectedItems(0), DDB.SickLeave)) <> EntityState.Unchanged Then
-                    DDB.Generals.WriteLog(E_Log_Types.Edit)
+                    WriteLog(E_Log_Types.Edit, NameOf(DDB.SickLeave), NameOf(SickLeaveGridView_MouseDoubleClick))
                 End If
             End If
         End If
@@ -92,14 +103,14 @@ Partial Public Class PaneOther
     Private Sub btnAddSickleave_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles btnAddSickleave.Click
         ' DateFromReading takes today's date with the time cut off, while DateCreated keeps the
         ' full time.
-        Dim Row As New DDB.SickLeave With {.DateCreated = Date.Now, .DoctorId = DDB.Generals.DoctorId, .DateFromReading = Date.Now.Date}
+        Dim Row As New DDB.SickLeave With {.DateCreated = Date.Now, .DoctorId = DDB.Generals.CurrentUserId, .DateFromReading = Date.Now.Date}
         Dim Dlg As New ZSickLeave
         Dlg.Row = Row
         Dim vm As Boolean? = Dlg.ShowDialog()
         If Dlg.DialogResult = True Then
             ' The new row joins the user's list only after OK, so cancelling leaves it out of both
             ' the list and the grid.
-            DDB.Generals.User.LstSickLeave.Add(Row)
+            LstSickLeave.Add(Row)
             SickLeaveGridView.Rebind()
             ' A report is printed for a new row only if the dialog gave it a patient (see
             ' ShowSickReport).

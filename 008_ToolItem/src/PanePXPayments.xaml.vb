@@ -11,6 +11,28 @@ Partial Public Class PanePXPayments
 
     End Sub
 
+    ''' <summary>The pane's caption.</summary>
+    Public Property CardTitle As String
+        Get
+            Return TryCast(Title, String)
+        End Get
+        Set(value As String)
+            Title = value
+        End Set
+    End Property
+
+    Private _workingType As PaneWTypes
+    ''' <summary>What the pane shows; Payments puts the patients' payments list in it.</summary>
+    Public Property PaneWorkingType As PaneWTypes
+        Get
+            Return _workingType
+        End Get
+        Set(value As PaneWTypes)
+            _workingType = value
+            If value = PaneWTypes.Payments AndAlso TypeOf Content IsNot PXPaymentsView Then Content = New PXPaymentsView()
+        End Set
+    End Property
+
     ''' <summary>
     ''' Runs each time the header TextBlock loads, so it picks up the current clinic language; a
     ''' language outside these four leaves the text unchanged.
@@ -44,3 +66,9 @@ Partial Public Class PanePXPayments
         Utils.RemovePaneFromWindows(Me)
     End Sub
 End Class
+
+''' <summary>What a PanePXPayments pane shows.</summary>
+Public Enum PaneWTypes
+    None = 0
+    Payments = 1
+End Enum

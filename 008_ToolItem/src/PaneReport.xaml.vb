@@ -8,7 +8,7 @@ Imports DentexSchema.Classes
 Imports SyncModule
 
 
-Public Class GeneralReportsPane
+Partial Public Class PaneReport
     Inherits RadPane
     Implements INotifyPropertyChanged
 
@@ -37,7 +37,7 @@ Public Class GeneralReportsPane
 
         DragDropManager.AddPreviewDropHandler(Me, AddressOf Report_Grid_OnElementDrop)
 
-        If Generals.GetColorTheme = 1 Then FluentPalette.LoadPreset(FluentPalette.ColorVariation.Light)
+        If Generals.CurrTheme = 1 Then FluentPalette.LoadPreset(FluentPalette.ColorVariation.Light)
 
     End Sub
 
@@ -224,7 +224,7 @@ Public Class GeneralReportsPane
         docComboBox.Visibility = Visibility.Visible
         ' A Worker user with ActiveFakeAccount > 0 gets that worker preselected. If no worker has
         ' that Id, FirstOrDefault leaves the picker empty.
-        If Generals.CurrentUser.UserType = UserType.Worker AndAlso ActiveUser().ActiveFakeAccount > 0 Then
+        If Generals.CurrentUserType = UserType.Worker AndAlso ActiveUser().ActiveFakeAccount > 0 Then
             docComboBox.SelectedItem = ClinicJ.CurrentClinic.Workers.Where(Function(n) n.Id = ActiveUser().ActiveFakeAccount).FirstOrDefault
         Else
             ' Index 0 is the first doctor by FullName, following the ordering in CollectDoctors.
@@ -246,7 +246,7 @@ Public Class GeneralReportsPane
     ''' </summary>
     Private Sub SetDateToYearEnd()
         docComboBox.Visibility = Visibility.Visible
-        If Generals.CurrentUser.UserType = UserType.Worker AndAlso ActiveUser().ActiveFakeAccount > 0 Then
+        If Generals.CurrentUserType = UserType.Worker AndAlso ActiveUser().ActiveFakeAccount > 0 Then
             docComboBox.SelectedItem = ClinicJ.CurrentClinic.Workers.Where(Function(n) n.Id = ActiveUser().ActiveFakeAccount).FirstOrDefault
         Else
             docComboBox.SelectedIndex = 0

@@ -9,11 +9,35 @@ Imports DDB
 Imports SOLMENO
 Imports Reports
 
-Partial Public Class PaneShed
+Partial Public Class PaneSched
     Inherits Telerik.Windows.Controls.RadPane
     Dim CheckAppDay As DDB.AppointmentsV
 
     Dim Title As String = ""
+    ''' <summary>The docking host (tool bar) that opened the pane.</summary>
+    Public Property Owner As Object
+    ''' <summary>The doctor the pane was opened on.</summary>
+    Public Property DoctorIndex As Integer
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Public Sub New(owner As Object)
+        Me.New()
+        Me.Owner = owner
+    End Sub
+
+    ''' <summary>Opens the pane on a doctor; a pane without data gets the clinic's schedule.</summary>
+    Public Sub NewPane(docIndex As Integer)
+        DoctorIndex = docIndex
+        If DataContext Is Nothing Then DataContext = New AppointmentsV
+    End Sub
+
+    ''' <summary>Fetches the appointments again (once the pane has loaded).</summary>
+    Public Sub Reload()
+        If CheckAppDay IsNot Nothing Then Process_Refresh()
+    End Sub
 
     Private Sub appoint_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
 
@@ -51,7 +75,7 @@ Partial Public Class PaneShed
     End Sub
 
     Private Sub Sched_Languages()
-        If DDB.Generals.UserLevel = DDB.Generals.UserType.Doctor Then
+        If DDB.Generals.CurrentUserType = DDB.Generals.UserType.Doctor Then
             If DDB.Generals.CurrentLanguage = Generals.ProgramLanguage.None Then
                 NameABG.Text = DDB.Languages.TranslatedString(74222)
             Else
@@ -65,8 +89,8 @@ Partial Public Class PaneShed
         ' Room grouping stays disabled while no worker of type 1 exists.
         btnWithRoom.IsEnabled = CBool(IIf(AppData.Workers.Where(Function(i) i.WorkerType = 1).Select(Function(i) i).Count > 0, True, False))
         ' Doctor users can neither group by doctor nor choose which doctors are shown.
-        btnWithDoctor.Visibility = CType(IIf((DDB.Generals.UserLevel = DDB.Generals.UserType.Doctor), Visibility.Collapsed, Visibility.Visible), Visibility)
-        DocDropButton.Visibility = CType(IIf((DDB.Generals.UserLevel = DDB.Generals.UserType.Doctor), Visibility.Collapsed, Visibility.Visible), Visibility)
+        btnWithDoctor.Visibility = CType(IIf((DDB.Generals.CurrentUserType = DDB.Generals.UserType.Doctor), Visibility.Collapsed, Visibility.Visible), Visibility)
+        DocDropButton.Visibility = CType(IIf((DDB.Generals.CurrentUserType = DDB.Generals.UserType.Doctor), Visibility.Collapsed, Visibility.Visible), Visibility)
     End Sub
 
     Private Sub ValidateBtn_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles ValidateBtn.Click
@@ -167,15 +191,18 @@ Partial Public Class PaneShed
         Process_Refresh()
     End Sub
 
+    ''' <summary>The reminders drop-down's buttons: send the reminders, or set them up.</summary>
     Private Sub SendReminderToDoctorsBtn_Click(sender As Object, e As EventArgs)
-
+        SendReminderToDoctorsBtn_Click(sender, New RoutedEventArgs())
     End Sub
 
     Private Sub SendReminderToPXBtn_Click(sender As Object, e As EventArgs)
-
+        SendReminderToPXBtn_Click(sender, New RoutedEventArgs())
     End Sub
 
     Private Sub SetupRemindersBtn_Click(sender As Object, e As EventArgs)
+        Dim setup As New RemidersDialog
+        setup.ShowDialog()
     End Sub
 
     Private Sub Sched_Loaded(sender As Object, e As RoutedEventArgs)
@@ -190,7 +217,7 @@ Partial Public Class PaneShed
     End Sub
 
     Private Sub RadButtonScreen_Click(sender As Object, e As RoutedEventArgs) Handles RadButtonScreen.Click
-        ScreenSetup(DDB.SystemParams)
+        ScreenSetup(Generals.Settings)
     End Sub
 
     Private Sub AddAppointmentByDialog(sender As Object, e As EventArgs)

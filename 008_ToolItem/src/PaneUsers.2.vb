@@ -43,7 +43,6 @@ Partial Public Class PaneUsers
     Friend WithEvents Name29s As GridViewDataColumn
     Friend WithEvents NameA3FU As GridViewDataColumn
     Friend WithEvents CredentialsGrid As StackPanel
-    Friend WithEvents addperm As RadButton
     Friend WithEvents NameAFW As TextBlock
     Friend WithEvents removeAccountbtn As RadButton
     Friend WithEvents NameAFZ As TextBlock
@@ -54,13 +53,7 @@ Partial Public Class PaneUsers
     Friend WithEvents Name34 As System.Windows.Controls.Label
     Friend WithEvents UNtextbox As System.Windows.Controls.TextBox
     Friend WithEvents NameAGA As System.Windows.Controls.Label
-    ''' <summary>
-    ''' The password entries are RadPasswordBox fields rather than the plain TextBox used for the
-    ''' user name.
-    ''' </summary>
-    Friend WithEvents KStextblock As RadPasswordBox
     Friend WithEvents lblPswConfirm As System.Windows.Controls.Label
-    Friend WithEvents KStextblock2 As RadPasswordBox
     Friend WithEvents Title3 As TextBlock
     Friend WithEvents UserProfileLog As Grid
     Friend WithEvents RadGridView114 As RadGridView
@@ -70,7 +63,6 @@ Partial Public Class PaneUsers
     Friend WithEvents Name36 As GridViewDataColumn
     Friend WithEvents Title4 As TextBlock
     Friend WithEvents Grid2667 As Grid
-    Friend WithEvents ShiftTabControl As RadTabControl
     Friend WithEvents RadTabItem9 As RadTabItem
     Friend WithEvents Grid47 As Grid
     Friend WithEvents GroupBox7 As GroupBox

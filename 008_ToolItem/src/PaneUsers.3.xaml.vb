@@ -36,7 +36,7 @@ Partial Public Class PaneUsers
                 Generals.db.LOGs.Add(New LOG With {.LobjectType = Managment.Events.logtype.UserEdit, .Amount = "Assigned All Accounts Permissions", .Luser = CStr(MembersGridview.SelectedItem.PersonId), .Time = Date.Now})
                 Generals.TraceLine(571)
             Catch ex As Exception
-                Generals.LogError(5497, ex.Message, "")
+                Generals.WriteErrorLog(5497, ex.Message, "")
             End Try
 
             MembersGridview.Items.Refresh()
@@ -315,7 +315,7 @@ Partial Public Class PaneUsers
             NewpasswordForUser.IsEnabled = False
         Catch exs As Exception
             MessageBoxes.Warning("")
-            Generals.LogError(6581, exs.Message, "")
+            Generals.WriteErrorLog(6581, exs.Message, "")
 
         End Try
 

@@ -177,7 +177,7 @@ Partial Public Class PaneUsers
                                 ' The row leaves the grid before Membersend and ShowResultCount
                                 ' run, so both see the list without it.
                                 worker.Items.Remove(selectedWorker)
-                                Membersend(worker.Instance)
+                                Membersend(worker)
                                 ShowResultCount(worker.FilterDescriptors)
                             Else
                                 If ProgramLanuageSettings() = 0 Then
@@ -201,7 +201,7 @@ Partial Public Class PaneUsers
                             l.EventTime = Now()
                             db.LOG.Add(l)
                             worker.Items.Remove(selectedWorker)
-                            Membersend(worker.Instance)
+                            Membersend(worker)
                             ShowResultCount(worker.FilterDescriptors)
                         End If
                     End If

@@ -7,7 +7,6 @@ Imports Prilefen.Dentex.Managment
 Imports System.Data.Entity
 Imports Telerik.Windows.Controls.GridView
 
-<Microsoft.VisualBasic.CompilerServices.DesignerGenerated>
 Partial Public Class PaneUsers
     Inherits RadPane
 
@@ -30,10 +29,6 @@ Partial Public Class PaneUsers
     Friend WithEvents RadRadioButton22 As RadRadioButton
     Friend WithEvents RadRadioButton23 As RadRadioButton
     Friend WithEvents RadRadioButton24 As RadRadioButton
-    ''' <summary>
-    ''' The list of staff members. The detail tabs below show whichever member is selected here.
-    ''' </summary>
-    Friend WithEvents MembersGridview As RadGridView
     Friend WithEvents NameAEU As GridViewDataColumn
     Friend WithEvents Name24 As GridViewDataColumn
     Friend WithEvents Label22 As System.Windows.Controls.Label
@@ -47,8 +42,6 @@ Partial Public Class PaneUsers
     Friend WithEvents GridCadreDataPersonal As System.Windows.Controls.Grid
     Friend WithEvents Border110 As System.Windows.Controls.Border
     Friend WithEvents Image166 As System.Windows.Controls.Image
-    Friend WithEvents btnAddImage As RadButton
-    Friend WithEvents btnDeleteImage As RadButton
     Friend WithEvents ChangeAvatar As RadSplitButton
     Friend WithEvents NameAEW As System.Windows.Controls.Label
     Friend WithEvents NameTextBoxx As System.Windows.Controls.TextBox

@@ -3,7 +3,7 @@ Imports System.Windows.Controls
 Imports System.Windows.Input
 Imports Telerik.Windows.Controls
 
-Partial Public Class Paycheck
+Partial Public Class PanePaychecks
     Inherits RadPane
 
     Private db As DDB.FinanceV
@@ -30,6 +30,21 @@ Partial Public Class Paycheck
         End If
         Refresh_Filter()
     End Sub
+
+    ''' <summary>The paychecks grid shows the loaded paychecks; the border over it tells when there are none.</summary>
+    Private Sub TransactionPane_Visibility(pane As PanePaychecks, hasPayments As Boolean)
+        pane.RadGridView6.ItemsSource = If(hasPayments, db.Paychecks, Nothing)
+    End Sub
+    ''' <summary>The add button shows only when there is someone to pay.</summary>
+    Private Sub ui_NewPaycheckImage_Visibility(pane As PanePaychecks, visibility As Visibility)
+        pane.RadButton10.Visibility = If(GetFinanceData().Payees.Count = 0, Visibility.Collapsed, Visibility.Visible)
+    End Sub
+    Private Function Paycheck_GradientText_Visibility(connection As Common.DbConnection) As Visibility
+        Return If(DB_PaymentNum(connection.ConnectionString, DB_CurrentPeriod(connection)) = 0, Visibility.Collapsed, Visibility.Visible)
+    End Function
+    Private Function Paycheck_GradientText1_Visibility(connection As Common.DbConnection) As Visibility
+        Return If(DB_PaymentNum(connection.ConnectionString, DB_CurrentPeriod(connection)) = 0, Visibility.Visible, Visibility.Collapsed)
+    End Function
 
     Private Sub PanePaychecks_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
         Getdb(GetMain(Me)).Dispose()

@@ -26,15 +26,15 @@ Partial Public Class PaymentForWorkerWindow
             Lang()
             ' GetWorkers is called twice, so the payor list and the worker list are separate List
             ' instances.
-            RadComboBox3.ItemsSource = GetWorkers().ToList()
-            Workercombo.ItemsSource = GetWorkers().ToList()
+            RadComboBox3.ItemsSource = Generals.db.Workers.ToList()
+            Workercombo.ItemsSource = Generals.db.Workers.ToList()
             If TextBoxPayement.Text = "" Then
                 TextBoxPayement.Focus()
                 TextBoxPayement.SelectAll()
             End If
         Catch ex As Exception
-            DebLog.WriteToLogFile(36, "PaymentForWorkerWindow_Loaded: " & ErrMessage(ex), "")
-            MessageBox(25, "שגיאה ב-PaymentForWorkerWindow_Loaded" & ErrMessage(ex))
+            DebLog.WriteToLogFile(36, "PaymentForWorkerWindow_Loaded: " & ex.Message)
+            ShowError(25, "שגיאה ב-PaymentForWorkerWindow_Loaded" & ex.Message, "")
         End Try
     End Sub
 
@@ -44,7 +44,7 @@ Partial Public Class PaymentForWorkerWindow
 
     Private Sub RadButton2_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles RadButton2.Click
         Me.DialogResult = False
-        Close_Window(Me)
+        CloseMyWindow(Me)
     End Sub
 
 
@@ -52,9 +52,8 @@ Partial Public Class PaymentForWorkerWindow
         ' IsNumeric also rejects empty text, so only a positive number closes the dialog with
         ' True.
         If Not TextBoxPayement.Text Is String.Empty AndAlso IsNumeric(TextBoxPayement.Text) AndAlso CDbl(TextBoxPayement.Text) > 0 Then
-            setVariableNullValue(44)
             Me.DialogResult = True
-            Close_Window(Me)
+            CloseMyWindow(Me)
         End If
 
     End Sub
@@ -64,10 +63,10 @@ Partial Public Class PaymentForWorkerWindow
         ' applies.
         If e.Key = Key.Enter Then
             Me.DialogResult = True
-            Close_Window(Me)
+            CloseMyWindow(Me)
         ElseIf e.Key = Key.Escape Then
             Me.DialogResult = False
-            Close_Window(Me)
+            CloseMyWindow(Me)
         End If
     End Sub
 
@@ -98,8 +97,8 @@ Partial Public Class PaymentForWorkerWindow
             End Select
             setShareInfo()
         Catch ex As Exception
-            DebLog.WriteToLogFile(71, "PaymentForWorkerWindow: " & ErrMessage(ex), "")
-            MessageBox(96, ErrMessage(ex))
+            DebLog.WriteToLogFile(71, "PaymentForWorkerWindow: " & ex.Message)
+            ShowError(96, ex.Message, "")
         End Try
     End Sub
     Private Sub setShareInfo()
@@ -119,7 +118,7 @@ Partial Public Class PaymentForWorkerWindow
                         ' CInt rounds a fractional percentage to the nearest whole number, with .5
                         ' going to the even neighbour. A result of zero or less stops the
                         ' computation.
-                        Dim percentageValue As Integer = CInt(tmpWorker.perc)
+                        Dim percentageValue As Integer = CInt(tmpWorker.SharePerc)
                         If percentageValue > 0 Then
                             If Me.MonthCombo.Text IsNot Nothing Then
                                 Mouse.OverrideCursor = Cursors.Wait
@@ -134,15 +133,15 @@ Partial Public Class PaymentForWorkerWindow
                                     clinicincome = CInt(GetClinicMonthIncome())
                                     monthincome = CInt(GetMonthIncome(tmpWorker.NetIncome))
                                     Me.DocMonthIncomeTextBlock.Text = CStr(monthincome)
-                                    Select Case tmpWorker.Pays
+                                    Select Case tmpWorker.ShareOpt
                                         Case 0
                                             ' Only income above the worker's minimum is shared.
                                             ' For example, income 8000, minimum 5000 and 10
                                             ' percent give 300. When income is at or below the
                                             ' minimum, no amount is written and only the message
                                             ' is shown.
-                                            LittleValue = monthincome - CInt(tmpWorker.MinLabNetIncom)
-                                            If monthincome > CInt(tmpWorker.MinLabNetIncom) Then
+                                            LittleValue = monthincome - CInt(tmpWorker.ShareMin)
+                                            If monthincome > CInt(tmpWorker.ShareMin) Then
                                                 Me.TextBoxPayement.Text = CStr(setfun(percentageValue, LittleValue))
                                                 ' UsedPercentage receives the computed amount read
                                                 ' back from the text box, not the percentage itself.
@@ -170,8 +169,8 @@ Partial Public Class PaymentForWorkerWindow
                                             Me.MinimumForShareLabel.Visibility = System.Windows.Visibility.Collapsed
                                     End Select
                                 Catch selex As Exception
-                                    DebLog.WriteToLogFile(177, "setShareInfo: " & ErrMessage(selex), "")
-                                    MessageBox(ErrMessage(selex))
+                                    DebLog.WriteToLogFile(177, "setShareInfo: " & selex.Message)
+                                    MessageBox.Show(selex.Message)
                                 End Try
                                 Mouse.OverrideCursor = Cursors.Arrow
                             Else
@@ -194,14 +193,14 @@ Partial Public Class PaymentForWorkerWindow
         Me.ClinicMonthIncomeTxtBlk.Visibility = System.Windows.Visibility.Collapsed
         ' A missing ShareType counts as 0, which shows the doctor income for Pays 0.
         Dim shareType As Integer = tmpWorker.ShareType.GetValueOrDefault()
-        Select Case tmpWorker.Pays
+        Select Case tmpWorker.ShareOpt
             Case 0
-                If Langg = ProgramLanguage.Hebrew Then
+                If CurrentLang = ProgramLanguage.Hebrew Then
                     Me.typevalLabel.Text = "אחוז מהכנסה"
                 Else
                     Me.typevalLabel.Text = "Percent of income"
                 End If
-                If Langg = ProgramLanguage.Hebrew Then
+                If CurrentLang = ProgramLanguage.Hebrew Then
                     Me.DocMonthIncomelbl.Text = "סכום אחר"
                 Else
                     Me.DocMonthIncomelbl.Text = "Doctor income"
@@ -215,7 +214,7 @@ Partial Public Class PaymentForWorkerWindow
             Case 1
                 Me.DocMonthIncomelbl.Visibility = System.Windows.Visibility.Visible
                 Me.DocMonthIncomeTextBlock.Visibility = System.Windows.Visibility.Visible
-                If Langg = ProgramLanguage.Hebrew Then
+                If CurrentLang = ProgramLanguage.Hebrew Then
                     Me.typevalLabel.Text = "הכנסת רופא"
                     Me.DocMonthIncomelbl.Text = "הכנסת רופא"
                 Else
@@ -225,7 +224,7 @@ Partial Public Class PaymentForWorkerWindow
             ' The doctor income label text is set here but stays hidden. Only the clinic income is
             ' made visible.
             Case 2
-                If Langg = ProgramLanguage.Hebrew Then
+                If CurrentLang = ProgramLanguage.Hebrew Then
                     Me.typevalLabel.Text = "משולב"
                     Me.DocMonthIncomelbl.Text = "הכנסת רופא"
                     Me.ClinicMonthIncomeBlock.Text = "הכנסת מרפאה"
@@ -261,15 +260,15 @@ Partial Public Class PaymentForWorkerWindow
                     Me.ClinicMonthIncomeTxtBlk.Text = CStr(0)
                     Dim tmpWorker As Worker = CType(CType(e.Source, RadComboBox).SelectedValue, Worker)
                     If Not tmpWorker Is Nothing Then
-                        Me.percvalLabel.Text = CStr(tmpWorker.perc)
-                        Me.MinimumForShareLabel.Text = CStr(tmpWorker.MinLabNetIncom)
+                        Me.percvalLabel.Text = CStr(tmpWorker.SharePerc)
+                        Me.MinimumForShareLabel.Text = CStr(tmpWorker.ShareMin)
                         setShareInfo()
                     End If
 
             End Select
         Catch ex As Exception
-            DebLog.WriteToLogFile(228, "PaymentForWorkerWindow: " & ErrMessage(ex), "")
-            MessageBox(ErrMessage(ex))
+            DebLog.WriteToLogFile(228, "PaymentForWorkerWindow: " & ex.Message)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -281,20 +280,20 @@ Partial Public Class PaymentForWorkerWindow
     End Sub
 
     Private Sub Lang()
-        Select Case Langg
+        Select Case Generals.CurrentLanguage
             Case ProgramLanguage.Hebrew
                 HebLang()
-            Case ProgramLanguage.Eng
+            Case ProgramLanguage.English
                 EngLang()
-            Case ProgramLanguage.rus
+            Case ProgramLanguage.Russian
                 RusLang()
-            Case ProgramLanguage.ArabLang
+            Case ProgramLanguage.Arabic
                 ArabLang()
         End Select
         ' Every language after Hebrew in enum order gets the English pay type items. The order
         ' Select, Salary, Share, Other must match the Hebrew items in the XAML, because handlers
         ' and the report use SelectedIndex.
-        If Langg > ProgramLanguage.Hebrew Then
+        If Generals.CurrentLanguage > ProgramLanguage.Hebrew Then
             RadComboBoxPayType.Items.Clear()
             RadComboBoxPayType.Items.Add("Select")
             RadComboBoxPayType.Items.Add("Salary")
@@ -414,9 +413,25 @@ Partial Public Class PaymentForWorkerWindow
             PaymentForWorkerWindow.PayType = paytype
             PaymentForWorkerWindow.Show()
         Else
-            MessageBox("בחר עובד")
+            MessageBox.Show("בחר עובד")
 
         End If
 
     End Sub
+    ''' <summary>
+    ''' The clinic's income of the chosen month (MonthCombo, 1 to 12) and year (the year button):
+    ''' the amounts of the treatment payments made then.
+    ''' </summary>
+    Private Function GetClinicMonthIncome() As Decimal
+        Dim month As Integer = MonthCombo.SelectedIndex + 1
+        Dim year As Integer = CInt(Val(YearSelectorDropButton.Content))
+        Return Generals.db.Finances.OfType(Of TreatPayment)().Where(Function(p) p.Fdate.Value.Month = month AndAlso p.Fdate.Value.Year = year).Sum(Function(p) If(p.Famount, 0D))
+    End Function
+
+    ''' <summary>
+    ''' A worker's income for the month: the net income the worker record holds (0 when none).
+    ''' </summary>
+    Private Shared Function GetMonthIncome(netIncome As Object) As Decimal
+        Return If(netIncome Is Nothing, 0D, CDec(netIncome))
+    End Function
 End Class

@@ -23,8 +23,8 @@ Public Class PhotoManager
     Public Property PersonIdyy As Integer
     Private Sub FileManager_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         DragDropManager.AddDropHandler(Me.RadGridViewGPics, AddressOf OnElementDrop)
-        Me.btnAddImgFromFolder.BorderBrush = DDB.Generals.ApplicationTheme()
-        Me.ImageDropLabel.BorderBrush = DDB.Generals.ApplicationTheme()
+        Me.btnAddImgFromFolder.BorderBrush = SystemColors.ActiveBorderBrush
+        Me.ImageDropLabel.BorderBrush = SystemColors.ActiveBorderBrush
         ChangeCultureForControls()
         loading_picdaty()
         ' This runs after the query on purpose, so a non-empty DataContext replaces the patient's
@@ -45,7 +45,7 @@ Public Class PhotoManager
         Dim SelectedItemx = CType(e.Source, RadTileView).SelectedItem
         If IsNothing(SelectedItemx) Then Exit Sub
         Dim path As String = ""
-        Dim p As String = SelectedItemx.Path_ex
+        Dim p As String = SelectedItemx.PPath
         ' Stored paths containing "c:\" are used as they are, and any other path is resolved under
         ' MyDir.
         If p.Contains("c:\") Then
@@ -72,12 +72,12 @@ Public Class PhotoManager
                 End If
             Catch ex As Win32Exception
                 ' Process.Start throws Win32Exception when no program can open the file.
-                Dim result As MessageBoxResult = MessageBox.Show(ex.Message, LangTR("تنبيه"), MessageBoxButton.OK, MessageBoxImage.Information, MessageBoxResult.OK, MessageBoxOptions.RightAlign)
+                Dim result As MessageBoxResult = MessageBox.Show(ex.Message, Translate("تنبيه"), MessageBoxButton.OK, MessageBoxImage.Information, MessageBoxResult.OK, MessageBoxOptions.RightAlign)
             Catch ex1 As Exception
                 Dim result As MessageBoxResult = MessageBox.Show(ex1.Message)
             End Try
         Else
-            Dim result As MessageBoxResult = MessageBox.Show(LangTR("ملف غير موجود"), LangTR("تنبيه"), MessageBoxButton.OK, MessageBoxImage.Information, MessageBoxResult.OK, MessageBoxOptions.RightAlign)
+            Dim result As MessageBoxResult = MessageBox.Show(Translate("ملف غير موجود"), Translate("تنبيه"), MessageBoxButton.OK, MessageBoxImage.Information, MessageBoxResult.OK, MessageBoxOptions.RightAlign)
         End If
     End Sub
     Private Sub btnAddImgFromFolder_Click(sender As Object, e As RoutedEventArgs) Handles btnAddImgFromFolder.Click
@@ -88,7 +88,7 @@ Public Class PhotoManager
         If Me.RadGridViewGPics.SelectedItems.Count > 0 Then
 
             ' No is the default button, so pressing Enter does not delete.
-            If MessageBox.Show(LangTR(" سوف يتم حذف ملفات الاشعة المختارة هل أنت متأكد من الاستمرار ؟"), LangTR("حذف ملفات أشعة "), MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No, MessageBoxOptions.RightAlign) = MessageBoxResult.Yes Then
+            If MessageBox.Show(Translate(" سوف يتم حذف ملفات الاشعة المختارة هل أنت متأكد من الاستمرار ؟"), Translate("حذف ملفات أشعة "), MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No, MessageBoxOptions.RightAlign) = MessageBoxResult.Yes Then
                 DeleteImages(Me.RadGridViewGPics.SelectedItems)
                 Me.RadGridViewGPics.Items.Refresh()
             End If
@@ -120,14 +120,14 @@ Public Class PhotoManager
 
         Dim targetData = DragDropPayloadManager.GetDataFromObject(e.Data, "DragPics")
 
-        ' The payload is either a single RadDataEntryFile or a collection that may hold several.
-        If TryCast(targetData, RadDataEntryFile) IsNot Nothing Then
-            AddImageToList(MyImage(targetData))
+        ' The payload is either a single file path or a collection that may hold several.
+        If TryCast(targetData, String) IsNot Nothing Then
+            AddImageToList(CStr(targetData))
             Return
         End If
         For Each item In targetData
-            If TryCast(item, RadDataEntryFile) IsNot Nothing Then
-                AddImageToList(MyImage(item))
+            If TryCast(item, String) IsNot Nothing Then
+                AddImageToList(CStr(item))
             End If
         Next
 
@@ -150,13 +150,13 @@ Public Class PhotoManager
         Else
             DlgFile.SaveImage(Pic, ImgID, 0, 0)
         End If
-        UNHState.Info(138)
+        WriteLog(138, "", "")
         If Me.Name = "PatientPhotos" Then
             RaiseEvent RefreshEvent(Nothing, EventArgs.Empty)
         End If
         ' An upload command is queued only for these two WorkingWith values.
-        If AccountMain.WorkingWith = 154 Or AccountMain.WorkingWith = 214 Then
-            FTP.TFile.UploadFTPCommand(DDB.Generals.Commando.AddImage, 6, Nothing, DDB.Generals.UpdateType.Insert, "", 0)
+        If Generals.CurrentVersionType = 154 Or Generals.CurrentVersionType = 214 Then
+            TU_Sync.Instance.Sync(DDB.Generals.Commando.AddImage, 6, Nothing, DDB.Generals.UpdateType.Insert, "", 0)
         End If
     End Sub
     Private Sub DeleteImages(Itms As Object)
@@ -166,12 +166,12 @@ Public Class PhotoManager
             For Each item As DDB.Pic In Itms
                 item.Deleted = True
                 item.DateDeleted = Date.Now
-                UNHState.Info(134)
+                WriteLog(134, "", "")
                 Dim x = Pic.Remove(item)
             Next
 
         Catch ex As Exception
-            UnhandledException(131, " خطأ ما", "")
+            ShowError(131, " خطأ ما", "")
         End Try
     End Sub
     Private Sub CheckBox_Checked(sender As Object, e As RoutedEventArgs)
@@ -189,13 +189,13 @@ Public Class PhotoManager
     End Sub
 
     Sub ChangeCultureForControls()
-        If DDB.Generals.UserLanguage = DDB.Generals.ProgramLanguage.ArabicLang Then
+        If DDB.Generals.CurrentLanguage = DDB.Generals.ProgramLanguage.Arabic Then
             ArabicLng()
-        ElseIf DDB.Generals.UserLanguage = DDB.Generals.ProgramLanguage.EnglishLang Then
+        ElseIf DDB.Generals.CurrentLanguage = DDB.Generals.ProgramLanguage.English Then
             EnglishLng()
-        ElseIf DDB.Generals.UserLanguage = DDB.Generals.ProgramLanguage.KurdishLang Then
+        ElseIf DDB.Generals.CurrentLanguage = DDB.Generals.ProgramLanguage.kurdish Then
             KurdishLng()
-        ElseIf DDB.Generals.UserLanguage = DDB.Generals.ProgramLanguage.kurmanji Then
+        ElseIf DDB.Generals.CurrentLanguage = DDB.Generals.ProgramLanguage.kurmanji Then
             KurmanjiLng()
         End If
     End Sub
@@ -276,8 +276,8 @@ Public Class PhotoManager
                     Dim p_Img As New DDB.Pic
                     If IsImageExtension(ext) Then
                         p_Img.PicName = filename
-                        p_Img.PLC_ex = NewFileName
-                        p_Img.CreationDate = Date.Now
+                        p_Img.disc = NewFileName
+                        p_Img.[date] = Date.Now
                         p_Img.Deleted = False
                         p_Img.DateDeleted = Nothing
                         If GImg Then
@@ -288,11 +288,11 @@ Public Class PhotoManager
                             ' Path_ex is stored relative to MyDir, e.g. MyDir "D:\App" and dgPics
                             ' "D:\App\Pics" store "\Pics\scan.jpg", which is why the print path
                             ' simply appends it to MyDir.
-                            p_Img.Path_ex = String.Format("{0}\{1}", DDB.Generals.dgPics.Replace(DDB.Generals.MyDir, ""), filename)
+                            p_Img.PPath = String.Format("{0}\{1}", DDB.Generals.dgPics.Replace(DDB.Generals.MyDir, ""), filename)
                         Else
                             My.Computer.FileSystem.MoveFile(IO.Path.Combine(DDB.Generals.ScaningDir, filename), IO.Path.Combine(DDB.Generals.dcPics, filename), True)
 
-                            p_Img.Path_ex = String.Format("{0}\{1}", DDB.Generals.dcPics.Replace(DDB.Generals.MyDir, ""), filename)
+                            p_Img.PPath = String.Format("{0}\{1}", DDB.Generals.dcPics.Replace(DDB.Generals.MyDir, ""), filename)
 
                         End If
                         pics.Add(p_Img)
@@ -305,10 +305,10 @@ Public Class PhotoManager
                 For Each f In Files
                     FilesHelper.DeleteFiles(f)
                 Next
-                UNHState.Info(257)
+                WriteLog(257, "", "")
             End If
         Catch ex As Exception
-            UnhandledException(1747, ex.Message, "")
+            ShowError(1747, ex.Message, "")
         End Try
         ' This is True even when the catch above ran.
         Return True
@@ -328,7 +328,7 @@ Public Class PhotoManager
     Private Function p_SetPicID(b As Boolean)
         Dim PicID = 1
         ' An empty list gives 0 here, so numbering starts at 1.
-        Dim LastID As Integer = (From d In Pic Order By d.ID_Pic Descending Select d.ID_Pic).FirstOrDefault
+        Dim LastID As Integer = (From d In Pic Order By d.Id Descending Select d.Id).FirstOrDefault
 
         If Not IsNothing(LastID) Then
             PicID += LastID
@@ -340,7 +340,7 @@ Public Class PhotoManager
     Private Sub btnPrintImage_Click(sender As Object, e As RoutedEventArgs) Handles btnPrintImage.Click
         If Not Me.RadGridViewGPics.SelectedItem Is Nothing Then
             ' No separator is added because relative paths are stored with a leading backslash.
-            Dim path As String = MyDir & CType(Me.RadGridViewGPics.SelectedItem, DDB.Pic).Path_ex
+            Dim path As String = MyDir & CType(Me.RadGridViewGPics.SelectedItem, DDB.Pic).PPath
 
 
             If My.Computer.FileSystem.FileExists(path) Then
@@ -386,4 +386,10 @@ Public Class PhotoManager
         End Try
     End Function
 
+    ''' <summary>
+    ''' True for the extensions (lower case, with the dot) that open in the image viewer.
+    ''' </summary>
+    Private Shared Function IsImageExtension(ext As String) As Boolean
+        Return {".jpg", ".jpeg", ".png", ".bmp", ".gif", ".tif", ".tiff"}.Contains(ext)
+    End Function
 End Class

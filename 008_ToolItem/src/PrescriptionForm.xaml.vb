@@ -22,10 +22,10 @@ Partial Public Class PrescriptionForm
         SetWindowLanguage()
         CheckPresTypeDefs()
         SelectedPers = CType(DataContext, Pers)
-        pid = SelectedPers.PatID.Value
+        pid = SelectedPers.PX_id.Value
         ' FirstOrDefault gives Nothing when no patient matches, which leaves the patient combo
         ' empty.
-        SelectedPx = PatList.Where(Function(u) u.Pat_AutoID = pid).FirstOrDefault()
+        SelectedPx = Generals.db.Patiants.Where(Function(u) u.PersonId = pid).FirstOrDefault()
         BiasComboBox.ItemsSource = BiasCollection
         Dim Cnt = PatComboBox.Items.IndexOf(SelectedPx)
         PatComboBox.SelectedItem = SelectedPx
@@ -38,27 +38,26 @@ Partial Public Class PrescriptionForm
         Try
             ' A non-zero Per_AutoID marks a saved prescription: its items are shown and
             ' RadComboBox5 is locked. New ones start with an unbound grid.
-            If SelectedPers.Per_AutoID <> 0 Then
+            If SelectedPers.Id <> 0 Then
                 RadComboBox5.IsEnabled = False
                 PermsItemGridView.ItemsSource = PresItemsList
             End If
-            ' A positive NAvTypeLastAType overrides the stored repeat number, kept as text.
-            If NAvTypeLastAType > 0 Then SelectedPers.Per_RepeatNo = CStr(NAvTypeLastAType)
+            ' A chosen refill count overrides the stored repeat number.
+            If RefillComboBox.SelectedIndex > 0 Then SelectedPers.Times = RefillComboBox.SelectedIndex
         Catch ex As Exception
             MessageBox.Show(getTraslate(85371))
-            LogException(35, getTraslate(85426) & ex.Message, "")
+            LogError(35, getTraslate(85426) & ex.Message, "")
         End Try
     End Sub
 
     Private Sub CheckPresTypeDefs()
-        ' Defaults are written only when no header exists, so a saved layout is never overwritten.
-        ' For example, the top margin becomes 14 and the width 50.
-        If PresStruct.Per_Header Is Nothing Then
-            PresStruct.Per_Header = getTraslate(85487)
-            PresStruct.Per_TopMargin = 14
-            PresStruct.Per_FontSize = 1
-            PresStruct.Per_Font = getTraslate(85518)
-            PresStruct.Per_width = 50
+        ' Defaults are written only when no print font is set, so a saved layout is never
+        ' overwritten. For example, the top offset becomes 14 and the page size 50.
+        If Generals.Settings.P_FontFamily Is Nothing Then
+            Generals.Settings.P_TopOffset = 14
+            Generals.Settings.P_fontSize = 1
+            Generals.Settings.P_FontFamily = getTraslate(85518)
+            Generals.Settings.P_PageSize = 50
         End If
     End Sub
 
@@ -74,7 +73,7 @@ Partial Public Class PrescriptionForm
                     dragCue.ItemsSource = payload
                     dragCue.IsDropPossible = False
                     dragCue.ApplyTemplate()
-                    If getProgramLanguage() = Generals.ProgramLanguage.Arabic Then
+                    If Generals.CurrentLanguage = Generals.ProgramLanguage.Arabic Then
                         Dim Adoc1 As Object = New System.Windows.Documents.FlowDocument
                         Adoc1.FlowDirection = System.Windows.FlowDirection.RightToLeft
                     End If
@@ -92,9 +91,9 @@ Partial Public Class PrescriptionForm
         If DrugsItem IsNot Nothing Then
             ' This is the same list instance, so Add changes PresItemsList itself.
             Dim IndxI = PresItemsList
-            ' Hid is the current Per_AutoID, which is 0 for a new prescription. Printing assigns
+            ' PersId is the current prescription Id, which is 0 for a new prescription. Printing assigns
             ' it again.
-            Dim PItem = New Pers_Item With {.AirDrugName = DrugsItem.DrugName, .Hid = SelectedPers.Per_AutoID}
+            Dim PItem = New Pers_Item With {.Drug_Id = DrugsItem.Id, .PersId = SelectedPers.Id}
             IndxI.Add(PItem)
             ' List(Of T) raises no change events, so the source is cleared and reset to make the
             ' grid show the new row.
@@ -127,8 +126,8 @@ Partial Public Class PrescriptionForm
 
     Private Sub DeleteRowHandler(ByVal sender As Object, ByVal e As RoutedEventArgs)
         Dim delRow = CType(CType(sender, RadButton).DataContext, Pers_Item)
-        delRow.PItem_Deleted = False
-        delRow.PItem_Updated_on = Date.Now()
+        delRow.Deleted = False
+        delRow.Deleted_Date = Date.Now()
     End Sub
 
     Private Sub OkBtn_Click(sender As Object, e As RoutedEventArgs) Handles OkBtn.Click
@@ -144,18 +143,18 @@ Partial Public Class PrescriptionForm
         Try
             ' The prescription is attached to the context as added.
             Generals.db.Pers.Local.Add(SelectedPers)
-            ' Only rows the grid currently shows are written, each with its Hid set to the
+            ' Only rows the grid currently shows are written, each with its PersId set to the
             ' prescription id.
             For Each itm In PermsItemGridView.Items
-                itm.Hid = SelectedPers.Per_AutoID
-                PermsItems_Table.PermsItems_DataTable.NewPermsItems_Row(CType(itm, Pers_Item))
+                itm.PersId = SelectedPers.Id
+                If itm.Id = 0 Then Generals.db.Pers_Item.Add(CType(itm, Pers_Item))
             Next
             ' Nothing prints when no patient is chosen, and no message is shown.
             If PatComboBox.SelectedItem IsNot Nothing Then
                 Dim rfx = CType(PatComboBox.SelectedItem, Patiants).ToString()
                 If Not IsNothing(DoctorCombo.SelectedItem) Then
-                    Dim bia = CType(DoctorCombo.SelectedItem, Doctors).ToString()
-                    Dim PatFileN = CType(PatComboBox.SelectedItem, Patiants).Pat_FileNo
+                    Dim bia = CType(DoctorCombo.SelectedItem, Worker).ToString()
+                    Dim PatFileN = CType(PatComboBox.SelectedItem, Patiants).pfile
                     ' The date uses the current culture's short format.
                     Dim Today = Now.ToShortDateString
                     Dim mPersReport = New Reports.PersReport()
@@ -164,22 +163,21 @@ Partial Public Class PrescriptionForm
                     mPersReport.Dated = Today
                     mPersReport.Docname = DoctorCombo.Text
                     mPersReport.PatFileNum = PatFileN
-                    PereReport(mPersReport)
+                    mPersReport.ShowDialog()
                 Else
                     MessageBox.Show("Doctor field cannot be empty.")
                 End If
             End If
         Catch ex As Exception
             ' Print errors are logged, not shown to the user.
-            LogException(182, ex.Message, getTraslate(85658))
+            LogError(182, ex.Message, getTraslate(85658))
         End Try
     End Sub
 
     Private Sub radButtonAddNewDrug_Click(sender As Object, e As RoutedEventArgs) Handles radButtonAddNewDrug.Click
         Dim SearchKey = DrugsSearchTextBox.Text
         Dim winx As New AddDrug
-        winx.IsMultiChildAdd = True
-        winx.ParameterSrch = SearchKey
+        winx.Item = New Drug1 With {.PackageName = SearchKey}
         Dim resu = winx.ShowDialog()
         ' The tree is refreshed with the same key whatever the dialog returned.
         DrugsTree.ItemsSource = FarmedList(SearchKey, True)
@@ -187,13 +185,11 @@ Partial Public Class PrescriptionForm
 
     Private Sub SetWindowLanguage()
         ' Any other language keeps the XAML text.
-        Select Case getProgramLanguage()
+        Select Case Generals.CurrentLanguage
             Case Generals.ProgramLanguage.Arabic
                 EnableARabic()
             Case Generals.ProgramLanguage.English
                 EnableEnglish()
-            Case Generals.ProgramLanguage.bangeno
-                EnableBangeno()
             Case Generals.ProgramLanguage.German
                 EnableGerman()
         End Select
@@ -229,4 +225,10 @@ Partial Public Class PrescriptionForm
         Label6_Copy1.Content = getTraslate(56593)
     End Sub
 
+    ''' <summary>
+    ''' The drugs of the catalogue whose package or generic name contains the text (at most 100).
+    ''' </summary>
+    Private Function FarmedList(text As String, all As Boolean) As List(Of Drug1)
+        Return Generals.dbs.Drugs().Where(Function(d) d.PackageName.Contains(text) OrElse d.GenericName.Contains(text)).Take(100).ToList()
+    End Function
 End Class

@@ -22,9 +22,11 @@ Public Class PrescriptionGrid
         InitializeComponent()
     End Sub
     Private Sub PrescriptionGrid_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
-        If DDB.Generals.Open_Dental_DB IsNot Nothing Then
+        If DDB.Generals.db IsNot Nothing Then
             ' PrescriptIons stays Nothing when no database is open.
-            PrescriptIons = DDB.Generals.Open_Dental_DB.Pers
+            Dim patientId As Integer = PXIIID
+            PrescriptIons = New ObservableCollection(Of DDB.Pers)(DDB.Generals.db.Pers.Where(Function(p) p.PX_id = patientId AndAlso Not (p.Deleted = True)).ToList())
+            PersSetDataGrid.ItemsSource = PrescriptIons
         End If
     End Sub
     Private Sub FromDatePicker_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles FromDatePicker.SelectionChanged
@@ -50,10 +52,10 @@ Public Class PrescriptionGrid
     End Sub
     Private Sub PersSetDataGrid_MouseDoubleClick(sender As Object, e As System.Windows.Input.MouseButtonEventArgs) Handles PersSetDataGrid.MouseDoubleClick
         'perscription
-        Dim ____Pers = TryCast(Data_Grid_Utilities.GetSelectedItemInGrid(sender), DDB.Pers)
-        Dim Form_Perscription = PresForm_Pool_Manager.Get()
-        Form_Perscription.ViewModel = ____Pers
-        Form_Perscription.PXIIID = Me.PXIIID
+        Dim ____Pers = TryCast(CType(sender, RadGridView).SelectedItem, DDB.Pers)
+        Dim Form_Perscription As New PrescriptionForm
+        Form_Perscription.DataContext = ____Pers
+        Form_Perscription.pid = Me.PXIIID
         Dim __result = Form_Perscription.ShowDialog()
     End Sub
     Private Sub btnAddPers_Click(sender As Object, e As RoutedEventArgs) Handles btnAddPers.Click
@@ -63,17 +65,17 @@ Public Class PrescriptionGrid
 
     Private Sub add_edit_Pers()
 
-        Dim __Pers = Generals.Shared_DDB_Operations.Create_New_pers()
+        Dim __Pers As New DDB.Pers
         With __Pers
-            .PXIIDREF = Me.PXIIID
-            .DateCreated = Generals.Shared_DDB_Operations.Get_Date_Time_Now
-            .PersNumber = ToolSign_DB_Operations.get_next_Pers_number(Me.PXIIID)
+            .PX_id = Me.PXIIID
+            .Dated = Now
+            .Pres_Num = CStr(PrescriptIons.Count + 1)
         End With
 
 
-        Dim ___pres_form = PresForm_Pool_Manager.Get()
+        Dim ___pres_form As New PrescriptionForm
 
-        ___pres_form.ViewModel = __Pers
+        ___pres_form.DataContext = __Pers
         With ___pres_form
             Dim __add = .ShowDialog()
             ' Refresh is inhibited only after the dialog closes and is turned back on at the end,
@@ -82,16 +84,12 @@ Public Class PrescriptionGrid
 
             If .DialogResult = True Then
                 Me.PrescriptIons.Add(__Pers)
-                ' The items are added between two calls with the same argument, so keep the calls
-                ' paired around the loop.
-                Generals.Start_Limited_Bulk_Operations(103) 'app
-                For Each __PersItem In .Pers_Items
-                    ' Each item is linked to the new prescription's ID before it goes into the
-                    ' shared items grid.
-                    __PersItem.App_IDREF = __Pers.ID
-                    PX_Grid.Pers_Items.Add(__PersItem)
+                For Each __PersItem In .PresItemsList
+                    ' Each item is linked to the new prescription's Id before it is added to the
+                    ' database.
+                    __PersItem.PersId = __Pers.Id
+                    Generals.db.Pers_Item.Add(__PersItem)
                 Next
-                Generals.Start_Limited_Bulk_Operations(103)
             End If
             Generals.Inhibit_Data_Refresh = False
         End With
@@ -100,7 +98,7 @@ Public Class PrescriptionGrid
     End Sub
     Private Sub remove_Pers()
         ' No is the default button, and only Yes goes on to delete.
-        If MessageBox.Show(Generals.get_ResStr(9140), "",
+        If MessageBox.Show(get_ResStr(9140), "",
                  MessageBoxButton.YesNo,
                  MessageBoxImage.Question,
                  MessageBoxResult.No,
@@ -108,18 +106,17 @@ Public Class PrescriptionGrid
 
             ' ToList copies the selection first, because removing items from PrescriptIons inside
             ' the loop changes the grid's SelectedItems while it is being walked.
-            Dim Selected_Items = Me.PersSetDataGrid.SelectedItems.ToList
+            Dim Selected_Items = Me.PersSetDataGrid.SelectedItems.Cast(Of Object).ToList
             ' DirectCast throws if any selected row is not a DDB.Pers.
             Dim Selected_Pers = Selected_Items.Select(Function(m) DirectCast(m, DDB.Pers))
             For Each _Pers In Selected_Pers
                 ' The record is flagged and dated as deleted, then taken out of the list shown in
                 ' the grid.
                 _Pers.Deleted = True
-                _Pers.DateDeleted = Generals.Shared_DDB_Operations.Get_Date_Time_Now()
+                _Pers.Deleted_Date = Now
                 Dim __add = PrescriptIons.Remove(_Pers)
             Next
             Me.PersSetDataGrid.Items.Refresh()
-            ToolSign_Form_Module_Operations.Refresh_Reord_Tx_Amounts_Txt(Me.PersSetDataGrid)
 
         End If
     End Sub

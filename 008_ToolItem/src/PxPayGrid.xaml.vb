@@ -11,7 +11,7 @@ Partial Public Class PxPayGrid
     ''' Registered as a dependency property so the flag can be bound or styled from XAML.
     ''' </summary>
     Public Shared ReadOnly ShowPXNameHeaderProperty As DependencyProperty =
-        DependencyProperty.Register("ShowPXNameHeader", GetType(Boolean), GetType(PxPayGrid), New PropertyMetadata(DenSh_Visibility.Visible))
+        DependencyProperty.Register("ShowPXNameHeader", GetType(Boolean), GetType(PxPayGrid), New PropertyMetadata(True))
     Public Property ShowPXNameHeader As Boolean
         Get
             Return CBool(GetValue(ShowPXNameHeaderProperty))
@@ -41,12 +41,12 @@ Partial Public Class PxPayGrid
     End Sub
 
     ''' <summary>
-    ''' Entry point for language changes. It does nothing unless Hali converts to a value above
+    ''' Entry point for language changes. It does nothing unless the current language is above
     ''' zero.
     ''' </summary>
     Public Sub PPantranslate()
 
-        If CInt(Hali) > 0 Then
+        If CInt(Generals.CurrentLanguage) > 0 Then
 
             ComboTranslate()
         End If
@@ -60,15 +60,15 @@ Partial Public Class PxPayGrid
     ''' </summary>
     Private Sub ComboTranslate()
 
-        Me.GridViewD22.Header = RetWord(-1832647977, Arabic, English)
-        Me.PXName.Header = RetWord(2045238413, Arabic, English)
-        Me.ItemName3133497.Header = RetWord(1808788406, Arabic, English)
-        Me.FTaxValu1270514770.Header = RetWord(-1818419235, Arabic, English)
-        Me.FdiscValu1270514770.Header = RetWord(-1818054795, Arabic, English)
-        Me.ItemName944119.Header = RetWord(751322670, Arabic, English)
-        Me.ItemName3789871.Header = RetWord(-1791121616, Arabic, English)
-        Me.ItemName1370700.Header = RetWord(-1822956108, Arabic, English)
-        Me.GridViewDataColumn1745301541.Header = RetWord(1745301541, Arabic, English)
+        Me.GridViewD22.Header = RetWord(-1832647977, ProgramLanguage.Arabic, ProgramLanguage.English)
+        Me.PXName.Header = RetWord(2045238413, ProgramLanguage.Arabic, ProgramLanguage.English)
+        Me.ItemName3133497.Header = RetWord(1808788406, ProgramLanguage.Arabic, ProgramLanguage.English)
+        Me.FTaxValu1270514770.Header = RetWord(-1818419235, ProgramLanguage.Arabic, ProgramLanguage.English)
+        Me.FdiscValu1270514770.Header = RetWord(-1818054795, ProgramLanguage.Arabic, ProgramLanguage.English)
+        Me.ItemName944119.Header = RetWord(751322670, ProgramLanguage.Arabic, ProgramLanguage.English)
+        Me.ItemName3789871.Header = RetWord(-1791121616, ProgramLanguage.Arabic, ProgramLanguage.English)
+        Me.ItemName1370700.Header = RetWord(-1822956108, ProgramLanguage.Arabic, ProgramLanguage.English)
+        Me.GridViewDataColumn1745301541.Header = RetWord(1745301541, ProgramLanguage.Arabic, ProgramLanguage.English)
 
 
     End Sub

@@ -11,6 +11,18 @@ Partial Public Class PxPreviewWindow
         InitializeComponent()
     End Sub
 
+    ''' <summary>
+    ''' The patients that the grid shows and exports.
+    ''' </summary>
+    Public Property PxList As IEnumerable
+        Get
+            Return CType(PxGrid.ItemsSource, IEnumerable)
+        End Get
+        Set(value As IEnumerable)
+            PxGrid.ItemsSource = value
+        End Set
+    End Property
+
 #End Region
 
 #Region "Shared"

@@ -15,13 +15,23 @@ Partial Public Class SQLInstallation
     Private TotalInstallTime As TimeSpan = New TimeSpan(0, 10, 0)
     Private ReadOnly DotnetInstallerBase As Integer = 80000
     Private mystep As Integer = 0
+    ''' <summary>
+    ''' The set-up is started from the folder of FileSetup, the file that the caller found, and
+    ''' opens SQL Server's own install wizard.
+    ''' </summary>
+    Private ReadOnly Property setupfolder As String
+        Get
+            Return If(String.IsNullOrEmpty(FileSetup), "", IO.Path.GetDirectoryName(FileSetup) & IO.Path.DirectorySeparatorChar)
+        End Get
+    End Property
+    Private Const setuparguments As String = "/ACTION=Install /FEATURES=SQLEngine"
     Dim vm As DDB.SqlInstallerVM
 
 
     Public Sub New()
         ' Language 0 is the one chosen by ArLangbtn and is laid out right to left. FlowDirection
         ' is set before InitializeComponent.
-        If mProgramLanguage = 0 Then
+        If Generals.CurrentLanguage = 0 Then
             Me.FlowDirection = FlowDirection.RightToLeft
         Else
             Me.FlowDirection = FlowDirection.LeftToRight
@@ -51,11 +61,11 @@ Partial Public Class SQLInstallation
 
     Private Sub NextButton_Click(sender As Object, e As RoutedEventArgs) Handles NextButton.Click
         ' The view model moves in steps of 2. The Closed handler steps back by the same amount.
-        vm.Step += 2
+        vm.SelectedView += 2
     End Sub
 
     Private Sub PrevButton_Click(sender As Object, e As RoutedEventArgs) Handles PrevButton.Click
-        vm.Step -= 2
+        vm.SelectedView -= 2
     End Sub
 
 
@@ -86,12 +96,12 @@ Partial Public Class SQLInstallation
             ' The log codes are offsets from DotnetInstallerBase: 80069 for an error, 80072 for
             ' cancelled, 80666 for the result, 80082 for the detail message and 80098 for no
             ' result.
-            DDB.UploadErrorNoMsg(DotnetInstallerBase + 69, e.Error.Message, "")
+            Generals.CFLOG_EVENTS_DB(DotnetInstallerBase + 69, e.Error.Message, "")
         ElseIf e.Cancelled Then
-            DDB.UploadErrorNoMsg(DotnetInstallerBase + 72, MyTxt(52215), "")
+            Generals.CFLOG_EVENTS_DB(DotnetInstallerBase + 72, MyTxt(52215), "")
         ElseIf e.Result IsNot Nothing Then
             If e.Result = True Then
-                DDB.UploadErrorNoMsg(DotnetInstallerBase + 666, MyTxt(52268) & e.Result & MyTxt(52361) & watch.Elapsed.ToString & MyTxt(52380), "")
+                Generals.CFLOG_EVENTS_DB(DotnetInstallerBase + 666, MyTxt(52268) & e.Result & MyTxt(52361) & watch.Elapsed.ToString & MyTxt(52380), "")
                 myint = 1
             Else
                 If e.Result = MyTxt(52385) _
@@ -111,18 +121,18 @@ Partial Public Class SQLInstallation
                 Else
                     errMesg = MyTxt(53153)
                 End If
-                DDB.UploadErrorNoMsg(DotnetInstallerBase + 666, MyTxt(53196) & e.Result & MyTxt(53273) & watch.Elapsed.ToString & MyTxt(52380), "")
+                Generals.CFLOG_EVENTS_DB(DotnetInstallerBase + 666, MyTxt(53196) & e.Result & MyTxt(53273) & watch.Elapsed.ToString & MyTxt(52380), "")
                 If String.IsNullOrEmpty(errMesg) = False Then
-                    DDB.UploadErrorNoMsg(DotnetInstallerBase + 82, errMesg, "")
+                    Generals.CFLOG_EVENTS_DB(DotnetInstallerBase + 82, errMesg, "")
                 End If
             End If
         Else
-            DDB.UploadErrorNoMsg(DotnetInstallerBase + 98, MyTxt(53296), "")
+            Generals.CFLOG_EVENTS_DB(DotnetInstallerBase + 98, MyTxt(53296), "")
         End If
         Dim result = mRelaise.DDB_Write_Ini_No_Comma(MyTxt(52118), CStr(myint))
         If myint = 1 Then
             Me.radTransitionControl.Content = String.Empty
-            If mProgramLanguage = 0 Then
+            If Generals.CurrentLanguage = 0 Then
                 Me.radTransitionControl.Content = Me.Resources(MyTxt(53349))
             Else
                 Me.radTransitionControl.Content = Me.Resources(MyTxt(53392))
@@ -130,14 +140,14 @@ Partial Public Class SQLInstallation
             Me.OptionsStack.Visibility = Visibility.Collapsed
             NextButton.Tag = spr.RefreshAccount
             NextButton.Visibility = Visibility.Visible
-            If mProgramLanguage = 0 Then
+            If Generals.CurrentLanguage = 0 Then
                 NextBlock.Text = MyTxt(53439)
             Else
                 NextBlock.Text = MyTxt(53452)
             End If
             Dim resulti = mRelaise.DDB_Write_Ini_No_Comma(MyTxt(53469), MyTxt(32054))
         Else
-            If mProgramLanguage = 0 Then
+            If Generals.CurrentLanguage = 0 Then
                 Me.radTransitionControl.Content = Me.Resources(MyTxt(53474))
             Else
                 Me.radTransitionControl.Content = Me.Resources(MyTxt(53511))
@@ -148,7 +158,7 @@ Partial Public Class SQLInstallation
     End Sub
 
     Private Sub Appendtextblock2()
-        If mProgramLanguage = 0 Then
+        If Generals.CurrentLanguage = 0 Then
             Me.radTransitionControl.Content = Me.Resources(MyTxt(53552))
         Else
             Me.radTransitionControl.Content = Me.Resources(MyTxt(53561))
@@ -185,7 +195,7 @@ Partial Public Class SQLInstallation
     Private Sub btnCancel_Click(sender As Object, e As RoutedEventArgs) Handles btnCancel.Click
         If Me.Install_SQL_Worker.IsBusy Then
             Dim msg As New Msg
-            If mProgramLanguage = 0 Then
+            If Generals.CurrentLanguage = 0 Then
                 msg.Title = MyTxt(53572)
                 msg.Message = MyTxt(53599)
             Else
@@ -204,7 +214,7 @@ Partial Public Class SQLInstallation
     End Sub
 
     Private Sub TransTimer_Tick(sender As Object, e As EventArgs) Handles TransTimer.Tick
-        If mProgramLanguage = 0 Then
+        If Generals.CurrentLanguage = 0 Then
             ' TransText starts at 2 and counts 2 to 8, then wraps to 4, so the first two messages
             ' show only once. The += 1 converts the string to a number and back.
             If CDbl(TransText) > 8 Then TransText = CStr(4)
@@ -234,27 +244,27 @@ Partial Public Class SQLInstallation
     End Sub
 
     Private Sub ArLangbtn_Click(sender As Object, e As RoutedEventArgs) Handles ArLangbtn.Click
-        mProgramLanguage = ProgramLanguage.Arabic
+        Generals.CurrentLanguage = ProgramLanguage.Arabic
         ' The choice is saved before the texts are reloaded.
-        Dim result = mRelaise.DDB_Write_Ini_No_Comma(MyTxt(7586), mProgramLanguage)
+        Dim result = mRelaise.DDB_Write_Ini_No_Comma(MyTxt(7586), Generals.CurrentLanguage)
         loading()
     End Sub
 
     Private Sub EnLangbtn_Click(sender As Object, e As RoutedEventArgs) Handles EnLangbtn.Click
-        mProgramLanguage = ProgramLanguage.English
-        Dim result = mRelaise.DDB_Write_Ini_No_Comma(MyTxt(7586), mProgramLanguage)
+        Generals.CurrentLanguage = ProgramLanguage.English
+        Dim result = mRelaise.DDB_Write_Ini_No_Comma(MyTxt(7586), Generals.CurrentLanguage)
         loading()
     End Sub
 
     Private Sub FrLangbtn_Click(sender As Object, e As RoutedEventArgs) Handles FrLangbtn.Click
-        mProgramLanguage = ProgramLanguage.Franch
-        Dim result = mRelaise.DDB_Write_Ini_No_Comma(MyTxt(7586), mProgramLanguage)
+        Generals.CurrentLanguage = ProgramLanguage.French
+        Dim result = mRelaise.DDB_Write_Ini_No_Comma(MyTxt(7586), Generals.CurrentLanguage)
         loading()
     End Sub
 
     Private Sub EsLangbtn_Click(sender As Object, e As RoutedEventArgs) Handles EsLangbtn.Click
-        mProgramLanguage = ProgramLanguage.Spanish
-        Dim result = mRelaise.DDB_Write_Ini_No_Comma(MyTxt(7586), mProgramLanguage)
+        Generals.CurrentLanguage = ProgramLanguage.Spanish
+        Dim result = mRelaise.DDB_Write_Ini_No_Comma(MyTxt(7586), Generals.CurrentLanguage)
         loading()
     End Sub
 
@@ -264,7 +274,7 @@ Partial Public Class SQLInstallation
         UpdateFlowDirection(childitem)
         ' Only values 0 to 3 update the texts and the checked button. Any other value leaves both
         ' unchanged.
-        Select Case mProgramLanguage
+        Select Case Generals.CurrentLanguage
             Case 0
                 loadAR()
                 Me.ArLangbtn.IsChecked = True
@@ -330,7 +340,7 @@ Partial Public Class SQLInstallation
 
         If Me.Install_SQL_Worker.IsBusy Then
             Dim msg As New Msg
-            If mProgramLanguage = 0 Then
+            If Generals.CurrentLanguage = 0 Then
                 msg.Title = MyTxt(53572)
                 msg.Message = MyTxt(53599)
             Else
@@ -350,15 +360,15 @@ Partial Public Class SQLInstallation
         ' equals MyTxt(30648).
         If Not Me.DialogResult AndAlso _
             mRelaise.DDB_Read_Ini_File(MyTxt(52118)) <> MyTxt(30648) Then
-            SetErrorLine(315)
+            Generals.GetErrorLine(315)
             ErrorLine = 315
-            DDB.UploadErrorNoMsg(315, MyTxt(54858), "")
+            Generals.CFLOG_EVENTS_DB(315, MyTxt(54858), "")
         End If
     End Sub
 
     Private Sub SQLInstallation_Closed(ByVal sender As Object, ByVal e As R3.WindowClosedEventArgs) Handles Me.Closed
-        If DDB.Generals.ProcessKilled Then
-            vm.Step -= 2
+        If ProcessKilled Then
+            vm.SelectedView -= 2
         Else
             Me.btnCancel.Visibility = Visibility.Collapsed
         End If
@@ -375,6 +385,15 @@ Partial Public Class SQLInstallation
         End If
     End Sub
 
+    ''' <summary>
+    ''' Lays the language area out right to left for Arabic and left to right otherwise.
+    ''' </summary>
+    Private Sub UpdateFlowDirection(item As LanguageGrid)
+        If item IsNot Nothing Then
+            item.FlowDirection = If(Generals.CurrentLanguage = ProgramLanguage.Arabic, FlowDirection.RightToLeft, FlowDirection.LeftToRight)
+        End If
+    End Sub
+
     Public Function RunCommandCom(ByVal filename As String, ByVal arguments As String)
         Dim p As Process
         Try
@@ -385,7 +404,7 @@ Partial Public Class SQLInstallation
             p.WaitForExit()
             Return p.ExitCode = 0
         Catch ex As Exception
-            DDB.UploadErrorNoMsg(52, filename & MyTxt(30447) & ex.ToString, "")
+            Generals.CFLOG_EVENTS_DB(52, filename & MyTxt(30447) & ex.ToString, "")
             Return False
         End Try
     End Function

@@ -106,7 +106,6 @@ Partial Public Class SS
     Friend WithEvents AppCatGroupBox As GroupBox
     Friend WithEvents AddAppTypeBtn As RadButton
     Friend WithEvents SaveAppTypeBtn As RadButton
-    Friend WithEvents RmoveAppTypeBtn As RadButton
     Friend WithEvents AppCAT_ListBox As RadListBox
     Friend WithEvents AppCatLabel As TextBlock
     Friend WithEvents TypeNameTextbox As TextBox
@@ -240,7 +239,6 @@ Partial Public Class SS
     Friend WithEvents RaRemind As TextBlock
     Friend WithEvents ReminderGrid As Grid
     Friend WithEvents EnableOutLookEditingButton As RadToggleButton
-    Friend WithEvents EnableSMSEditingButton As RadToggleButton
     Friend WithEvents EnableOutLookSyncEditingButton As RadToggleButton
     Friend WithEvents GridReminder As Grid
     Friend WithEvents lbldefmail As System.Windows.Controls.Label
@@ -251,7 +249,6 @@ Partial Public Class SS
     Friend WithEvents lblmsg2 As System.Windows.Controls.Label
     Friend WithEvents lblmsgmail As System.Windows.Controls.Label
     Friend WithEvents GridReminder2 As Grid
-    Friend WithEvents txtUsername As System.Windows.Controls.TextBox
     Friend WithEvents lblUserName As System.Windows.Controls.Label
     Friend WithEvents lblPassword As System.Windows.Controls.Label
     ''' <summary>
@@ -260,20 +257,12 @@ Partial Public Class SS
     ''' </summary>
     Friend WithEvents txtPassword As PasswordBox
     Friend WithEvents lblPassword2 As Label
-    ''' <summary>
-    ''' This box has the same binding limits as txtPassword. Any check that the two match has to
-    ''' compare their Password strings in code.
-    ''' </summary>
-    Friend WithEvents txtPassword2 As PasswordBox
-    Friend WithEvents txtSenderId As System.Windows.Controls.TextBox
     Friend WithEvents lblSenderId As System.Windows.Controls.Label
     Friend WithEvents txtMobile As System.Windows.Controls.TextBox
     Friend WithEvents lblMobile As System.Windows.Controls.Label
-    Friend WithEvents ComboUrl As RadComboBox
     Friend WithEvents lblUrl As System.Windows.Controls.Label
     Friend WithEvents lblTitle As System.Windows.Controls.Label
     Friend WithEvents ListBoxSMSTest As RadListBox
-    Friend WithEvents btnSMSTest As RadButton
     Friend WithEvents checkBoxPatiants_sms As CheckBox
     Friend WithEvents ReminderComboBox_sms As RadComboBox
     Friend WithEvents lblperiod_Copy As Label
@@ -287,75 +276,31 @@ Partial Public Class SS
     Friend WithEvents SickLivesGrid As System.Windows.Controls.StackPanel
 
     Friend WithEvents lblDocAssign As System.Windows.Controls.Label
-    Friend WithEvents TextBoxDocAssign As System.Windows.Controls.TextBox
 
-    Friend WithEvents lblSickHeider As System.Windows.Controls.Label
-    Friend WithEvents btnSelectSickHeiderImage As Telerik.Windows.Controls.RadButton
-    Friend WithEvents btnDeleteSickHeiderImage As Telerik.Windows.Controls.RadButton
     ''' <summary>
     ''' Like LogoPhoto, Source is Nothing while no header image is chosen.
     ''' </summary>
-    Friend WithEvents HeiderReport As System.Windows.Controls.Image
 
-    Friend WithEvents PrescriptionsSettings As System.Windows.Controls.TextBlock
     ''' <summary>
     ''' Text is a string, so the offset has to be parsed. Empty or non-numeric input has to be
     ''' handled before the number is used.
     ''' </summary>
-    Friend WithEvents TopOffsetTextBox As Telerik.Windows.Controls.RadWatermarkTextBox
-    Friend WithEvents PageSizeCombo As Telerik.Windows.Controls.RadComboBox
-    Friend WithEvents FontTypeCombo As Telerik.Windows.Controls.RadComboBox
-    Friend WithEvents PFontSizeCombo As Telerik.Windows.Controls.RadComboBox
-    Friend WithEvents TextAlignmentCombo As Telerik.Windows.Controls.RadComboBox
 
 
-    Friend WithEvents RadTabTax As Telerik.Windows.Controls.RadTabItem
-    Friend WithEvents RaTax As TextBlock
-    Friend WithEvents TaxGrid As Grid
 
-    Friend WithEvents GroupBox6tax As Controls.GroupBox
-    Friend WithEvents Labeltax As Label
-    Friend WithEvents RadComboBox6tax As RadComboBox
-    Friend WithEvents lblTaxDateStart As System.Windows.Controls.Label
     ''' <summary>
     ''' SelectedDate is Nullable(Of Date) and is Nothing while no date is picked. Reading .Value
     ''' without checking HasValue throws.
     ''' </summary>
-    Friend WithEvents STaxDateStartDatePicker As System.Windows.Controls.DatePicker
-
-    Friend WithEvents VATReg As System.Windows.Controls.Label
-    Friend WithEvents VATregNoTextBox As System.Windows.Controls.TextBox
-    Friend WithEvents VATregNoCheckBox As System.Windows.Controls.CheckBox
-    Friend WithEvents VATDisplayCheckBox As System.Windows.Controls.CheckBox
-
-    Friend WithEvents btnSavetax As Telerik.Windows.Controls.RadButton
-    Friend WithEvents btnStoptax As RadButton
-
-    Friend WithEvents NatinalityExcluded As System.Windows.Controls.Label
-    Friend WithEvents NationalityCombo As Telerik.Windows.Controls.RadComboBox
-    Friend WithEvents btnNat As Telerik.Windows.Controls.RadButton
-    Friend WithEvents btnNatSave As Telerik.Windows.Controls.RadButton
-    Friend WithEvents btnNatDel As Telerik.Windows.Controls.RadButton
-    Friend WithEvents ExcludeListBox As System.Windows.Controls.ListBox
 
 
-    Friend WithEvents RadTabBackup As Telerik.Windows.Controls.RadTabItem
-    Friend WithEvents RadiBackup As TextBlock
-    Friend WithEvents GridBackupTab As Grid
-    Friend WithEvents lblBackup As TextBlock
-    Friend WithEvents radButtonBackupPath As RadButton
-    Friend WithEvents btnDeleteBakDir As RadButton
-    Friend WithEvents btnUnLockAllFile As Telerik.Windows.Controls.RadButton
-    Friend WithEvents textBlockBackupPath As TextBlock
-    Friend WithEvents lblBacupOption As System.Windows.Controls.Label
-    Friend WithEvents radComboBoxBacupOption As RadComboBox
+
+
+
     ''' <summary>
     ''' Like the root items, these are fields so the chosen backup option can be found by comparing
     ''' SelectedItem with them by reference.
     ''' </summary>
-    Friend WithEvents BacupWeek As RadComboBoxItem
-    Friend WithEvents BacupMonth As RadComboBoxItem
-    Friend WithEvents BacupAll As RadComboBoxItem
 
     ''' <summary>
     ''' A plain field that starts as False. It is not shared between instances of the panel.

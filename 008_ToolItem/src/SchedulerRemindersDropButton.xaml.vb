@@ -45,7 +45,7 @@ Public Class SchedulerRemindersDropButton
         ' A fresh snapshot of the users is taken on each open. Setting the list's own DataContext
         ' overrides what it would inherit from ReminderPanelGrid, so the grid's DataContext set in
         ' FetchReminders never replaces the list items.
-        UsersListbox.DataContext = Generals.UsersList.ToList
+        UsersListbox.DataContext = Generals.AllWorkers.ToList
     End Sub
 
     Private Sub FetchReminders()
@@ -219,23 +219,6 @@ Public Class SchedulerRemindersDropButton
     End Sub
 
 
-#Region " Xaml Part "
-    Friend WithEvents ReminderPanelGrid As Grid
-    Friend WithEvents SendReminderToPXBtn As Telerik.Windows.Controls.RadButton
-    Friend WithEvents PX_ReminderSndBlock As TextBlock
-    Friend WithEvents PX_ReminderContentBlock As TextBlock
-    Friend WithEvents PXReminderBlock As TextBlock
-    Friend WithEvents SendReminderToDoctorsBtn As Telerik.Windows.Controls.RadButton
-    Friend WithEvents DX_ReminderSndBlock As TextBlock
-    Friend WithEvents DX_ReminderContentBlock As TextBlock
-    Friend WithEvents DoctorRemindersBlok As TextBlock
-    Friend WithEvents UserRemiderListHeaderBlock As TextBlock
-    Friend WithEvents UserRemiderListHeaderBlocknote As TextBlock
-    Friend WithEvents UsersListbox As Telerik.Windows.Controls.RadListBox
-    Friend WithEvents SetupRemindersBtn As Telerik.Windows.Controls.RadButton
-    Friend WithEvents NameABHt As TextBlock
-
-#End Region
 
 
 End Class

@@ -23,6 +23,35 @@ Partial Public Class SelectBias
         End Set
     End Property
 
+    ''' <summary>
+    ''' The biases to choose from; 007's TM and TmAdv hand them over under these names.
+    ''' </summary>
+    Public WriteOnly Property List_Active_Bias As Object
+        Set(value As Object)
+            coBiases = value
+        End Set
+    End Property
+    Public WriteOnly Property SelectionBiass As Object
+        Set(value As Object)
+            coBiases = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' True once the user confirmed with OK: TM then disables the listed biases, TmAdv deletes
+    ''' them one by one.
+    ''' </summary>
+    Public ReadOnly Property DisActiveAllBias As Boolean
+        Get
+            Return DialogResult = True
+        End Get
+    End Property
+    Public ReadOnly Property Singleradio As Boolean
+        Get
+            Return DialogResult = True
+        End Get
+    End Property
+
     Public Sub New()
 
         ' This call is required by the designer.

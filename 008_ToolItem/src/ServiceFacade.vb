@@ -40,7 +40,7 @@ Public NotInheritable Class ServiceFacade
     ''' </summary>
     Public Sub LoadChildren(d As xDrive)
         Dim dirs = Directory.GetDirectories(d.Name)
-        For Each dir In dirs
+        For Each dir As String In dirs
             Dim info As New DirectoryInfo(dir)
             d.Children.Add(New xDirectory(dir, info.Name))
         Next
@@ -57,7 +57,7 @@ Public NotInheritable Class ServiceFacade
     ''' </summary>
     Public Sub LoadChildren(d As xDirectory)
         Dim dirs = Directory.GetDirectories(d.FullPath)
-        For Each dir In dirs
+        For Each dir As String In dirs
             Dim info As New DirectoryInfo(dir)
             d.Children.Add(New xDirectory(dir, info.Name))
         Next

@@ -6,7 +6,7 @@ Imports Telerik.Windows.Controls
 Imports ToolItem.Classes
 Imports DDB
 
-Partial Public Class StorageTab
+Partial Public Class PaneStorage
     Inherits RadPane
     Public Property VM() As LabsV
     Private Sub PaneStorage_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
@@ -17,13 +17,30 @@ Partial Public Class StorageTab
         LanguageSetup()
         Dim Ok = SafeSetup(Me)
     End Sub
+    ''' <summary>
+    ''' Binds the pane to its lab view model (a new one when the caller gave none) and fills the
+    ''' materials grid; False when the data could not be read.
+    ''' </summary>
+    Private Function SafeSetup(pane As PaneStorage) As Boolean
+        Try
+            If VM Is Nothing Then
+                VM = New LabsV
+                DataContext = VM
+            End If
+            ViewMaterialsGrid()
+            Return True
+        Catch ex As Exception
+            Log(212, "StorageTab  1" & ex.ToString, "")
+            Return False
+        End Try
+    End Function
     Private Sub ReloadGrid()
         For Each G As BaseTab In CType(Me.Content, DependencyObject).ChildrenOfType(Of BaseTab)()
             G.VM.ReloadOrders()
         Next
     End Sub
     Private Sub AddOrderBtn_Click(sender As Object, e As RoutedEventArgs) Handles AddOrderBtn.Click
-        Dim res = New SharedFunctions().AddLabOrder(VM, Generals.Ordertypo.MaterialOrder, 0, 0, 0)
+        Dim res = New SharedFunctions().AddLabOrder(VM, Generals.Ordertypo.Supplies, 0, 0, 0)
         ' Nothing means no order was added, so the grids are left as they are.
         If res Is Nothing Then
         Else
@@ -35,7 +52,7 @@ Partial Public Class StorageTab
         Dim Controla As TextBlock = sender
         ' Only Default gets English; every other language, French included, gets the Arabic
         ' header.
-        If Generals.UserLanguage = Generals.ProgramLanguage.Default Then
+        If Generals.CurrentLanguage = Generals.ProgramLanguage.Default Then
             Controla.Text = "Storage"
         Else
             Controla.Text = "تخزين"
@@ -66,11 +83,11 @@ Partial Public Class StorageTab
 
 #Region "Language"
     Private Sub LanguageSetup()
-        If Generals.UserLanguage = Generals.ProgramLanguage.English Then
+        If Generals.CurrentLanguage = Generals.ProgramLanguage.English Then
             LanguageSetupEnglish()
-        ElseIf Generals.UserLanguage = Generals.ProgramLanguage.French Then
+        ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.French Then
             LanguageSetupFrench()
-        ElseIf Generals.UserLanguage = Generals.ProgramLanguage.Arabic Then
+        ElseIf Generals.CurrentLanguage = Generals.ProgramLanguage.Arabic Then
             LanguageSetupArabic()
         End If
     End Sub

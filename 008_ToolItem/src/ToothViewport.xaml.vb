@@ -99,7 +99,7 @@ Public Class ToothViewport
     ''' missing tooth number each show their own message and mark nothing.
     ''' </summary>
     Public Sub LoadTooth()
-        If BDSType = ClinicTypes.Ortho Then
+        If Generals.ApplicationType = ClinicTypes.Ortho Then
 
             Try
                 If Not (Bias Is Nothing) Then
@@ -107,11 +107,11 @@ Public Class ToothViewport
                     ' added.
                     ContentGrid.Children.Clear()
                     If (Bias.Isfullmouth Is Nothing) OrElse (Not Bias.Isfullmouth) Then
-                        If Not (Bias.ToothNumber Is Nothing) Then
+                        If Not (Bias.ToothN Is Nothing) Then
                             ' Tooth 7 becomes "07", giving the key "Teeth07". FindResource throws
                             ' when the key is absent, and the Catch below logs it and shows
                             ' message 88.
-                            Dim path As String = CStr(Bias.ToothNumber)
+                            Dim path As String = CStr(Bias.ToothN)
                             If Len(path) = 1 Then
                                 path = "0" & path
                             End If
@@ -129,11 +129,11 @@ Public Class ToothViewport
                             ' children.
                             Dim MyToothStringList As New ArrayList()
 
-                            Dim btm = MyToothStringList.Add(Bias.BottomTooth)
-                            Dim ltm = MyToothStringList.Add(Bias.LeftToothMaster)
-                            Dim rtm = MyToothStringList.Add(Bias.RightToothMaster)
-                            Dim ttm = MyToothStringList.Add(Bias.TopTooth)
-                            Dim trtm = MyToothStringList.Add(Bias.TreatmentTypeNumberCode)
+                            Dim btm = MyToothStringList.Add(Bias.S1)
+                            Dim ltm = MyToothStringList.Add(Bias.S2)
+                            Dim rtm = MyToothStringList.Add(Bias.S3)
+                            Dim ttm = MyToothStringList.Add(Bias.S4)
+                            Dim trtm = MyToothStringList.Add(Bias.S5)
 
                             ' Resets every surface so that marks from an earlier load do not
                             ' remain.
@@ -218,17 +218,17 @@ Public Class ToothViewport
                                 End If
                             End If
                         Else
-                            ShowMessage(76, GloIpad.RES_Policy, "")
+                            ShowError(76, StringTable.Lookup("RES_Policy"), "")
                         End If
                     Else
-                        ShowMessage(79, GloIpad.RES_Error, "")
+                        ShowError(79, StringTable.Lookup("RES_Error"), "")
                     End If
                 Else
-                    ShowMessage(82, GloIpad.RES_Treatment, "")
+                    ShowError(82, StringTable.Lookup("RES_Treatment"), "")
                 End If
             Catch ex As Exception
-                LerrorsInstance.LogErrors(ex, Reflection.MethodBase.GetCurrentMethod().Name)
-                ShowMessage(88, GloIpad.RES_Error & ex.Message & GloIpad.ResourceManager.GetString("bias_enabled") & Bias.ID.ToString(), "")
+                LogError(0, ex.Message, Reflection.MethodBase.GetCurrentMethod().Name)
+                ShowError(88, StringTable.Lookup("RES_Error") & ex.Message & StringTable.Lookup("bias_enabled") & Bias.ID.ToString(), "")
             End Try
 
         End If
@@ -242,7 +242,7 @@ Public Class ToothViewport
         If Not (Bias Is Nothing) Then
             ContentGrid.Children.Clear()
 
-            Dim path As String = CStr(Bias.ToothNumber)
+            Dim path As String = CStr(Bias.ToothN)
             If Len(path) = 1 Then
                 path = "0" & path
             End If
@@ -255,7 +255,7 @@ Public Class ToothViewport
 
 
             If Not (Bias.Isfullmouth = True) Then
-                If Not (Bias.ToothNumber Is Nothing) Then
+                If Not (Bias.ToothN Is Nothing) Then
                     Try
                         If Len(path) = 1 Then
                             path = "0" & path
@@ -263,11 +263,11 @@ Public Class ToothViewport
 
                         Dim MyToothStringList As New ArrayList()
 
-                        Dim btm = MyToothStringList.Add(Bias.BottomTooth)
-                        Dim ltm = MyToothStringList.Add(Bias.LeftToothMaster)
-                        Dim rtm = MyToothStringList.Add(Bias.RightToothMaster)
-                        Dim ttm = MyToothStringList.Add(Bias.TopTooth)
-                        Dim trtm = MyToothStringList.Add(Bias.TreatmentTypeNumberCode)
+                        Dim btm = MyToothStringList.Add(Bias.S1)
+                        Dim ltm = MyToothStringList.Add(Bias.S2)
+                        Dim rtm = MyToothStringList.Add(Bias.S3)
+                        Dim ttm = MyToothStringList.Add(Bias.S4)
+                        Dim trtm = MyToothStringList.Add(Bias.S5)
 
                         For Each pnts As Shapes.Path In mainSVG.Children
 
@@ -334,8 +334,8 @@ Public Class ToothViewport
 
 
                     Catch ex As Exception
-                        LerrorsInstance.LogErrors(ex, Reflection.MethodBase.GetCurrentMethod().Name)
-                        ShowMessage(74, ex.Message & GloIpad.ResourceManager.GetString("is_not_present_in_the_policy_due_to_the_reason") & path & GloIpad.ResourceManager.GetString("the_object_is_from_object") & Bias.ID.ToString(), "")
+                        LogError(0, ex.Message, Reflection.MethodBase.GetCurrentMethod().Name)
+                        ShowError(74, ex.Message & StringTable.Lookup("is_not_present_in_the_policy_due_to_the_reason") & path & StringTable.Lookup("the_object_is_from_object") & Bias.ID.ToString(), "")
                     End Try
 
                 End If
@@ -358,34 +358,34 @@ Public Class ToothViewport
                     Case 1
                         ' Nothing or False turns into True, and True turns into Nothing, never
                         ' False. Loading therefore treats a cleared surface as unset.
-                        If (Not Bias.BottomTooth) Or (Bias.BottomTooth Is Nothing) Then
-                            Bias.BottomTooth = True
+                        If (Not Bias.S1) Or (Bias.S1 Is Nothing) Then
+                            Bias.S1 = True
                         Else
-                            Bias.BottomTooth = Nothing
+                            Bias.S1 = Nothing
                         End If
                     Case 2
-                        If (Not Bias.LeftToothMaster) Or (Bias.LeftToothMaster Is Nothing) Then
-                            Bias.LeftToothMaster = True
+                        If (Not Bias.S2) Or (Bias.S2 Is Nothing) Then
+                            Bias.S2 = True
                         Else
-                            Bias.LeftToothMaster = Nothing
+                            Bias.S2 = Nothing
                         End If
                     Case 3
-                        If (Not Bias.RightToothMaster) Or (Bias.RightToothMaster Is Nothing) Then
-                            Bias.RightToothMaster = True
+                        If (Not Bias.S3) Or (Bias.S3 Is Nothing) Then
+                            Bias.S3 = True
                         Else
-                            Bias.RightToothMaster = Nothing
+                            Bias.S3 = Nothing
                         End If
                     Case 4
-                        If (Not Bias.TopTooth) Or (Bias.TopTooth Is Nothing) Then
-                            Bias.TopTooth = True
+                        If (Not Bias.S4) Or (Bias.S4 Is Nothing) Then
+                            Bias.S4 = True
                         Else
-                            Bias.TopTooth = Nothing
+                            Bias.S4 = Nothing
                         End If
                     Case 5
-                        If (Not Bias.TreatmentTypeNumberCode) Or (Bias.TreatmentTypeNumberCode Is Nothing) Then
-                            Bias.TreatmentTypeNumberCode = True
+                        If (Not Bias.S5) Or (Bias.S5 Is Nothing) Then
+                            Bias.S5 = True
                         Else
-                            Bias.TreatmentTypeNumberCode = Nothing
+                            Bias.S5 = Nothing
                         End If
                 End Select
                 Call ScaleImage()

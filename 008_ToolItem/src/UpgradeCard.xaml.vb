@@ -18,7 +18,7 @@ Public Class UpgradeCard
     Private Sub UpgradeCard_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         ' The match is exact, so any other value leaves both tier labels empty in their default
         ' colour.
-        Dim VType As String = DDB.DbC.Fetch_Version_Type
+        Dim VType As String = Generals.Backg.VersionType
         If VType = "Gold" Then
             TypeLabel_Copy.Content = "Gold Version"
             TypeLabel_Copy3.Content = "Prilefen Dentex Gold"

@@ -6,6 +6,6 @@ Public Class UpgradeWindow
     ''' Closes through the shared CloseWindow helper, not Me.Close.
     ''' </summary>
     Private Sub RadButton1_Click(sender As Object, e As RoutedEventArgs) Handles RadButton1.Click
-        Windows.CloseWindow(Me)
+        CloseMyWindow(Me)
     End Sub
 End Class

@@ -22,7 +22,7 @@ Public Class ValueMsg
             ' Setting DialogResult closes the window and becomes the ShowDialog result.
             Me.DialogResult = True
         Else
-            bipp("Number must be posotive.")
+            MessageBox.Show("Number must be posotive.")
         End If
     End Sub
 
@@ -45,7 +45,7 @@ Public Class ValueMsg
             Me.Label1.Content = "Nominal price changed to :"
             Me.TitleLabel.Text = "Really?"
             Me.DiscriptionLabel.Content = "Enter new nominal price"
-            Me.FlowDirection = Windows.FlowDirection.LeftToRight
+            Me.FlowDirection = FlowDirection.LeftToRight
         End If
         Dim tr As Boolean = Me.AmountTextBox.Focus
     End Sub

@@ -18,6 +18,17 @@ Partial Public Class ZSickLeave
     End Sub
     Dim SickLeave As SickLeave
     ''' <summary>
+    ''' The sick leave the window edits; it becomes the DataContext that Loaded reads.
+    ''' </summary>
+    Public Property Row As SickLeave
+        Get
+            Return TryCast(DataContext, SickLeave)
+        End Get
+        Set(value As SickLeave)
+            DataContext = value
+        End Set
+    End Property
+    ''' <summary>
     ''' Set while one handler updates fields that raise other handlers. It stops a date change and a
     ''' period-count change from recalculating each other in a loop.
     ''' </summary>
@@ -28,16 +39,16 @@ Partial Public Class ZSickLeave
             ' handler reads it through this field.
             SickLeave = Me.DataContext
 
-            radWatermarkTextBox_ICD.ItemsSource = GetICDs()
+            radWatermarkTextBox_ICD.ItemsSource = dbs.ICD_Dictionary1.ToList()
 
             SetPageForLanguage()
 
-            radWatermarkTextBox_HawehNumb.ItemsSource = GetDB().Patiants
-            radWatermarkTextBox_Patiant.ItemsSource = GetDB().Patiants
-            radWatermarkTextBox_PersFileNumb.ItemsSource = GetDB().Peoples
+            radWatermarkTextBox_HawehNumb.ItemsSource = Generals.db.Patiants
+            radWatermarkTextBox_Patiant.ItemsSource = Generals.db.Patiants
+            radWatermarkTextBox_PersFileNumb.ItemsSource = Generals.db.People
 
             ' The same object is selected in all three boxes so they start in agreement.
-            Dim Patiant As Patiants = CType(CType(GetDB().Peoples, IEnumerable(Of People)).Where(Function(b) b.P_FileNumber = Me.DataContext.PersFileNumb).Select(Function(b) b).FirstOrDefault, Patiants)
+            Dim Patiant As Patiants = CType(CType(Generals.db.People, IEnumerable(Of People)).Where(Function(b) b.PersonId = Row.PersonId).Select(Function(b) b).FirstOrDefault, Patiants)
             radWatermarkTextBox_HawehNumb.SelectedItem = Patiant
             radWatermarkTextBox_Patiant.SelectedItem = Patiant
             radWatermarkTextBox_PersFileNumb.SelectedItem = Patiant
@@ -45,7 +56,7 @@ Partial Public Class ZSickLeave
         Catch ex As Exception
             ' Failures are only reported; the window stays open with whatever was set before the
             ' error.
-            ZDebug(MsgBoxStyle.Critical, "Error : " & ex.Message, "")
+            MessageBox.Show("Error : " & ex.Message)
         End Try
 
 
@@ -68,9 +79,9 @@ Partial Public Class ZSickLeave
         radWatermarkTextBox_PersFileNumb.SelectedItem = Button.SelectedItem
         If Button.SelectedItem IsNot Nothing Then
             If TryCast(Button.SelectedItem, People) IsNot Nothing Then
-                Me.DataContext.P_Block = Button.SelectedItem.PersFileNumb
+                Row.PersonId = Button.SelectedItem.PersonId
             Else
-                Me.DataContext.P_Block = Button.SelectedItem.PersFileNumb
+                Row.PersonId = Button.SelectedItem.PersonId
             End If
         End If
     End Sub
@@ -80,7 +91,7 @@ Partial Public Class ZSickLeave
     End Sub
     Private Sub SetPageForLanguage()
         ' A value that matches none of the cases leaves the texts from the XAML in place.
-        Select Case ToolItem.LanguageIsArabic
+        Select Case Generals.CurrentLanguage
             Case Generals.ProgramLanguage.German
                 SetPageLangGer()
             Case Generals.ProgramLanguage.Arabic
@@ -182,7 +193,7 @@ Partial Public Class ZSickLeave
     ''' </summary>
     Private Sub DueSelectionChanged(Optional ByVal Selected As Integer = 0)
         If Selected = 1 Then
-            radWatermarkTextBox_PeriodNumber.Text = (SickLeave.DT_DateTo.Value - SickLeave.DT_DateFrom.Value).Days + 1
+            radWatermarkTextBox_PeriodNumber.Text = (SickLeave.DueTo.Value - SickLeave.DueFrom.Value).Days + 1
             Return
         End If
         ' Only a positive whole count recalculates; empty, zero, negative or non-numeric text
@@ -191,22 +202,22 @@ Partial Public Class ZSickLeave
             If radWatermarkTextBox_PeriodNumber.Text Then
                 If Combo_PeriodType.SelectedIndex = 0 Then
                     ' With no start date, the leave starts at the current time.
-                    If Not SickLeave.DT_DateFrom.HasValue Then
-                        SickLeave.DT_DateFrom = Now
+                    If Not SickLeave.DueFrom.HasValue Then
+                        SickLeave.DueFrom = Now
                     End If
                     ' Index 0 counts hours, so 5 added to 09:00 ends at 14:00 on the same day.
-                    SickLeave.DT_DateTo = SickLeave.DT_DateFrom.Value.AddHours(CDbl(radWatermarkTextBox_PeriodNumber.Text))
+                    SickLeave.DueTo = SickLeave.DueFrom.Value.AddHours(CDbl(radWatermarkTextBox_PeriodNumber.Text))
 
                 Else
-                    If Not SickLeave.DT_DateFrom.HasValue Then
-                        SickLeave.DT_DateFrom = Now()
+                    If Not SickLeave.DueFrom.HasValue Then
+                        SickLeave.DueFrom = Now()
                     End If
                     ' Counting days starts on the start day itself: from the 10th, 3 days ends on
                     ' the 12th, which is then pushed to 23:59:59 so that last day is covered in
                     ' full.
-                    SickLeave.DT_DateTo = SickLeave.DT_DateFrom.Value.AddDays(CDbl(radWatermarkTextBox_PeriodNumber.Text) - 1)
+                    SickLeave.DueTo = SickLeave.DueFrom.Value.AddDays(CDbl(radWatermarkTextBox_PeriodNumber.Text) - 1)
 
-                    SickLeave.DT_DateTo = New DateTime(SickLeave.DT_DateTo.Value.Year, SickLeave.DT_DateTo.Value.Month, SickLeave.DT_DateTo.Value.Day, 23, 59, 59)
+                    SickLeave.DueTo = New DateTime(SickLeave.DueTo.Value.Year, SickLeave.DueTo.Value.Month, SickLeave.DueTo.Value.Day, 23, 59, 59)
                 End If
             End If
         End If
@@ -252,12 +263,12 @@ Partial Public Class ZSickLeave
         If Not IsNothing(data) Then
             ' Stored as name and text joined by " - ". It is copied into the diagnosis box, where
             ' it can still be edited.
-            SickLeave.DT_Diagnosis = data.ICD_Nam & " - " & data.ICD_Text
-            radWatermarkTextBox_Diagnosises.Text = SickLeave.DT_Diagnosis
+            SickLeave.Diagnosis = data.ICD_Nam & " - " & data.ICD_Text
+            radWatermarkTextBox_Diagnosises.Text = SickLeave.Diagnosis
         Else
             ' Clearing the code empties DT_Diagnosis, but the diagnosis box keeps its earlier
             ' text.
-            SickLeave.DT_Diagnosis = ""
+            SickLeave.Diagnosis = ""
         End If
     End Sub
 

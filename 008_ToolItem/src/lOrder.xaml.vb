@@ -39,11 +39,11 @@ Partial Public Class lOrder
         Try
             Dim mat = theCurrentOrder.ID
             ' Deleted is nullable, so rows with Deleted unset count as live.
-            labPaymentsList = New ObservableCollection(Of LabPayment)(_VM.LabPayments.Where(Function(p) ((Not p.Deleted) OrElse p.Deleted Is Nothing) AndAlso p.OrderID = mat))
+            labPaymentsList = New ObservableCollection(Of LabPayment)(_VM.LabPayments.Where(Function(p) ((Not p.Deleted) OrElse p.Deleted Is Nothing) AndAlso p.LabOrderId = mat))
             ' Existing items are loaded only when newLabOrder is False.
             If newLabOrder = False Then
-                Dim daos As List(Of OrderItem) = _VM.OrderItems.Where(Function(p) ((Not p.Deleted) OrElse p.Deleted Is Nothing) AndAlso p.OrderID = mat).ToList()
-                OrderItemsList.AddRange(daos)
+                Dim daos As List(Of OrderItem) = _VM.OrderItems.Where(Function(p) ((Not p.Deleted) OrElse p.Deleted Is Nothing) AndAlso p.LabOrderId = mat).ToList()
+                For Each d In daos : OrderItemsList.Add(d) : Next
             End If
 
             LabpaymentsGridView.ItemsSource = labPaymentsList
@@ -56,7 +56,7 @@ Partial Public Class lOrder
             calculateTotalPaid()
             calculateOrderTotal()
         Catch ex As Exception
-            showErrorMessage(66, "Error: " & ex.Message, "")
+            ShowError(66, "Error: " & ex.Message, "")
             showWarningMessage("The order could not be loaded.")
             DialogResult = False
         End Try
@@ -82,9 +82,9 @@ Partial Public Class lOrder
 
         Dim itm As OrderItem = New OrderItem()
 
-        ' PatientID is replaced only when the new item starts at 1 and the user is of ServeType.
-        If itm.PatientID = 1 AndAlso UserType = Generals.UserType.ServeType Then
-            itm.PatientID = patient_User_ID
+        ' PatientID is replaced only when the new item starts at 1 and the order has a patient.
+        If itm.PatientID = 1 AndAlso theCurrentOrder.OrderPXID.HasValue Then
+            itm.PatientID = theCurrentOrder.OrderPXID.Value
         End If
         itm.Presciptiondate = [DateTime].Now
         itm.Quantity = 1
@@ -141,7 +141,7 @@ Partial Public Class lOrder
             Dim messageResult As System.Windows.MessageBoxResult
 
 
-            If ProgramLanguage = Generals.ProgramLanguage.Arabic Then
+            If Generals.CurrentLanguage = Generals.ProgramLanguage.Arabic Then
                 messageResult = System.Windows.MessageBox.Show("Delete the selected row?", "Delete", System.Windows.MessageBoxButton.YesNo, System.Windows.MessageBoxImage.Question, System.Windows.MessageBoxResult.No, System.Windows.MessageBoxOptions.RtlReading)
 
             Else
@@ -159,7 +159,7 @@ Partial Public Class lOrder
             End If
 
             objItem.Deleted = True
-            objItem.DeletedAt = [DateTime].Now
+            objItem.Deleted_Date = [DateTime].Now
 
             calulateTotal()
             calculateTotalPaid()
@@ -185,17 +185,17 @@ Partial Public Class lOrder
 
         For Each mater As OrderItem In OrderItemsGridView.Items
 
-            If IsNothing(mater.Price) Then
-                mater.Price = 0
+            If IsNothing(mater.UnitPrice) Then
+                mater.UnitPrice = 0
             End If
 
             If mater.Quantity IsNot Nothing Then
-                If mater.Price IsNot Nothing Then
-                    mater.Total = CType(mater.Price * mater.Quantity, Integer?)
+                If mater.UnitPrice IsNot Nothing Then
+                    mater.SubTotal = CType(mater.UnitPrice * mater.Quantity, Integer?)
                     calculateOrderTotal()
 
                     If mater.Quantity <> 0 Then
-                        mater.Price = CType(mater.Total / mater.Quantity, Integer?)
+                        mater.UnitPrice = CType(mater.SubTotal / mater.Quantity, Integer?)
                     End If
                     calculateOrderTotal()
 
@@ -205,10 +205,10 @@ Partial Public Class lOrder
             ' With PaymentStatus 2 and stock not yet moved, Quantity is capped at the stock held
             ' by the MAT whose ID equals MatID. No match converts to 0, and 0 or negative stock
             ' leaves the quantity alone. Example: ordered 8, stock 5 gives 5.
-            If theCurrentOrder.PaymentStatus = 2 And mater.InStock Is Nothing Then
+            If theCurrentOrder.PaymentStatus = 2 And mater.CheckedOut Is Nothing Then
                 If mater.Quantity IsNot Nothing Then
                     If mater.Quantity > 0 Then
-                        Dim stockQty As Integer = CInt(_VM.MATs.Where(Function(m) m.ID = mater.MatID).Select(Function(m) m.Quantity).FirstOrDefault())
+                        Dim stockQty As Integer = CInt(_VM.MATs.Where(Function(m) m.ID = mater.MatID).Select(Function(m) m.CurrentQ).FirstOrDefault())
                         If stockQty > 0 Then
                             If mater.Quantity > stockQty Then
                                 mater.Quantity = stockQty
@@ -219,21 +219,21 @@ Partial Public Class lOrder
             End If
 
             ' Runs after the cap so Total reflects the capped quantity.
-            If mater.Quantity IsNot Nothing And mater.Price IsNot Nothing Then
-                mater.Total = CType(mater.Price * mater.Quantity, Integer?)
+            If mater.Quantity IsNot Nothing And mater.UnitPrice IsNot Nothing Then
+                mater.SubTotal = CType(mater.UnitPrice * mater.Quantity, Integer?)
                 calculateOrderTotal()
-            ElseIf mater.Price IsNot Nothing And mater.Total IsNot Nothing Then
-                mater.Quantity = CType(mater.Total / mater.Price, Decimal?)
+            ElseIf mater.UnitPrice IsNot Nothing And mater.SubTotal IsNot Nothing Then
+                mater.Quantity = CType(mater.SubTotal / mater.UnitPrice, Decimal?)
                 calculateOrderTotal()
             End If
 
-            If mater.Quantity IsNot Nothing And mater.Total IsNot Nothing Then
+            If mater.Quantity IsNot Nothing And mater.SubTotal IsNot Nothing Then
                 If mater.Quantity <> 0 Then
-                    mater.Price = CType(mater.Total / mater.Quantity, Integer?)
+                    mater.UnitPrice = CType(mater.SubTotal / mater.Quantity, Integer?)
                 End If
                 calculateOrderTotal()
-            ElseIf mater.Price IsNot Nothing And mater.Total IsNot Nothing Then
-                mater.Quantity = CType(mater.Total / mater.Price, Decimal?)
+            ElseIf mater.UnitPrice IsNot Nothing And mater.SubTotal IsNot Nothing Then
+                mater.Quantity = CType(mater.SubTotal / mater.UnitPrice, Decimal?)
                 calculateOrderTotal()
             End If
 
@@ -291,7 +291,7 @@ Partial Public Class lOrder
                     Return
 
                 Else
-                    If ProgramLanguage = Generals.ProgramLanguage.Arabic Then
+                    If Generals.CurrentLanguage = Generals.ProgramLanguage.Arabic Then
                         showWarningMessage("Please select a value.")
                     Else
                         showWarningMessage("Please select a value.")
@@ -303,7 +303,7 @@ Partial Public Class lOrder
 
 
             Else
-                If ProgramLanguage = Generals.ProgramLanguage.Arabic Then
+                If Generals.CurrentLanguage = Generals.ProgramLanguage.Arabic Then
                     showWarningMessage("Every payment needs an amount.")
                 Else
                     showWarningMessage("Every payment needs an amount.")
@@ -314,7 +314,7 @@ Partial Public Class lOrder
 
 
         Else
-            If ProgramLanguage = Generals.ProgramLanguage.Arabic Then
+            If Generals.CurrentLanguage = Generals.ProgramLanguage.Arabic Then
                 showWarningMessage("Every item needs a quantity.")
             Else
                 showWarningMessage("Every item needs a quantity.")
@@ -335,7 +335,7 @@ Partial Public Class lOrder
         If LabpaymentsGridView.SelectedItem IsNot Nothing Then
 
             Dim ViewerUni As PXP = New PXP()
-            ViewerUni.OrderPayment = CvrtDto(CType(LabpaymentsGridView.SelectedItem, LabPayment))
+            ViewerUni.OrderPayment = CType(LabpaymentsGridView.SelectedItem, LabPayment)
             ViewerUni.CopyProperties(LabpaymentsGridView.SelectedItem)
             Dim daObject As PXP = ViewerUni
             daObject.ShowDialog()
@@ -344,10 +344,10 @@ Partial Public Class lOrder
                 ' The entry is looked up through daObject.Tag, so PXP must leave the edited entity
                 ' there. Unchanged keeps Entity Framework from saving it; Modified marks all its
                 ' properties for update.
-                _VM.db.Entry(daObject.Tag).State = System.Data.Entity.EntityState.Unchanged
+                _VM.dbx.Entry(daObject.Tag).State = System.Data.Entity.EntityState.Unchanged
             Else
                 If CBool(daObject.DataChanged) Then
-                    _VM.db.Entry(daObject.Tag).State = System.Data.Entity.EntityState.Modified
+                    _VM.dbx.Entry(daObject.Tag).State = System.Data.Entity.EntityState.Modified
                 End If
 
 
@@ -378,7 +378,7 @@ Partial Public Class lOrder
     End Sub
     Private Sub setform()
         ' A language not listed here leaves every label at its markup default.
-        Select Case ProgramLanguage
+        Select Case Generals.CurrentLanguage
             Case Generals.ProgramLanguage.Arabic
                 setAR()
 
@@ -536,9 +536,9 @@ Partial Public Class lOrder
         If OrderItemsList.Count > 0 Then
             For Each item As OrderItem In OrderItemsList
                 If item.MatID IsNot Nothing And item.Quantity IsNot Nothing Then
-                    If theCurrentOrder.Received IsNot Nothing Then
-                        If item.InStock Is Nothing Then
-                            Dim matId As Integer = item.SourceMatID
+                    If theCurrentOrder.LdelivDate IsNot Nothing Then
+                        If item.CheckedOut Is Nothing Then
+                            Dim matId As Integer = item.MatId
                             ' LabID must have a value; .Value throws when it is Nothing.
                             Dim labId As Integer = item.LabID.Value
                             ' Source stock is only drawn down when PaymentStatus is 2; the lab row
@@ -546,51 +546,51 @@ Partial Public Class lOrder
                             If theCurrentOrder.PaymentStatus = 2 Then
                                 Dim sourceMat As MAT = _VM.MATs.Where(Function(m) m.ID = matId).Select(Function(m) m).FirstOrDefault()
                                 If sourceMat IsNot Nothing Then
-                                    If sourceMat.Quantity Is Nothing Then
-                                        sourceMat.Quantity = 0
+                                    If sourceMat.CurrentQ Is Nothing Then
+                                        sourceMat.CurrentQ = 0
                                     End If
-                                    sourceMat.Quantity -= item.Quantity
+                                    sourceMat.CurrentQ -= item.Quantity
                                 End If
                             End If
                             ' The lab's own stock row is the MAT whose LabID matches and whose
                             ' ParentID is the source material. Example: Quantity 3, source 10, lab
                             ' 4 gives source 7, lab 7, LastQuantity 3.
-                            Dim labMat As MAT = _VM.MATs.Where(Function(m) m.LabID = labId And m.ParentID = matId).Select(Function(m) m).FirstOrDefault()
+                            Dim labMat As MAT = _VM.MATs.Where(Function(m) m.LabID = labId And m.MatId = matId).Select(Function(m) m).FirstOrDefault()
                             If labMat IsNot Nothing Then
-                                If labMat.Quantity Is Nothing Then
-                                    labMat.Quantity = 0
+                                If labMat.CurrentQ Is Nothing Then
+                                    labMat.CurrentQ = 0
                                 End If
                                 labMat.LastQuantity = CType(item.Quantity, Integer?)
-                                labMat.Quantity += item.Quantity
+                                labMat.CurrentQ += item.Quantity
                             End If
                             ' InStock going from Nothing to False marks this item's quantity as
                             ' moved, so a later call does not move it again.
-                            item.InStock = False
+                            item.CheckedOut = False
                         End If
                     Else
                         ' Received is empty, so an item already moved is moved back: source
                         ' credited, lab debited, InStock cleared to Nothing.
-                        If item.InStock IsNot Nothing Then
-                            Dim matId As Integer = item.SourceMatID
+                        If item.CheckedOut IsNot Nothing Then
+                            Dim matId As Integer = item.MatId
                             Dim labId As Integer = item.LabID.Value
                             If theCurrentOrder.PaymentStatus = 2 Then
                                 Dim sourceMat As MAT = _VM.MATs.Where(Function(m) m.ID = matId).Select(Function(m) m).FirstOrDefault()
                                 If sourceMat IsNot Nothing Then
-                                    If sourceMat.Quantity Is Nothing Then
-                                        sourceMat.Quantity = 0
+                                    If sourceMat.CurrentQ Is Nothing Then
+                                        sourceMat.CurrentQ = 0
                                     End If
-                                    sourceMat.Quantity += item.Quantity
+                                    sourceMat.CurrentQ += item.Quantity
                                 End If
                             End If
-                            Dim labMat As MAT = _VM.MATs.Where(Function(m) m.LabID = labId And m.ParentID = matId).Select(Function(m) m).FirstOrDefault()
+                            Dim labMat As MAT = _VM.MATs.Where(Function(m) m.LabID = labId And m.MatId = matId).Select(Function(m) m).FirstOrDefault()
                             If labMat IsNot Nothing Then
-                                If labMat.Quantity Is Nothing Then
-                                    labMat.Quantity = 0
+                                If labMat.CurrentQ Is Nothing Then
+                                    labMat.CurrentQ = 0
                                 End If
                                 labMat.LastQuantity = 0
-                                labMat.Quantity -= item.Quantity
+                                labMat.CurrentQ -= item.Quantity
                             End If
-                            item.InStock = Nothing
+                            item.CheckedOut = Nothing
                         End If
                     End If
                 Else
@@ -636,7 +636,7 @@ Partial Public Class lOrder
         Dim allpayments = labPaymentsList
         ' A Nothing Price1 makes the equality Nothing, and Nothing Or True is True, so unset
         ' amounts fail too. An empty payment list passes.
-        Dim chechdass = allpayments.Where(Function(c) c.Price1 = 0 Or c.Price1 Is Nothing)
+        Dim chechdass = allpayments.Where(Function(c) c.Famount = 0 Or c.Famount Is Nothing)
         If chechdass.Count() > 0 Then
 
 
@@ -651,7 +651,7 @@ Partial Public Class lOrder
     Private Sub addPayment()
 
         Dim newpayment = New LabPayment()
-        newpayment.RequestedDate = [DateTime].Now
+        newpayment.Fdate = [DateTime].Now
         newpayment.AlertOnly = False
         newpayment.PaidTypeSelected = 2
         ' Val turns a missing PaymentStatus into 0.
@@ -659,9 +659,9 @@ Partial Public Class lOrder
 
         If db IsNot Nothing Then
 
-            ' A default payment type is looked up only when db is set; otherwise PaymentTypeID
+            ' The default payment type (2) is set only when db is set; otherwise PaymentTypeID
             ' keeps its initial value.
-            newpayment.PaymentTypeID = CInt(getDefaultID(2))
+            newpayment.PaymentTypeID = 2
 
         End If
 
@@ -676,7 +676,7 @@ Partial Public Class lOrder
             LabpaymentsGridView.ItemsSource = labPaymentsList
         Else
             newpayment.Deleted = True
-            newpayment.DeletedAt = [DateTime].Now
+            newpayment.Deleted_Date = [DateTime].Now
             Dim removed = labPaymentsList.Remove(newpayment)
 
         End If
@@ -694,7 +694,7 @@ Partial Public Class lOrder
         If e.Items().Count > 0 Then
             Dim objItem As LabPayment = CType(e.Items().First(), LabPayment)
             Dim messageResult As System.Windows.MessageBoxResult
-            If ProgramLanguage = Generals.ProgramLanguage.Arabic Then
+            If Generals.CurrentLanguage = Generals.ProgramLanguage.Arabic Then
                 messageResult = System.Windows.MessageBox.Show("Delete the selected row?", "Delete", System.Windows.MessageBoxButton.YesNo, System.Windows.MessageBoxImage.Question, System.Windows.MessageBoxResult.No, System.Windows.MessageBoxOptions.RtlReading)
 
             Else
@@ -709,7 +709,7 @@ Partial Public Class lOrder
             End If
 
             objItem.Deleted = True
-            objItem.DeletedAt = [DateTime].Now
+            objItem.Deleted_Date = [DateTime].Now
 
             calulateTotal()
             calculateTotalPaid()
@@ -729,7 +729,7 @@ Partial Public Class lOrder
             PaidLabel.Content = 0
 
             For Each lpay As LabPayment In LabpaymentsGridView.Items
-                lpayments = lpayments + CDec(lpay.Price1)
+                lpayments = lpayments + CDec(lpay.Famount)
 
             Next
             PaidLabel.Content = lpayments
@@ -751,7 +751,7 @@ Partial Public Class lOrder
     ''' </summary>
     Private Sub calculateOrderTotal()
 
-        Dim tot As Int32 = OrderItemsList.Select(Function(c) c.Total).Sum
+        Dim tot As Int32 = OrderItemsList.Select(Function(c) c.SubTotal).Sum
 
         theCurrentOrder.OrderTotal = tot
         LabsCombo.UpdateLayout()

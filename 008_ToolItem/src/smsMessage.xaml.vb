@@ -13,7 +13,7 @@ Public Class smsMessage
 		Dim smsobj As SOLMENO.sSMS = SOLMENO.sSMS.[GetInstance]()
 
 		Dim retVal As Boolean = False
-		If Not (ConStat = ConStat.Closed) Then
+		If Not (Generals.db.Database.Connection.State = ConnectionState.Closed) Then
 			' If the sender is not ready, no message appears and the dialog closes with False.
 			If smsobj.IsReady Then
 				Dim tmpMsg As String = MessageTextBox.Text

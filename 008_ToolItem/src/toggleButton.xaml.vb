@@ -8,9 +8,9 @@ Partial Public Class toggleButton
     ''' <summary>
     ''' Defaults are an empty string for the text properties and a black brush.
     ''' </summary>
-    Public Shared ReadOnly TextProperty As DependencyProperty = DependencyProperty.Register("", GetType(String), GetType(MainWindow), New PropertyMetadata(String.Empty))
-    Public Shared ReadOnly PathDataProperty As DependencyProperty = DependencyProperty.Register("", GetType(String), GetType(MainWindow), New PropertyMetadata(String.Empty))
-    Public Shared ReadOnly BrushProperty As DependencyProperty = DependencyProperty.Register("", GetType(Brush), GetType(MainWindow), New PropertyMetadata(Brushes.Black))
+    Public Shared ReadOnly TextProperty As DependencyProperty = DependencyProperty.Register("Text", GetType(String), GetType(toggleButton), New PropertyMetadata(String.Empty))
+    Public Shared ReadOnly PathDataProperty As DependencyProperty = DependencyProperty.Register("PathData", GetType(String), GetType(toggleButton), New PropertyMetadata(String.Empty))
+    Public Shared ReadOnly BrushProperty As DependencyProperty = DependencyProperty.Register("Brush", GetType(Brush), GetType(toggleButton), New PropertyMetadata(Brushes.Black))
 
     Public Sub New()
 

@@ -58,8 +58,6 @@ Namespace My
             <Global.System.ThreadStatic()>
             Private Shared s_WindowBeingCreated As Global.System.Collections.Hashtable
 
-            <Global.System.ComponentModel.EditorBrowsable(Global.System.ComponentModel.EditorBrowsableState.Never)>
-            Public m_M As Global.DENTEX.M
 
             <Global.System.Diagnostics.DebuggerHidden()>
             <Global.System.ComponentModel.EditorBrowsable(Global.System.ComponentModel.EditorBrowsableState.Never)>
@@ -113,25 +111,6 @@ Namespace My
                 Return MyBase.ToString()
             End Function
 
-            Public Property M() As Global.DENTEX.M
-                Get
-                    ' The window is created on first read and the same instance is returned until
-                    ' the property is set to Nothing.
-                    m_M = Create__Instance__(Of Global.DENTEX.M)(m_M)
-                    Return m_M
-                End Get
-                Set(ByVal value As Global.DENTEX.M)
-                    ' Assigning the instance already held does nothing; any other non-Nothing
-                    ' value throws, so the only allowed change is clearing the field.
-                    If value IsNot m_M Then
-                        If value IsNot Nothing Then
-                            Throw New Global.System.ArgumentException("Only Nothing can be assigned to this property.")
-                        End If
-                        ' Clearing the field sends the next read through Create__Instance__ again.
-                        Dispose__Instance__(Of Global.DENTEX.M)(m_M)
-                    End If
-                End Set
-            End Property
         End Class
     End Module
 End Namespace

@@ -13,9 +13,9 @@ Partial Public Class SharedFunctions
 
 
 #Region "Labs Shared Functions"
-    Public Function AddnewLabOrder(vm As LabsV, orderType As Generals.Ordertypo, roomId As Integer, Optional matLabId As Integer = 0, Optional pxid As Integer = 0) As LabOrder
+    Public Function AddLabOrder(vm As LabsV, orderType As Generals.Ordertypo, roomId As Integer, Optional matLabId As Integer = 0, Optional pxid As Integer = 0) As LabOrder
 
-        If Generals.MainVM.Labs.Count > 0 Then
+        If Generals.db.People.OfType(Of Labs)().Any() Then
             Try
                 Generals.newLabOrder = True                       'ADD NEW ORDER---------------------------ORDER ADDED OR NOT
                 Dim thisLabOrder As LabOrder = CreateLabOrder(orderType, roomId, matLabId, pxid) '<Points to the order
@@ -25,23 +25,23 @@ Partial Public Class SharedFunctions
                     If UOW.DialogResult = True Then
                         ' An id of 0 means the order is not stored yet, so only then is it added
                         ' to the view collection.
-                        If thisLabOrder.LabOrderId = 0 Then
+                        If thisLabOrder.Id = 0 Then
                             thisLabOrder.ParentOrderId = Nothing
                             vm.LabOrders.Add(thisLabOrder)
                         End If
-                        For Each pay As LabPayment In UOW.Payments
+                        For Each pay As LabPayment In UOW.labPaymentsList
                             ' Payments with a stored id already belong to the collection and are
                             ' skipped to avoid adding them twice.
                             If pay.PXpayId = 0 Then
                                 ' Copies the order's current id, which is still 0 for an order
                                 ' added above until it is saved.
-                                pay.LabOrderId = thisLabOrder.LabOrderId
+                                pay.LabOrderId = thisLabOrder.Id
                                 vm.LabPayments.Add(pay)
                             End If
                         Next
-                        For Each item As OrderItem In UOW.OrderItems
-                            If item.OrderItemId = 0 Then
-                                item.LabOrderId = thisLabOrder.LabOrderId
+                        For Each item As OrderItem In UOW.OrderItemsList
+                            If item.Id = 0 Then
+                                item.LabOrderId = thisLabOrder.Id
                                 vm.OrderItems.Add(item)
                             End If
                         Next
@@ -51,10 +51,10 @@ Partial Public Class SharedFunctions
                     ' Unchanged, so dialog edits are not written on the next save.
                     If Generals.newLabOrder = False Then
                         Generals.db.Entry(thisLabOrder).State = EntityState.Unchanged
-                        For Each item As OrderItem In UOW.OrderItems
+                        For Each item As OrderItem In UOW.OrderItemsList
                             Generals.db.Entry(item).State = EntityState.Unchanged
                         Next
-                        For Each pay As LabPayment In UOW.Payments
+                        For Each pay As LabPayment In UOW.labPaymentsList
                             Generals.db.Entry(pay).State = EntityState.Unchanged
                         Next
                     End If
@@ -72,8 +72,19 @@ Partial Public Class SharedFunctions
         End If
         Return Nothing
     End Function
-    Public Function EditLabOrder(vm As LabsV, currOrder As LabOrder) As Boolean
-        If Generals.MainVM.Labs.Count > 0 Then
+    ''' <summary>
+    ''' A new, unsaved order of the given type for the lab (matLabId) and patient (pxid), dated now
+    ''' and ordered by the current user. 0 leaves the lab or patient empty; roomId is not stored
+    ''' on orders.
+    ''' </summary>
+    Private Function CreateLabOrder(orderType As Generals.Ordertypo, roomId As Integer, matLabId As Integer, pxid As Integer) As LabOrder
+        Dim order As New LabOrder With {.OrderType = CByte(orderType), .LorderDate = Now, .Lorderby = Generals.CurrentUserId, .Deleted = False}
+        If matLabId > 0 Then order.LabsPersonId = matLabId
+        If pxid > 0 Then order.OrderPXID = pxid
+        Return order
+    End Function
+    Public Function LoadLabOrder(vm As LabsV, currOrder As LabOrder) As Boolean
+        If Generals.db.People.OfType(Of Labs)().Any() Then
             Try
 
                 Dim UOW As New lOrder(vm) With {.DataContext = currOrder}
@@ -81,46 +92,46 @@ Partial Public Class SharedFunctions
                 If UOW.DialogResult.HasValue Then
                     If UOW.DialogResult = True Then
                         'Add to collection
-                        For Each pay As LabPayment In UOW.Payments
+                        For Each pay As LabPayment In UOW.labPaymentsList
                             If pay.PXpayId = 0 Then
-                                pay.LabOrderId = currOrder.LabOrderId
+                                pay.LabOrderId = currOrder.Id
                                 vm.LabPayments.Add(pay)
                             End If
                         Next
 
-                        For Each item As OrderItem In UOW.OrderItems
-                            If item.OrderItemId = 0 Then
-                                item.LabOrderId = currOrder.LabOrderId
+                        For Each item As OrderItem In UOW.OrderItemsList
+                            If item.Id = 0 Then
+                                item.LabOrderId = currOrder.Id
                                 vm.OrderItems.Add(item)
                             End If
                         Next
                         ' Marked Modified so SaveChanges writes the order even if no tracked
                         ' property changed.
-                        vm.db.Entry(currOrder).State = EntityState.Modified
+                        vm.dbx.Entry(currOrder).State = EntityState.Modified
                         ' The count covers every item in the dialog list, both new and existing.
-                        currOrder.ItemsCount = UOW.OrderItems.Count
-                        Dim s = vm.db.SaveChanges()
+                        currOrder.Lcount = UOW.OrderItemsList.Count
+                        Dim s = vm.dbx.SaveChanges()
 
                         Return True
                     Else
                         ' Only rows with a stored id (greater than 0) are reset; entries created
                         ' in the dialog keep their state.
-                        vm.db.Entry(currOrder).State = EntityState.Unchanged
-                        For Each item As OrderItem In UOW.OrderItems
-                            If item.OrderItemId > 0 Then
-                                vm.db.Entry(item).State = EntityState.Unchanged
+                        vm.dbx.Entry(currOrder).State = EntityState.Unchanged
+                        For Each item As OrderItem In UOW.OrderItemsList
+                            If item.Id > 0 Then
+                                vm.dbx.Entry(item).State = EntityState.Unchanged
                             End If
                         Next
-                        For Each pay As LabPayment In UOW.Payments
+                        For Each pay As LabPayment In UOW.labPaymentsList
                             If pay.PXpayId > 0 Then
-                                vm.db.Entry(pay).State = EntityState.Unchanged
+                                vm.dbx.Entry(pay).State = EntityState.Unchanged
                             End If
                         Next
                         ' Even on cancel the count is refreshed and SaveChanges runs. The existing
                         ' items and payments reset above are not written, but new ones keep
                         ' whatever state they had.
-                        currOrder.ItemsCount = UOW.OrderItems.Count
-                        Dim s = vm.db.SaveChanges()
+                        currOrder.Lcount = UOW.OrderItemsList.Count
+                        Dim s = vm.dbx.SaveChanges()
                         Return False
                     End If
                 End If
@@ -137,7 +148,7 @@ Partial Public Class SharedFunctions
 
 
 #Region "Treatment Shared Functions"
-    Public Function CreatePXpay(px As Patiants, biasCollection As IEnumerable(Of Bias), Services As ObservableCollection(Of Bias), pxopsPayCollection As ObservableCollection(Of TreatPayment), trtTransactions As ObservableCollection(Of TrtTransaction)) As TreatPayment
+    Public Function CreateNewTreatPayment(px As Patiants, biasCollection As IEnumerable(Of Bias), Services As ObservableCollection(Of Bias), pxopsPayCollection As ObservableCollection(Of TreatPayment), trtTransactions As ObservableCollection(Of TrtTransaction)) As TreatPayment
 
         ' Refresh is held off while the dialog is open; Finally clears the flag even if an error
         ' occurs.
@@ -145,21 +156,21 @@ Partial Public Class SharedFunctions
         'Generate a new General Payment to add the operations' payments.
         Dim GeneralPayment As New TreatPayment With {
             .PatiantsPersonId = px.PersonId,
-            .Payment_Date = Now,
-            .PersonId = px.PersonId,
-            .WorkerPersonId = Generals.UserId,
-            .Ptype = 1,
+            .Fdate = Now,
+            .Fpaidby = px.PersonId,
+            .recievedby = Generals.CurrentUserId,
+            .Ftype = 1,
             .IsCanceled = False}
 
         ' Falls back to 0 when the current room has no id.
-        GeneralPayment.RoomId = Generals.CurrentRoom.RoomId.GetValueOrDefault
+        GeneralPayment.RoomId = Generals.CurrentUserRoomId
 
-        Dim payView As New TreatmentPaymentView With {
+        Dim payView As New PXPay With {
             .DataContext = GeneralPayment,
-            .px = px,
-            .biaCollection = biasCollection,
-            .mytreatments = New ObservableCollection(Of Bias)(Services.AsEnumerable),
-            .td_tr = trtTransactions.ToList}
+            .Patient = px,
+            .PayBias = biasCollection,
+            .PayWorker = New ObservableCollection(Of Bias)(Services.AsEnumerable),
+            .BindedCollection = trtTransactions.ToList}
 
         Try
             payView.ShowDialog()
@@ -167,11 +178,11 @@ Partial Public Class SharedFunctions
                 If payView.DialogResult = True Then
                     pxopsPayCollection.Add(GeneralPayment)
 
-                    For Each trans_item As TrtTransaction In payView.td_tr
+                    For Each trans_item As TrtTransaction In payView.BindedCollection
                         ' Takes the payment id as it stands, which is 0 until the payment is
                         ' stored.
                         trans_item.PxpayId = GeneralPayment.PXpayId
-                        trans_item.PaymentDate = GeneralPayment.Payment_Date
+                        trans_item.Tdate = GeneralPayment.Fdate
                         trans_item.ToString()
                         'This action links all transactions with the Treatment Payment (pxOp payment). Not only the ones created in the current session.
                         trtTransactions.Add(trans_item)
@@ -195,7 +206,7 @@ Partial Public Class SharedFunctions
     ''' Every element must be a TreatPayment or the loop cast throws. Payments are not removed here;
     ''' only their transactions are removed and a log is written.
     ''' </summary>
-    Public Sub DeletePXpayment(payments As List(Of Object), otherItemsCollection As ObservableCollection(Of Bias),
+    Public Sub DeleteTaskSyncPayment(payments As List(Of Object), otherItemsCollection As ObservableCollection(Of Bias),
                                trtTransactions As ObservableCollection(Of TrtTransaction))
         Generals.Inhibit_Data_Refresh = True
         For Each obj As TreatPayment In payments
@@ -216,7 +227,7 @@ Partial Public Class SharedFunctions
             Next
 
             ' Throws if the payment has no patient id.
-            InsertLog(Translate(GetText(33147)) & Amn.ToString & GetText(33180) & CStr(obj.Payment_Date), obj.PatiantsPersonId.Value)
+            InsertLog(Translate(GetText(33147)) & Amn.ToString & GetText(33180) & CStr(obj.Fdate), obj.PatiantsPersonId.Value)
         Next
         Generals.Inhibit_Data_Refresh = False
     End Sub
@@ -230,15 +241,15 @@ Partial Public Class SharedFunctions
         If workerid > 0 Then
             workerpay.WorkerId = workerid        'WorkerId
         End If
-        workerpay.Payment_Date = Now        'Payment_Date
-        If Generals.UserId > 0 Then
-            workerpay.PersonId = Generals.UserId        'PersonId
+        workerpay.Fdate = Now        'Payment_Date
+        If Generals.CurrentUserId > 0 Then
+            workerpay.Fpaidby = Generals.CurrentUserId        'PersonId
         End If
         workerpay.IsDeleted = False          'IsDeleted
-        workerpay.PaycType = 4       'PaycType
-        workerpay.Ptype = 1              'Ptype - Treatment Payment
+        workerpay.fsubtype = 4       'PaycType
+        workerpay.Ftype = 1              'Ptype - Treatment Payment
 
-        Dim s As New WorkerPaymentView With {.DataContext = workerpay}
+        Dim s As New PaymentForWorkerWindow With {.Tag = workerpay}
         s.ShowDialog()
         If s.DialogResult.HasValue Then
             If s.DialogResult = True Then
@@ -260,8 +271,8 @@ Partial Public Class SharedFunctions
     Public Function AddToWorkerpayView(thisWorkerPayment As Paycheck, view As ObservableCollection(Of Paycheck)) As Paycheck
 
         thisWorkerPayment.IsDeleted = False          'IsDeleted
-        thisWorkerPayment.PaycType = 4       'PaycType
-        thisWorkerPayment.IsPayed = False              'IsPayed
+        thisWorkerPayment.fsubtype = 4       'PaycType
+        thisWorkerPayment.PCpaid = False              'IsPayed
         view.Add(thisWorkerPayment)
         Return thisWorkerPayment
     End Function
@@ -291,7 +302,7 @@ Partial Public Class SharedFunctions
                 Next
             Next
             'PxPayments
-            Dim payList = Generals.db.PxPayments.OfType(Of TreatPayment).Where(Function(d) d.PatiantsPersonId = thisPX_id).ToList
+            Dim payList = Generals.db.Finances.OfType(Of TreatPayment).Where(Function(d) d.PatiantsPersonId = thisPX_id).ToList
             For Each s In payList
                 s.IsDeleted = True  'IsDeleted
                 s.DateDeleted = Now  'DateDeleted
@@ -340,12 +351,54 @@ Partial Public Class SharedFunctions
             Return False
         End Try
     End Function
+    ''' <summary>
+    ''' Soft-deletes the patient with their treatments, payments, appointments and pictures
+    ''' (DeletePX_and_Related_stuff); the caller saves.
+    ''' </summary>
+    Public Function DeletePatient(pxi As Patiants) As Boolean
+        Return CBool(DeletePX_and_Related_stuff(pxi))
+    End Function
+
+    ''' <summary>
+    ''' Soft-deletes one appointment (IsDeleted and DateDeleted, as for a patient's appointments);
+    ''' the caller saves.
+    ''' </summary>
+    Public Function DeleteAppointment(app As DatabaseAppointments) As Boolean
+        app.IsDeleted = True
+        app.DateDeleted = Now
+        Return True
+    End Function
+    ''' <summary>
+    ''' Prints a cash bill (Bill) or a lab's bill (Labs) as one page listing its fields; True when
+    ''' it was sent to the printer.
+    ''' </summary>
+    Public Function PrintCashBill(bill As Bill) As Boolean
+        Return PrintFields(bill, "Bill")
+    End Function
+    Public Function PrintLabBill(lab As Labs) As Boolean
+        Return PrintFields(lab, "Lab")
+    End Function
+    Private Function PrintFields(item As Object, title As String) As Boolean
+        Dim dialog As New PrintDialog()
+        If dialog.ShowDialog() <> True Then Return False
+        Dim page As New StackPanel With {.Margin = New Thickness(48)}
+        For Each p In item.GetType().GetProperties().Where(Function(x) x.PropertyType.IsValueType OrElse x.PropertyType Is GetType(String))
+            page.Children.Add(New TextBlock With {.Text = p.Name & ": " & CStr(p.GetValue(item))})
+        Next
+        page.Measure(New Size(dialog.PrintableAreaWidth, dialog.PrintableAreaHeight))
+        page.Arrange(New Rect(page.DesiredSize))
+        dialog.PrintVisual(page, title)
+        Return True
+    End Function
+
     Public Function DeleteCompany_and_Related_stuff(pxi As Company)
-        Dim re = Generals.MainVM.Companies.Remove(pxi)
+        pxi.Deleted = True
+        pxi.Deleted_Date = Now
         Return True
     End Function
     Public Function DeleteLab_and_Related_stuff(pxi As Labs)
-        Dim re = Generals.MainVM.Labs.Remove(pxi)
+        pxi.Deleted = True
+        pxi.Deleted_Date = Now
         Return True
     End Function
     Public Function DeleteWorker_and_Related_stuff(pxi As Worker)
@@ -361,10 +414,10 @@ Partial Public Class SharedFunctions
     ''' </summary>
     Public Sub RemoveSelectedLabOrder(vm As LabsV, labOrder As LabOrder)
         If labOrder IsNot Nothing Then
-            Dim OrderId = labOrder.LabOrderId
+            Dim OrderId = labOrder.Id
             Dim itemsList = vm.OrderItems.ToList
             For Each Ritem As OrderItem In itemsList.Where(Function(d) d.LabOrderId = OrderId)
-                Ritem.IsDeleted = True
+                Ritem.Deleted = True
                 Dim re = vm.OrderItems.Remove(Ritem)
             Next
             Dim payList = vm.LabPayments.ToList
@@ -374,7 +427,7 @@ Partial Public Class SharedFunctions
                 Dim hhj = vm.LabPayments.Remove(gfg)
             Next
 
-            labOrder.IsDeleted = True
+            labOrder.Deleted = True
             Dim ww = vm.LabOrders.Remove(labOrder)
         End If
 
@@ -390,9 +443,9 @@ Partial Public Class SharedFunctions
     Public Function DeleteThisBias(biasCollection As ObservableCollection(Of Bias), b As Bias, Optional noMsg As Boolean = False) As Boolean
         Dim va As Boolean = False
         Dim b_id = b.BiasId
-        Dim TotalPaid_ = b.TotalPaid
+        Dim TotalPaid_ = b.bPaid
         If TotalPaid_ > 0 Then
-            If Generals.Language = Generals.ProgramLanguage.English Then
+            If Generals.CurrentLanguage = Generals.ProgramLanguage.English Then
                 MessageBox.Show(GetText(33238))
             Else
                 MessageBox.Show(GetText(33339))
@@ -404,12 +457,12 @@ Partial Public Class SharedFunctions
             Dim Delconf As String = ""
             Try
                 Dim tt = ""
-                If Not IsNothing(b.TreatmentId) Then
-                    tt = CStr(GetTreatmentName(b.TreatmentId.Value))
+                If Not IsNothing(b.Itreatment) Then
+                    tt = CStr(GetTreatmentName(b.Itreatment.Value))
                 End If
 
                 ' A priced, completed treatment gets a different confirmation text.
-                If b.Price > 0 AndAlso b.IsCompleted Then
+                If b.Price > 0 AndAlso b.Tisdone Then
                     Delconf = GetText(33487)
                 Else
                     Delconf = GetText(33546)
@@ -433,9 +486,9 @@ Partial Public Class SharedFunctions
                     If Generals.db Is Nothing = False Then
                         Dim em = Generals.db.LOGs
                         Dim log As New LOG
-                        log.UserId = CStr(Generals.UserId)       'UserId
-                        log.Description = Translate(Delconf) & GetText(33567) & tt       'Description
-                        log.PorEid = CStr(b.PatiantsPersonId)       'PorEid
+                        log.Luser = CStr(Generals.CurrentUserId)       'UserId
+                        log.Laction = Translate(Delconf) & GetText(33567) & tt       'Description
+                        log.Ltarget = CStr(b.PatiantsPersonId)       'PorEid
                         log.logDate = Now       'logDate
 
                         Dim dn = em.Add(log)
@@ -469,13 +522,13 @@ Partial Public Class SharedFunctions
     ''' </summary>
     Public Function GetMaterialDefaultPrice(vm As LabsV, matId As Integer) As Decimal
         Dim x As Decimal
-        Dim item = vm.Materials.Where(Function(b) b.MatId = matId).Select(Function(b) b)
+        Dim item = vm.Mats.Where(Function(b) b.MatId = matId).Select(Function(b) b)
         Dim price = item.FirstOrDefault
         If price IsNot Nothing Then
             ' An empty DefaultPrice makes this comparison not True, so the code falls through to
             ' 0.
-            If price.DefaultPrice > 0 Then
-                Return price.DefaultPrice.Value
+            If price.DefPrice > 0 Then
+                Return price.DefPrice.Value
             Else
                 Return x
             End If

@@ -13,8 +13,8 @@ Public Class ScannerImageConverter
         ' The counter is saved before the file is written, so a failed save still uses up a
         ' number. For example, LastImageNumber 7 writes image7.jpg and stores 8.
         Dim y As Integer = My.Settings.LastImageNumber
-        ' save it to the temporary file path
-        Dim tempFile As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\image" & y & ".jpg"
+        ' save it in the scan folder, where Remove, Cancel and Move look for it
+        Dim tempFile As String = DDB.Generals.ScaningDir & "\image" & y & ".jpg"
         y = y + 1
         My.Settings.LastImageNumber = y
         My.Settings.Save()
