@@ -35,8 +35,21 @@ Public Class PrilefenCfgTests
         Assert.True(Prilefen.Cfg.csDACData.GetComp("[application rule] Clinic", exe.ToUpper()))
         Assert.False(Prilefen.Cfg.csDACData.GetComp("[application rule] Clinic", "C:\other.exe"))
         Assert.True(Prilefen.Cfg.csDACData.AddPorturl("[port rule]", 11000, NetFwTypeLib.NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NetFwTypeLib.NET_FW_IP_PROTOCOL_.NET_FW_IP_PROTOCOL_UDP, NetFwTypeLib.NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY))
-        Dim port = New NetFwTypeLib.NetFwMgr().LocalPolicy.CurrentProfile.GloballyOpenPorts.Single(Function(p) p.Name = "[port rule]")
+        Dim port = New NetFwTypeLib.NetFwMgr().LocalPolicy.CurrentProfile.GloballyOpenPorts.Last(Function(p) p.Name = "[port rule]")
         Assert.Equal(11000, port.Port)
         Assert.Equal(NetFwTypeLib.NET_FW_IP_PROTOCOL_.NET_FW_IP_PROTOCOL_UDP, port.Protocol)
+    End Sub
+
+    <Theory>
+    <InlineData(Prilefen.Cfg.gInit.VersionType.Server, "[SQL Server rule],[application rule] Clinic,[port rule] 11000")>
+    <InlineData(Prilefen.Cfg.gInit.VersionType.Station, "[application rule] Clinic,[port rule] 11000")>
+    <InlineData(Prilefen.Cfg.gInit.VersionType.Starter, "[SQL Server rule],[application rule] Clinic")>
+    Public Sub FreshConfigurationAddsTheFirewallRulesOfItsVersion(version As Integer, rules As String)
+        Dim profile = New NetFwTypeLib.NetFwMgr().LocalPolicy.CurrentProfile
+        profile.AuthorizedApplications.Clear()
+        profile.GloballyOpenPorts.Clear()
+        Prilefen.Cfg.gInit.SQLPath = "C:\SQL\sqlservr.exe"
+        Prilefen.Cfg.csDACData.AddFreshRules(version, True, "[application rule] Clinic", "C:\Clinic\SQLPrilefen.exe", AddressOf Prilefen.Cfg.csDACData.configureSQLpermissions, Sub() Prilefen.Cfg.csDACData.AllowPort(11000))
+        Assert.Equal(rules, String.Join(",", profile.AuthorizedApplications.Select(Function(a) a.Name).Concat(profile.GloballyOpenPorts.Select(Function(p) p.Name & " " & p.Port))))
     End Sub
 End Class

@@ -194,22 +194,16 @@ Partial Public Class MainWindow
                 RaiseEvent Notify(CBool(MyFilenames(1)), 7)
                 RaiseEvent Notify(CBool(MyFilenames(2)), 8)
                 step1 = 4
-
-                If SQLInstalled = True Then
-                    Configuresqlserver()
-                End If
             End If
 
             ' The rule points at this running executable, not at the application started by the
             ' button.
             sfile = "[application rule] " & GetSoftwareName()
-            AddFirewallApp(sfile, System.Windows.Forms.Application.ExecutablePath)
+            AddFreshRules(myVersion, SQLInstalled, sfile, System.Windows.Forms.Application.ExecutablePath, AddressOf Configuresqlserver, AddressOf ConfigureSQL2)
 
             step1 = 5
-            ' Versions 154 and 214 also open UDP port 11000 and write the IBS_Setup registry
-            ' value.
+            ' Versions 154 and 214 also write the IBS_Setup registry value.
             If (myVersion = 154) Or (myVersion = 214) Then
-                ConfigureSQL2()
                 Dim rslt As Boolean = CreateSubKey(gInit.mRelaise, "IBS_Setup", "English")
 
             End If
@@ -352,57 +346,6 @@ Partial Public Class MainWindow
         End If
 
     End Sub
-
-    '*********************************************************************
-    '** Allow SQL to be accessed through firewall
-    '*********************************************************************
-    Private Sub configureSQLpermissions()
-        Try
-            If Not String.IsNullOrEmpty("[SQL Server rule]") Then
-
-                Dim rslt As Boolean = AddAppurl("[SQL Server rule]", gInit.SQLPath, NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY)
-
-                ' The outcome is decided by GetComp checking the firewall, not by the value
-                ' AddAppurl returns.
-                If GetComp("[SQL Server rule]", gInit.SQLPath) = True Then
-                    AddToLog(165, "[SQL Server rule added]")
-                Else
-                    AddToLog(167, "[SQL Server rule not added]")
-                End If
-            Else
-                AddToLog(199, "[no SQL Server rule name]")
-            End If
-
-        Catch ex As Exception
-
-            AddToLog(213, getExtendedErrMess(ex))
-
-        End Try
-
-    End Sub
-
-
-    '*******************************************************************************************
-    ' This function adds the port to the firewall exceptions and checks in the list of
-    ' firewall exceptions that it is there
-    '*******************************************************************************************
-    Private Function AllowPort(myPort As Integer) As Boolean
-
-        Dim AppName As String = "[port rule]"
-        ' Add a port to the exceptions list
-        Dim blnAdded As Boolean = AddPorturl(AppName, myPort, NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NET_FW_IP_PROTOCOL_.NET_FW_IP_PROTOCOL_UDP, NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY)
-
-        'Now check if it's really been put in list firewall
-        Dim firewallList As System.Windows.Forms.ListBox = list_firwall
-        ' The list check can only turn the result to True. Any entry containing the rule name,
-        ' case-insensitively, counts as success even if AddPorturl returned False.
-        For Each listViewitm As Object In firewallList.Items
-            If UCase(CStr(listViewitm)).Contains(UCase(AppName)) Then
-                blnAdded = True
-            End If
-        Next
-        Return blnAdded
-    End Function
 
     '*******************************************************************************************
     ' This enables to show what is the Port access or not
@@ -773,18 +716,6 @@ Partial Public Class MainWindow
         End Try
         Return stopped
     End Function
-
-    '*******************************************************************************************
-    ' Adds the application to the firewall exceptions
-    '*******************************************************************************************
-    Private Sub AddFirewallApp(appName As String, appPath As String)
-        Dim added As Boolean = AddAppurl(appName, appPath, NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY)
-        If GetComp(appName, appPath) Then
-            AddToLog(577, "[application rule added]")
-            Exit Sub
-        End If
-        AddToLog(579, "[application rule not added]")
-    End Sub
 
     '*******************************************************************************************
     ' Uninstalls and installs again the web service

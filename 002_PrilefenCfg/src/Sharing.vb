@@ -67,7 +67,7 @@ End Module
 ' Writes the firewall's rules to the log, as cacheTimeInfo writes the time zone.
 Public Class List_Cache
     Public Shared Sub add_items()
-        For Each rule As Object In list_firwall.Items
+        For Each rule As Object In list_firwall
             AddToLog(930, "[firewall rule] " & CStr(rule))
         Next
     End Sub

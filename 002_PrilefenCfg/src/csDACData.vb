@@ -134,15 +134,93 @@ Public Module csDACData
     End Function
 
     ' The firewall's programs and open ports, one line each.
-    Public Function list_firwall() As System.Windows.Forms.ListBox
-        Dim lst As New System.Windows.Forms.ListBox
+    Public Function list_firwall() As List(Of String)
+        Dim lst As New List(Of String)
         For Each app In FwProfile().AuthorizedApplications
-            lst.Items.Add(app.Name & " " & app.ProcessImageFileName)
+            lst.Add(app.Name & " " & app.ProcessImageFileName)
         Next
         For Each port In FwProfile().GloballyOpenPorts
-            lst.Items.Add(port.Name & " " & port.Port & " " & port.Protocol.ToString())
+            lst.Add(port.Name & " " & port.Port & " " & port.Protocol.ToString())
         Next
         Return lst
     End Function
+
+    '*******************************************************************************************
+    ' The firewall rules of a fresh configuration by version type: SQL Server's (all but 214, when
+    ' SQL is installed; Configuresqlserver), this program's (all) and UDP port 11000 (154 and 214;
+    ' ConfigureSQL2). The two SQL steps start SQL Server first and add their rule only if it starts.
+    '*******************************************************************************************
+    Public Sub AddFreshRules(myVersion As Integer, SQLInstalled As Boolean, sfile As String, exePath As String, Configuresqlserver As Action, ConfigureSQL2 As Action)
+        If Not myVersion = 214 AndAlso SQLInstalled = True Then
+            Configuresqlserver()
+        End If
+        AddFirewallApp(sfile, exePath)
+        If (myVersion = 154) Or (myVersion = 214) Then
+            ConfigureSQL2()
+        End If
+    End Sub
+
+    '*********************************************************************
+    '** Allow SQL to be accessed through firewall
+    '*********************************************************************
+    Public Sub configureSQLpermissions()
+        Try
+            If Not String.IsNullOrEmpty("[SQL Server rule]") Then
+
+                Dim rslt As Boolean = AddAppurl("[SQL Server rule]", gInit.SQLPath, NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY)
+
+                ' The outcome is decided by GetComp checking the firewall, not by the value
+                ' AddAppurl returns.
+                If GetComp("[SQL Server rule]", gInit.SQLPath) = True Then
+                    AddToLog(165, "[SQL Server rule added]")
+                Else
+                    AddToLog(167, "[SQL Server rule not added]")
+                End If
+            Else
+                AddToLog(199, "[no SQL Server rule name]")
+            End If
+
+        Catch ex As Exception
+
+            AddToLog(213, getExtendedErrMess(ex))
+
+        End Try
+
+    End Sub
+
+
+    '*******************************************************************************************
+    ' This function adds the port to the firewall exceptions and checks in the list of
+    ' firewall exceptions that it is there
+    '*******************************************************************************************
+    Public Function AllowPort(myPort As Integer) As Boolean
+
+        Dim AppName As String = "[port rule]"
+        ' Add a port to the exceptions list
+        Dim blnAdded As Boolean = AddPorturl(AppName, myPort, NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NET_FW_IP_PROTOCOL_.NET_FW_IP_PROTOCOL_UDP, NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY)
+
+        'Now check if it's really been put in list firewall
+        Dim firewallList As List(Of String) = list_firwall
+        ' The list check can only turn the result to True. Any entry containing the rule name,
+        ' case-insensitively, counts as success even if AddPorturl returned False.
+        For Each listViewitm As Object In firewallList
+            If UCase(CStr(listViewitm)).Contains(UCase(AppName)) Then
+                blnAdded = True
+            End If
+        Next
+        Return blnAdded
+    End Function
+
+    '*******************************************************************************************
+    ' Adds the application to the firewall exceptions
+    '*******************************************************************************************
+    Public Sub AddFirewallApp(appName As String, appPath As String)
+        Dim added As Boolean = AddAppurl(appName, appPath, NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY)
+        If GetComp(appName, appPath) Then
+            AddToLog(577, "[application rule added]")
+            Exit Sub
+        End If
+        AddToLog(579, "[application rule not added]")
+    End Sub
 
 End Module
