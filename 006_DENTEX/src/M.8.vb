@@ -140,6 +140,7 @@ Partial Public Class M
         DateTBculture.Text = Threading.Thread.CurrentThread.CurrentCulture.Name
     End Sub
     Private Sub StartSync()
+        OBRAREL.SyncManager.StartUdpSyncListener(SocketNO)
         Dim t = SyncNow(1, Me, EventArgs.Empty)
     End Sub
     ''' <summary>Shows the licence state the start-up checks left (days left, expiry).</summary>
