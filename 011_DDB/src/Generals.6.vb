@@ -389,7 +389,7 @@ Partial Public Class Generals
         ConnectedNoInternet = 1
         InternetAvailable = 2
         LanNetworkavailable = 3
-        Connected = ConnectedNoInternet
+        Connected = InternetAvailable
         Online = InternetAvailable
         Offline = Disconnected
         LocalOnly = LanNetworkavailable
