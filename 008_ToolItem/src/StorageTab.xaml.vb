@@ -9,24 +9,25 @@ Imports DDB
 Partial Public Class PaneStorage
     Inherits RadPane
     Public Property VM() As LabsV
-    Private Sub PaneStorage_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Async Sub PaneStorage_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         ' Loaded fires again each time the pane re-enters the visual tree, so setup is guarded to
         ' run once.
         If Not FirstTime(Me) Then Exit Sub
-        VM = CType(Me.DataContext, LabsV)
+        VM = TryCast(Me.DataContext, LabsV)
         LanguageSetup()
-        Dim Ok = SafeSetup(Me)
+        Dim Ok = Await SafeSetup(Me)
     End Sub
     ''' <summary>
-    ''' Binds the pane to its lab view model (a new one when the caller gave none) and fills the
-    ''' materials grid; False when the data could not be read.
+    ''' Binds the pane to its lab view model (a new one when the caller gave none), loads it and
+    ''' fills the materials grid; False when the data could not be read.
     ''' </summary>
-    Private Function SafeSetup(pane As PaneStorage) As Boolean
+    Private Async Function SafeSetup(pane As PaneStorage) As Task(Of Boolean)
         Try
             If VM Is Nothing Then
                 VM = New LabsV
                 DataContext = VM
             End If
+            Await VM.LoadAll()
             ViewMaterialsGrid()
             Return True
         Catch ex As Exception

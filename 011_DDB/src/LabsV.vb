@@ -37,12 +37,14 @@ Public Class LabsV
         Dim cn As New CNT
         dbx = New DDB1Entities()
 
+        CollectionTracker.GetCollectionTracker(dbx.LabOrders).Track(New CollectionTrackerRequest(cn))
+        CollectionTracker.GetCollectionTracker(dbx.LabOrders).Clear()
     End Sub
     ''' <summary>
     ''' Creates dbx on first use. Until then every CollectionChanged handler does nothing, so edits
     ''' made before the first load are never stored.
     ''' </summary>
-    Private Async Function LoadAll() As Task(Of Boolean)
+    Public Async Function LoadAll() As Task(Of Boolean)
         Return Await Task.Run(Function()
                                   If Me.dbx Is Nothing Then makeobs()
                                   ' Deleted is nullable, and Nothing counts as not deleted.
