@@ -61,11 +61,10 @@ Partial Public Class InvoiceDesigner
     ''' </summary>
     Private Sub LoadDesign()
         DesignCVS = New CollectionViewSource With {.Source = Generals.db.InvoiceDesigns.ToList()}
+        ListElmentsCVS = New CollectionViewSource
         DesignView = CType(DesignCVS.View, ListCollectionView)
+        DesignView_CurrentChanged(DesignView, EventArgs.Empty)
         Me.DocumentsDesignsList.ItemsSource = DesignView
-        Dim design As DDB.InvoiceDesign = TryCast(DesignView.CurrentItem, DDB.InvoiceDesign)
-        ListElmentsCVS = New CollectionViewSource With {.Source = If(design Is Nothing, New ObservableCollection(Of DDB.InvoiceElement), design.InvoiceElement)}
-        ListView = CType(ListElmentsCVS.View, ListCollectionView)
     End Sub
 
     ''' <summary>
@@ -309,7 +308,7 @@ Partial Public Class InvoiceDesigner
             If DesignView IsNot Nothing AndAlso DesignView.Count > 0 Then
                 ' Continues only when the click came from this button itself.
                 If e.OriginalSource IsNot Me.SetInvoiceBluePrintBtn Then Exit Sub
-                Dim employees = Generals.db.Workers.ToList()
+                Dim employees = ShowEmployees(Now, "", True, 0)
                 If employees Is Nothing Then Exit Sub
                 ' Only the first employee returned is used.
                 For Each employee In employees
@@ -339,7 +338,9 @@ Partial Public Class InvoiceDesigner
     ''' newly selected design.
     ''' </summary>
     Private Sub DesignView_CurrentChanged(sender As Object, e As EventArgs) Handles DesignView.CurrentChanged
-        ListView = CType(DesignCVS.View.SourceCollection, ListCollectionView)
+        Dim design As DDB.InvoiceDesign = TryCast(DesignView.CurrentItem, DDB.InvoiceDesign)
+        ListElmentsCVS.Source = If(design Is Nothing, New ObservableCollection(Of DDB.InvoiceElement), design.InvoiceElement)
+        ListView = CType(ListElmentsCVS.View, ListCollectionView)
 
     End Sub
 
@@ -356,6 +357,7 @@ Partial Public Class InvoiceDesigner
             Dim newDesign As New DDB.InvoiceDesign With {.DWidth = 14, .DHeight = 20.5, .Copies = 1, .DocumentName = "" & CStr(DesignView.Count), .Drotation = 0, .Scale = 1}
 
             DesignView.AddNewItem(newDesign)
+            DesignView.CommitNew()
             ' The design goes into both the view and the database set before saving.
             DDB.Generals.db.InvoiceDesigns.Add(newDesign)
 
@@ -493,8 +495,10 @@ Partial Public Class InvoiceDesigner
     ''' </summary>
 
     Friend Sub InvDesFranslate()
-        Header = ""
+        TitleGenerator(Me, "")
 
+        dr(rbu(Me), "")
+        dr(sbu(Me), "")
     End Sub
 
     ''' <summary>
@@ -502,8 +506,10 @@ Partial Public Class InvoiceDesigner
     ''' </summary>
 
     Friend Sub InvDesARranslate()
-        Header = ""
+        TitleGenerator(Me, "")
 
+        dr(rbu(Me), "")
+        dr(sbu(Me), "")
     End Sub
 
     ''' <summary>
@@ -511,6 +517,8 @@ Partial Public Class InvoiceDesigner
     ''' </summary>
     Friend Sub InvDesranslate()
 
+        dr(rbu(Me), "")
+        dr(sbu(Me), "")
     End Sub
 
     ''' <summary>
@@ -519,7 +527,39 @@ Partial Public Class InvoiceDesigner
 
     Friend Sub InvDesTraslate()
 
+        dr(rbu(Me), "")
+        dr(sbu(Me), "")
     End Sub
+
+    ''' <summary>The window's title.</summary>
+    Private Shared Sub TitleGenerator(window As RadWindow, text As String)
+        window.Header = text
+    End Sub
+
+    ''' <summary>The window's buttons (rbu) and its drop-down buttons (sbu).</summary>
+    Private Shared Function rbu(window As RadWindow) As IEnumerable(Of FrameworkElement)
+        Return window.ChildrenOfType(Of RadButton)()
+    End Function
+    Private Shared Function sbu(window As RadWindow) As IEnumerable(Of FrameworkElement)
+        Return window.ChildrenOfType(Of RadDropDownButton)()
+    End Function
+
+    ''' <summary>Turns the elements to the direction the text names (ToolQuery.GetFlowDirection).</summary>
+    Private Shared Sub dr(elements As IEnumerable(Of FrameworkElement), text As String)
+        For Each element In elements
+            element.FlowDirection = ToolQuery.GetFlowDirection(text)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The staff whose name holds the text; with current set, only those not deleted and still in
+    ''' their job on the date; a type other than 0 keeps only that account type.
+    ''' </summary>
+    Private Shared Function ShowEmployees(onDate As Date, text As String, current As Boolean, type As Integer) As List(Of DDB.Worker)
+        Return Generals.db.Workers.ToList().Where(Function(w) (w.name & "").Contains(text) AndAlso
+            (Not current OrElse (Not w.IsDeleted AndAlso w.inJob.GetValueOrDefault(True) AndAlso (w.EndJobDate Is Nothing OrElse w.EndJobDate > onDate))) AndAlso
+            (type = 0 OrElse w.AccType.GetValueOrDefault() = type)).ToList()
+    End Function
 
 
     Private Sub AngleComboBox_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles AngleComboBox.SelectionChanged

@@ -51,10 +51,11 @@ Public Class xTree
     End Sub
 
     Private Sub RadTreeView_ItemDoubleClick(ByVal sender As Object, ByVal e As RadRoutedEventArgs)
-        Dim _file As xFile = TryCast(e.OriginalSource, xFile)
+        ' The source is the tree item; the file is its data. A document opens through the shell.
+        Dim _file As xFile = TryCast(CType(e.OriginalSource, FrameworkElement).DataContext, xFile)
 
         If _file IsNot Nothing Then
-            Dim p As System.Diagnostics.Process = System.Diagnostics.Process.Start(_file.FullPath)
+            Dim p As System.Diagnostics.Process = System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(_file.FullPath) With {.UseShellExecute = True})
         End If
     End Sub
 End Class

@@ -27,6 +27,8 @@ Partial Public Class PrescriptionForm
         ' empty.
         SelectedPx = Generals.db.Patiants.Where(Function(u) u.PersonId = pid).FirstOrDefault()
         BiasComboBox.ItemsSource = BiasCollection
+        PatComboBox.ItemsSource = Generals.db.Patiants.ToList()
+        DoctorCombo.ItemsSource = Generals.db.Workers.Where(Function(x) x.IsDoctor = 1).ToList()
         Dim Cnt = PatComboBox.Items.IndexOf(SelectedPx)
         PatComboBox.SelectedItem = SelectedPx
         ' The list must be filled before ShortDataSrch, which binds the grid to it.
@@ -110,6 +112,17 @@ Partial Public Class PrescriptionForm
         e.Handled = True
     End Sub
 
+    ''' <summary>
+    ''' A drug dropped on the items grid (the payload DrugTreeDragInfo leaves) is added as a
+    ''' double-click adds it.
+    ''' </summary>
+    Private Sub Pers_ItemsDropInfo(ByVal sender As Object, ByVal e As DragDropEventArgs)
+        If e.Options.Status <> DragStatus.DropComplete Then Return
+        PresItemsList.Add(New Pers_Item With {.Drug_Id = CType(e.Options.Payload, Drug1).Id, .PersId = SelectedPers.Id})
+        PermsItemGridView.ItemsSource = Nothing
+        PermsItemGridView.ItemsSource = PresItemsList
+    End Sub
+
     Private Sub DrugsSearchTextBox_TextChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.TextChangedEventArgs) Handles DrugsSearchTextBox.TextChanged
         ' Text changes raised while the window is still initializing are ignored.
         If IsLoaded Then
@@ -126,7 +139,7 @@ Partial Public Class PrescriptionForm
 
     Private Sub DeleteRowHandler(ByVal sender As Object, ByVal e As RoutedEventArgs)
         Dim delRow = CType(CType(sender, RadButton).DataContext, Pers_Item)
-        delRow.Deleted = False
+        delRow.Deleted = True
         delRow.Deleted_Date = Date.Now()
     End Sub
 

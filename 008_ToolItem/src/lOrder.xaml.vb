@@ -38,6 +38,7 @@ Partial Public Class lOrder
     Private Sub PrepareForm()
         Try
             Dim mat = theCurrentOrder.ID
+            RadComboBox3.ItemsSource = Generals.db.People.OfType(Of Labs)().ToList()
             ' Deleted is nullable, so rows with Deleted unset count as live.
             labPaymentsList = New ObservableCollection(Of LabPayment)(_VM.LabPayments.Where(Function(p) ((Not p.Deleted) OrElse p.Deleted Is Nothing) AndAlso p.LabOrderId = mat))
             ' Existing items are loaded only when newLabOrder is False.
@@ -66,9 +67,9 @@ Partial Public Class lOrder
 
 
     Private Sub Window_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
-        ' If Tag holds no LabOrder, theCurrentOrder is Nothing and PrepareForm's first line
-        ' throws, which its Catch reports.
-        theCurrentOrder = CType(Me.Tag, LabOrder)
+        ' The order comes as the DataContext (SharedFunctions); without a LabOrder there,
+        ' theCurrentOrder is Nothing and PrepareForm's first line throws, which its Catch reports.
+        theCurrentOrder = CType(Me.DataContext, LabOrder)
         ' Labels are set before loading so they show even if loading fails.
         setform()
         PrepareForm()

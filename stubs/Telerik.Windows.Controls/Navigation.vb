@@ -25,6 +25,7 @@ Namespace Telerik.Windows.Controls
             [AddHandler](TreeViewItem.ExpandedEvent, New RoutedEventHandler(AddressOf OnItemExpanded))
             [AddHandler](TreeViewItem.CollapsedEvent, New RoutedEventHandler(Sub(s, e) RaiseEvent Collapsed(Me, New RadRoutedEventArgs(e.RoutedEvent, e.OriginalSource))))
             [AddHandler](Control.MouseDoubleClickEvent, New MouseButtonEventHandler(AddressOf OnItemDoubleClick), True)
+            [AddHandler](DragDrop.RadDragAndDropManager.DragQueryEvent, New DragDrop.DragDropQueryEventHandler(AddressOf OnDragQuery))
         End Sub
 
         Public Event Selected As EventHandler(Of RadRoutedEventArgs)
@@ -36,6 +37,22 @@ Namespace Telerik.Windows.Controls
 
         ''' <summary>When set, expanding an item that has no children yet raises LoadOnDemand.</summary>
         Public Property IsLoadOnDemandEnabled As Boolean
+
+        ''' <summary>When set, the selected items can be dragged (RadDragAndDropManager): the drag's payload is their list.</summary>
+        Public Property IsDragDropEnabled As Boolean
+            Get
+                Return DragDrop.RadDragAndDropManager.GetAllowDrag(Me)
+            End Get
+            Set(value As Boolean)
+                DragDrop.RadDragAndDropManager.SetAllowDrag(Me, value)
+            End Set
+        End Property
+
+        Private Sub OnDragQuery(sender As Object, e As DragDrop.DragDropQueryEventArgs)
+            If Not IsDragDropEnabled OrElse SelectedItems.Count = 0 Then Return
+            e.Options.Payload = SelectedItems.ToList()
+            e.QueryResult = True
+        End Sub
 
         ''' <summary>The selected item; set it to select the item's container, or to Nothing to clear the selection.</summary>
         Public Shadows Property SelectedItem As Object
