@@ -109,6 +109,28 @@ Partial Public Class PXVM
     Public Sub Calc_Numbers()
         PxCalcStats()
     End Sub
+    ''' <summary>
+    ''' Releases the card's data when the card closes (PaneHolder): the sync handlers are detached and
+    ''' the card's rows drop their unsaved edits (new ones leave the shared context, changed ones take
+    ''' back their stored values), so the next save, wherever it is made, does not write them. The
+    ''' patient and the appointments, which other panes hold as well, are left as they are.
+    ''' </summary>
+    Public Sub UnLoadObjects()
+        Dispose()
+        If Dbx Is Nothing Then Return
+        Dim rows As IEnumerable(Of Object) = BiasBase.Items.Cast(Of Object)().Concat(Bias.Items).Concat(DenHistory.Items).Concat(Services.Items).Concat(TreatmentPlan.Items).
+            Concat(Pic.Items).Concat(Pers.Items).Concat(Pers.PresItems).Concat(History.Items).Concat(TreatmentPayments).Concat(TrtTransactions)
+        Dbx.ChangeTracker.DetectChanges()
+        For Each row In rows.Distinct().ToList()
+            Dim entry = Dbx.Entry(row)
+            If entry.State = System.Data.Entity.EntityState.Added Then
+                entry.State = System.Data.Entity.EntityState.Detached
+            ElseIf entry.State = System.Data.Entity.EntityState.Modified OrElse entry.State = System.Data.Entity.EntityState.Deleted Then
+                entry.CurrentValues.SetValues(entry.OriginalValues)
+                entry.State = System.Data.Entity.EntityState.Unchanged
+            End If
+        Next
+    End Sub
 End Class
 
 ''' <summary>A patient's other charges, shown beside the account (007 Pxfinan's OthersGrid).</summary>

@@ -144,7 +144,7 @@ Public Class PXVM
 
     Private _data As ObservableCollection(Of PXItem) = New ObservableCollection(Of PXItem)
     ''' <summary>
-    ''' Never set by this class. Process_RefreshRelay does nothing until it is True.
+    ''' Set once LoadAllData has loaded the card. Process_RefreshRelay does nothing until it is True.
     ''' </summary>
     Private _isLoaded As Boolean = False
     Private _loadType As Integer = 0
@@ -387,14 +387,20 @@ Public Class PXVM
     End Function
 
     ''' <summary>
-    ''' Same busy handling as LoadRelativeData; errors are logged with code 251.
+    ''' Same busy handling as LoadRelativeData; errors are logged with code 251. As Pxfinan loads
+    ''' the account (FillData(0), then the payments), stage 0 builds BiasBase from the patient's
+    ''' findings before LoadAllData2 loads the sections and payments and recalculates the figures.
+    ''' Once loaded, the model is marked loaded and every name the card binds is notified.
     ''' </summary>
     Public Async Sub LoadAllData(param As Object)
         Try
             If IsBusy = False Then
                 If Person IsNot Nothing Then
                     IsBusy = True
+                    Await FillData(0)
                     Await LoadAllData2(param)
+                    IsLoaded = True
+                    NotifyPropertyChanged()
                     IsBusy = False
                 End If
             Else
@@ -406,9 +412,10 @@ Public Class PXVM
     End Sub
 
     ''' <summary>
-    ''' Loads every section in one pass, whatever the Loaded flags say, and sets none of them.
-    ''' BiasBase is not rebuilt here, so PxCalcStats uses whatever BiasBase already holds. Returns
-    ''' False only when Dbx is Nothing.
+    ''' Loads every section in one pass, whatever the Loaded flags say, and sets none of them. Each
+    ''' section gets the context, as LoadRelativeDataRelay gives it. BiasBase is not rebuilt here,
+    ''' so PxCalcStats uses the BiasBase stage 0 built (LoadAllData runs it first). Returns False
+    ''' only when Dbx is Nothing.
     ''' </summary>
     Public Async Function LoadAllData2(Optional ByVal param As Object = Nothing) As System.Threading.Tasks.Task(Of Boolean)
         Return Await Task.Run(Function()
@@ -420,6 +427,8 @@ Public Class PXVM
                                               DenHistory = New PX_DentalHistory
                                               Services = New PX_Services
                                               With Bias
+                                                  .Context = Dbx
+                                                  .BiasBase = BiasBase
                                                   If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                       .Name = "حساب شخصي"
                                                   Else
@@ -449,12 +458,13 @@ Public Class PXVM
                                                   .OpsItemType = Generals.PXItem_Type.Services
                                                   .Count = .Items.Count
                                               End With
-                                              ' Assigns the field rather than Data, so no change
-                                              ' notification for Data is raised.
+                                              ' Assigns the field rather than Data; LoadAllData
+                                              ' notifies every name once the load ends.
                                               _data = New ObservableCollection(Of PXItem)
                                               With _data
                                                   TreatmentPlan = New PX_TreatmentPlans
                                                   With TreatmentPlan
+                                                      .Context = Dbx
                                                       If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                           .Name = "خطط العلاج"
                                                       Else
@@ -471,6 +481,7 @@ Public Class PXVM
                                                   'Appointments
                                                   Apps = New PX_Appointments
                                                   With Apps
+                                                      .Context = Dbx
                                                       If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                           .Name = "المواعيد"
                                                       Else
@@ -486,6 +497,7 @@ Public Class PXVM
                                                   'Pics
                                                   Pic = New PX_Pics
                                                   With Pic
+                                                      .Context = Dbx
                                                       If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                           .Name = "صور"
                                                       Else
@@ -501,6 +513,7 @@ Public Class PXVM
                                                   'Prescriptions
                                                   Pers = New PX_Prescriptions
                                                   With Pers
+                                                      .Context = Dbx
                                                       If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                           .Name = "الأدوية"
                                                       Else
@@ -516,6 +529,7 @@ Public Class PXVM
                                                   'History
                                                   History = New PX_History
                                                   With History
+                                                      .Context = Dbx
                                                       If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                           .Name = "التاريخ"
                                                       Else
@@ -528,6 +542,7 @@ Public Class PXVM
                                                   End With
                                                   .Add(History)
 
+                                                  DenHistory.Context = Dbx
                                                   If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                                                       DenHistory.Name = "التاريخ الطبي"
                                                   Else
@@ -619,7 +634,7 @@ Public Class PXVM
 
     ''' <summary>
     ''' Handler for SyncData.NewSyncObjReceived. Notifications are ignored until IsLoaded is True, which
-    ''' this class never sets itself. They are also ignored unless misc2 (the patient) equals this patient's
+    ''' LoadAllData sets once the card is loaded. They are also ignored unless misc2 (the patient) equals this patient's
     ''' Pxpeople_Id.
     ''' </summary>
     Public Sub Process_RefreshRelay(sender As Object, e As EventArgs)
@@ -1166,7 +1181,7 @@ Public Class PXVM
 
     ''' <summary>
     ''' Add: a buulshitID of 0 marks a payment not yet in the database. It is flagged Updated with
-    ''' TimeStamp 1, then added and saved at once; nothing is stored when Dbx is Nothing. Remove:
+    ''' TimeStamp 1, then added and saved at once, and PaymentUpdated is raised; nothing is stored when Dbx is Nothing. Remove:
     ''' with ToBeDeleted, it is marked Deleted with Deleted_Date, the change is saved and a Deleted payment log is
     ''' written with buulshitID and FinLogId. Otherwise only Deleted is set, and it reaches the
     ''' database at the next SaveChanges. Replace and Reset do nothing.
@@ -1181,6 +1196,8 @@ Public Class PXVM
                         If Dbx IsNot Nothing Then
                             Dbx.Finances.Add(i)
                             Dbx.SaveChanges()
+                            ' The open cards reload the balances of the plan shown.
+                            ITMS.SyncDataClass.PaymentSaved(SelectedTreatPlanItems.Select(Function(b) b.TrtPlanID).FirstOrDefault())
                         End If
                     End If
                 Next

@@ -6,6 +6,10 @@
 Friend Class SyncDataClass
     ''' <summary>Raised with the treatment plan id whose payments changed.</summary>
     Public Shared Event PaymentUpdated As EventHandler
+    ''' <summary>Tells the open cards that a payment was saved, with the plan whose balances it changes.</summary>
+    Public Shared Sub PaymentSaved(trtPlanId As Object)
+        RaiseEvent PaymentUpdated(trtPlanId, EventArgs.Empty)
+    End Sub
 
     Public Shared Function Pxpeople_Id(p As People) As Integer
         Return If(p Is Nothing, 0, p.PersonId)

@@ -41,6 +41,10 @@ Public Class MedicalHistory
     Private Sub MedicalHistory_DataContextChanged(sender As Object, e As DependencyPropertyChangedEventArgs) Handles Me.DataContextChanged
         RaiseEvent DataReloaded(Me, EventArgs.Empty)
     End Sub
+    ''' <summary>The patient's view model told of its loaded sections: the owner reads them again.</summary>
+    Private Sub Carousel_TargetUpdated(sender As Object, e As DataTransferEventArgs)
+        RaiseEvent DataReloaded(Me, EventArgs.Empty)
+    End Sub
     Private Sub AddButton_Click(sender As Object, e As RoutedEventArgs) Handles AddButton.Click
         ' The sender's DataContext is the selected section; with none selected it is the carousel.
         RaiseEvent AddButtonClicked(If(Carousel.ItemContainerGenerator.ContainerFromItem(Carousel.SelectedItem), Carousel), e)

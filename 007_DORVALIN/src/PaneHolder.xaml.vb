@@ -21,7 +21,7 @@ Public Class PaneHolder
                 ' Releases each profile pane's data. Panes whose content has no data context are
                 ' skipped.
                 For Each PPanett As PPane In Me.Presenter.ChildrenOfType(Of PPane)()
-                    If PPanett.Content.DataContext IsNot Nothing Then PPanett.Content.DataContext.Dispose()
+                    If PPanett.Content.DataContext IsNot Nothing Then PPanett.Content.DataContext.UnLoadObjects()
                 Next
             End If
             Me.Presenter.ClearValue(ContentControl.ContentProperty)
