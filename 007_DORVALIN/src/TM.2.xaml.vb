@@ -69,12 +69,12 @@ Partial Public Class TM
 
             Dim MyTM As New ToolItem.Msg
 
-            ' The Uid must be at least five characters long. The first character is the position,
-            ' and characters at index 3 and 4 are the tooth. A shorter Uid throws here and ends in
-            ' ErrorLog.
+            ' The Uid must be at least five characters long. The first character is the surface,
+            ' and characters at index 3 and 4 are the tooth, the position create_new_bias gives a
+            ' finding. A shorter Uid throws here and ends in ErrorLog.
             Dim qr As String = activeTooth.Uid.Substring(0, 1)
             Dim tooth As String = activeTooth.Uid.Substring(3, 2)
-            Dim pos As String = Mid(qr, 1, 2)
+            Dim pos As String = Mid(tooth, 1, 2)
 
             ' tempTxt is a deferred query, so each Count and For Each re-reads BiasCollection. Two
             ' or more matches go through the selection dialog, while fewer go through a plain
@@ -149,7 +149,7 @@ Partial Public Class TM
             ' 5 mesio-palatal. Val gives 0 for a non-digit, and any value outside 1 to 5 sets no
             ' surface flag.
             Dim qr As Byte = Val(activeTooth.Uid.Last)
-            Dim tooth As String = Mid(activeTooth.Uid.Substring(0, 1), 1, 2)
+            Dim tooth As String = Mid(activeTooth.Uid.Substring(3, 2), 1, 2)
             Select Case qr
                 Case 1
                     newBias.DH_Distal = True
@@ -256,9 +256,9 @@ Partial Public Class TM
             For Each layer As Path In TryCast(activeTooth.Parent, Canvas).Children
 
                 If CStr(layer.Tag) <> "" Then
-                    ' The layer is the second character of the tooth slice. For a slice "23" the
-                    ' layer is "3".
-                    T0.T_layer = activeTooth.Uid.Substring(3, 2).Substring(1)
+                    ' The layer is the tooth slice, the position create_new_bias gives the tooth's
+                    ' findings. For a slice "23" the layer is "23".
+                    T0.T_layer = activeTooth.Uid.Substring(3, 2)
                     Exit For
                 End If
             Next
@@ -266,7 +266,7 @@ Partial Public Class TM
             ' When several entries share Pos, the last one wins.
             Dim selectedBias = BiasCollection.Where(Function(c) c.Pos = layerNum).LastOrDefault
             If Not IsNothing(selectedBias) Then
-                If Not selectedBias.Active Then
+                If Not selectedBias.Active.GetValueOrDefault Then
                     If Not String.IsNullOrEmpty(T0.T_layer) Then
                         Call setT(T0, selectedBias)
                         T0.ShowDialog()

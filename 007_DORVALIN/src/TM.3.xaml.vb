@@ -210,6 +210,8 @@ Partial Public Class TM
                             ' The first drop turns Nothing into 0, and later drops count up: 0, 1,
                             ' 2.
                             ThisDiagnosis.RepeatCount = If(ThisDiagnosis.RepeatCount Is Nothing, 0, ThisDiagnosis.RepeatCount + 1)
+                            ' The finding goes on the tooth dropped on, as a click would put it.
+                            activeTooth = ThisProtected
                             Dim Liasion = create_new_bias(GetDiagType(ThisDiagnosis.Id), CType(e.Options.DropPoint, Point).X, CType(e.Options.DropPoint, Point).Y, 0)
 
                         End If
@@ -226,10 +228,11 @@ Partial Public Class TM
                             If e.Status = DragStatus.DropComplete Then
                                 Dim ThisTreatment As Treatment1 = TryCast(e.Options.Payload, Treatment1)
                                 ThisTreatment.RepeatCount = If(ThisTreatment.RepeatCount Is Nothing, 0, ThisTreatment.RepeatCount + 1)
-                                ' Here the tooth number comes from the first two characters of the
-                                ' path name. MissingTooth_Click reads characters 2 and 3 of the
-                                ' same name instead.
-                                Dim diagBIAS = CInt(BiasPath.Name.Substring(0, 2))
+                                activeTooth = ThisProtected
+                                ' Here the tooth number comes from the two characters after the "T"
+                                ' of the path name (T11_2 is tooth 11). MissingTooth_Click reads
+                                ' characters 2 and 3 of the same name instead.
+                                Dim diagBIAS = CInt(BiasPath.Name.Substring(1, 2))
                                 Dim BiasType = GetChartBiasType(diagBIAS)
                                 Dim index = 0
                                 ' An existing element of the same chart type is reused, choosing

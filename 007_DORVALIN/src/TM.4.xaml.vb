@@ -402,12 +402,13 @@ Partial Public Class TM
     End Sub
 
     ''' <summary>
-    ''' The header of the clicked item must resolve, through MBI2, to an existing Treatment1 key;
-    ''' Find returns Nothing when no row has that key.
+    ''' Handles the treatments of the chart's menu (AddTreat). The header of the clicked item must
+    ''' resolve, through MBI2, to an existing Treatment1 key; Find returns Nothing when no row has
+    ''' that key.
     ''' </summary>
     Private Sub TRTItemsClick(ByVal sender As Object, ByVal e As RoutedEventArgs)
         Dim w As Double = MBI2(CType(e.OriginalSource, MenuItem).Header, 0, 1)
-        Dim trtx As Treatment1 = Generals.dbs.Treatment1.Find(w)
+        Dim trtx As Treatment1 = Generals.dbs.Treatment1.Find(CInt(w))
 
         ' The extra data is built from the stored original width and height together with the
         ' treatment's SYRTCONTRL value.

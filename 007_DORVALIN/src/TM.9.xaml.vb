@@ -33,21 +33,22 @@ Partial Public Class TM
         Map2.Background = Generals.HistoryBrush
     End Sub
 
-    ''' <summary>Clears every tooth and draws the findings again.</summary>
+    ''' <summary>Clears every tooth and draws the findings again; a finding without a tooth is drawn on none.</summary>
     Public Sub ClearBiasAndReBuild()
         For n As Integer = 1 To 52
             ToggleSelection(n)
         Next
         If BiasCollection Is Nothing Then Return
-        For Each b As Bias In BiasCollection
+        For Each b As Bias In BiasCollection.Where(Function(x) x.TOOTHID.HasValue)
             ToothMapping(b)
             Bind_Label(b)
         Next
     End Sub
 
-    ''' <summary>The finding belongs to the clicked tooth and is active.</summary>
+    ''' <summary>The finding belongs to the patient and the clicked tooth, and is active.</summary>
     Private Sub Active_Tooth_Status_TM(b As Bias)
         b.Active = True
+        b.PatiantsPersonId = PatientId
         b.TOOTHID = CInt(Val(activeTooth.Uid.Substring(3, 2)))
     End Sub
 
@@ -86,12 +87,14 @@ Partial Public Class TM
         Return If(d Is Nothing, "", CStr(d.InfectionTypes1Id))
     End Function
 
+    ''' <summary>The type of the newest finding the chart shows on the tooth (Nothing when it shows none).</summary>
     Private Function GetChartBiasType(tooth As Integer) As String
-        Return CStr(MT2TH(tooth))
+        Return ChartElements.Where(Function(b) b.TOOTHID = tooth).OrderByDescending(Function(b) b.Id).Select(Function(b) b.Type).FirstOrDefault()
     End Function
 
+    ''' <summary>The scale a treatment's marker takes: its SYRTCONTRL, the control the menu hands to BuildXtraData.</summary>
     Private Function ReturnIndex(t As Treatment1) As Integer
-        Return t.Id
+        Return CInt(If(t.SYRTCONTRL, 0))
     End Function
 
     ''' <summary>The finding gets the treatment and its cost, and is saved.</summary>
@@ -103,18 +106,21 @@ Partial Public Class TM
         ClearBiasAndReBuild()
     End Sub
 
-    ''' <summary>The chart position of a tooth id, and the number forms the chart code reads.</summary>
+    ''' <summary>The chart position of a tooth id; "" for a finding without a tooth, which names no element.</summary>
     Private Function T2M(toothId As Object) As String
-        Return CStr(toothId)
+        Return If(toothId Is Nothing, "", CStr(toothId))
     End Function
+    ''' <summary>The number a chart position or a surface flag stands for: a set flag is 1, an unset one 0.</summary>
     Private Function FTT(value As Object) As Integer
+        If TypeOf value Is Boolean Then Return If(CBool(value), 1, 0)
         Return CInt(Val(value))
     End Function
     Private Function FTurAsArr(tooth As String) As Integer
         Return CInt(Val(tooth))
     End Function
-    ''' <summary>The number in a menu item's header (the treatment id the item stands for).</summary>
+    ''' <summary>The treatment id a menu item's header stands for: the treatment itself, or the number in its text.</summary>
     Private Function MBI2(header As Object, start As Integer, length As Integer) As Integer
+        If TypeOf header Is Treatment1 Then Return CType(header, Treatment1).Id
         Return CInt(Val(CStr(header)))
     End Function
 
@@ -125,7 +131,7 @@ Partial Public Class TM
     ''' <summary>Adds a finding of the treatment in the middle of the area.</summary>
     Private Sub ReadLoadXtraData(t As Treatment1, area As Rect)
         If t Is Nothing Then Return
-        LiasonBiasAndTreatment(t, create_new_bias("Scale", area.X + area.Width / 2, area.Y + area.Height / 2, 0))
+        LiasonBiasAndTreatment(t, create_new_bias("Scale", area.X + area.Width / 2, area.Y + area.Height / 2, ReturnIndex(t)))
     End Sub
 
     ''' <summary>The string table holds each language's entries under the same numbers.</summary>
@@ -140,7 +146,10 @@ Partial Public Class TM
     End Sub
 End Class
 
-''' <summary>A finding drawn as a dot on its tooth of a TM chart; in planning it belongs to the plan.</summary>
+''' <summary>
+''' A finding drawn as a dot on its tooth of a TM chart; in planning it belongs to the plan. It is stored
+''' under the chart's patient and the tooth before it joins the chart's findings, whose list saves it.
+''' </summary>
 Public Class BiasMarker
     Public Property X As Double
     Public Property Y As Double
@@ -151,6 +160,8 @@ Public Class BiasMarker
 
     Public Sub Draw()
         If Plan IsNot Nothing Then Bias.TrtPlanID = Plan.Id
+        Bias.PatiantsPersonId = Owner.PatientId
+        Bias.TOOTHID = CInt(Val(Tooth))
         If Owner.BiasCollection IsNot Nothing AndAlso Not Owner.BiasCollection.Contains(Bias) Then Owner.BiasCollection.Add(Bias)
         Dim toothCanvas = TryCast(Owner.FindName("T" & Tooth.PadLeft(2, "0"c)), Canvas)
         If toothCanvas Is Nothing Then Return

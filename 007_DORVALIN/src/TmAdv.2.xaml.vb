@@ -162,7 +162,7 @@ Partial Public Class TmAdv
                     End If
                 Else
 
-                    Dim canvasplot = TryCast(FindName("Can" & tooth), Canvas)
+                    Dim canvasplot = TryCast(FindName("T" & tooth), Canvas)
                     AttachBias_Canvas(canvasplot, e)
 
                     ' A cantilever count of 1 dims the tooth like a canin, but the bias is still
@@ -257,15 +257,16 @@ Partial Public Class TmAdv
     End Sub
     Private Sub AttachBias_Canvas(cnv As Canvas, t As DDB.Bias)
         If cnv IsNot Nothing Then
-            ' The canvas DataContext collects every bias drawn on that tooth. The first bias
-            ' creates the list, and a DataContext that is not a List(Of Bias) makes CType throw.
-            If TryCast(cnv, Canvas).DataContext IsNot Nothing Then
-                Dim bilist = CType(TryCast(cnv, Canvas).DataContext, List(Of DDB.Bias))
+            ' The tag of the tooth's canvas collects every bias drawn on that tooth; the click and
+            ' the menus read it there. The first bias creates the list, and a Tag that is not a
+            ' List(Of Bias) makes CType throw.
+            If TryCast(cnv, Canvas).Tag IsNot Nothing Then
+                Dim bilist = CType(TryCast(cnv, Canvas).Tag, List(Of DDB.Bias))
                 bilist.Add(t)
             Else
                 Dim bilist As New List(Of DDB.Bias)
                 bilist.Add(t)
-                cnv.SetValue(Grid.DataContextProperty, bilist)
+                cnv.Tag = bilist
             End If
 
 
@@ -338,6 +339,9 @@ Partial Public Class TmAdv
             For Each elemnt4 As Canvas In tatxal.ChildrenOfType(Of Canvas)()
                 elemnt4.Opacity = 1
                 elemnt4.DataContext = Nothing
+            Next
+            For Each toothCanvas As Canvas In one.ChildrenOfType(Of Canvas)()
+                toothCanvas.Tag = Nothing
             Next
 
             For Each labelname As System.Windows.Controls.Label In one.ChildrenOfType(Of System.Windows.Controls.Label)()

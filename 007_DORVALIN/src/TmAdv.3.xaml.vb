@@ -63,6 +63,10 @@ Partial Public Class TmAdv
                 If TrtPlanid > 0 Then BILBILA.TrtPlanId = CInt(TrtPlanid)
                 Dim curPatId As Integer = PatientId
                 If curPatId > 0 Then BILBILA.PatientId = curPatId
+                ' Stored under the patient the card reads findings by, on the chart position of
+                ' the clicked tooth (T13_5 is tooth 13), which the chart draws it by.
+                If curPatId > 0 Then BILBILA.PatiantsPersonId = curPatId
+                BILBILA.ToothValues = CInt(Mid(clickedpath.Name, 2, 2))
                 BILBILA.FingersCount = 0
                 BILBILA.ZoneItem = ToolType
                 BILBILA.ZoneNo = PatientId
@@ -303,11 +307,11 @@ Partial Public Class TmAdv
 
         If clickedpath IsNot Nothing Then
 
-            ' The fourth and fifth characters of the path name carry the code. If they are
-            ' "35", numstr is 3 and Tooltype is "5". A name shorter than five characters, or
-            ' one whose fourth character is not a digit, throws here.
+            ' The path name is T, the tooth and the surface (T13_5): numstr is the tooth (13)
+            ' and Tooltype the last character of the code "_5", the surface "5". A name shorter
+            ' than five characters throws here.
             Dim sCode As String = clickedpath.Name.Substring(3, 2)
-            Dim numstr As Integer = CInt(Left(sCode, 1))
+            Dim numstr As Integer = CInt(Mid(clickedpath.Name, 2, 2))
 
             Dim tothNumber As String = numstr.ToString()
             Dim Tooltype As String = Mid(sCode, 2, 2)

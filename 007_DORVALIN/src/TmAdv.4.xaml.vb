@@ -244,7 +244,7 @@ Partial Public Class TmAdv
 
         If TryCast(e.Options.Payload, InfectionItems1) IsNot Nothing Then
             Dim maa As System.Windows.Shapes.Path = TryCast(e.Options.Source, System.Windows.Shapes.Path)
-            _lastDroppedItem.Name = maa.Name
+            _lastDroppedItem = maa
             If e.Options.Status = DragStatus.DropComplete Then
 
                 If maa IsNot Nothing Then
@@ -253,6 +253,8 @@ Partial Public Class TmAdv
                             e.Options.Status = DragStatus.DropComplete Then
 
                         Dim droppedFood As InfectionItems1 = TryCast(e.Options.Payload, InfectionItems1)
+                        ' The finding goes on the tooth dropped on, as a click would put it.
+                        clickedpath = maa
                         If droppedFood.OccurrenceNum Is Nothing Then
                             droppedFood.OccurrenceNum = 1
                         Else
@@ -281,6 +283,7 @@ Partial Public Class TmAdv
                         e.Options.Payload IsNot Nothing AndAlso
                                 e.Options.Status = DragStatus.DropComplete Then
                         Dim droppedFood As Treatment1 = TryCast(e.Options.Payload, Treatment1)
+                        clickedpath = maa
                         Dim Cuurtoos = _lastDroppedItem.Name.Remove(0, 1)
                         Dim ido As Integer = CInt(CDbl(Mid(Cuurtoos, 1, 2)))
                         Dim bia = (From bi In BiasCollection

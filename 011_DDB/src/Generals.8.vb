@@ -55,11 +55,11 @@ Partial Public Class Generals
     Public Shared Property CurrentPatientModel As Bias
     ''' <summary>The element DMF passes to open the diagnosis panel.</summary>
     Public Shared Property DiagnosisTrigger As FrameworkElement
-    Private Shared _dragCue As ContentControl
-    ''' <summary>The drag cue shown while a treatment is dragged from the tree; made on first use.</summary>
-    Public Shared ReadOnly Property DragCueContent As ContentControl
+    Private Shared _dragCue As Telerik.Windows.Controls.TreeView.TreeViewDragCue
+    ''' <summary>The drag cue shown while a treatment is dragged from the tree (the charts' drop query marks it); made on first use.</summary>
+    Public Shared ReadOnly Property DragCueContent As Telerik.Windows.Controls.TreeView.TreeViewDragCue
         Get
-            If _dragCue Is Nothing Then _dragCue = New ContentControl
+            If _dragCue Is Nothing Then _dragCue = New Telerik.Windows.Controls.TreeView.TreeViewDragCue
             Return _dragCue
         End Get
     End Property

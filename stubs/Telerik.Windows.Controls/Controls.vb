@@ -13,6 +13,8 @@ Namespace Telerik.Windows
         End Sub
     End Class
 
+    Public Delegate Sub RadRoutedEventHandler(sender As Object, e As RadRoutedEventArgs)
+
 End Namespace
 
 Namespace Telerik.Windows.Controls
@@ -230,6 +232,12 @@ Namespace Telerik.Windows.Controls
 
     Public Class RadContextMenu
         Inherits ContextMenu
+        ''' <summary>Raised as the menu opens, before Opened.</summary>
+        Public Event Opening As RadRoutedEventHandler
+        Protected Overrides Sub OnOpened(e As RoutedEventArgs)
+            RaiseEvent Opening(Me, New RadRoutedEventArgs(OpenedEvent, Me))
+            MyBase.OnOpened(e)
+        End Sub
     End Class
 
     Public Class RadMenu

@@ -124,7 +124,7 @@ Namespace Telerik.Windows.DragDrop
         End Sub
 
         ' The item container (tree item, list item, grid row) under the pressed point, else the pressed element.
-        Private Shared Function ItemContainer(pressed As DependencyObject, root As DependencyObject) As Object
+        Friend Shared Function ItemContainer(pressed As DependencyObject, root As DependencyObject) As Object
             Dim current = pressed
             While current IsNot Nothing AndAlso current IsNot root
                 If ItemsControl.ItemsControlFromItemContainer(current) IsNot Nothing Then Return current
@@ -217,7 +217,9 @@ Namespace Telerik.Windows.Controls.DragDrop
 
     ''' <summary>
     ''' Elements with AllowDrag start a drag once DragQuery answers True (then DragInfo reports progress and
-    ''' the end); elements with AllowDrop take it once DropQuery answers True (then DropInfo reports the drop).
+    ''' the end); the drag carries the dragged items (the item under the pressed point) as Payload. Elements
+    ''' with AllowDrop take it once DropQuery answers True (then DropInfo reports the drop); both are raised on
+    ''' the element dropped on, which the drop side reads as Source, with the drop point relative to it.
     ''' </summary>
     Public NotInheritable Class RadDragAndDropManager
         Private Sub New()
@@ -280,11 +282,15 @@ Namespace Telerik.Windows.Controls.DragDrop
         End Function
 
         Private Shared _start As Point?
+        Private Shared _pressed As DependencyObject
 
         Private Shared Sub OnAllowDragChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             Dim element = TryCast(d, FrameworkElement)
             If element Is Nothing OrElse Not CBool(e.NewValue) Then Return
-            AddHandler element.PreviewMouseLeftButtonDown, Sub(s, a) _start = a.GetPosition(element)
+            AddHandler element.PreviewMouseLeftButtonDown, Sub(s, a)
+                                                                _start = a.GetPosition(element)
+                                                                _pressed = TryCast(a.OriginalSource, DependencyObject)
+                                                            End Sub
             AddHandler element.PreviewMouseMove, Sub(s, a) TryStartDrag(element, a)
         End Sub
 
@@ -295,6 +301,9 @@ Namespace Telerik.Windows.Controls.DragDrop
             _start = Nothing
             Dim from = If(TryCast(e.OriginalSource, UIElement), source)
             Dim options As New DragDropOptions With {.Source = source, .Status = DragStatus.DragQuery, .CurrentDragPoint = e.GetPosition(Nothing)}
+            Dim container = TryCast(Telerik.Windows.DragDrop.DragDropManager.ItemContainer(_pressed, source), DependencyObject)
+            Dim owner = If(container Is Nothing, Nothing, ItemsControl.ItemsControlFromItemContainer(container))
+            If owner IsNot Nothing Then options.Payload = New List(Of Object) From {owner.ItemContainerGenerator.ItemFromContainer(container)}
             Dim query As New DragDropQueryEventArgs(DragQueryEvent, from, options)
             from.RaiseEvent(query)
             If query.QueryResult <> True Then Return
@@ -320,6 +329,7 @@ Namespace Telerik.Windows.Controls.DragDrop
             options.Status = DragStatus.DropDestinationQuery
             options.CurrentDragPoint = e.GetPosition(Nothing)
             Dim at = If(TryCast(e.OriginalSource, UIElement), target)
+            options.Source = If(TryCast(at, FrameworkElement), target)
             Dim query As New DragDropQueryEventArgs(DropQueryEvent, at, options)
             at.RaiseEvent(query)
             Return query.QueryResult = True
@@ -335,8 +345,8 @@ Namespace Telerik.Windows.Controls.DragDrop
             Dim options As DragDropOptions = Nothing
             If Not QueryDrop(target, e, options) Then Return
             options.Status = DragStatus.DropComplete
-            options.DropPoint = e.GetPosition(target)
             Dim at = If(TryCast(e.OriginalSource, UIElement), target)
+            options.DropPoint = e.GetPosition(at)
             at.RaiseEvent(New DragDropEventArgs(DropInfoEvent, at, options))
             e.Handled = True
         End Sub
