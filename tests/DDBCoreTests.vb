@@ -6,7 +6,7 @@ Public Class DDBCoreTests
     Public Sub ConnectionStringsFillTheSettingsTemplates()
         Dim c As New CNT()
         Dim main As String = c.GetConnectionString("Reservations")
-        Assert.Contains("Data Source=localhost;", main)
+        Assert.Contains("Data Source=localhost,4305;", main)
         Assert.Contains("Initial Catalog=prilefen;", main)
         Assert.Contains("Initial Catalog=syrteccost;", c.GetConnectionString("SDB"))
         Assert.Contains("Initial Catalog=syrteconline;", c.GetConnectionString("dbsettingEntities"))

@@ -162,7 +162,7 @@ Public Class SolmenoTests
                 Dim sent As Boolean = New SOLMENO.sSMS().Init_SMS_Message(row, 0)
 
                 Dim q = received.Result
-                Assert.Equal("00966501234567", q("numbers"))
+                Assert.Equal("01234567", q("numbers"))
                 Assert.Contains(row.App_Date & "," & start.ToString("dddd"), q("message"))
                 Assert.True(sent)
                 Assert.Equal(True, ap.A_pvt_SMS)

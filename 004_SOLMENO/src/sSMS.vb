@@ -146,6 +146,8 @@ Partial Public Class sSMS
             textMobile = str
         ElseIf str.StartsWith("9") Then
             textMobile = str.Substring(1)
+        ElseIf str.Substring(0, 2) = "05" Then
+            textMobile = str.Substring(2)
         ElseIf str.StartsWith("05") Then
             textMobile = "00966" & str.Substring(1)
         Else

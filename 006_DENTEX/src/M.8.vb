@@ -140,6 +140,7 @@ Partial Public Class M
         DateTBculture.Text = Threading.Thread.CurrentThread.CurrentCulture.Name
     End Sub
     Private Sub StartSync()
+        Generals.Mouse.RegisteMyStat()
         OBRAREL.SyncManager.StartUdpSyncListener(SocketNO)
         Dim t = SyncNow(1, Me, EventArgs.Empty)
     End Sub

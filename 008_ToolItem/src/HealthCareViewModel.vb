@@ -178,20 +178,27 @@ Public Class HealthCareViewModel
         End If
     End Sub
 
+    ''' <summary>Stores the message as an IC row to the Audience (Cns 1, not yet seen) and sends it as the sync's message command.</summary>
     Private Sub OnMessageSubmitted(text As String)
+        Dim ic As New DDB.IC With {.Singer = DDB.Generals.CurrentUserId, .audience = Audience.PersonId, .Message = text, .Cns = 1, .MessTime = Now}
+        DDB.Generals.db.ICs.Add(ic)
+        DDB.Generals.db.SaveChanges()
+        DDB.Generals.sync_add(DDB.Generals.Commando.Message, 0, ic.Id, DDB.Generals.UpdateType.add, Audience.PersonId)
     End Sub
     ''' <summary>
     ''' Handler for SyncData's shared NewMessageReceived event; the sender carries the IC. It reacts
-    ''' only to rows whose Singer is the current user and whose audience is this panel's Audience. Cns 2 is a typing
+    ''' only to messages from this panel's Audience addressed to the current user, and reads the row
+    ''' the command names (nRow) as the sender stored it. Cns 2 is a typing
     ''' signal: a non-empty Message shows the indicator and an empty one hides it. Cns 1 is a
     ''' message to append.
     ''' </summary>
     Private Sub DDB_NewIC(ByVal sender As Object, ByVal e As System.EventArgs)
         If sender IsNot Nothing Then
             Dim IC As DDB.IC = CType(sender, DDB.IC)
-            Dim issinger = (IC.Singer = DDB.Generals.CurrentUserId)
-            Dim isaudience = (IC.audience = Audience.PersonId)
+            Dim issinger = (IC.Singer = Audience.PersonId)
+            Dim isaudience = (IC.audience = DDB.Generals.CurrentUserId)
             If issinger AndAlso isaudience Then
+                IC = If(DDB.Generals.db.ICs.Find(If(IC.nRow, 0)), IC)
                 If IC.Cns = 2 Then
                     If IC.Message.Length > 0 Then
                         Me.TypingIndicatorVisibility = Visibility.Visible
@@ -199,9 +206,9 @@ Public Class HealthCareViewModel
                         Me.TypingIndicatorVisibility = Visibility.Collapsed
                     End If
                 ElseIf IC.Cns = 1 Then
-                    ' The argument is cast to DDB.IC, so this call resolves to the one-argument
+                    ' The argument is a DDB.IC, so this call resolves to the one-argument
                     ' overload below; it does not recurse into this handler.
-                    DDB_NewIC(CType(sender, DDB.IC))
+                    DDB_NewIC(IC)
                 Else
                     Dim m = New TextMessage(BotAuthor, "", Date.MinValue)
                 End If

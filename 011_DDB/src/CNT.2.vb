@@ -1,9 +1,9 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' The connection strings of the program. Each is the template in My.Settings (ConStr for SQL
-''' Server, wConStr for the MySQL licence and log server) with the server, database and login
-''' from the user settings put in place of #SERVER#, #DB#, #ID#, #PSWD#, #PORT# and #TMOUT#.
+''' The connection strings of the program. SQL Server's is the one GetConStr builds; the MySQL
+''' licence and log server's is the template wConStr in My.Settings with the server, database and
+''' login from the user settings put in place of #SERVER#, #DB#, #ID#, #PSWD#, #PORT# and #TMOUT#.
 ''' </summary>
 Partial Public Class CNT
     ''' <summary>Name of the main database (setting DB).</summary>
@@ -13,10 +13,9 @@ Partial Public Class CNT
         End Get
     End Property
 
-    ''' <summary>SQL Server connection string for the database dbName.</summary>
+    ''' <summary>SQL Server connection string for the database dbName: the one GetConStr builds.</summary>
     Public Function Cnnstr(dbName As String) As String
-        Return My.Settings.ConStr.Replace("#SERVER#", My.Settings.Server).Replace("#DB#", dbName) _
-            .Replace("#ID#", My.Settings.UserId).Replace("#PSWD#", My.Settings.Password)
+        Return GetConStr(dbName)
     End Function
 
     ''' <summary>Connection string for a connection name (ConMachine, ConDDB1, ConDbSetting).</summary>

@@ -64,9 +64,9 @@ Partial Public Class Generals
     Public Shared Function GetSqlErrMsg(ex As SqlException) As String
         Return ex.Message
     End Function
-    ''' <summary>Logs a call that arrives off the UI thread.</summary>
+    ''' <summary>Logs a call that arrives off the UI thread (a thread with no synchronization context).</summary>
     Public Shared Sub CheckUIThread()
-        If Application.Current IsNot Nothing AndAlso Not Application.Current.Dispatcher.CheckAccess() Then
+        If Threading.SynchronizationContext.Current Is Nothing Then
             SaveToLog(0, "Called off the UI thread", New StackTrace().GetFrame(1).GetMethod().Name)
         End If
     End Sub
@@ -408,9 +408,10 @@ Partial Public Class Generals
     Public Shared m_FileNo As String
     ''' <summary>The logged-in user's record.</summary>
     Public Shared m_LoggedUser As Object
-    ''' <summary>No network, a network without internet, or internet (the internet flag).</summary>
+    ''' <summary>No network, a network without internet, or internet: the network check sets the internet flag.</summary>
     Public Shared Function GetNetworkStatus() As NetworkStatus
-        If Not Net.NetworkInformation.NetworkInterface.GetIsNetworkAvailable() Then Return NetworkStatus.Disconnected
+        If Not NetworkChecker.IsLocalNetworkAvailable() Then Return NetworkStatus.Disconnected
+        internet = Task.Run(Function() NetworkChecker.HasInternetAccessAsync()).Result
         Return If(internet, NetworkStatus.InternetAvailable, NetworkStatus.ConnectedNoInternet)
     End Function
 

@@ -34,7 +34,7 @@ Partial Public Class IC
     Public Property The_CRUD_Method As Integer?
     Public Property FK_Appointment_ID As Integer?
     Public Property St As String
-    Public Property Cns As Nullable(Of Boolean)
+    Public Property Cns As Nullable(Of Integer)
     Public Property Message As String
     <DataAnnotations.Schema.NotMapped>
     Public Property Cni As Date

@@ -555,13 +555,15 @@ Partial Public Class Mouse1
             '------------------------------------------------------------
             step1 = 4
             Generals.IPs = GetIPsLan()
+            Generals.IPMask = New List(Of String)
             Dim th As String = ""
             For Each ip As String In Generals.IPs           '*State*
-                Dim ipp = ip.IndexOf(".")
+                ' Each network of the stations (its first three numbers) is sent to at its broadcast address.
+                Dim ipp = ip.LastIndexOf(".")
                 If ipp > 2 Then
                     Dim Masque = Left(ip, ipp)
                     If Not th = Masque Then
-                        Generals.IPMask.Add(Left(ip, ipp) & ".")
+                        Generals.IPMask.Add(Left(ip, ipp) & ".255")
                         th = Left(ip, ipp)
                     End If
 

@@ -32,7 +32,7 @@ Public Class SyncData
                 TokenByte = Encoding.UTF8.GetBytes(Token)
 
                 For Each Address As String In IPMask
-                    Dim sDc_Socket = New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
+                    Dim sDc_Socket = New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp) With {.EnableBroadcast = True}
                     Dim ipep = IPAddress.Parse(Address)
                     Dim broadcast = New IPEndPoint(ipep, SocketNO)
                     Dim byteSend = sDc_Socket.SendTo(TokenByte, broadcast)

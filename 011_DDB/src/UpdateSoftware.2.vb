@@ -2,11 +2,10 @@
 ''' What NotificationModel calls on the updater, and the helpers the updater calls bare.
 ''' </summary>
 Partial Public Class UpdateSoftware
-    ''' <summary>The update server: the store's "UpdateServer" entry, else this machine.</summary>
+    ''' <summary>The update server's FTP address, ending in "/": the UpdateServer setting.</summary>
     Private ReadOnly Property UpdateServer As String
         Get
-            Dim s As String = If(Generals.mRelaise, "").ReadValue("UpdateServer")
-            Return If(String.IsNullOrEmpty(s), "ftp://127.0.0.1/", s)
+            Return My.Settings.UpdateServer
         End Get
     End Property
 

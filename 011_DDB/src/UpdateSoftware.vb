@@ -19,6 +19,7 @@ Partial Public Class UpdateSoftware
         curVersion = CurDir()
         curVersionype = getCurVersion()
         Try
+            Await GetLastUpateVersioninWeb()
             Select Case Generals.LastVersionInWeb.CompareTo(curVersionype)
                 Case 0
                     PrintLine(VersionMinIndex + 153 + VersionMinIndex, "Software is up to date", "")
@@ -172,7 +173,7 @@ Partial Public Class UpdateSoftware
         Dim cNode As System.Xml.XmlElement
         mNodelist = xmlDoc.GetElementsByTagName(node)
         For Each mNode In mNodelist
-            If LCase(mNode.InnerText).Equals(LCase(Generals.AppTitle) & "_Version") Then
+            If LCase(mNode.InnerText).Contains(LCase(Generals.AppTitle & "_Version")) Then
                 For Each sNode In mNode
                     cNode = CType(sNode.FirstChild, System.Xml.XmlElement)
                     res = cNode.InnerText
@@ -351,7 +352,7 @@ Partial Public Class UpdateSoftware
                     End If
                     Dim NotificationModel As NotificationModel = GetNotification()
                     NotificationModel.NewVersionCount = NotificationModel.NewVersionCount + 1
-                    If LCase(version.ToString()).Contains(LCase(Generals.AppTitle) & "_Version") Then
+                    If LCase(version.ToString()).Contains(LCase(Generals.AppTitle & "_Version")) Then
                         Dim cdebug As Boolean = SetReleaseValue(Generals.mRelaise, "UpdateState", "Updated")
                     End If
                 Else

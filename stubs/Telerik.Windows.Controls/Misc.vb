@@ -49,17 +49,87 @@ Namespace Telerik.Windows.Controls
         Public Shared ReadOnly Property Close As New RoutedUICommand("Close", "Close", GetType(WindowCommands))
     End Class
 
-    ''' <summary>A chat area with the input box (named inputTextBox) at its foot.</summary>
+    ''' <summary>
+    ''' A chat area: the messages of DataSource (their text), the typing indicator, and the input box
+    ''' (named inputTextBox) at its foot. Enter sends the typed text as a TextMessage of CurrentAuthor
+    ''' through SendMessageCommand and adds it to DataSource, as the chat does.
+    ''' </summary>
     Public Class RadChat
         Inherits ContentControl
 
+        Public Shared ReadOnly DataSourceProperty As DependencyProperty = DependencyProperty.Register(NameOf(DataSource), GetType(IEnumerable), GetType(RadChat),
+            New PropertyMetadata(Nothing, Sub(d, e) CType(d, RadChat).messages.ItemsSource = CType(e.NewValue, IEnumerable)))
+        Public Shared ReadOnly CurrentAuthorProperty As DependencyProperty = DependencyProperty.Register(NameOf(CurrentAuthor), GetType(ConversationalUI.Author), GetType(RadChat))
+        Public Shared ReadOnly SendMessageCommandProperty As DependencyProperty = DependencyProperty.Register(NameOf(SendMessageCommand), GetType(ICommand), GetType(RadChat))
+        Public Shared ReadOnly TypingIndicatorTextProperty As DependencyProperty = DependencyProperty.Register(NameOf(TypingIndicatorText), GetType(String), GetType(RadChat),
+            New PropertyMetadata(Nothing, Sub(d, e) CType(d, RadChat).typing.Text = CStr(e.NewValue)))
+        Public Shared ReadOnly TypingIndicatorVisibilityProperty As DependencyProperty = DependencyProperty.Register(NameOf(TypingIndicatorVisibility), GetType(Visibility), GetType(RadChat),
+            New PropertyMetadata(Visibility.Collapsed, Sub(d, e) CType(d, RadChat).typing.Visibility = CType(e.NewValue, Visibility)))
+
+        Private ReadOnly messages As New ItemsControl With {.DisplayMemberPath = "Text"}
+        Private ReadOnly typing As New TextBlock With {.Visibility = Visibility.Collapsed}
+        Private ReadOnly input As New RadWatermarkTextBox With {.Name = "inputTextBox"}
+
         Public Sub New()
             Dim panel As New DockPanel With {.LastChildFill = True}
-            Dim input As New RadWatermarkTextBox With {.Name = "inputTextBox"}
             DockPanel.SetDock(input, Dock.Bottom)
+            DockPanel.SetDock(typing, Dock.Bottom)
             panel.Children.Add(input)
-            panel.Children.Add(New ItemsControl())
+            panel.Children.Add(typing)
+            panel.Children.Add(messages)
             Content = panel
+            AddHandler input.KeyDown, AddressOf Input_KeyDown
+        End Sub
+
+        Public Property DataSource As IEnumerable
+            Get
+                Return CType(GetValue(DataSourceProperty), IEnumerable)
+            End Get
+            Set(value As IEnumerable)
+                SetValue(DataSourceProperty, value)
+            End Set
+        End Property
+        Public Property CurrentAuthor As ConversationalUI.Author
+            Get
+                Return CType(GetValue(CurrentAuthorProperty), ConversationalUI.Author)
+            End Get
+            Set(value As ConversationalUI.Author)
+                SetValue(CurrentAuthorProperty, value)
+            End Set
+        End Property
+        Public Property SendMessageCommand As ICommand
+            Get
+                Return CType(GetValue(SendMessageCommandProperty), ICommand)
+            End Get
+            Set(value As ICommand)
+                SetValue(SendMessageCommandProperty, value)
+            End Set
+        End Property
+        Public Property TypingIndicatorText As String
+            Get
+                Return CStr(GetValue(TypingIndicatorTextProperty))
+            End Get
+            Set(value As String)
+                SetValue(TypingIndicatorTextProperty, value)
+            End Set
+        End Property
+        Public Property TypingIndicatorVisibility As Visibility
+            Get
+                Return CType(GetValue(TypingIndicatorVisibilityProperty), Visibility)
+            End Get
+            Set(value As Visibility)
+                SetValue(TypingIndicatorVisibilityProperty, value)
+            End Set
+        End Property
+
+        Private Sub Input_KeyDown(sender As Object, e As KeyEventArgs)
+            If e.Key <> Key.Enter OrElse input.Text = "" Then Return
+            Dim message As New ConversationalUI.TextMessage(CurrentAuthor, input.Text, Date.Now)
+            Dim args As New ConversationalUI.SendMessageEventArgs(message)
+            If SendMessageCommand IsNot Nothing AndAlso SendMessageCommand.CanExecute(args) Then SendMessageCommand.Execute(args)
+            TryCast(DataSource, IList)?.Add(message)
+            input.Clear()
+            e.Handled = True
         End Sub
     End Class
 

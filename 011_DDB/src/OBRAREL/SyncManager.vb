@@ -8,12 +8,15 @@ Public Module SyncManager
     Private udpServer As System.Net.Sockets.UdpClient
     Private udpListenerThread As System.Threading.Thread
     Private Running As Boolean = False
+    ''' <summary>The context of the thread that started the listener (the UI's), where each command is handed on.</summary>
+    Private uiContext As System.Threading.SynchronizationContext
 
     Public Sub StartUdpSyncListener(ByVal port As Integer)
 
         CheckUIThread()
         Try
             Running = True
+            uiContext = System.Threading.SynchronizationContext.Current
             ' A port already in use throws here; the Catch drops it and the caller gets no signal.
             udpServer = New System.Net.Sockets.UdpClient(port)
             udpServer.Client.SetSocketOption(System.Net.Sockets.SocketOptionLevel.Socket, System.Net.Sockets.SocketOptionName.ReuseAddress, True)
@@ -27,7 +30,9 @@ Public Module SyncManager
 
     ''' <summary>
     ''' Receives what SyncData.Command broadcasts (tab-separated: commando, table, row id, update type, song,
-    ''' audience, sender id, session), makes each an IC and hands it to SyncData on the UI thread.
+    ''' audience, sender id, session), makes each an IC (misc2 the patient the song names) and hands it
+    ''' to SyncData on the UI thread: the interpreter, then, for a command from another station, the
+    ''' update interpreter that raises the screens' events.
     ''' </summary>
     Private Sub ListenForSyncMessages(ByVal message As String)
         Dim ep As New System.Net.IPEndPoint(System.Net.IPAddress.Any, 0)
@@ -36,8 +41,9 @@ Public Module SyncManager
                 Dim f = System.Text.Encoding.UTF8.GetString(udpServer.Receive(ep)).Split(CChar(vbTab))
                 If f.Length < 8 Then Continue Do
                 Dim ic As New IC With {.SongStatus = CInt(Val(f(0))), .nFile = CInt(Val(f(1))), .nRow = CInt(Val(f(2))), .The_CRUD_Method = CInt(Val(f(3))),
-                    .Song = f(4), .audience = CInt(Val(f(5))), .Singer = CInt(Val(f(6))), .St = f(7), .MessTime = Now}
-                Application.Current?.Dispatcher.Invoke(Sub() SyncData.Commands_interpreter(ic))
+                    .Song = f(4), .misc2 = CInt(Val(f(4))), .audience = CInt(Val(f(5))), .Singer = CInt(Val(f(6))), .St = f(7), .MessTime = Now}
+                Dim handOn As System.Threading.SendOrPostCallback = Sub(o) If SyncData.Commands_interpreter(ic) Then SyncData.UpdateInterpreter(ic)
+                If uiContext Is Nothing Then handOn(Nothing) Else uiContext.Send(handOn, Nothing)
             Catch ex As Exception
                 If Running Then SaveToLog(5560, ex.Message, NameOf(ListenForSyncMessages))
             End Try
