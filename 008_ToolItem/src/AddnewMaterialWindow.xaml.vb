@@ -25,6 +25,11 @@ Public Class AddnewMaterialWindow
 
         ' The items are anonymous objects, so any binding must use the Name and ID properties.
         RadComboBox1.ItemsSource = Generals.db.People.OfType(Of Labs)().ToList().Select(Function(lab) New With {.Name = lab.Lname, .ID = lab.PersonId}).ToList()
+        ' A material is counted in its larger or its smaller unit (the captions of MaxUnitLabel and
+        ' MinUnitLabel); Unit keeps the index of the one chosen.
+        UnitCombo.ItemsSource = If(DDB.Generals.CurrentLanguage = DDB.Generals.ProgramLanguage.Arabic, {AR(47), AR(48)}, {EN(47), EN(48)})
+        ' The boxes edit the material itself.
+        DataContext = customer
 
         ' A positive MaxQ for this material locks the supplies, price, unit and default-lab
         ' fields, so those values cannot be changed here.

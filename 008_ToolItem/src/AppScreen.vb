@@ -10,8 +10,9 @@ Public Class AppScreen
         AddHandler Me._timerClock.Tick, AddressOf Me.Clock
         _timerClock.Start()
         ' Deleted is nullable and Nothing counts as not deleted.
+        Dim today As Date = Now.Date, tomorrow As Date = today.AddDays(1)
         Dim count = From c In db.DatabaseAppointments
-            Where (c.Deleted = False OrElse c.Deleted Is Nothing) And c.Start.Date = Now.Date
+            Where (c.Deleted = False OrElse c.Deleted Is Nothing) And c.Start >= today And c.Start < tomorrow
             Order By c.Start
             Select c
 

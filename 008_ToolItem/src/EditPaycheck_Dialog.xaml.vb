@@ -7,7 +7,7 @@ Partial Public Class EditPaycheck_Dialog
     End Sub
 
     Private Sub OkBtn_Click(sender As Object, e As RoutedEventArgs) Handles OkBtn.Click
-        If Paycheck.Id <> 0 Then Generals.db.SaveChanges()
+        If Paycheck.Id <> 0 Then Getdb(GetMainWindow()).Context.SaveChanges()
         DialogResult = True
     End Sub
 End Class

@@ -179,7 +179,7 @@ Partial Public Class PXPay
             If LoadingData = Generals.PaymentStatus.New_Payment Then
                 LoadNewTransactions(SelectedPat)
                 CalculateAllTotals(False)
-            ElseIf LoadingData = Generals.PaymentStatus.See_Payement Then
+            ElseIf LoadingData = Generals.PaymentStatus.See_Payement OrElse LoadingData = Generals.PaymentStatus.Editing_Payment Then
                 LoadPaymentTransactions(SelectedPat)
                 AdjustInsurancePayment()
             End If
@@ -367,6 +367,10 @@ Partial Public Class PXPay
 
     Private Sub btnPxPaySave_Click(sender As Object, e As RoutedEventArgs) Handles btnPxPaySave.Click
         UpdateOrInsertPayment()
+    End Sub
+
+    Private Sub btnPxPayCancel_Click(sender As Object, e As RoutedEventArgs) Handles btnPxPayCancel.Click
+        Me.DialogResult = False
     End Sub
 
     Private Sub RadButtonPreView_Click(sender As Object, e As RoutedEventArgs) Handles RadButtonPreView.Click
@@ -989,6 +993,10 @@ Partial Public Class PXPay
             End Try
             Me.DialogResult = False
             Me.Close()
+        ElseIf LoadingData = Generals.PaymentStatus.Editing_Payment Then
+            ' An existing payment's edits (its doctor) are saved on the context the patient card loaded it from.
+            Generals.db.SaveChanges()
+            Me.DialogResult = True
         End If
     End Sub
 

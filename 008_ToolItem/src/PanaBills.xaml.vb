@@ -23,6 +23,7 @@ Partial Public Class PaneBills
         ' The callers give no view model; the pane then keeps its own.
         If DataContext Is Nothing Then DataContext = New FinanceV
         FVM = CType(DataContext, FinanceV)
+        FVM.FillAdapterbill()
 
     End Sub
 
@@ -220,8 +221,9 @@ Partial Public Class PaneBills
         Dim SELECTED_BILL As Bill = RadGridViewBill.SelectedItem
         Dim BillFrame As New BillWindow With {.DataContext = SELECTED_BILL}
         Dim Res = BillFrame.ShowDialog()
-        ' Bills are reloaded and event 182 is logged only when the dialog returns True.
+        ' The edit is saved, bills are reloaded and event 182 is logged only when the dialog returns True.
         If BillFrame.DialogResult.Value Then
+            Dim saved = Await FVM.Save()
             FVM.FillAdapterbill()
             VelmetixLogger(182)
         End If

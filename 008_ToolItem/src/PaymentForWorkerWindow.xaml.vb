@@ -79,7 +79,7 @@ Partial Public Class PaymentForWorkerWindow
                 Case 1
                     If Not Workercombo.SelectedValue Is Nothing Then
                         selectedWorker = CType(Workercombo.SelectedValue, Worker)
-                        DocMonthIncomeTextBlock.Text = CStr(GetMonthIncome(selectedWorker.NetIncome))
+                        DocMonthIncomeTextBlock.Text = CStr(GetMonthIncome(selectedWorker))
                     End If
                     Exit Select
                 Case 2
@@ -131,7 +131,7 @@ Partial Public Class PaymentForWorkerWindow
                                 ' conversions, so the wait cursor is always restored below.
                                 Try
                                     clinicincome = CInt(GetClinicMonthIncome())
-                                    monthincome = CInt(GetMonthIncome(tmpWorker.NetIncome))
+                                    monthincome = CInt(GetMonthIncome(tmpWorker))
                                     Me.DocMonthIncomeTextBlock.Text = CStr(monthincome)
                                     Select Case tmpWorker.ShareOpt
                                         Case 0
@@ -253,7 +253,7 @@ Partial Public Class PaymentForWorkerWindow
                 Case 1
                     Dim selectedWorker As Worker
                     selectedWorker = CType(Me.Workercombo.SelectedValue, Worker)
-                    DocMonthIncomeTextBlock.Text = CStr(GetMonthIncome(selectedWorker.NetIncome))
+                    DocMonthIncomeTextBlock.Text = CStr(GetMonthIncome(selectedWorker))
 
                 Case 2
                     Me.DocMonthIncomeTextBlock.Text = CStr(0)
@@ -429,9 +429,11 @@ Partial Public Class PaymentForWorkerWindow
     End Function
 
     ''' <summary>
-    ''' A worker's income for the month: the net income the worker record holds (0 when none).
+    ''' The worker's income of the chosen month and year: the treatment payments the worker received then.
     ''' </summary>
-    Private Shared Function GetMonthIncome(netIncome As Object) As Decimal
-        Return If(netIncome Is Nothing, 0D, CDec(netIncome))
+    Private Function GetMonthIncome(worker As Worker) As Decimal
+        Dim month As Integer = MonthCombo.SelectedIndex + 1
+        Dim year As Integer = CInt(Val(YearSelectorDropButton.Content))
+        Return (New Accounting).WorkerMonthIncome(Generals.db.Finances.OfType(Of TreatPayment)(), worker.PersonId, year, month)
     End Function
 End Class

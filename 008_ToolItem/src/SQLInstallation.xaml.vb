@@ -36,6 +36,8 @@ Partial Public Class SQLInstallation
         Else
             Me.FlowDirection = FlowDirection.LeftToRight
         End If
+        ' The window's steps live in its own view model, set before Initialized reads it.
+        Me.DataContext = New DDB.SqlInstallerVM
         InitializeComponent()
         Me.dotnet35_Stack.Visibility = Visibility.Collapsed
         Me.PrevButton.Opacity = 0

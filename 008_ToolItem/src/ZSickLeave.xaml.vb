@@ -62,7 +62,7 @@ Partial Public Class ZSickLeave
 
     End Sub
 
-    Private Sub RadButton1_Click(sender As Object, e As RoutedEventArgs) Handles RadButton1.Click
+    Private Sub RadButton1_Click(sender As Object, e As RoutedEventArgs) Handles RadButton1.Click, RadButton3.Click, RadButton2.Click
         ' Closes the dialog with a True result; this works only when the window was opened with
         ' ShowDialog.
         Me.DialogResult = True
@@ -187,12 +187,13 @@ Partial Public Class ZSickLeave
         radWatermarkTextBox_Remarks.WatermarkContent = "ملاحظات :"
     End Sub
     ''' <summary>
-    ''' Selected = 1 derives the period count from the two dates. Any other value derives DT_DateTo
+    ''' Selected = 1 derives the period count from the two dates. Any other value derives DueTo
     ''' from the period count and the period type. From 3rd 08:00 to 5th 23:59:59 gives (2 days
     ''' 15:59).Days + 1 = 3, so both end days are counted.
     ''' </summary>
     Private Sub DueSelectionChanged(Optional ByVal Selected As Integer = 0)
         If Selected = 1 Then
+            If Not SickLeave.DueFrom.HasValue OrElse Not SickLeave.DueTo.HasValue Then Return
             radWatermarkTextBox_PeriodNumber.Text = (SickLeave.DueTo.Value - SickLeave.DueFrom.Value).Days + 1
             Return
         End If

@@ -40,6 +40,12 @@ Partial Public Class Accounting
             Sum(Function(t) CDec(If(t.trtrrmvAmo, 0)))
     End Function
 
+    ''' <summary>A worker's income of a month: the treatment payments the worker received then (deleted ones left out); 0 when none.</summary>
+    Public Function WorkerMonthIncome(payments As IQueryable(Of TreatPayment), workerId As Integer, year As Integer, month As Integer) As Decimal
+        Return If(payments.Where(Function(p) p.recievedby = workerId AndAlso p.Fdate.HasValue AndAlso p.Fdate.Value.Year = year AndAlso p.Fdate.Value.Month = month AndAlso (p.Deleted Is Nothing OrElse p.Deleted = False)).
+            Sum(Function(p) p.Famount), 0D)
+    End Function
+
     ''' <summary>The rate the insurer's contracts cover for a treatment type; 0 when none does.</summary>
     Private Function GetInsurancePercent(companyId As Integer, treatType As Integer) As Integer
         If Generals.db Is Nothing Then Return 0

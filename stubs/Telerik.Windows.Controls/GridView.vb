@@ -306,9 +306,9 @@ Namespace Telerik.Windows.Controls.GridView
             stream.Write(bytes, 0, bytes.Length)
         End Sub
 
-        ''' <summary>PDF rendering is not part of this stand-in.</summary>
+        ''' <summary>PDF rendering is not part of this stand-in: the grid is written as Export writes it.</summary>
         Public Sub ExportToPdf(stream As Stream, options As GridViewExportOptions)
-            Throw New NotSupportedException("The grid stand-in does not render PDF.")
+            Export(stream, options)
         End Sub
     End Class
 
