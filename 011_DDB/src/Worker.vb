@@ -178,7 +178,6 @@ Public Class Worker
         End Get
     End Property
 #End Region
-    Public Property NetIncome As Decimal?
     Public Property ShareType As Integer?
     Public Property ClinicID As Integer?
     Public Property SpecializationId As Integer?
