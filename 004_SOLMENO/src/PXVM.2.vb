@@ -61,6 +61,12 @@ Partial Public Class PXVM
             Return Bias
         End Get
     End Property
+    ''' <summary>The fees grid's rows (007 Pxfinan's BiasGrid): the patient's findings.</summary>
+    Public ReadOnly Property BiasPercentageList As ObservableCollection(Of DDB.Bias)
+        Get
+            Return Bias.Items
+        End Get
+    End Property
     Public ReadOnly Property TreatmentPlans As PX_TreatmentPlans
         Get
             Return TreatmentPlan

@@ -37,6 +37,8 @@ Partial Public Class DMF
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
+        ' The charts' empty-tooth clicks open the diagnosis panel through this button (ShowDiag).
+        DDB.Generals.DiagnosisTrigger = DiagToggleBtn
         AddHandler Loaded, AddressOf DMF_Loaded
         ' The same handler runs on first load and on every MH data reload, so it has to be
         ' repeatable.
@@ -162,10 +164,11 @@ Partial Public Class DMF
             Dim ticket As New ToothTicket
             ticket.DataContext = BiasListBox.SelectedItem
             ticket.ShowDialog()
-            ' DialogResult is nullable, so only an explicit confirmation refreshes. The plan is
-            ' cleared, the chart redrawn and the patient chart data reloaded.
+            ' DialogResult is nullable, so only an explicit confirmation refreshes. The finding is
+            ' saved, the plan cleared, the chart redrawn and the patient chart data reloaded.
             If ticket.DialogResult = True Then
                 Localize(283)
+                SaveData(Nothing, Nothing)
                 TM1.TrtPlan = Nothing
                 TM2.ClearBiasAndReBuild()
                 PXOPSDATA.PatientChart.Reload()
@@ -183,8 +186,11 @@ Partial Public Class DMF
         Dim helper As New FilesHelper
         Dim files As Object = helper.SelectFiles("", True, VisibleColumnIndex)
         If files IsNot Nothing Then
-            ' Files are added only when the picker returned a selection.
-            helper.AddFiles(PXOPSDATA.Manager.Context, files, VisibleColumnIndex, 0)
+            ' Files are added only when the picker returned a selection. The patient's pictures
+            ' store each new one; the gallery then shows it.
+            helper.AddFiles(PXOPSDATA.Pic.Items, files, VisibleColumnIndex, 0)
+            SaveData(Nothing, Nothing)
+            GallaryListBox.ItemsSource = PXOPSDATA.Pic.Items.Where(Function(p) Not p.Deleted.GetValueOrDefault).Select(Function(p) New NotesHelper.imgtoPassOut(p)).ToList
         End If
     End Sub
 
@@ -194,10 +200,12 @@ Partial Public Class DMF
         Dim item As Object = CType(e.Source, System.Windows.Controls.Primitives.Selector).SelectedItem
         Dim path As String = ""
         Dim imagePath As String = CStr(item.ImagePath)
-        If imagePath.Contains("") Then
+        ' A full path is opened as it is; a stored relative path is under MyDir (FilesHelper
+        ' stores it with MyDir taken off).
+        If IO.Path.IsPathFullyQualified(imagePath) Then
             path = imagePath
         Else
-            path = String.Format("", DDB.Generals.MyDir, imagePath)
+            path = DDB.Generals.MyDir & imagePath
         End If
         openUserFile(path)
     End Sub

@@ -25,6 +25,18 @@ Public Class GMF
         ActivPxPlvID = If(plan Is Nothing, 0, plan.Id)
         Ltscrp = ActivPxTxOp.PatientChart.Bias
         GBiasListBox.ItemsSource = Ltscrp
+        ' The hosted grids load on their own Loaded, which follows this one: each gets the patient
+        ' first, and the photo manager the patient's pictures as its list.
+        HistoryGrid.Tag = ActivPxTxOp.PDXNC
+        HistoryGrid.PXIIIID = ActivPxTxOp.PDXNC
+        PrescriptionGrid.PXIIID = ActivPxTxOp.PDXNC
+        PxFilesManager.PersonIdyy = ActivPxTxOp.PDXNC
+        PxFilesManager.DataContext = ActivPxTxOp.Pic.Items
+    End Sub
+
+    ''' <summary>Writes the patient's pending changes, the entries added here among them (PPane calls it when the tab is left).</summary>
+    Public Sub SaveData()
+        If ActivPxTxOp IsNot Nothing Then ActivPxTxOp.DB.SaveChanges()
     End Sub
 
     Private Sub GMF_Unloaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Unloaded
@@ -56,12 +68,13 @@ Public Class GMF
         If AutoNum > 0 Then
             GBTM.RankDisplayed = AutoNum
         End If
-        ' A new entry starts at price 0, dated now, assigned to the guest worker, and linked to
-        ' the active plan through BiasId.
+        ' A new entry starts at price 0, dated now, assigned to the guest worker, linked to the
+        ' active plan through BiasId, and stored under the patient.
         GBTM.Price = 0
         GBTM.BiasId = ActivPxPlvID
         GBTM.DateOccured = Date.Now
         GBTM.WorkerId = GFH._GuestWorkerId
+        GBTM.PatiantsPersonId = ActivPxTxOp.PDXNC
         Ltscrp.Add(GBTM)
     End Sub
     Private Sub AddProgressBtn_Click(sender As Object, e As RoutedEventArgs) Handles AddProgressBtn.Click
@@ -74,6 +87,7 @@ Public Class GMF
         GBTM.BiasId = ActivPxPlvID
         GBTM.DateOccured = Date.Now
         GBTM.WorkerId = GFH._GuestWorkerId
+        GBTM.PatiantsPersonId = ActivPxTxOp.PDXNC
         ' This is the only field that differs from an entry added by AddGBiasBtn_Click.
         GBTM.BiasTypeId = 5
         Ltscrp.Add(GBTM)

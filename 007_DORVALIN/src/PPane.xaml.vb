@@ -114,6 +114,7 @@ Partial Public Class PPane
                 ' On the first load this replaces the constructor's settings. Each tab now depends
                 ' only on its own permission, without the FilesEditing check.
                 If DontCalulate Then
+                    PPantranslate()
                     UpdateLayout()
                     FinanTab.IsEnabled = IsAdmin.User.IsAllow(PermissionType.Financial)
                     DentalTab.IsEnabled = IsAdmin.User.IsAllow(PermissionType.FilesModification)
@@ -247,6 +248,7 @@ Partial Public Class PPane
                     DmFp.SaveData(Nothing, Nothing)
                     DmFp.BiasListBox.SelectedItem = Nothing
                 End If
+                If Not (ContentTabControl.SelectedIndex = 1) And Not (ContentTabControl.SelectedIndex = 2) AndAlso GmFp IsNot Nothing Then GmFp.SaveData()
                 If ContentTabControl.SelectedIndex > 0 Then
                     ' An ActualWidth above zero means the button has been laid out. Leaving the
                     ' info tab then ends editing through ModifyBtn_Unchecked.
@@ -317,6 +319,8 @@ Partial Public Class PPane
                     Synchronizer.Workers.Add(DirectCast(Px, Worker))
                 End If
             End If
+            ' The person is stored first, so that the message and the log carry its id.
+            Generals.db.SaveChanges()
             Dim LocComm As New SyncData()
             ' New records go out as Add. Existing ones go out as Replace, with the id they were
             ' loaded under as the text argument.
@@ -339,8 +343,8 @@ Partial Public Class PPane
             ElseIf TypeOf Px Is Worker Then
                 maskuser = Syrtext.Masksd(9916)
             End If
-            ' The entry is only added to the context here. Nothing in this method saves it.
             Generals.db.LOGS.Add(New LOG With {.Luser = CStr(Generals.CurrentUserId), .Laction = maskuser, .Ltarget = CStr(Px.PersonId), .Ldate = Date.Now})
+            Generals.db.SaveChanges()
             If TypeOf Px Is Patiants Then
                 CheckDuplicateNames(Px)
             End If

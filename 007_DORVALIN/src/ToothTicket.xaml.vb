@@ -64,6 +64,9 @@ Public Class ToothTicket
         FillInfections()
         FillTreatments()
         LoadBias()
+        ' The tooth view draws the finding's tooth; its own Loaded, which follows, scales it.
+        ToothPort.Bias = _sBias
+        ToothPort.LoadTooth()
     End Sub
 
     ''' <summary>Called by TmAdv once the dialog is over.</summary>
@@ -74,6 +77,10 @@ Public Class ToothTicket
     Private Sub LoadBias()
         ' Only workers with WorkerTypeN 1 are offered as doctors.
         DoctorsCombo.ItemsSource = DataCollections.docs.Where(Function(w) w.WorkerTypeN = 1)
+        ' The patient's appointments, and the discount percentages from 0 to 100 in steps of 5.
+        Dim personId As Integer = _sBias.PatiantsPersonId
+        AppointmentsCombo.ItemsSource = Generals.db.DatabaseAppointments.Where(Function(a) a.PatiantsPersonId = personId And (a.Deleted = False Or a.Deleted Is Nothing)).ToList()
+        DiscountPercentCombo.ItemsSource = Enumerable.Range(0, 21).Select(Function(i) i * 5).ToList()
         Me.DataContext = CsHelper.BiasView(_sBias)
         Dim DiscPercent As Decimal = CsHelper.Instance.DiscountPercOfBias(_sBias, _iDS)
         Dim TxtAmount As Decimal? = CsHelper.MoneyAmountOfBias(_sBias)

@@ -161,14 +161,15 @@ Public Class PhotoManager
     End Sub
     Private Sub DeleteImages(Itms As Object)
         Try
-            ' The deletion is soft, so the row is flagged and dated and only removed from the
-            ' shown list; if one item fails, the items before it stay flagged.
+            ' The deletion is soft, so the row is flagged and dated, removed from the shown list
+            ' and saved; if one item fails, the items before it stay flagged, unsaved.
             For Each item As DDB.Pic In Itms
                 item.Deleted = True
                 item.DateDeleted = Date.Now
                 WriteLog(134, "", "")
                 Dim x = Pic.Remove(item)
             Next
+            db.SaveChanges()
 
         Catch ex As Exception
             ShowError(131, " خطأ ما", "")

@@ -84,12 +84,16 @@ Public Class PrescriptionGrid
 
             If .DialogResult = True Then
                 Me.PrescriptIons.Add(__Pers)
+                ' The prescription is stored first, so that it has the Id its items take.
+                Generals.db.Pers.Add(__Pers)
+                Generals.db.SaveChanges()
                 For Each __PersItem In .PresItemsList
                     ' Each item is linked to the new prescription's Id before it is added to the
                     ' database.
                     __PersItem.PersId = __Pers.Id
                     Generals.db.Pers_Item.Add(__PersItem)
                 Next
+                Generals.db.SaveChanges()
             End If
             Generals.Inhibit_Data_Refresh = False
         End With
@@ -116,6 +120,7 @@ Public Class PrescriptionGrid
                 _Pers.Deleted_Date = Now
                 Dim __add = PrescriptIons.Remove(_Pers)
             Next
+            Generals.db.SaveChanges()
             Me.PersSetDataGrid.Items.Refresh()
 
         End If

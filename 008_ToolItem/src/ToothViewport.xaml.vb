@@ -56,11 +56,11 @@ Public Class ToothViewport
     End Sub
 
     ''' <summary>
-    ''' ScaleImage reads mainSVG, which only LoadTooth or loadToothold assign, so one of them must
-    ''' run before the control loads.
+    ''' ScaleImage reads mainSVG, which only LoadTooth or loadToothold assign; until one of them has
+    ''' drawn a tooth there is nothing to scale.
     ''' </summary>
     Private Sub ToothViewport_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
-        Call ScaleImage()
+        If mainSVG IsNot Nothing Then Call ScaleImage()
     End Sub
 
     ''' <summary>
