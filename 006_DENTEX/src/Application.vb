@@ -19,6 +19,8 @@ Partial Public Class Application
     Public Shared LastUnhandleMsg As String = ""
 
     Public Sub New()
+        ' The program's key and folders are named first: the registry reads below and the log use them.
+        Generals.SetAppFolders(Info.ProductName)
         Dim args() As String = Environment.GetCommandLineArgs()
         Dim ls As String
         If args.Length > 1 Then

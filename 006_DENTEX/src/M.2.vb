@@ -44,6 +44,13 @@ Partial Public Class M
 
 #Region "Display messages"
 
+    Private Sub OutLookSyncWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles _outLookSyncWorker.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            WriteToDebug2(11094, "ERROR in OutLookSyncWorker RunWorkerCompleted...", "")
+            Exit Sub
+        End If
+        Dim res As Boolean = e.Cancelled
+    End Sub
 
 
 

@@ -40,6 +40,7 @@ Partial Public Class M
                     InitTimeHandler()
                     LoadIntercomeCats()
                     StartSync()
+                    StartSession()
                     InitLicence(Me)
                     SetAutoUpdateTimer(AutoUpdateEnabled())
                     If CurrentAct.ActExpired Then CHANGEAPPMODE()
@@ -68,7 +69,7 @@ Partial Public Class M
     ''' These calls run on a thread-pool thread. Touching WPF elements inside them would throw,
     ''' because that only works on the dispatcher thread.
     ''' </summary>
-    Private Async Sub Window_ContentRendered(sender As Object, e As EventArgs)
+    Private Async Sub Window_ContentRendered(sender As Object, e As EventArgs) Handles Me.ContentRendered
         Await System.Threading.Tasks.Task.Run(Sub()
                                                   RefreshDBVersionsProperty()
                                                   ExpireLic()

@@ -20,7 +20,7 @@ Partial Public Class M
 
 #Region " Split 2         Timer Events   "
 
-    Private Async Sub ActivationTimer_Tick(sender As Object, e As EventArgs)
+    Private Async Sub ActivationTimer_Tick(sender As Object, e As EventArgs) Handles _timerSReceiveActivation.Tick
         ' A check only starts when fully online and no activation is already running, so
         ' overlapping ticks do not start a second one.
         If CurrentNetworkStatus = Generals.NetworkStatus.Online AndAlso Not Generals.GetActivationIsBusy Then
@@ -53,7 +53,7 @@ Partial Public Class M
         End If
     End Sub
 
-    Private Async Sub ActivationCheck_Tick(sender As Object, e As EventArgs)
+    Private Async Sub ActivationCheck_Tick(sender As Object, e As EventArgs) Handles _timerCheckActivate.Tick
         If Not Generals.GetActivationIsBusy Then
             Dim licence As Mouse1 = Generals.Mouse
             ActivationCheckWnd.Show()
@@ -69,7 +69,7 @@ Partial Public Class M
 
 #Region " Split 3     Window Load Events  and Processors "
 
-    Private Async Sub CheckNetworkStatus()
+    Private Async Sub CheckNetworkStatus() Handles NetworkStatusBtn.Click
         ' Disabled while the check is awaited, so the button cannot start a second check on top of
         ' this one.
         NetworkStatusBtn.IsEnabled = False
@@ -86,7 +86,7 @@ Partial Public Class M
         NetworkStatusBtn.IsEnabled = True
     End Sub
 
-    Private Async Sub ActivationWorker_DoWork(sender As Object, e As DoWorkEventArgs)
+    Private Async Sub ActivationWorker_DoWork(sender As Object, e As DoWorkEventArgs) Handles _activationWorker.DoWork
         Dim licence As Mouse1 = Generals.Mouse
         e.Result = Await licence.GetActivationStateAsync()
     End Sub

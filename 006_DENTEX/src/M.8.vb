@@ -1,3 +1,4 @@
+Imports System.Data.Entity
 Imports System.Windows.Interop
 Imports System.Windows.Threading
 Imports Telerik.Windows.Controls
@@ -81,9 +82,10 @@ Partial Public Class M
             Return Generals.Settings
         End Get
     End Property
+    ''' <summary>A new patient, in the context so that the card's save stores it.</summary>
     Private ReadOnly Property NewPatient As Patiants
         Get
-            Return New Patiants()
+            Return CType(db.People.Add(New Patiants()), Patiants)
         End Get
     End Property
     Private _schedule As AppointmentsV
@@ -147,11 +149,39 @@ Partial Public Class M
     Private Sub InitLicence(win As M)
         win.ActivationModeAnn.Text = CurrentAct.HaveDaysMsg
         win.DemoTextblock.Visibility = If(LicenseVerification.CHKOPTIXD = vtype.vDemo, Visibility.Visible, Visibility.Collapsed)
+        ' While an activation is due, the licence timers look for it.
+        If IsActivationRequired() Then
+            _timerSReceiveActivation.Interval = TimeSpan.FromMinutes(13)
+            _timerCheckActivate.Interval = TimeSpan.FromMinutes(13)
+            _timerSReceiveActivation.Start()
+            _timerCheckActivate.Start()
+        End If
     End Sub
     ''' <summary>An activation without days left is expired; the window then locks to activation mode.</summary>
     Private Sub ExpireLic()
         If CurrentAct.HaveDays <= 0 Then CurrentAct.ActExpired = True
         If CurrentAct.ActExpired AndAlso Not _isActivationMode Then Dispatcher.Invoke(AddressOf CHANGEAPPMODE)
+    End Sub
+    ''' <summary>
+    ''' Loads once, with the database connected, the shared lists that the panes and the patient card
+    ''' read (patients and staff, treatment names, diagnosis items), gives the tree's provider the
+    ''' patients, and notes whether Outlook can be used (sOutlook's own check).
+    ''' </summary>
+    Private Async Sub StartSession()
+        Try
+            OutlookIsReady = New SOLMENO.sOutlook().checkOutlook()
+            CType(Resources("PeopleProvider"), ObjectDataProvider).ObjectInstance = DataCollections.PeopleView.Patiants
+            Await DataCollections.PeopleView.Source()
+            Await Task.Run(Sub()
+                               If dbs Is Nothing Then dbs = New SDBEntities()
+                               dbs.Treatments1.Load()
+                               DataCollections.InfectedItems.Refresh(True)
+                           End Sub)
+            DataCollections.TreatmentNameView = dbs.Treatments1.Local
+            DataCollections.InfectedItemsView = DataCollections.InfectedItems.View
+        Catch ex As Exception
+            ExceptionCheck(ex, NameOf(StartSession))
+        End Try
     End Sub
     Private Function ActivationCheckDue() As Boolean
         Return CurrentAct.ActExpired OrElse CurrentAct.HaveDays <= 0
@@ -165,9 +195,10 @@ Partial Public Class M
     Private Function AutoUpdateEnabled() As Boolean
         Return My.Settings.updateSetting <> "0"
     End Function
+    ''' <summary>Nothing handles the update timer's tick (BackStage's button updates), so it is never started.</summary>
     Private Sub SetAutoUpdateTimer(enabled As Boolean)
         _TimerInstallUpdate.Interval = TimeSpan.FromHours(1)
-        If enabled Then _TimerInstallUpdate.Start() Else _TimerInstallUpdate.Stop()
+        _TimerInstallUpdate.Stop()
     End Sub
     Private Sub BuildDBversion()
         Set_Registry_String(mRelaise, NameOf(BuildDBversion), AppVersion)
@@ -236,10 +267,9 @@ Partial Public Class M
 #Region "Rights"
     Private UserRights As Rights
     Private ThisActRights As Rights
-    ''' <summary>An administrator may do everything; other users may view.</summary>
+    ''' <summary>An administrator may do everything; other users what their PERM rows grant.</summary>
     Private Function DefaultRights() As Rights
-        Dim w As Worker = TryCast(loginscreen?.Tag, Worker)
-        Return New Rights(w Is Nothing OrElse w.ISSYSadmin.GetValueOrDefault())
+        Return Rights.OfWorker(TryCast(loginscreen?.Tag, Worker))
     End Function
     Private Sub OpenMenus(win As M)
         win.RadRibbonView.IsMinimized = False
@@ -261,12 +291,17 @@ Partial Public Class M
         Dim open As PaneFiles = RadDocking.ChildrenOfType(Of PaneFiles)().FirstOrDefault()
         If open IsNot Nothing Then open.IsActive = True Else CreateFileScustManger(sender, e, New PaneFiles())
     End Sub
-    ''' <summary>Marks the patients deleted and saves; True once saved.</summary>
+    ''' <summary>
+    ''' Marks the patients deleted and takes them out of the shared patients list, whose delete
+    ''' (PeopleV) stamps the date and the user, sends the sync notice and saves; True once one went.
+    ''' </summary>
     Private Function DeletePatients(items As IEnumerable(Of People)) As Boolean
-        For Each p In items.ToList()
+        Dim done As Boolean = False
+        For Each p In items.OfType(Of Patiants)().ToList()
             p.Deleted = True
+            done = DataCollections.PeopleView.Patiants.Remove(p) OrElse done
         Next
-        Return db.SaveChanges() > 0
+        Return done
     End Function
     Private Sub Add_Px()
         OpenmaaPaties()
@@ -279,7 +314,7 @@ Partial Public Class M
         UsersTreeBtn.IsChecked = True
     End Sub
     Private Function _DisplayCustomerDetailes() As Boolean
-        Call New CustomerService().Show()
+        Call New CustomerService().ShowDialog()
         Return True
     End Function
     Private Sub RefreshWorkingDoctor()
@@ -399,32 +434,6 @@ Partial Public Class M
         Application.Current.Shutdown(ExitCode)
     End Sub
 #End Region
-End Class
-
-''' <summary>What the signed-in user may do, screen by screen.</summary>
-Public Class Rights
-    Public Class Right
-        Public Property CanView As Boolean
-        Public Property CanAdd As Boolean
-        Public Property CanDelete As Boolean
-        Public Property CanDelAtLess As Boolean
-        Public Sub New(all As Boolean)
-            CanView = True
-            CanAdd = all
-            CanDelete = all
-            CanDelAtLess = all
-        End Sub
-    End Class
-    Public ReadOnly Accounting, Reports, Store, Workers, Images, Statistics, Patients, Assurance, Bills, Team, Users, Role As Right
-    Public Sub New(all As Boolean)
-        Accounting = New Right(all) : Reports = New Right(all) : Store = New Right(all) : Workers = New Right(all)
-        Images = New Right(all) : Statistics = New Right(all) : Patients = New Right(all) : Assurance = New Right(all)
-        Bills = New Right(all) : Team = New Right(all) : Users = New Right(all) : Role = New Right(all)
-        Users.CanView = all
-    End Sub
-    Public Function VisibilityOf(allowed As Boolean) As Visibility
-        Return If(allowed, Visibility.Visible, Visibility.Collapsed)
-    End Function
 End Class
 
 ''' <summary>The licence option the edition runs under (the version type: 147 demo, 246 starter).</summary>

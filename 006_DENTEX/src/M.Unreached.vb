@@ -1,4 +1,4 @@
-' Members of M from another version that nothing calls or wires, moved here from Main.xaml.vb,
+' Members of M that nothing calls (one handles a worker that nothing runs), moved here from Main.xaml.vb,
 ' M.2.vb, M.2.xaml.vb and M.6.xaml.vb. They need DBSettings, AppGlobals, the msg resources, the
 ' Outlook and UDP intercom helpers and entity columns that exist nowhere, so DENTEX.vbproj leaves
 ' this file out of the build (README).
@@ -455,14 +455,6 @@ Partial Public Class M
             ZOutlookConrol.SetReminders(cnfig)
         End If
         e.Result = True
-    End Sub
-
-    Private Sub OutLookSyncWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles _outLookSyncWorker.RunWorkerCompleted
-        If e.Error IsNot Nothing Then
-            WriteToDebug2(11094, "ERROR in OutLookSyncWorker RunWorkerCompleted...", "")
-            Exit Sub
-        End If
-        Dim res As Boolean = e.Cancelled
     End Sub
 
     Private Sub AutoSendReminder(sender As Object, e As EventArgs)

@@ -25,6 +25,7 @@ Public Class Startup
         Dim StepNo As Integer = 0
         Dim Result As Boolean = False
         Dim Watch As Stopwatch = Stopwatch.StartNew
+        ReadBackage()
         ' The network status must be set before the timer starts, because the Tick handler and
         ' CheckServerNetwork both read it.
         CurrentNetworkStatus = Await CheckNetworkStatus()
@@ -87,6 +88,20 @@ Public Class Startup
         End If
         Return Result
     End Function
+
+    ''' <summary>
+    ''' Reads the licence package once, before the checks that compare its version type and days.
+    ''' Its days count only when its code is this installation's; without a package or its key
+    ''' none are stored and the checks below refuse.
+    ''' </summary>
+    Private Sub ReadBackage()
+        Try
+            Generals.Mouse.GetBackage()
+            Generals.Mouse.UpdateFromBackage(False)
+        Catch ex As Exception
+            TerminateApplication(90 + TimeOutLimit, ex.Message, "")
+        End Try
+    End Sub
 
     Private Sub CheckVersionActivation()
         Try
@@ -336,9 +351,9 @@ Public Class Startup
                     aa.DbRestText = True
                     loginscreen = aa
                     CallByName(loginscreen, LoadResString(11117), CallType.Method)
-                    ' Tag True means logged in, Nothing means the screen closed with no result,
-                    ' and any other value means the login was refused.
-                    If CBool(loginscreen.Tag) Then
+                    ' Tag holds the worker who logged in; Nothing means the screen closed with no
+                    ' result, and any other value means the login was refused.
+                    If TypeOf loginscreen.Tag Is Worker Then
                         Dim Logged As Boolean = UpdateLog(mRelaise, LoadResString(11163), CurrentUserName)
                         BusinessDialogs()
                         btUsername = True

@@ -2,7 +2,7 @@ Imports DDB
 
 ''' <summary>
 ''' The login that Startup opens when the database holds worker accounts. GettextData shows it
-''' modally; Tag is True once a worker's name and password match, False after three refusals and
+''' modally; Tag is the worker once a worker's name and password match, False after three refusals and
 ''' Nothing when the window is closed without an answer.
 ''' </summary>
 Public Class Logon
@@ -28,7 +28,7 @@ Public Class Logon
         If worker IsNot Nothing Then
             Generals.CurrentUserId = worker.PersonId
             Generals.CurrentUserName = worker.UN
-            Tag = True
+            Tag = worker
             DialogResult = True
             Return
         End If

@@ -11,7 +11,7 @@ Partial Public Class PaneLog
         ' Buttons are set up only when DentexApplication is True and SADPass is not True.
         If DentexApplication = True Then
             If Not SADPass = True Then
-                SetButtons()
+                SetButtons(Me)
             End If
         End If
     End Sub

@@ -515,9 +515,11 @@ Public Module PaneHelpers
     Private ReadOnly LogLock As New Object
     Private LogLocked As Boolean
 
-    ''' <summary>Enables the log pane's buttons by the user's rights (the administrator sees every entry).</summary>
-    Public Sub SetButtons()
+    ''' <summary>Enables the log pane's buttons by the signed-in worker's rights on the users' screens (the administrator sees every entry).</summary>
+    Public Sub SetButtons(log As PaneLog)
         SetDateLogFilter = DateType.AllLog
+        Dim canView As Boolean = Rights.OfWorker(TryCast(Generals.loginscreen?.Tag, Worker)).Users.CanView
+        log.btnUAMonth.IsEnabled = canView : log.btnUAYear.IsEnabled = canView : log.btnUAAll.IsEnabled = canView
     End Sub
     ''' <summary>Marks the log as being read, so two readers don't overlap.</summary>
     Public Sub LoaclLockUpdate()

@@ -200,6 +200,18 @@ Partial Public Class Generals : Inherits ViewModelBase : Implements INotifyPrope
         Return String.Join(String.Empty, hexstring.Select(Function(c) GerHebaStr(c)))
     End Function
     ''' <summary>
+    ''' The program's title, its key under HKCU\SOFTWARE and its folders in the user's application
+    ''' data, named from the product; the start sets them first. A value already set is kept. The
+    ''' licence file is written under ActDir and read under SettingDir, so both name one folder.
+    ''' </summary>
+    Public Shared Sub SetAppFolders(product As String)
+        If String.IsNullOrEmpty(AppTitle) Then AppTitle = product
+        If String.IsNullOrEmpty(mRelaise) Then mRelaise = "SOFTWARE\" & AppTitle
+        If String.IsNullOrEmpty(LocalDir) Then LocalDir = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), AppTitle)
+        If String.IsNullOrEmpty(SettingDir) Then SettingDir = IO.Path.Combine(LocalDir, "Settings")
+        If String.IsNullOrEmpty(ActDir) Then ActDir = SettingDir
+    End Sub
+    ''' <summary>
     ''' Everything runs in one Try, so a failure in an early step leaves the later folders,
     ''' invoiceFolder and MyDir unset, and is only logged.
     ''' </summary>

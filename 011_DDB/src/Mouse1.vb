@@ -449,6 +449,9 @@ Partial Public Class Mouse1
                 Dim DtRcv = Backg.DateReceived
                 Dim maxDay = ToInt(Backg.maxdays)
                 SaveDaynInReg(GetDayActif(), maxDay, DtRcv, zeroOldDay)
+                ' The days left of the accepted package, which the start and the main window read.
+                CurrentAct.HaveDays = DurationToInt(CliniqueId)
+                CurrentAct.HaveDaysMsg = VersionDuration(CliniqueId)
                 theRes = True
                 Exit While
             End If
