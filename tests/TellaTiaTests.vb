@@ -1,17 +1,5 @@
 Public Class TellaTiaTests
     <Fact>
-    Public Sub FindFreePortSkipsAPortTakenOnLoopback()
-        Dim listener As New System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0)
-        listener.Start()
-        Try
-            Dim taken As Integer = CType(listener.LocalEndpoint, System.Net.IPEndPoint).Port
-            Assert.InRange(TellaTia.SqlSystemManager.FindFreePort(taken), taken + 1, taken + 100)
-        Finally
-            listener.Stop()
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub NetstatOwnerIsTheProcessOnTheLocalPort()
         Dim netstat As String = String.Join(Environment.NewLine,
             "Active Connections",

@@ -27,7 +27,7 @@ Partial Public Class MainWindow
     ''' SerIwsDir is still empty when field initialisers run, so this holds only the file name part.
     ''' InitPaths sets SerIwsDir later but does not update this value.
     ''' </summary>
-    Dim SerWsFile As String = SerIwsDir & "[service exe]"
+    Dim SerWsFile As String = SerIwsDir & gInit.ServiceExe
 
     Public Sub New()
 
@@ -660,7 +660,7 @@ Partial Public Class MainWindow
                 result = True
             Else
                 Dim installed As Boolean = IsServiceInstalled()
-                If arguments = "[install]" Then
+                If arguments = gInit.ServiceInstall Then
                     If Not installed Then
                         result = False
                         AddToLog(506, "[service not installed]")
@@ -668,7 +668,7 @@ Partial Public Class MainWindow
                         result = True
                         AddToLog(511, "[service installed]")
                     End If
-                ElseIf arguments = "[uninstall]" Then
+                ElseIf arguments = gInit.ServiceUninstall Then
                     If Not installed Then
                         result = True
                         AddToLog(516, "[service uninstalled]")
@@ -733,7 +733,7 @@ Partial Public Class MainWindow
             ' having set the folders.
             InitPaths()
             Dim copied As Boolean = InitServiceWindows("")
-            Dim serviceName As String = "[service name]"
+            Dim serviceName As String = gInit.ServiceName
             Dim wsPath As String = GetServiceFolder()
             If IsServiceInstalled() Then
                 wsPath = GetServiceFolder()
@@ -744,16 +744,16 @@ Partial Public Class MainWindow
                         wsPath = GetDefaultWSPath()
                     End If
                 End If
-                result = RunServiceSetup(wsPath, serviceName, "[uninstall]")
+                result = RunServiceSetup(wsPath, serviceName, gInit.ServiceUninstall)
                 If result Then
                     AddToLog(742, "[service uninstalled]")
                 End If
             End If
-            If Not IsServiceInstalled() Then
+            If IsServiceInstalled() Then
                 result = True
             Else
                 wsPath = GetDefaultWSPath()
-                result = RunServiceSetup(wsPath, serviceName, "[install]")
+                result = RunServiceSetup(wsPath, serviceName, gInit.ServiceInstall)
             End If
             If IsServiceInstalled() Then
                 AddToLog(746, "[service is installed]")
@@ -768,10 +768,9 @@ Partial Public Class MainWindow
     End Function
 
     Public Function GetDefaultWSPath() As String
-        ' The file name is appended with no separator, so SerBaseDir and SerIwsDir must already
-        ' end where the name can follow directly.
-        Dim sourceFile As String = SerBaseDir & "[service exe]"
-        Dim targetFile As String = SerIwsDir & "[service exe]"
+        ' The file name (ServiceExe) begins with its separator and is appended to SerBaseDir and SerIwsDir.
+        Dim sourceFile As String = SerBaseDir & gInit.ServiceExe
+        Dim targetFile As String = SerIwsDir & gInit.ServiceExe
         Try
             If File.Exists(targetFile) Then
                 Dim sourceVersion As Version = GetFileVersion(sourceFile)
@@ -799,12 +798,12 @@ Partial Public Class MainWindow
     End Function
 
     Public Function GetServiceFolder() As String
-        Return readklmSubKey("[service key]", "[image path value]")
+        Return readklmSubKey(gInit.ServiceKey, gInit.ImagePathValue)
     End Function
 
     Public Function GetServiceStat() As String
         Dim stat As String = ""
-        Dim startValue As String = CStr(Registry.GetValue("HKEY_LOCAL_MACHINE\" & "[service key]", "[start value]", ""))
+        Dim startValue As String = CStr(Registry.GetValue("HKEY_LOCAL_MACHINE\" & gInit.ServiceKey, gInit.StartValue, ""))
         ' The raw Start value is returned, not its label. A value not listed here logs an empty
         ' label.
         Select Case startValue
@@ -918,7 +917,7 @@ Partial Public Class MainWindow
 
     Private Shared Function IsServiceRunning() As Boolean
         Dim running As Boolean
-        Using sc As ServiceController = New ServiceController("[service name]")
+        Using sc As ServiceController = New ServiceController(gInit.ServiceName)
             ' The installed check must come first, because reading Status for a missing service
             ' throws.
             If Not IsServiceInstalled() Then
@@ -936,7 +935,7 @@ Partial Public Class MainWindow
         Dim installed As Boolean = False
         Try
             Dim services() As ServiceController = ServiceController.GetServices()
-            Dim sc As ServiceController = services.FirstOrDefault(Function(s) s.ServiceName = "[service name]")
+            Dim sc As ServiceController = services.FirstOrDefault(Function(s) s.ServiceName = gInit.ServiceName)
             If sc IsNot Nothing Then
                 installed = True
                 ' Each check writes the current status to the log, so repeated calls add repeated
@@ -951,16 +950,16 @@ Partial Public Class MainWindow
 
     Public Function DeleteREgWs() As Boolean
         Try
-            Dim servicesKey As String = "[services key]"
+            Dim servicesKey As String = gInit.ServicesKey
             ' Opening the key for writing under HKLM needs administrator rights. Without them it
             ' throws, and the method returns False.
             Dim key As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(servicesKey, True)
             If key IsNot Nothing Then
                 ' The registry entry is deleted before the service is stopped. The method returns
                 ' True once the key is gone, whatever StopService reports.
-                key.DeleteSubKeyTree("[service name]")
+                key.DeleteSubKeyTree(gInit.ServiceName)
                 AddToLog(58, "[service key deleted]")
-                Dim stopped As Boolean = StopService("[service name]")
+                Dim stopped As Boolean = StopService(gInit.ServiceName)
                 Return True
             End If
             AddToLog(896, "[service key not found]")

@@ -35,6 +35,17 @@ Public Class gInit
     Public Shared CurrentDir As String = AppContext.BaseDirectory
     ' The java setup program beside this program (killRunningProcess adds it to the folder).
     Public Shared JavaExe As String = "\[java setup exe]"
+    ' The update service that 001_CysaLin installs: its ServiceName, the arguments its Main takes, its built program
+    ' (appended to a folder), and its key under the system's services with Windows's value names for the image path
+    ' and the start type.
+    Public Const ServiceName As String = "prilefen-network"
+    Public Const ServiceInstall As String = "-install"
+    Public Const ServiceUninstall As String = "-uninstall"
+    Public Const ServiceExe As String = "\CysaLin.exe"
+    Public Const ServicesKey As String = "SYSTEM\CurrentControlSet\Services"
+    Public Const ServiceKey As String = ServicesKey & "\" & ServiceName
+    Public Const ImagePathValue As String = "ImagePath"
+    Public Const StartValue As String = "Start"
     ' A log line starts with TIMEFORMAT & ":" & the milliseconds (DATEFORMAT).
     Public Const DATEFORMAT As String = "fff"
     Public Shared ReadOnly Property TIMEFORMAT As String

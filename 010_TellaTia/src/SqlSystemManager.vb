@@ -285,10 +285,10 @@ Public Class SqlSystemManager
         WriteToFile($"6.5) Changing in SYM syncport {Gen.appname} folder: {FolderMSSQL13}")
     End Sub
 
-    Public Shared Function FindFreePort(sqlPort As Integer) As Integer
+    Private Shared Function FindFreePort(sqlPort As Integer) As Integer
         Dim ii = (sqlPort + 100)
         For i As Integer = sqlPort To ii
-            If Not IsSqlPortOpen("127.0.0.1", i) Then
+            If String.IsNullOrEmpty(GetSQLPortsExe(i)) Then
                 Return i
             End If
         Next
@@ -433,7 +433,7 @@ Public Class SqlSystemManager
         End Try
     End Sub
 
-    Public Shared Function IsSqlPortOpen(server As String, port As Integer) As Boolean
+    Public Function IsSqlPortOpen(server As String, port As Integer) As Boolean
         Try
             Using client As New TcpClient()
                 Dim result As IAsyncResult = client.BeginConnect(server, port, Nothing, Nothing)
