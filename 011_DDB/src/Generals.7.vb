@@ -119,15 +119,24 @@ Partial Public Class Generals
             End Using
         End Using
     End Sub
-    ''' <summary>The creation scripts of the three databases are entries of the string table.</summary>
+    ''' <summary>
+    ''' The creation scripts of the three databases: the tables, keys and relations that Entity Framework derives from
+    ''' each database's context model.
+    ''' </summary>
     Public Shared Function DbSettingScript() As String
-        Return StringTable.Lookup(NameOf(DbSettingScript))
+        Return CreationScript(GetType(dbsettingEntities))
     End Function
     Public Shared Function SDBScript() As String
-        Return StringTable.Lookup(NameOf(SDBScript))
+        Return CreationScript(GetType(SDBEntities))
     End Function
     Public Shared Function DDB1Script() As String
-        Return StringTable.Lookup(NameOf(DDB1Script))
+        Return CreationScript(GetType(DDB1Entities))
+    End Function
+    ''' <summary>The context's model is built for SQL Server 2008 and later, so that no server is asked its version.</summary>
+    Friend Shared Function CreationScript(contextType As Type) As String
+        Using context = New DbContextInfo(contextType, New DbProviderInfo("System.Data.SqlClient", "2008")).CreateInstance()
+            Return CType(context, IObjectContextAdapter).ObjectContext.CreateDatabaseScript()
+        End Using
     End Function
 #End Region
 
@@ -348,8 +357,12 @@ Partial Public Class Generals
     Public Shared UsedClinicId As Integer
     ''' <summary>File extension of the logo and flag images.</summary>
     Public Const LG_Exten As String = ".png"
-    ''' <summary>Language of the scheduler and chart texts: 0 English, other values the local language.</summary>
-    Public Shared LangId As Integer
+    ''' <summary>Language of the scheduler and chart texts: the language the program sets (CurrentLang), as a number.</summary>
+    Public Shared ReadOnly Property LangId As Integer
+        Get
+            Return CurrentLang
+        End Get
+    End Property
     Public Shared Property prLang As ProgramLanguage
         Get
             Return CurrentLang

@@ -10,16 +10,29 @@ Partial Public Class SDB_utl
     Private Const basefExt As String = ".mdf"
     Private Shared ReadOnly DentDb As String = Generals.ConDDB1
     Private Shared ReadOnly MachineNo As String = Environment.MachineName
-    ' Names of the string table: the SQL Server instance, the data sub-folder, database prefix, invoice table suffix, scripts
-    Private Shared ReadOnly basicPreDbName As String = StringTable.Lookup(NameOf(basicPreDbName))
-    Private Shared ReadOnly basepath As String = StringTable.Lookup(NameOf(basepath))
-    Private Shared ReadOnly OrginalDatabasePrefix As String = StringTable.Lookup(NameOf(OrginalDatabasePrefix))
-    Private Shared ReadOnly ActsPreName As String = StringTable.Lookup(NameOf(ActsPreName))
+    ''' <summary>
+    ''' The SQL Server instance of the program's connection, whose data folder the restore moves the files into: what
+    ''' follows "\" in its data source, or the default instance MSSQLSERVER when it names none.
+    ''' </summary>
+    Private Shared ReadOnly Property basicPreDbName As String
+        Get
+            Dim source As String = New SqlConnectionStringBuilder(New CNT().ConStr).DataSource.Split(","c)(0)
+            Return If(source.Contains("\"), source.Substring(source.IndexOf("\"c) + 1), "MSSQLSERVER")
+        End Get
+    End Property
+    ' The restored files go straight into the instance's data folder.
+    Private Const basepath As String = ""
+    ' The main database carries the name DentDb itself, with no prefix.
+    Private Const OrginalDatabasePrefix As String = ""
+    ' The activations' table, as the settings model names it (dbsettingEntities.Acts, table Act).
+    Private Const ActsPreName As String = NameOf(Act)
+    ''' <summary>The library's tables: the dictionaries (drugs, treatments, diagnoses) of the SDB model that the library pane reads.</summary>
     Private Shared Function GetLibsScript() As String
-        Return StringTable.Lookup(NameOf(GetLibsScript))
+        Return Generals.SDBScript()
     End Function
+    ''' <summary>The library's views: no model or query of the program reads a view of the library, so the batch creates none.</summary>
     Private Shared Function GetLibvScript() As String
-        Return StringTable.Lookup(NameOf(GetLibvScript))
+        Return "-- no views"
     End Function
     Private Shared Function GetActionName(n As Integer) As String
         Return StringTable.Lookup(n)
