@@ -20,6 +20,8 @@ Partial Class Appointments
             SqlDataSource2.Name = "SqlDataSource2"
             SqlDataSource2.ProviderName = "System.Data.SqlClient"
             SqlDataSource2.SelectCommand = "Select DoctorName,RoomNameAr As RoomName,ClinicName From Fnc_GetReservationDetails( ) Where AppointId = @AppointId"
+            ' The header's doctor, room and clinic are those of the listed appointment.
+            SqlDataSource2.Parameters.Add("@AppointId", DbType.Int32, "=Fields.AppointId")
             If Not (String.IsNullOrEmpty(DDB.Generals.LogoPath)) Then
                 If System.IO.File.Exists(DDB.Generals.LogoPath) Then
                     Me.PictureBox1.Value = System.IO.File.ReadAllBytes(DDB.Generals.LogoPath)

@@ -969,6 +969,16 @@ Partial Public Class DoctorShare2
         Me.textBox65.Style.VerticalAlign = Telerik.Reporting.Drawing.VerticalAlign.Middle
         Me.textBox65.Value = ""
         '
+        'txtDocname, txtPeriod (under the clinic's table), LMinimum, LPrecent, LPrimer (the report footer's last row)
+        '
+        Me.txtDocname = New Telerik.Reporting.TextBox() With {.Name = "txtDocname", .Location = New Telerik.Reporting.Drawing.PointU(Global.Telerik.Reporting.Drawing.Unit.Mm(92.0R), Global.Telerik.Reporting.Drawing.Unit.Mm(17.0R)), .Size = New Telerik.Reporting.Drawing.SizeU(Global.Telerik.Reporting.Drawing.Unit.Mm(90.0R), Global.Telerik.Reporting.Drawing.Unit.Mm(5.0R))}
+        Me.txtPeriod = New Telerik.Reporting.TextBox() With {.Name = "txtPeriod", .Location = New Telerik.Reporting.Drawing.PointU(Global.Telerik.Reporting.Drawing.Unit.Mm(1.0R), Global.Telerik.Reporting.Drawing.Unit.Mm(17.0R)), .Size = New Telerik.Reporting.Drawing.SizeU(Global.Telerik.Reporting.Drawing.Unit.Mm(90.0R), Global.Telerik.Reporting.Drawing.Unit.Mm(5.0R))}
+        Me.LMinimum = New Telerik.Reporting.TextBox() With {.Name = "LMinimum", .Location = New Telerik.Reporting.Drawing.PointU(Global.Telerik.Reporting.Drawing.Unit.Mm(91.31R), Global.Telerik.Reporting.Drawing.Unit.Mm(20.7R)), .Size = New Telerik.Reporting.Drawing.SizeU(Global.Telerik.Reporting.Drawing.Unit.Mm(25.0R), Global.Telerik.Reporting.Drawing.Unit.Mm(6.0R))}
+        Me.LPrecent = New Telerik.Reporting.TextBox() With {.Name = "LPrecent", .Location = New Telerik.Reporting.Drawing.PointU(Global.Telerik.Reporting.Drawing.Unit.Mm(129.27R), Global.Telerik.Reporting.Drawing.Unit.Mm(20.7R)), .Size = New Telerik.Reporting.Drawing.SizeU(Global.Telerik.Reporting.Drawing.Unit.Mm(25.0R), Global.Telerik.Reporting.Drawing.Unit.Mm(6.0R))}
+        Me.LPrimer = New Telerik.Reporting.TextBox() With {.Name = "LPrimer", .Location = New Telerik.Reporting.Drawing.PointU(Global.Telerik.Reporting.Drawing.Unit.Mm(157.0R), Global.Telerik.Reporting.Drawing.Unit.Mm(20.7R)), .Size = New Telerik.Reporting.Drawing.SizeU(Global.Telerik.Reporting.Drawing.Unit.Mm(25.0R), Global.Telerik.Reporting.Drawing.Unit.Mm(6.0R))}
+        Me.groupHeaderSection1.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.txtDocname, Me.txtPeriod})
+        Me.reportFooter.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.LMinimum, Me.LPrecent, Me.LPrimer})
+        '
         'DoctorShare2
         '
         Me.DataSource = Nothing
@@ -1029,7 +1039,7 @@ Partial Public Class DoctorShare2
     Private textBox49 As Telerik.Reporting.TextBox
     Private reportFooter As Telerik.Reporting.ReportFooterSection
     Private textBox51 As Telerik.Reporting.TextBox
-    Private textBox52 As Telerik.Reporting.TextBox
+    Private WithEvents textBox52 As Telerik.Reporting.TextBox
     Private textBox54 As Telerik.Reporting.TextBox
     Private textBox55 As Telerik.Reporting.TextBox
     Private textBox56 As Telerik.Reporting.TextBox

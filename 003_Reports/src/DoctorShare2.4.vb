@@ -5,7 +5,7 @@ Partial Public Class DoctorShare2
     Inherits Telerik.Reporting.Report
 
 
-    Private Sub Report_NeedDataSource(sender As Object, e As System.EventArgs)
+    Private Sub Report_NeedDataSource(sender As Object, e As System.EventArgs) Handles Me.NeedDataSource
         Me.txtDocname.Value = docname
         Me.txtPeriod.Value = Period
         Dim s = Period.Split("-"c)
@@ -20,7 +20,7 @@ Partial Public Class DoctorShare2
         Me.LPrecent.Value = CStr(Percent) + ChrW(8635603 \ 65536)
         Me.LPrimer.Value = CStr(0)
     End Sub
-    Private Sub Group3Footer_ItemDataBound(sender As Object, e As EventArgs)
+    Private Sub Group3Footer_ItemDataBound(sender As Object, e As EventArgs) Handles TextBox24.ItemDataBound
         Dim label = DirectCast(sender, Telerik.Reporting.Processing.TextBox)
         If String.IsNullOrEmpty(CStr(label.Value)) Then
             totOrderSum = CInt(ChrW(8635599 \ 65536) + ChrW(8630509 \ 65536))
@@ -41,7 +41,7 @@ Partial Public Class DoctorShare2
         Dim label = DirectCast(sender, Telerik.Reporting.Processing.TextBox)
         label.Value = totOrderSum
     End Sub
-    Private Sub TotSum_ItemDataBound(sender As Object, e As EventArgs)
+    Private Sub TotSum_ItemDataBound(sender As Object, e As EventArgs) Handles TextBox42.ItemDataBound
         Dim label = DirectCast(sender, Telerik.Reporting.Processing.TextBox)
         ' An empty value keeps the previous totsum.
         If String.IsNullOrEmpty(CStr(label.Value)) Then
@@ -69,11 +69,11 @@ Partial Public Class DoctorShare2
     ''' These handlers only show stored fields, so they must bind after Group3Footer to show current
     ''' figures.
     ''' </summary>
-    Private Sub Share_ItemDataBound(sender As Object, e As EventArgs)
+    Private Sub Share_ItemDataBound(sender As Object, e As EventArgs) Handles textBox52.ItemDataBound
         Dim label = DirectCast(sender, Telerik.Reporting.Processing.TextBox)
         label.Value = Share
     End Sub
-    Private Sub NetDoctorIncome_ItemDataBound(sender As Object, e As EventArgs)
+    Private Sub NetDoctorIncome_ItemDataBound(sender As Object, e As EventArgs) Handles TextBox53.ItemDataBound
         Dim label = DirectCast(sender, Telerik.Reporting.Processing.TextBox)
         label.Value = NetDoctorIncome
 

@@ -140,6 +140,13 @@ Partial Public Class DoctorShare2
         Threading.Thread.CurrentThread.CurrentCulture = StartupCulture
         Threading.Thread.CurrentThread.CurrentUICulture = ReportsCulture
 
+        ' The four data sources read the program's database.
+        Dim srv As New GetSrv
+        For Each source In {SqlDataSource1, SqlDataSource2, SqlDataSource3, SqlDataSource4}
+            source.ConnectionString = srv.GetConnString
+            source.ProviderName = "System.Data.SqlClient"
+        Next
+
         ' Both data sources get the same three parameters. Their names and types must match the
         ' parameters that each source's SQL uses.
         SqlDataSource1.Parameters.Add("@UserID", System.Data.DbType.Int32, "=Parameters.UserID.Value")

@@ -144,6 +144,8 @@ Partial Public Class DoctorTreatShare
                 Me.ReportParameterPatient.Text = Me.MultiSelctstr
             Case Generals.ProgramLanguage.kurdish
                 Me.ReportParameterPatient.Text = Me.MultiSelctstr
+            Case Generals.ProgramLanguage.TURKISH
+                Me.ReportParameterPatient.Text = ""
         End Select
         ' All three data sources share the program's one connection string.
         Dim editHelper As New GetSrv()
@@ -183,23 +185,94 @@ Partial Public Class DoctorTreatShare
     End Sub
 
     ''' <summary>
-    ''' The layout that the code fills: the three data sources (rows from SqlDataSource1), the parameters, the
-    ''' doctor (TextBox1), period (TextBox16) and logo in the report header, the treatment (TextBox4) and paid
-    ''' (TextBox11) cells of the detail, and the paid total (TextBox41) in the report footer.
+    ''' The layout, as Treat3 lays out the same items: the patient's table (from SqlDataSourcePatient), title and period
+    ''' in the report header; the treatments of SqlDataSource1 grouped by doctor, with their fields, counts and sums;
+    ''' the paid lines (SqlDataSourcePaid) and the paid total (TextBox41) in the report footer; the parameters.
     ''' </summary>
     Private Sub InitializeComponent()
         Me.SqlDataSourcePatient = New Telerik.Reporting.SqlDataSource()
         Me.SqlDataSource1 = New Telerik.Reporting.SqlDataSource()
         Me.SqlDataSourcePaid = New Telerik.Reporting.SqlDataSource()
+        Me.SqlDataSource2 = New Telerik.Reporting.SqlDataSource()
+        Me.SqlDataTreatments = New Telerik.Reporting.SqlDataSource()
         Me.reportHeader = New Telerik.Reporting.ReportHeaderSection()
+        Me.pageHeader = New Telerik.Reporting.PageHeaderSection()
+        Me.drGroupHeaderSection = New Telerik.Reporting.GroupHeaderSection()
+        Me.drGroupFooterSection = New Telerik.Reporting.GroupFooterSection()
+        Me.labelsGroupHeaderSection = New Telerik.Reporting.GroupHeaderSection()
+        Me.labelsGroupFooterSection = New Telerik.Reporting.GroupFooterSection()
         Me.detail = New Telerik.Reporting.DetailSection()
         Me.reportFooter = New Telerik.Reporting.ReportFooterSection()
+        Me.pageFooter = New Telerik.Reporting.PageFooterSection()
+        Me.Table1 = New Telerik.Reporting.Table()
+        Me.Table2 = New Telerik.Reporting.Table()
+        Me.SubReport1 = New Telerik.Reporting.SubReport()
         Me.PictureBox1 = New Telerik.Reporting.PictureBox()
+        Me.drDataTextBox = New Telerik.Reporting.TextBox With {.Value = "=Fields.dr"}
+        Me.pXTrtCostCaptionTextBox = New Telerik.Reporting.TextBox()
+        Me.idateCaptionTextBox = New Telerik.Reporting.TextBox()
+        Me.patiantCaptionTextBox = New Telerik.Reporting.TextBox()
+        Me.toothNCaptionTextBox = New Telerik.Reporting.TextBox()
+        Me.treatmentnameCaptionTextBox = New Telerik.Reporting.TextBox()
+        Me.treatmentCodeCaptionTextBox = New Telerik.Reporting.TextBox()
+        Me.pXTrtCostDataTextBox = New Telerik.Reporting.TextBox With {.Value = "=Fields.pXTrtCost"}
+        Me.idateDataTextBox = New Telerik.Reporting.TextBox With {.Value = "=Fields.idate"}
+        Me.patiantDataTextBox = New Telerik.Reporting.TextBox With {.Value = "=Fields.patiant"}
+        Me.toothNDataTextBox = New Telerik.Reporting.TextBox With {.Value = "=Fields.toothN"}
+        Me.treatmentnameDataTextBox = New Telerik.Reporting.TextBox With {.Value = "=Fields.treatmentname"}
+        Me.treatmentCodeDataTextBox = New Telerik.Reporting.TextBox With {.Value = "=Fields.treatmentCode"}
+        Me.pXTrtCostSumFunctionTextBox = New Telerik.Reporting.TextBox With {.Value = "=Sum(Fields.pXTrtCost)"}
+        Me.treatmentnameCountFunctionTextBox = New Telerik.Reporting.TextBox With {.Value = "=Count(Fields.treatmentname)"}
+        Me.pXTrtCostSumFunctionTextBox1 = New Telerik.Reporting.TextBox With {.Value = "=Sum(Fields.pXTrtCost)"}
+        Me.treatmentnameCountFunctionTextBox1 = New Telerik.Reporting.TextBox With {.Value = "=Count(Fields.treatmentname)"}
+        Me.treatmentCodeCountFunctionTextBox1 = New Telerik.Reporting.TextBox With {.Value = "=Count(Fields.treatmentCode)"}
+        Me.reportNameTextBox = New Telerik.Reporting.TextBox()
+        Me.currentTimeTextBox = New Telerik.Reporting.TextBox With {.Value = "=NOW()"}
+        Me.pageInfoTextBox = New Telerik.Reporting.TextBox With {.Value = "=PageNumber"}
+        Me.TextBoxPeriod = New Telerik.Reporting.TextBox()
+        ' TextBox11 holds each doctor's sum, which its handler adds up into TextBox41.
+        Me.TextBox11 = New Telerik.Reporting.TextBox With {.Value = "=Sum(Fields.pXTrtCost)"}
         Me.TextBox1 = New Telerik.Reporting.TextBox()
-        Me.TextBox16 = New Telerik.Reporting.TextBox()
+        Me.TextBox2 = New Telerik.Reporting.TextBox()
+        Me.TextBox3 = New Telerik.Reporting.TextBox()
         Me.TextBox4 = New Telerik.Reporting.TextBox()
-        Me.TextBox11 = New Telerik.Reporting.TextBox()
+        Me.TextBox5 = New Telerik.Reporting.TextBox()
+        Me.TextBox6 = New Telerik.Reporting.TextBox()
+        Me.TextBox7 = New Telerik.Reporting.TextBox()
+        Me.TextBox8 = New Telerik.Reporting.TextBox()
+        Me.TextBox9 = New Telerik.Reporting.TextBox()
+        Me.TextBox10 = New Telerik.Reporting.TextBox()
+        Me.TextBox12 = New Telerik.Reporting.TextBox()
+        Me.TextBox13 = New Telerik.Reporting.TextBox()
+        Me.TextBox14 = New Telerik.Reporting.TextBox()
+        Me.TextBox15 = New Telerik.Reporting.TextBox()
+        Me.TextBox16 = New Telerik.Reporting.TextBox()
+        Me.TextBox17 = New Telerik.Reporting.TextBox()
+        Me.TextBox18 = New Telerik.Reporting.TextBox()
+        Me.TextBox19 = New Telerik.Reporting.TextBox()
+        Me.TextBox20 = New Telerik.Reporting.TextBox()
+        Me.TextBox21 = New Telerik.Reporting.TextBox()
+        Me.TextBox22 = New Telerik.Reporting.TextBox()
+        Me.TextBox23 = New Telerik.Reporting.TextBox()
+        Me.TextBox24 = New Telerik.Reporting.TextBox()
+        Me.TextBox25 = New Telerik.Reporting.TextBox()
+        Me.TextBox26 = New Telerik.Reporting.TextBox()
+        Me.TextBox27 = New Telerik.Reporting.TextBox()
+        Me.TextBox28 = New Telerik.Reporting.TextBox()
+        Me.TextBox29 = New Telerik.Reporting.TextBox()
+        Me.TextBox30 = New Telerik.Reporting.TextBox()
+        Me.TextBox31 = New Telerik.Reporting.TextBox()
+        Me.TextBox32 = New Telerik.Reporting.TextBox()
+        Me.TextBox33 = New Telerik.Reporting.TextBox()
+        Me.TextBox34 = New Telerik.Reporting.TextBox()
+        Me.TextBox35 = New Telerik.Reporting.TextBox()
+        Me.TextBox36 = New Telerik.Reporting.TextBox()
+        Me.TextBox37 = New Telerik.Reporting.TextBox()
+        Me.TextBox38 = New Telerik.Reporting.TextBox()
+        Me.TextBox39 = New Telerik.Reporting.TextBox()
+        Me.TextBox40 = New Telerik.Reporting.TextBox()
         Me.TextBox41 = New Telerik.Reporting.TextBox()
+        Me.TextBox42 = New Telerik.Reporting.TextBox()
         Me.ReportParameterPatient = New Telerik.Reporting.ReportParameter With {.Name = "Patient"}
         Me.ReportParameterDoctor = New Telerik.Reporting.ReportParameter With {.Name = "Doctor"}
         Me.ReportParameterTreat = New Telerik.Reporting.ReportParameter With {.Name = "Treat"}
@@ -212,10 +285,23 @@ Partial Public Class DoctorTreatShare
         Me.ReportParameterRadiology = New Telerik.Reporting.ReportParameter With {.Name = "Radiology"}
         Me.ReportParameterLab = New Telerik.Reporting.ReportParameter With {.Name = "Lab"}
         Me.ReportParameterShare = New Telerik.Reporting.ReportParameter With {.Name = "Share"}
-        Me.reportHeader.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.TextBox1, Me.TextBox16, Me.PictureBox1})
-        Me.detail.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.TextBox4, Me.TextBox11})
-        Me.reportFooter.Items.Add(Me.TextBox41)
-        Me.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.reportHeader, Me.detail, Me.reportFooter})
+        Me.Table1.DataSource = Me.SqlDataSourcePatient
+        Me.Table1.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.TextBox8, Me.TextBox12, Me.TextBox13, Me.TextBox14, Me.TextBox15, Me.TextBox16, Me.TextBox17, Me.PictureBox1, Me.TextBox18, Me.TextBox19})
+        Me.Table2.DataSource = Me.SqlDataSourcePaid
+        Me.Table2.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.TextBox27, Me.TextBox28, Me.TextBox29, Me.TextBox30, Me.TextBox31, Me.TextBox32, Me.TextBox33, Me.TextBox34, Me.TextBox35, Me.TextBox36, Me.TextBox37, Me.TextBox38, Me.TextBox39, Me.TextBox40, Me.TextBox42})
+        Me.reportHeader.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.Table1, Me.TextBox1, Me.TextBoxPeriod})
+        Me.pageHeader.Items.Add(Me.reportNameTextBox)
+        Me.drGroupHeaderSection.Items.Add(Me.drDataTextBox)
+        Me.drGroupFooterSection.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.treatmentnameCountFunctionTextBox, Me.TextBox21, Me.TextBox11, Me.TextBox22, Me.pXTrtCostSumFunctionTextBox, Me.TextBox20})
+        Me.labelsGroupHeaderSection.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.idateCaptionTextBox, Me.patiantCaptionTextBox, Me.toothNCaptionTextBox, Me.treatmentnameCaptionTextBox, Me.treatmentCodeCaptionTextBox, Me.TextBox2, Me.TextBox6, Me.TextBox4, Me.pXTrtCostCaptionTextBox, Me.TextBox9})
+        Me.detail.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.pXTrtCostDataTextBox, Me.idateDataTextBox, Me.patiantDataTextBox, Me.toothNDataTextBox, Me.treatmentnameDataTextBox, Me.treatmentCodeDataTextBox, Me.TextBox3, Me.TextBox7, Me.TextBox5, Me.TextBox10})
+        Me.reportFooter.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.pXTrtCostSumFunctionTextBox1, Me.treatmentnameCountFunctionTextBox1, Me.treatmentCodeCountFunctionTextBox1, Me.TextBox25, Me.TextBox23, Me.TextBox26, Me.TextBox24, Me.TextBox41, Me.Table2, Me.SubReport1})
+        Me.pageFooter.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.currentTimeTextBox, Me.pageInfoTextBox})
+        Dim drGroup As New Telerik.Reporting.Group With {.Name = "drGroup", .GroupHeader = Me.drGroupHeaderSection, .GroupFooter = Me.drGroupFooterSection}
+        drGroup.Groupings.Add(New Telerik.Reporting.Grouping("=Fields.dr"))
+        Dim labelsGroup As New Telerik.Reporting.Group With {.Name = "labelsGroup", .GroupHeader = Me.labelsGroupHeaderSection, .GroupFooter = Me.labelsGroupFooterSection}
+        Me.Groups.AddRange(New Telerik.Reporting.Group() {drGroup, labelsGroup})
+        Me.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.drGroupHeaderSection, Me.drGroupFooterSection, Me.labelsGroupHeaderSection, Me.labelsGroupFooterSection, Me.reportFooter, Me.pageHeader, Me.pageFooter, Me.reportHeader, Me.detail})
         Me.ReportParameters.AddRange({Me.ReportParameterPatient, Me.ReportParameterDoctor, Me.ReportParameterTreat, Me.ReportParameterFrom, Me.ReportParameterTo, Me.ReportParameterTreatedTeeth, Me.ReportParameterNotTreated, Me.ReportParameterAnesthesia, Me.ReportParameterAdmission, Me.ReportParameterRadiology, Me.ReportParameterLab, Me.ReportParameterShare})
         Me.DataSource = Me.SqlDataSource1
         Me.Name = "DoctorTreatShare"

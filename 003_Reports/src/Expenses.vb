@@ -139,6 +139,8 @@ Public Class Expenses
                 & vbCrLf & " FROM Fico" _
                 & vbCrLf & " WHERE @DateFrom <=fdate AND fdate <= @DateTo" _
                 & vbCrLf & " AND ftype = 0"
+            Me.SqlDataSource2.Parameters.Add("@DateFrom", DbType.DateTime, "=Parameters.DateFrom.Value")
+            Me.SqlDataSource2.Parameters.Add("@DateTo", DbType.DateTime, "=Parameters.DateTo.Value")
 
 
             ' A configured path whose file is missing leaves the logo empty. The built-in logo is

@@ -1,7 +1,7 @@
 Imports System.Globalization
 Imports DDB
 
-Partial Class FinanceAllInComs
+Partial Public Class FinanceAllInComs
     Inherits Telerik.Reporting.Report
 
     ''' <summary>
@@ -41,6 +41,26 @@ Partial Class FinanceAllInComs
 
     Public period As String = ""
 
+    ''' <summary>The report of a period's incomes and expenses (tile IncomeCost), with the period as its parameters.</summary>
+    Public Shared Function ForPeriod(from As Date?, until As Date?) As FinanceAllInComs
+        'financial monthes and years report
+        If Not from.HasValue Then
+            ' With no from, the period is the whole current year, from 1 January to 31
+            ' December.
+            from = New Date(Now.Year, 1, 1)
+            until = New Date(Now.Year, 12, 31)
+        End If
+        Dim periodStart As String = from.Value.ToShortDateString()
+        ' The short date string drops the time, so for an until at midnight the end is the
+        ' until day itself. Only an until at or after 01:00 rolls into the next day.
+        Dim periodend As String = until.Value.AddHours(23).ToShortDateString()
+        Dim rptparam As New FinanceAllInComs
+        rptparam.period = periodStart & A.LZY.S(2314) & periodend ' primary parameter for the radioset according to period type
+        Dim PeriodParam1 = rptparam.ReportParameters.Add(A.LZY.S(3830), Telerik.Reporting.ReportParameterType.DateTime, periodStart)
+        Dim PeriodParam2 = rptparam.ReportParameters.Add(A.LZY.S(3849), Telerik.Reporting.ReportParameterType.DateTime, periodend)
+        Return rptparam
+    End Function
+
     Private Sub FinanceAllInComs_ItemDataBinding(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
         TextBoxperiod.Value = period
     End Sub
@@ -78,6 +98,22 @@ Partial Class FinanceAllInComs
                 TextBox8.Value = "From:"
                 TextBox13.Value = "To"
                 titleTextBox.Value = "Incomes Report"
+            Case Generals.ProgramLanguage.German
+                ftypeCaptionTextBox.Value = "Type"
+                fsubtypeCaptionTextBox.Value = "Sub Type"
+                famountCaptionTextBox.Value = "Amount"
+                fdateCaptionTextBox.Value = "Date"
+                TextBox8.Value = "From:"
+                titleTextBox.Value = "Incomes Report"
+                TextBox13.Value = "To"
+            Case Generals.ProgramLanguage.Italian_
+                ftypeCaptionTextBox.Value = "Type"
+                fsubtypeCaptionTextBox.Value = "Sub Type"
+                famountCaptionTextBox.Value = "Amount"
+                fdateCaptionTextBox.Value = "Date"
+                TextBox8.Value = "From:"
+                TextBox13.Value = "To"
+                titleTextBox.Value = "Incomes Report"
         End Select
 
         Dim srv As GetSrv = New GetSrv()
@@ -87,8 +123,8 @@ Partial Class FinanceAllInComs
             SqlDataIncoms.ProviderName = "System.Data.SqlClient"
             SqlDataIncoms.SelectCommand = "SqlDataIncoms"
             ' The report must define "from" and "to" parameters for these bindings to resolve.
-            SqlDataIncoms.Parameters.Add("@from", DbType.DateTime, "[Parameters.from.Value]")
-            SqlDataIncoms.Parameters.Add("@to", DbType.DateTime, "[Parameters.to.Value]")
+            SqlDataIncoms.Parameters.Add("@from", DbType.DateTime, "=Parameters.from.Value")
+            SqlDataIncoms.Parameters.Add("@to", DbType.DateTime, "=Parameters.to.Value")
 
             SqlDataSource2.ConnectionString = srv.GetConnString
             SqlDataSource2.Name = "SqlDataSource2"

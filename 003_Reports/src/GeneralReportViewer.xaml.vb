@@ -47,23 +47,8 @@ Public Class GeneralReportViewer
     End Sub
 
     Public Sub PatientsAppointmentAddTreatments(from As Date?, until As Date?, px As Patiants, doctor As Worker)
-        'financial monthes and years report
-        If Not from.HasValue Then
-            ' With no from, the period is the whole current year, from 1 January to 31
-            ' December.
-            from = New Date(Now.Year, 1, 1)
-            until = New Date(Now.Year, 12, 31)
-        End If
-        Dim periodStart As String = from.Value.ToShortDateString()
-        ' The short date string drops the time, so for an until at midnight the end is the
-        ' until day itself. Only an until at or after 01:00 rolls into the next day.
-        Dim periodend As String = until.Value.AddHours(23).ToShortDateString()
-        Dim rptparam As New FinanceAllInComs
-        rptparam.period = periodStart & A.LZY.S(2314) & periodend ' primary parameter for the radioset according to period type
         Dim MoniesReportpurameters As New InstanceReportSource
-        Dim PeriodParam1 = rptparam.ReportParameters.Add(A.LZY.S(3830), ReportParameterType.DateTime, periodStart)
-        Dim PeriodParam2 = rptparam.ReportParameters.Add(A.LZY.S(3849), ReportParameterType.DateTime, periodend)
-        MoniesReportpurameters.ReportDocument = rptparam
+        MoniesReportpurameters.ReportDocument = FinanceAllInComs.ForPeriod(from, until)
         reportviewer1.ReportSource = MoniesReportpurameters
     End Sub
 
@@ -152,13 +137,18 @@ Public Class GeneralReportViewer
         End Try
     End Sub
 
-    ''' <summary>The lab report (tile AllOrders): the period and the doctor's name on its header.</summary>
+    ''' <summary>The lab report (tile AllOrders): the period and the doctor's name on its header, the date of its labels.</summary>
     Public Sub LabAddTreatments(from As Date?, until As Date?, px As Patiants, doctor As Worker)
         If Not from.HasValue Then
             from = New Date(Now.Year, 1, 1)
             until = New Date(Now.Year, 12, 31)
         End If
-        ShowReport(New Lab With {.period = from.Value.ToShortDateString() & A.LZY.S(2314) & until.Value.ToShortDateString(), .docname = doctor?.FullName})
+        Dim rptLab As New Lab With {.period = from.Value.ToShortDateString() & A.LZY.S(2314) & until.Value.ToShortDateString(), .docname = doctor?.FullName}
+        ' The labels' date (its year, month and day) is the period's start.
+        For Each part In {"yy", "mm", "dd"}
+            rptLab.ReportParameters.Add(part, ReportParameterType.DateTime, from.Value)
+        Next
+        ShowReport(rptLab)
     End Sub
 
     ''' <summary>
@@ -192,9 +182,12 @@ Public Class GeneralReportViewer
         ShowReport(rptShare)
     End Sub
 
-    ''' <summary>A doctor's income and commission over a period (DoctorShare2, tile IncomeGrpBydoc): UserID, Fdate, Edate.</summary>
+    ''' <summary>
+    ''' A doctor's income and commission over a period (DoctorShare2, tile IncomeGrpBydoc): his share's percent and
+    ''' minimum, and the parameters UserID, Fdate, Edate.
+    ''' </summary>
     Public Sub DoctorsAddTreatementss(from As Date?, until As Date?, px As Patiants, doctor As Worker)
-        Dim rptShare As New DoctorShare2 With {.docname = doctor?.FullName}
+        Dim rptShare As New DoctorShare2 With {.docname = doctor?.FullName, .Percent = If(doctor?.SharePerc, -1), .minimum = If(doctor?.ShareMin, -1)}
         If from.HasValue Then
             rptShare.fDate = from.Value
             rptShare.eDate = until.Value
@@ -213,6 +206,7 @@ Public Class GeneralReportViewer
         If presc Is Nothing Then Return
         Dim rptPresc As New PrescriptionReport With {.prsId = presc.Id, .PatName = px.FullName, .Docname = doctor?.FullName, .Dated = CStr(presc.Dated)}
         rptPresc.ReportParameters.Add(A.LZY.S(4220), ReportParameterType.Integer, presc.Id)
+        rptPresc.ReportParameters.Add("PatId", ReportParameterType.Integer, px.PersonId)
         ShowReport(rptPresc)
     End Sub
 

@@ -460,7 +460,7 @@ Partial Class Lab
         '
         Me.SqlDataSource3.ConnectionString = "<connection-string>"
         Me.SqlDataSource3.Name = "SqlDataSource3"
-        Me.SqlDataSource3.Parameters.AddRange(New Telerik.Reporting.SqlDataSourceParameter() {New Telerik.Reporting.SqlDataSourceParameter("@yy", System.Data.DbType.String, String.Empty), New Telerik.Reporting.SqlDataSourceParameter("@mm", System.Data.DbType.String, String.Empty), New Telerik.Reporting.SqlDataSourceParameter("@dd", System.Data.DbType.String, String.Empty)})
+        Me.SqlDataSource3.Parameters.AddRange(New Telerik.Reporting.SqlDataSourceParameter() {New Telerik.Reporting.SqlDataSourceParameter("@yy", System.Data.DbType.String, "=Parameters.yy.Value"), New Telerik.Reporting.SqlDataSourceParameter("@mm", System.Data.DbType.String, "=Parameters.mm.Value"), New Telerik.Reporting.SqlDataSourceParameter("@dd", System.Data.DbType.String, "=Parameters.dd.Value")})
         Me.SqlDataSource3.ProviderName = "System.Data.SqlClient"
         Me.SqlDataSource3.SelectCommand = resources.GetString("SqlDataSource3.SelectCommand")
         '

@@ -24,15 +24,18 @@ Partial Class Lab
             Me.SqlDataSource1.ProviderName = "System.Data.SqlClient"
             Me.SqlDataSource1.SelectCommand = "uspDiagramLabels"
 
-            Me.SqlDataSource1.Parameters.Add("@yy", DbType.DateTime, "4/18/2011")
-            Me.SqlDataSource1.Parameters.Add("@mm", DbType.DateTime, "5/18/2011")
-            Me.SqlDataSource1.Parameters.Add("@dd", DbType.DateTime, "6/18/2011")
+            Me.SqlDataSource1.Parameters.Add("@yy", DbType.DateTime, "=Parameters.yy.Value")
+            Me.SqlDataSource1.Parameters.Add("@mm", DbType.DateTime, "=Parameters.mm.Value")
+            Me.SqlDataSource1.Parameters.Add("@dd", DbType.DateTime, "=Parameters.dd.Value")
 
 
             Me.SqlDataSource2.ConnectionString = barm3.GetConnString
             Me.SqlDataSource2.Name = "SqlDataSource2"
             Me.SqlDataSource2.ProviderName = "System.Data.SqlClient"
             Me.SqlDataSource2.SelectCommand = "uspPrintCards"
+
+            ' The report's own rows (SqlDataSource3) come from the program's database too.
+            Me.SqlDataSource3.ConnectionString = barm3.GetConnString
 
             If String.IsNullOrEmpty(DDB.Generals.LogoPath) Then
                 Dim buffer As IntPtr

@@ -32,6 +32,7 @@ Class PersReport
         report.prsId = prescriptionId
         Dim repS As New InstanceReportSource
         Dim DayParam As Telerik.Reporting.ReportParameter = report.ReportParameters.Add(A.LZY.S(4220), ReportParameterType.Integer, prescriptionId)
+        report.ReportParameters.Add("PatId", ReportParameterType.Integer, ThisPrescription.PX_id)
         repS.ReportDocument = report
         ReportViewerPers.ReportSource = repS
         ReportViewerPers.RefreshReport()

@@ -32,7 +32,9 @@ Partial Public Class PrescriptionReport
             SqlDataSource3.ConnectionString = gs.GetConnString
             SqlDataSource3.Name = "SqlDataSource3"
             SqlDataSource3.ProviderName = "System.Data.SqlClient"
-            SqlDataSource3.SelectCommand = "Select UseImplant, UsePartialPlate, UseFullPlate,UseVeneerF,UseVeneerV from Patients where Id="
+            SqlDataSource3.SelectCommand = "Select UseImplant, UsePartialPlate, UseFullPlate,UseVeneerF,UseVeneerV from Patients where Id=@PatId"
+            ' The prescription's patient, which the viewer passes.
+            SqlDataSource3.Parameters.Add("@PatId", DbType.Int32, "=Parameters.PatId.Value")
 
             ' A set path whose file is missing leaves the picture empty; only an empty path falls
             ' back to the embedded logo.

@@ -105,10 +105,16 @@ Public Class pxInvoice
 
         InitializeComponent()
 
-        ' A language other than English keeps the designer's text. The label is hidden unless
-        ' something else makes it visible.
+        ' German and Czech also get the English label. A language not listed keeps the designer's
+        ' Slovak text. The label is hidden unless something else makes it visible.
         Select Case Generals.CurrentLang
+            Case Generals.ProgramLanguage.Slovak
+                Me.TextBoxResult.Value = "Kód výsledku "
             Case Generals.ProgramLanguage.English
+                Me.TextBoxResult.Value = "Result code "
+            Case Generals.ProgramLanguage.German
+                Me.TextBoxResult.Value = "Result code "
+            Case Generals.ProgramLanguage.Czech
                 Me.TextBoxResult.Value = "Result code "
         End Select
 

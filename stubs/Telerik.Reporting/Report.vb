@@ -291,6 +291,8 @@ Namespace Telerik.Reporting
         Public ReadOnly Property StyleSheet As New ReportObjectCollection(Of StyleRule)
         Public ReadOnly Property ReportParameters As New ReportParameterCollection
         Public ReadOnly Property Filters As New ReportObjectCollection(Of Filter)
+        ''' <summary>Raised for a report whose DataSource is Nothing, before it is processed.</summary>
+        Public Event NeedDataSource As EventHandler
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
