@@ -94,11 +94,11 @@ Friend NotInheritable Class Connection
     End Class
 End Class
 
-''' <summary>Decrypts the SMS gateway password that the settings keep (Generals.Enk with the salt as key).</summary>
+''' <summary>Decrypts the SMS gateway password that the settings screen keeps (Generals.Enk with the salt as key; the pass phrase names the caller in the log, as the screen's StrEH.Encrypt does).</summary>
 Friend NotInheritable Class Security
     Friend Const AppKey As String = "SOLMENO.sSMS.Gateway"
 
     Friend Shared Function DecryptString(cipherText As String, salt As String, passPhrase As String) As String
-        Return Generals.Dnk(cipherText, salt & passPhrase)
+        Return Generals.Dnk(cipherText, salt, passPhrase)
     End Function
 End Class

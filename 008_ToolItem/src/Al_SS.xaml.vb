@@ -136,8 +136,9 @@ Partial Public Class SS
     Private Sub txtPassword2_PasswordChanged(sender As Object, e As System.Windows.RoutedEventArgs)
         If Not String.IsNullOrEmpty(txtPassword2.Password) Then
             If txtPassword1.Password = txtPassword2.Password Then
-                ' Stored as typed: SOLMENO's SMS sender reads it from the settings row.
-                Generals.Settings.smsPassword = txtPassword1.Password
+                ' Takes 15 characters of EncryptionKey starting at position 3. Decrypting needs
+                ' the same slice. SOLMENO's SMS sender reads it from the settings row.
+                Generals.Settings.smsPassword = StrEH.Encrypt(txtPassword1.Password, Mid(EncryptionKey, 3, 15), "")
                 SaveSetting(1373)
             End If
         Else
@@ -388,6 +389,7 @@ Partial Public Class SS
         DeleteSelectedItes()
         N()
         _selfUpdate = False
+        T()
     End Sub
 
     ''' <summary>The excluded nationalities as stored: "Id: Name" items joined by ", ".</summary>

@@ -73,11 +73,15 @@ Partial Public Class Invoice
     End Function
 
     ''' <summary>
-    ''' Prints the chosen layout (PrintGrid, the invoice grid until a design tab is chosen).
+    ''' Prints the chosen layout (PrintGrid, the invoice grid until a design tab is chosen). An invoice opened
+    ''' to be printed (PrintMe) then closes accepted, so its payment is saved.
     ''' </summary>
     Private Sub ApplyPrintBtn_Click(sender As Object, e As RoutedEventArgs)
         Dim dialog As New PrintDialog()
-        If dialog.ShowDialog() = True Then dialog.PrintVisual(If(PrintGrid, InvoiceGrid), Title)
+        If dialog.ShowDialog() = True Then
+            dialog.PrintVisual(If(PrintGrid, InvoiceGrid), Title)
+            If PrintMe Then DialogResult = True
+        End If
     End Sub
 
     Private Sub GenerateBarcodeButtonClick(sender As Object, e As RoutedEventArgs)

@@ -81,10 +81,12 @@ Partial Public Class PaneLog
 
 
             LogGridView.ItemsSource = Logss
-            LoaclLockSave()
 
         Catch ex As Exception
 
+        Finally
+            ' Released whatever the query did, so the next listing can take the lock.
+            LoaclLockSave()
         End Try
 
     End Sub

@@ -244,10 +244,10 @@ Public Module PaneHelpers
         Next
         AppData.SelectedDate = day
     End Sub
-    ''' <summary>Reloads the appointments of the scheduler's view model.</summary>
+    ''' <summary>Reloads the appointments of the scheduler's view model (the one that its Loaded command found).</summary>
     Public Sub GetExternalApp(view As RadScheduleView)
         Dim vm = TryCast(view.Tag, AppointmentsV)
-        If vm IsNot Nothing AndAlso vm.Loaded IsNot Nothing Then vm.Loaded.Execute(view)
+        If vm IsNot Nothing Then vm.Reload()
     End Sub
     ''' <summary>The signed-in user of the station that shows the element; Nothing when nobody signed in.</summary>
     Public Function ResolveCurrentUser(element As Object) As AppUser
@@ -258,7 +258,7 @@ Public Module PaneHelpers
 
 #Region "Paychecks"
     Private ReadOnly FinanceModels As New ConditionalWeakTable(Of Object, FinanceV)
-    Private ReadOnly FirstLoads As New ConditionalWeakTable(Of FrameworkElement, StrongBox(Of Boolean))
+    Private ReadOnly FirstLoads As New ConditionalWeakTable(Of Object, StrongBox(Of Boolean))
     ''' <summary>The window that shows the element (the element itself when it is in none).</summary>
     Public Function GetMain(element As FrameworkElement) As Object
         Return If(CObj(Window.GetWindow(element)), element)
@@ -270,13 +270,13 @@ Public Module PaneHelpers
     Public Function Getdb(main As Object) As FinanceV
         Return FinanceModels.GetValue(main, Function(k) New FinanceV)
     End Function
-    ''' <summary>True until the element has been unloaded once.</summary>
+    ''' <summary>True once the element's first load is over (it has been unloaded once); False while it shows for the first time.</summary>
     Public Function FirstTimeLoaded(element As FrameworkElement) As Boolean
         Dim box As StrongBox(Of Boolean) = Nothing
         If Not FirstLoads.TryGetValue(element, box) Then
-            box = New StrongBox(Of Boolean)(True)
+            box = New StrongBox(Of Boolean)(False)
             FirstLoads.Add(element, box)
-            AddHandler element.Unloaded, Sub() box.Value = False
+            AddHandler element.Unloaded, Sub() box.Value = True
         End If
         Return box.Value
     End Function
@@ -308,15 +308,13 @@ Public Module PaneHelpers
     Public Function GetFinanceData() As FinanceData
         Return New FinanceData With {.Payees = Generals.db.Workers.ToList()}
     End Function
-    ''' <summary>Asks for a new paycheck of a payee; adds and saves it on OK, and returns it (Nothing when cancelled).</summary>
+    ''' <summary>Asks for a new paycheck of a payee; adds it on OK (the paychecks list saves it) and returns it (Nothing when cancelled).</summary>
     Public Function ShowAddPaycheck(owner As Window, paychecks As ObservableCollection(Of Paycheck), payeeIndex As Integer) As Paycheck
         Dim payee = GetFinanceData().Payees(payeeIndex)
         Dim newPaycheck As New Paycheck With {.WorkerId = payee.PersonId, .Fdate = Date.Now}
         Dim dialog As New EditPaycheck_Dialog With {.Paycheck = newPaycheck, .Owner = owner}
         If dialog.ShowDialog() <> True Then Return Nothing
         paychecks.Add(newPaycheck)
-        Generals.db.Set(Of Paycheck)().Add(newPaycheck)
-        Generals.db.SaveChanges()
         Return newPaycheck
     End Function
     Public Sub ErrorSmallText_Show(text As String)
@@ -500,6 +498,11 @@ Public Module PaneHelpers
     End Function
 #End Region
 
+#Region "SMS password"
+    ''' <summary>The key of the SMS password: its 15 characters from position 3 (Mid) are the ones that SOLMENO's sSMS takes from index 3 of its gateway key to decrypt it.</summary>
+    Public Const EncryptionKey As String = "OLMENO.sSMS.Gateway"
+#End Region
+
 #Region "Activity log pane"
     Public Enum DateType
         AllLog
@@ -513,7 +516,6 @@ Public Module PaneHelpers
     Public Property SetDateSearch As String = ""
     Public Property SetDateLogFilter As DateType
     Private ReadOnly LogLock As New Object
-    Private LogLocked As Boolean
 
     ''' <summary>Enables the log pane's buttons by the user's rights (the administrator sees every entry).</summary>
     Public Sub SetButtons()
@@ -521,13 +523,12 @@ Public Module PaneHelpers
     End Sub
     ''' <summary>Marks the log as being read, so two readers don't overlap.</summary>
     Public Sub LoaclLockUpdate()
-        Threading.Monitor.Enter(LogLock, LogLocked)
+        ' A read of this thread that failed before its LoaclLockSave left the lock held: this read goes
+        ' on with it, and its LoaclLockSave releases it.
+        If Not Threading.Monitor.IsEntered(LogLock) Then Threading.Monitor.Enter(LogLock)
     End Sub
     Public Sub LoaclLockSave()
-        If LogLocked Then
-            LogLocked = False
-            Threading.Monitor.Exit(LogLock)
-        End If
+        If Threading.Monitor.IsEntered(LogLock) Then Threading.Monitor.Exit(LogLock)
     End Sub
 #End Region
 
@@ -612,6 +613,13 @@ Public NotInheritable Class CurrentUserRights
             Return CanModifyPayment OrElse UserType = Generals.UserType.Secretary
         End Get
     End Property
+End Class
+
+''' <summary>Encrypts the settings screen's SMS password (DDB.Generals.Enk); the third argument names the caller in the log.</summary>
+Public NotInheritable Class StrEH
+    Public Shared Function Encrypt(text As String, key As String, order As String) As String
+        Return Generals.Enk(text, key, order)
+    End Function
 End Class
 
 ''' <summary>The part's log (DDB.Generals.SaveToLog) under the names other files call it.</summary>

@@ -14,7 +14,7 @@ Partial Public Class PaneOther
     Public Property IsLoadedPresp As Boolean
     ''' <summary>Set once the outpatient (OPD) program has loaded.</summary>
     Public Property IsLoadedProgramOPD As Boolean
-    ''' <summary>The clinic's sick leaves (the main context's rows; new ones are saved with the context).</summary>
+    ''' <summary>The clinic's sick leaves (the main context's rows, which the pane's add, edit and delete save).</summary>
     Private ReadOnly Property LstSickLeave As ObservableCollection(Of DDB.SickLeave)
         Get
             DDB.Generals.db.SickLeaves.Load()
@@ -84,6 +84,7 @@ Partial Public Class PaneOther
                 ' state shows an actual change after OK.
                 If EDM.GetEntityState(Ent:=CType(sender.SelectedItems(0), DDB.SickLeave)) <> EntityState.Unchanged Then
                     WriteLog(E_Log_Types.Edit, NameOf(DDB.SickLeave), NameOf(SickLeaveGridView_MouseDoubleClick))
+                    DDB.Generals.db.SaveChanges()
                 End If
             End If
         End If
@@ -111,6 +112,8 @@ Partial Public Class PaneOther
             ' The new row joins the user's list only after OK, so cancelling leaves it out of both
             ' the list and the grid.
             LstSickLeave.Add(Row)
+            ' Saved first, so the report prints the leave under the number the database gave it.
+            DDB.Generals.db.SaveChanges()
             SickLeaveGridView.Rebind()
             ' A report is printed for a new row only if the dialog gave it a patient (see
             ' ShowSickReport).
@@ -128,6 +131,7 @@ Partial Public Class PaneOther
                     row.IsDeleted = True
                     row.DateModifikation = Date.Now
                 Next
+                DDB.Generals.db.SaveChanges()
                 SickLeaveGridView.Rebind()
             End If
         End If

@@ -67,6 +67,38 @@ Partial Public Class PaneSched
 
     End Sub
 
+    ''' <summary>The scheduler's view model: the data of the pane, which the scheduler's Tag holds.</summary>
+    Private ReadOnly Property SchedModel As DDB.AppointmentsV
+        Get
+            Return TryCast(RadScheduler1.Tag, DDB.AppointmentsV)
+        End Get
+    End Property
+
+    ''' <summary>The scheduler's events run its view model's commands, with the event's arguments (the visible range for its change).</summary>
+    Private Sub RadScheduler1_Loaded(sender As Object, e As RoutedEventArgs) Handles RadScheduler1.Loaded
+        SchedModel?.Loaded.Execute(e)
+    End Sub
+
+    Private Sub RadScheduler1_VisibleRangeChanged(sender As Object, e As EventArgs) Handles RadScheduler1.VisibleRangeChanged
+        If SchedModel IsNot Nothing AndAlso SchedModel.VisibleRangeChanged.CanExecute(RadScheduler1.VisibleRange) Then SchedModel.VisibleRangeChanged.Execute(RadScheduler1.VisibleRange)
+    End Sub
+
+    Private Sub RadScheduler1_AppointmentCreated(sender As Object, e As AppointmentCreatedEventArgs) Handles RadScheduler1.AppointmentCreated
+        SchedModel?.AppointmentCreated.Execute(e)
+    End Sub
+
+    Private Sub RadScheduler1_AppointmentEditing(sender As Object, e As AppointmentEditingEventArgs) Handles RadScheduler1.AppointmentEditing
+        SchedModel?.AppointmentEditing.Execute(e)
+    End Sub
+
+    Private Sub RadScheduler1_AppointmentEdited(sender As Object, e As AppointmentEditedEventArgs) Handles RadScheduler1.AppointmentEdited
+        SchedModel?.AppointmentEdited.Execute(e)
+    End Sub
+
+    Private Sub RadScheduler1_AppointmentDeleted(sender As Object, e As AppointmentDeletedEventArgs) Handles RadScheduler1.AppointmentDeleted
+        SchedModel?.AppointmentDeleted.Execute(e)
+    End Sub
+
     Private Sub PaneSched_Unloaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
         Me.Content = Nothing
         Me.Header = Nothing

@@ -186,6 +186,8 @@ Partial Public Class PaneUsers
         Dim selectedWorker = TryCast(CType(e.OriginalSource, RadGridView).SelectedItem, Worker)
         If selectedWorker IsNot Nothing Then
             tilev.DataContext = selectedWorker
+            ' The member's account, rights and deletion act on the worker that the card shows.
+            worker.DataContext = selectedWorker
             If Not selectedWorker.Typeg.HasValue Then
                 selectedWorker.Typeg = selectedWorker.UserType
             End If

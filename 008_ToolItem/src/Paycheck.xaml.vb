@@ -31,9 +31,14 @@ Partial Public Class PanePaychecks
         Refresh_Filter()
     End Sub
 
-    ''' <summary>The paychecks grid shows the loaded paychecks; the border over it tells when there are none.</summary>
+    ''' <summary>The paychecks grid shows the view model's paychecks, which are read here and again after each change; the border over it tells when there are none.</summary>
     Private Sub TransactionPane_Visibility(pane As PanePaychecks, hasPayments As Boolean)
-        pane.RadGridView6.ItemsSource = If(hasPayments, db.Paychecks, Nothing)
+        If hasPayments Then
+            pane.RadGridView6.SetBinding(ItemsControl.ItemsSourceProperty, New Data.Binding(NameOf(db.Paychecks)) With {.Source = db})
+            db.LoadPaychecksCommand.Execute(Nothing)
+        Else
+            pane.RadGridView6.ItemsSource = Nothing
+        End If
     End Sub
     ''' <summary>The add button shows only when there is someone to pay.</summary>
     Private Sub ui_NewPaycheckImage_Visibility(pane As PanePaychecks, visibility As Visibility)

@@ -40,7 +40,7 @@ Partial Public Class SS
     ''' declared here. ProgressChanged and RunWorkerCompleted come back on the UI thread only when
     ''' RunWorkerAsync is called from that thread.
     ''' </summary>
-    Private WithEvents BGWorker As System.ComponentModel.BackgroundWorker
+    Private WithEvents BGWorker As New System.ComponentModel.BackgroundWorker
 
     ''' <summary>
     ''' These fields are filled by InitializeComponent from the XAML names. Because they are

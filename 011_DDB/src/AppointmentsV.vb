@@ -99,7 +99,7 @@ Partial Public Class AppointmentsV
 #Region "Loading Appointments"
 
     ''' <summary>
-    ''' Finds the scheduler and loads the DB once
+    ''' Finds the scheduler and loads the DB once, then the appointments of the visible span
     ''' </summary>
     Private Async Sub loadAppointment(param As Object)
         ' Without event args, the scheduler reference already held is kept.
@@ -119,6 +119,7 @@ Partial Public Class AppointmentsV
             If param IsNot Nothing Then
                 ActiveSelected = False
             End If
+            Reload()
         End If
     End Sub
 

@@ -1,6 +1,7 @@
 ' Stands in for Telerik UI for WPF (Telerik.Windows.Controls, ScheduleView): resources, categories,
 ' time markers and a plain RadScheduleView control that holds its appointments source.
 Imports System.Collections.Specialized
+Imports System.Windows.Input
 Imports Telerik.Windows.Controls.ScheduleView
 
 Namespace Telerik.Windows.Controls
@@ -121,6 +122,33 @@ Namespace Telerik.Windows.Controls
         Public Property Cancel As Boolean
     End Class
 
+    Public Class AppointmentCreatedEventArgs
+        Inherits EventArgs
+        Public Sub New(appointment As IAppointment)
+            CreatedAppointment = appointment
+        End Sub
+        Public ReadOnly Property CreatedAppointment As IAppointment
+        Public Property Cancel As Boolean
+    End Class
+
+    Public Class AppointmentEditedEventArgs
+        Inherits EventArgs
+        Public Sub New(appointment As IAppointment)
+            Me.Appointment = appointment
+        End Sub
+        Public ReadOnly Property Appointment As IAppointment
+        Public Property Cancel As Boolean
+    End Class
+
+    Public Class AppointmentDeletedEventArgs
+        Inherits EventArgs
+        Public Sub New(appointment As IAppointment)
+            Me.Appointment = appointment
+        End Sub
+        Public ReadOnly Property Appointment As IAppointment
+        Public Property Cancel As Boolean
+    End Class
+
     ''' <summary>What an appointment's on-screen item and its tooltip bind to.</summary>
     Public Class AppointmentItemProxy
         Public Property Appointment As IAppointment
@@ -171,7 +199,9 @@ Namespace Telerik.Windows.Controls
 
     ''' <summary>
     ''' A plain schedule control: it lists the appointments source by subject, selects one, keeps the settings
-    ''' it is given, and adds or removes appointments in that source. Laying out days and times is not rebuilt.
+    ''' it is given, and adds, edits or removes appointments in that source (the Delete key removes the
+    ''' selected one), raising Telerik's events for each. Its visible range is the week from FirstDayOfWeek
+    ''' that holds today. Laying out days and times is not rebuilt.
     ''' </summary>
     Public Class RadScheduleView
         Inherits ListBox
@@ -179,9 +209,41 @@ Namespace Telerik.Windows.Controls
         Public Shared ReadOnly AppointmentsSourceProperty As DependencyProperty = DependencyProperty.Register("AppointmentsSource", GetType(IEnumerable), GetType(RadScheduleView),
             New PropertyMetadata(Nothing, Sub(d, e) CType(d, ItemsControl).ItemsSource = CType(e.NewValue, IEnumerable)))
 
+        Public Shared ReadOnly ResourceTypesSourceProperty As DependencyProperty = DependencyProperty.Register("ResourceTypesSource", GetType(IEnumerable), GetType(RadScheduleView))
+
+        Private _visibleRange As IDateSpan
+        Private _editing As IAppointment
+
+        Public Event AppointmentCreated As EventHandler(Of AppointmentCreatedEventArgs)
+        Public Event AppointmentEditing As EventHandler(Of AppointmentEditingEventArgs)
+        Public Event AppointmentEdited As EventHandler(Of AppointmentEditedEventArgs)
+        Public Event AppointmentDeleted As EventHandler(Of AppointmentDeletedEventArgs)
+        Public Event VisibleRangeChanged As EventHandler
+
         Public Sub New()
             DisplayMemberPath = "Subject"
+            AddHandler Loaded, Sub(s, e)
+                                   Dim first = If(FirstDayOfWeek, DayOfWeek.Sunday)
+                                   Dim start = Date.Today.AddDays(-((7 + Date.Today.DayOfWeek - first) Mod 7))
+                                   _visibleRange = New DateSpan(start, start.AddDays(7))
+                                   RaiseEvent VisibleRangeChanged(Me, EventArgs.Empty)
+                               End Sub
         End Sub
+
+        Public Property ResourceTypesSource As IEnumerable
+            Get
+                Return CType(GetValue(ResourceTypesSourceProperty), IEnumerable)
+            End Get
+            Set(value As IEnumerable)
+                SetValue(ResourceTypesSourceProperty, value)
+            End Set
+        End Property
+
+        Public ReadOnly Property VisibleRange As IDateSpan
+            Get
+                Return _visibleRange
+            End Get
+        End Property
 
         Public Property AppointmentsSource As IEnumerable
             Get
@@ -202,6 +264,10 @@ Namespace Telerik.Windows.Controls
         Public ReadOnly Property IsLoading As Boolean
         Public ReadOnly Property IsActiveDateBusy As Boolean
         Public ReadOnly Property IsViewInEditMode As Boolean
+            Get
+                Return _editing IsNot Nothing
+            End Get
+        End Property
 
         Public Property SelectedAppointment As IAppointment
             Get
@@ -231,7 +297,24 @@ Namespace Telerik.Windows.Controls
             Dim list = TryCast(AppointmentsSource, IList)
             If list Is Nothing Then Return Nothing
             list.Add(appointment)
+            RaiseEvent AppointmentCreated(Me, New AppointmentCreatedEventArgs(appointment))
             Return appointment
+        End Function
+
+        ''' <summary>Starts editing the appointment; False when AppointmentEditing cancels it.</summary>
+        Public Function BeginEdit(appointment As IAppointment) As Boolean
+            Dim args As New AppointmentEditingEventArgs(appointment)
+            RaiseEvent AppointmentEditing(Me, args)
+            If Not args.Cancel Then _editing = appointment
+            Return Not args.Cancel
+        End Function
+
+        ''' <summary>Ends the edit that BeginEdit started and raises AppointmentEdited; False when none was started.</summary>
+        Public Function Commit() As Boolean
+            Dim edited = _editing
+            _editing = Nothing
+            If edited IsNot Nothing Then RaiseEvent AppointmentEdited(Me, New AppointmentEditedEventArgs(edited))
+            Return edited IsNot Nothing
         End Function
 
         ''' <summary>Removes the appointment from the appointments source; False when it is not there.</summary>
@@ -239,8 +322,14 @@ Namespace Telerik.Windows.Controls
             Dim list = TryCast(AppointmentsSource, IList)
             If list Is Nothing OrElse appointment Is Nothing OrElse Not list.Contains(appointment) Then Return False
             list.Remove(appointment)
+            RaiseEvent AppointmentDeleted(Me, New AppointmentDeletedEventArgs(appointment))
             Return True
         End Function
+
+        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            If e.Key = Key.Delete AndAlso SelectedAppointment IsNot Nothing Then e.Handled = Remove(SelectedAppointment)
+            MyBase.OnKeyDown(e)
+        End Sub
     End Class
 
     ''' <summary>Decides what a drag over the schedule may do; derived classes override the checks.</summary>
@@ -264,6 +353,16 @@ Namespace Telerik.Windows.Controls.ScheduleView
 
     Public Class GroupHeaderProxy
         Public Property Name As Object
+    End Class
+
+    Public Class DateSpan
+        Implements IDateSpan
+        Public Sub New(start As DateTime, [end] As DateTime)
+            Me.Start = start
+            Me.End = [end]
+        End Sub
+        Public ReadOnly Property Start As DateTime Implements IDateSpan.Start
+        Public ReadOnly Property [End] As DateTime Implements IDateSpan.End
     End Class
 
 End Namespace

@@ -1,0 +1,162 @@
+Imports System.Collections.ObjectModel
+Imports System.Data.Entity
+Imports System.Net
+Imports DDB
+
+''' <summary>The jobs of 008_ToolItem's panes whose rules run without WPF: paychecks, the SMS password, statistics, the log lock.</summary>
+<Collection("Generals state")>
+Public Class PanesTests
+    ''' <summary>A main context whose finance rows, fiscal headers and findings are lists in memory; saving stores nothing more.</summary>
+    <DbConfigurationType(GetType(DDBDbConfiguration))>
+    Private Class MemDb
+        Inherits DDB1Entities
+        Public ReadOnly FinanceRows As New MemSet(Of Finance)
+        Public ReadOnly Headers As New MemSet(Of FiscalHeader)
+        Public ReadOnly Findings As New MemSet(Of DDB.Bias)
+        Public Sub New()
+            MyBase.New("Data Source=none")
+        End Sub
+        Public Overrides Property Finances As DbSet(Of Finance)
+            Get
+                Return FinanceRows
+            End Get
+            Set(value As DbSet(Of Finance))
+            End Set
+        End Property
+        Public Overrides Property FiscalHeaders As DbSet(Of FiscalHeader)
+            Get
+                Return Headers
+            End Get
+            Set(value As DbSet(Of FiscalHeader))
+            End Set
+        End Property
+        Public Overrides Property Bias As DbSet(Of DDB.Bias)
+            Get
+                Return Findings
+            End Get
+            Set(value As DbSet(Of DDB.Bias))
+            End Set
+        End Property
+        Public Overrides Function [Set](Of T As Class)() As DbSet(Of T)
+            ' The base constructor asks for the sets before the lists exist.
+            If FinanceRows Is Nothing Then Return MyBase.Set(Of T)()
+            Dim rows As New MemSet(Of T)
+            rows.Rows.AddRange(FinanceRows.Rows.OfType(Of T)())
+            Return rows
+        End Function
+        Public Overrides Function SaveChanges() As Integer
+            Return 0
+        End Function
+    End Class
+
+    Private Class MemSet(Of T As Class)
+        Inherits DbSet(Of T)
+        Implements IQueryable(Of T)
+        Public ReadOnly Rows As New List(Of T)
+        Public Overrides Function Add(entity As T) As T
+            Rows.Add(entity)
+            Return entity
+        End Function
+        Private ReadOnly Property ElementType As Type Implements IQueryable.ElementType
+            Get
+                Return GetType(T)
+            End Get
+        End Property
+        Private ReadOnly Property Expression As Linq.Expressions.Expression Implements IQueryable.Expression
+            Get
+                Return Rows.AsQueryable().Expression
+            End Get
+        End Property
+        Private ReadOnly Property Provider As IQueryProvider Implements IQueryable.Provider
+            Get
+                Return Rows.AsQueryable().Provider
+            End Get
+        End Property
+        Private Function GetEnumeratorOfT() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
+            Return Rows.GetEnumerator()
+        End Function
+        Private Function GetEnumeratorPlain() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return Rows.GetEnumerator()
+        End Function
+    End Class
+
+    ''' <summary>A finance view model on the in-memory context, with empty lists (its constructor opens the SQL Server connection, so it is made without it).</summary>
+    Private Shared Function NewFinance(db As MemDb) As FinanceV
+        Dim vm = CType(Runtime.CompilerServices.RuntimeHelpers.GetUninitializedObject(GetType(FinanceV)), FinanceV)
+        vm.dbx = db
+        vm.Finance = New ObservableCollection(Of Finance)
+        vm.Paychecks = New ObservableCollection(Of Paycheck)
+        vm.Bills = New ObservableCollection(Of Bill)
+        vm.LabPayments = New ObservableCollection(Of LabPayment)
+        vm.TreatPayments = New ObservableCollection(Of TreatPayment)
+        vm.TrtTransaction = New ObservableCollection(Of TrtTransaction)
+        vm.FiscalHeaders = New ObservableCollection(Of FiscalHeader)
+        vm.PayChecksOfTheMonths = New ObservableCollection(Of PaymentsMonthSummary)
+        vm.BiasAttached = New ObservableCollection(Of BiasOfMonth)
+        vm.BiasPaysSummary = New ObservableCollection(Of BiasMonthSummary)
+        vm.LabTRTPayments = New ObservableCollection(Of LabPaymentsMonth)
+        Return vm
+    End Function
+
+    <Fact>
+    Public Sub PaycheckAddedToThePaychecksListIsOneRow()
+        Dim stations As List(Of String) = Generals.IPMask
+        Generals.IPMask = New List(Of String)
+        Try
+            Dim db As New MemDb()
+            Dim pay As New Paycheck With {.WorkerId = 3, .Fdate = Date.Today}
+            ' ShowAddPaycheck's write: the pane's paychecks list.
+            NewFinance(db).Paychecks.Add(pay)
+            Assert.Same(pay, db.FinanceRows.Rows.Single())
+        Finally
+            Generals.IPMask = stations
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SmsPasswordSavedAsTheSettingsScreenSavesItIsTheOneSentToTheGateway()
+        Dim port As Integer
+        Using probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+            probe.Start()
+            port = CType(probe.LocalEndpoint, IPEndPoint).Port
+        End Using
+        Using gateway As New HttpListener()
+            gateway.Prefixes.Add("http://localhost:" & port & "/")
+            gateway.Start()
+            Dim received = gateway.GetContextAsync().ContinueWith(
+                Function(t)
+                    Dim q = t.Result.Request.QueryString
+                    t.Result.Response.Close()
+                    Return q
+                End Function)
+            Dim saved As S1 = Generals.Settings
+            ' As SS saves it (Al_SS, txtPassword2_PasswordChanged).
+            Dim stored As String = ToolItem.StrEH.Encrypt("s3cret!", Mid(ToolItem.PaneHelpers.EncryptionKey, 3, 15), "")
+            Generals.Settings = New S1 With {.SMSInterop = True, .smsUrl = "http://localhost:" & port, .misc1 = "jameelonweb", .smsUsername = "clinic", .smsPassword = stored}
+            Try
+                Call New SOLMENO.sSMS().SendMessage("test", "0501234567")
+                Assert.NotEqual("s3cret!", stored)
+                Assert.Equal("s3cret!", received.Result("password"))
+            Finally
+                Generals.Settings = saved
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LogLockCanBeTakenAgainAfterAFailingRead()
+        Try
+            ToolItem.PaneHelpers.LoaclLockUpdate()
+            Throw New InvalidOperationException("the read failed")
+            ToolItem.PaneHelpers.LoaclLockSave()
+        Catch ex As InvalidOperationException
+        End Try
+        ToolItem.PaneHelpers.LoaclLockUpdate()
+        ToolItem.PaneHelpers.LoaclLockSave()
+        ' Released: another reader takes it.
+        Assert.True(Task.Run(Sub()
+                                 ToolItem.PaneHelpers.LoaclLockUpdate()
+                                 ToolItem.PaneHelpers.LoaclLockSave()
+                             End Sub).Wait(5000))
+    End Sub
+End Class
