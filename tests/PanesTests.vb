@@ -144,6 +144,39 @@ Public Class PanesTests
     End Sub
 
     <Fact>
+    Public Sub ValidationQueryHoldsEachPaidFindingOnce()
+        Dim saved As DDB1Entities = Generals.db
+        Dim db As New MemDb()
+        db.Findings.Rows.AddRange({New DDB.Bias With {.Id = 1}, New DDB.Bias With {.Id = 2}, New DDB.Bias With {.Id = 3}})
+        db.FinanceRows.Rows.AddRange({New TreatPayment With {.BiasId = 1}, New TreatPayment With {.BiasId = 1}, New TreatPayment With {.BiasId = 2}})
+        Generals.db = db
+        Try
+            ' PaneStat.BiasQuery's join.
+            Dim found = (From b In Generals.db.Bias Join p In ToolItem.PaneHelpers.OpenedWorkerList On p.BiasId Equals b.Id Select b).ToList()
+            Assert.Equal({1, 2}, found.Select(Function(b) b.Id))
+        Finally
+            Generals.db = saved
+        End Try
+    End Sub
+
+    <Fact>
+    Public Async Function PeriodFiguresSumTheMonthsFindingsAndPayments() As Task
+        Dim vm = NewFinance(New MemDb())
+        Dim year As New FiscalHeader With {.Id = 1, .FH_YEAR = "2024", .FH_MONTH = "0"}
+        vm.FiscalHeaders = New ObservableCollection(Of FiscalHeader)({year})
+        vm.TreatPayments = New ObservableCollection(Of TreatPayment)({New TreatPayment With {.Fdate = New Date(2024, 3, 5), .Amount = 200D, .CHECK_STATUS = 2, .usd_value = 0D, .Collected = 0D, .TrdRET = 0D}})
+        vm.BiasAttached.Add(New BiasOfMonth With {.TimeYear = 2024, .TimeMonth = 3, .Status = 1, .PAY_BY_PATIENT = 150D})
+
+        Dim month As FiscalHeader = Await New Accounting().GetFiscalHead(vm, 2024, 3)
+
+        Assert.Equal({"2024", "3"}, {month.FH_YEAR, month.FH_MONTH})
+        ' The month's payments, and what its findings leave the patients to pay on the year's stored header.
+        Assert.Equal(200D, vm.PayChecksOfTheMonths.First().Sumtotal)
+        Assert.Equal(150D, year.SumbiasDebtor)
+        Assert.Single(vm.FiscalHeaders, Function(h) h.FH_YEAR = "2024" AndAlso h.FH_MONTH = "0")
+    End Function
+
+    <Fact>
     Public Sub LogLockCanBeTakenAgainAfterAFailingRead()
         Try
             ToolItem.PaneHelpers.LoaclLockUpdate()

@@ -28,13 +28,16 @@ Partial Public Class PaneStat
     ''' workers.
     ''' </summary>
     Private Sub PaneStat_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
-        ' The callers give no view model; the figures then come from the pane's own.
-        If DataContext Is Nothing Then DataContext = New FinanceV
+        ' The pane inherits the main window's data (its settings row) unless it is given a finance view
+        ' model; the figures then come from the pane's own.
+        If TypeOf DataContext IsNot FinanceV Then DataContext = New FinanceV
         finstat = CType(DataContext, FinanceV)
         updateContent()
         TabItem1.DataContext = TabItemListSelector.GetTabItem(Generals.GetTabItemText(Me))
         Dim Is_All_Validated_Calculated As Boolean = PX_Is_All_Validated_Calculated
         If Is_All_Validated_Calculated = True Or GetAccountWorkers(OpenedCompanyId).Where(Function(x) x.IsTreasury = False).Count = 0 Then ButtonsGrid.Visibility = Visibility.Collapsed
+        ' The pane opens on the figures of the current year.
+        ChooseDate(Date.Now.Year, 0)
     End Sub
 
     Private Sub PaneStat_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
@@ -189,12 +192,18 @@ Partial Public Class PaneStat
         ChooseDate(Fiscal_Year, 0)
     End Sub
 
-    Private Sub ChooseDate(Fiscal_Year As Integer, Month As Integer, Optional sender As Integer = 0)
+    Private Async Sub ChooseDate(Fiscal_Year As Integer, Month As Integer, Optional sender As Integer = 0)
         ' Before the pane is loaded nothing is changed and no fiscal data is fetched.
         If IsLoaded Then
             YearSelectorDropButton.Content = Fiscal_Year
             If Month > 0 Then MonthSelectorDropButton.Content = Month
-            Dim row = New Accounting().GetFiscalHead(TabControl1, Fiscal_Year, Month)
+            Try
+                ' The finance lists are read again; the Numbers tab then shows the period's figures.
+                Dim loaded As Boolean = Await finstat.RefreshAsync()
+                TabItem1.DataContext = Await New Accounting().GetFiscalHead(finstat, Fiscal_Year, Month)
+            Catch ex As Exception
+                AddMessage(27, "Error while computing the statistics: " & ex.ToString, "")
+            End Try
         End If
     End Sub
 
@@ -386,6 +395,8 @@ Partial Public Class PaneStat
             If Not e.Cancelled = True Then
                 RefreshStack.Visibility = Visibility.Collapsed
                 StopRotate()
+                ' The validated balances are kept.
+                Generals.db.SaveChanges()
             End If
             StandardMessage(AddMessages.TaskCompleted)
         End If

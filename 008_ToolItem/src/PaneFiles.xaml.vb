@@ -15,6 +15,12 @@ Public Class PaneFiles
         DataContext = patient
     End Sub
 
+    ''' <summary>The pane lists the files of the folder that it is given as its data.</summary>
+    Private Sub PaneFiles_DataContextChanged(sender As Object, e As DependencyPropertyChangedEventArgs) Handles Me.DataContextChanged
+        Dim folder = TryCast(DataContext, IO.DirectoryInfo)
+        FilesList.ItemsSource = If(folder IsNot Nothing AndAlso folder.Exists, folder.GetFiles(), Nothing)
+    End Sub
+
 
     ''' <summary>
     ''' Runs on every Loaded of the header TextBlock; any language not matched below keeps the XAML

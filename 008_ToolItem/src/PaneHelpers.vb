@@ -485,10 +485,10 @@ Public Module PaneHelpers
     Public Property PX_Is_All_Validated_Calculated As Boolean
     ''' <summary>The company (clinic) whose accounts are open.</summary>
     Public Property OpenedCompanyId As Integer
-    ''' <summary>The payments the workers took: the treatments (biases) they pay are the ones validated.</summary>
+    ''' <summary>The payments the workers took, one per treatment (bias) paid: those treatments are the ones validated.</summary>
     Public ReadOnly Property OpenedWorkerList As IQueryable(Of TreatPayment)
         Get
-            Return Generals.db.Set(Of TreatPayment)().Where(Function(x) x.Deleted = False Or x.Deleted Is Nothing)
+            Return Generals.db.Set(Of TreatPayment)().Where(Function(x) x.Deleted = False Or x.Deleted Is Nothing).GroupBy(Function(x) x.BiasId).Select(Function(g) g.FirstOrDefault())
         End Get
     End Property
     ''' <summary>The workers (the suite keeps one company per database).</summary>

@@ -187,6 +187,7 @@ Public Class PaneInsurance
         NewCompany.ContractType = 1
         NewCompany.ContractStartDate = Date.Today
         App.ViewModel.colCompanyView.Add(NewCompany)
+        SaveDbChanges()
 
         ' New companies are appended, so moving to the last item selects the new one through the
         ' synchronized current item.
@@ -272,6 +273,7 @@ Public Class PaneInsurance
 
                     Try
                         Logging.SetLine(156)
+                        SaveDbChanges()
 
                     Catch ex As Exception
                         MessageableException.SendMessage(10861, ex.ToString, "")
@@ -318,6 +320,7 @@ Public Class PaneInsurance
                 ' while an add is in progress.
                 ContractsView.CommitNew()
                 Logging.SetLine(179)
+                SaveDbChanges()
                 ContractsSource.View.Refresh()
                 lstbxCurrentChanges.UpdateLayout()
                 txtContractTitle.Focus()
@@ -394,6 +397,7 @@ Public Class PaneInsurance
 
 
                 Logging.SetLine(230)
+                SaveDbChanges()
 
             Catch ex As Exception
                 MessageableException.SendMessage(232, ex.ToString, "")
@@ -437,6 +441,7 @@ Public Class PaneInsurance
 
                         Next
                         Logging.SetLine(254)
+                        SaveDbChanges()
                     End If
                     ' Returns True whenever a contract is current, even when the plan view is
                     ' Nothing and nothing was added.
@@ -504,9 +509,9 @@ Public Class PaneInsurance
         If WPFMessagebox.Show(removeheader, Sureremove, MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No, MessageBoxOptions.RtlReading) = MessageBoxResult.No Then
         Else
 
-            ' The plan removed is the plan view's current item, and its coinsurance rows are
-            ' removed first.
-            Dim TRT_P As TreatPlan = CType(TreatPlanView.CurrentItem, TreatPlan)
+            ' The plan removed is the one of the row whose button was clicked, and its coinsurance
+            ' rows are removed first.
+            Dim TRT_P As TreatPlan = CType(CType(sender, FrameworkElement).DataContext, TreatPlan)
 
             If TRT_P IsNot Nothing Then
 
@@ -526,6 +531,7 @@ Public Class PaneInsurance
                 Generals.db.TreatPlan.Remove(TRT_P)
 
                 Logging.SetLine(293)
+                SaveDbChanges()
                 Populate_CollectionViews()
             End If
         End If
@@ -535,12 +541,19 @@ Public Class PaneInsurance
 
     Private Sub TreatPlan_Save_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles TreatPlan_Save.Click
         Logging.SetLine(297)
+        SaveDbChanges()
         ' Refreshing the plan view makes the list show edited titles.
         TreatPlanSource.View.Refresh()
     End Sub
 
     Private Sub DoneEditingPlanBtn_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles DoneEditingPlanBtn.Click
         Logging.SetLine(301)
+        SaveDbChanges()
+    End Sub
+
+    ''' <summary>The company profile's and the contracts' edits, which no button saves, are kept when the pane closes.</summary>
+    Private Sub PaneInsurance_Unloaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
+        SaveDbChanges()
     End Sub
 
     ''' <summary>

@@ -122,8 +122,8 @@ Public Class PaneLibrary
         Dim drg = DrugGridView.CurrentItem
         Dim myield As MessageBoxResult
         If Not drg Is Nothing Then ' si l'element existe dans la liste
-            DrugGridView.Items.Remove(drg) 'supprimer
-            Dim exists = Generals.dbs.Drugs.Contains(TryCast(drg, Drug1))
+            Generals.dbs.Drugs.Remove(TryCast(drg, Drug1)) 'supprimer
+            Generals.dbs.SaveChanges()
             ' Clearing the box raises TextChanged, and Search then also sees empty text and clears
             ' the grid source.
             DrugSearchTextBox.Text = "" 'reinitialiser le champ de Search
@@ -169,9 +169,9 @@ Public Class PaneLibrary
         ' infection type node fills the grid with its items.
         If TryCast(it.Tag, ICD_Dictionary1) IsNot Nothing Then
             Dim listicds = TryCast(it.Tag, ICD_Dictionary1).ID
-            ' WPF refuses to set ItemsSource while Items still holds entries, so the list is
-            ' cleared first.
-            it.Items.Clear()
+            ' The children loaded before are let go first (Items can't be cleared while an
+            ' ItemsSource fills them).
+            it.ItemsSource = Nothing
             Dim icds = (From c In Generals.dbs.InfectionTypes1
                       Where c.ICD_Dictionary1Id = listicds AndAlso c.DeleteMark = False).AsParallel
             it.ItemsSource = icds
@@ -191,7 +191,7 @@ Public Class PaneLibrary
         ' selecting it.
         If TryCast(it.Tag, ICD_Dictionary1) IsNot Nothing Then
             Dim listicdsType1 = TryCast(it.Tag, ICD_Dictionary1).ID
-            it.Items.Clear()
+            it.ItemsSource = Nothing
             Dim icdstype2 = (From c In Generals.dbs.InfectionTypes1
                        Where c.ICD_Dictionary1Id = listicdsType1 AndAlso c.DeleteMark = False).AsParallel
             it.ItemsSource = icdstype2

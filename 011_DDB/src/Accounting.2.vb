@@ -16,11 +16,19 @@ Partial Public Class Accounting
         End Get
     End Property
 
-    ''' <summary>The 008 fiscal pane: the header of the year (and month) of the finance view that owner shows; Nothing without one.</summary>
-    Public Function GetFiscalHead(owner As Object, year As Integer, month As Integer) As FiscalHeader
-        Dim vm = TryCast(TryCast(owner, FrameworkElement)?.DataContext, FinanceV)
-        If vm Is Nothing Then Return Nothing
-        Return MoveToYearOrCreateIt(vm, year, month)
+    ''' <summary>
+    ''' The 008 statistics pane: the figures of a year (month 0) or of one of its months over the finance
+    ''' view's lists, on that period's header (the stored one when the lists hold it). The paychecks and lab
+    ''' payments are summed before the balance, which reads them; a month's payment sums go on its row of
+    ''' PayChecksOfTheMonths, which FH_ClacAllPXStats expects to find.
+    ''' </summary>
+    Public Async Function GetFiscalHead(vm As FinanceV, year As Integer, month As Integer) As Task(Of FiscalHeader)
+        If month > 0 AndAlso Not vm.PayChecksOfTheMonths.Any(Function(s) s.PayYear = year AndAlso s.PayMonth = month) Then
+            vm.PayChecksOfTheMonths.Add(New PaymentsMonthSummary With {.PayYear = year, .PayMonth = month})
+        End If
+        Dim paid As Boolean = Await CalcPaychecks(vm, year, month)
+        CalcLabPayments(vm, year, month)
+        Return Await Calc_Balance(vm, year, month)
     End Function
 
     ''' <summary>The part of a bias paid through its transactions.</summary>

@@ -30,6 +30,10 @@ Partial Public Class FinanceV
     Public Function RefreshPaychecksAsync() As Task(Of Boolean)
         Return LoadPaycheckData()
     End Function
+    ''' <summary>Reads all the finance lists again (as Source does), for the statistics pane's figures.</summary>
+    Public Function RefreshAsync() As Task(Of Boolean)
+        Return LoadFinanceData()
+    End Function
 
     ''' <summary>The date whose year the statistics show.</summary>
     Public Function GetMax() As Date
