@@ -79,7 +79,7 @@ Partial Public Class B
 
         Catch ex As Exception
             Generals.MsgErr(37778)
-            SOLMENO.Generals.MsgWin(33, Generals.GetDicValue(37873) + vbCrLf + ex.Message, "")
+            DDB.Generals.MsgWin(33, Generals.GetDicValue(37873) + vbCrLf + ex.Message, "")
             Generals.CloseWaitImage()
         End Try
 

@@ -20,10 +20,10 @@ Partial Public Class Offers
         ' text. Any other release hides the label and puts a 20% discount text on the re-register
         ' button, in Arabic or English only.
         If mRelaise.Contains("V") Then
-            Me.lblDiscount.Visibility = Windows.Visibility.Visible
+            Me.lblDiscount.Visibility = Visibility.Visible
             Me.reRegisterBtnBlock2.Text = ""
         Else
-            Me.lblDiscount.Visibility = Windows.Visibility.Collapsed
+            Me.lblDiscount.Visibility = Visibility.Collapsed
             If Generals.CurrentLanguage = ProgramLanguage.Arabic Then
                 Me.reRegisterBtnBlock2.Text = "خصم " & "  %" & "20"
             Else
@@ -178,15 +178,15 @@ Partial Public Class Offers
                         End If
                     End If
                 End If
-                Me.BackButton2.Visibility = Windows.Visibility.Visible
+                Me.BackButton2.Visibility = Visibility.Visible
                 Me.ClickedOfferAction()
                 Return
             End If
             If TryCast(Me.ProTrans.Content, StackPanel) IsNot Nothing Then
                 LoadOfferT()
 
-                Me.BackButton.Visibility = Windows.Visibility.Collapsed
-                Me.ShowDetailsButton.Visibility = Windows.Visibility.Visible
+                Me.BackButton.Visibility = Visibility.Collapsed
+                Me.ShowDetailsButton.Visibility = Visibility.Visible
             End If
 
         End If
@@ -220,8 +220,8 @@ Partial Public Class Offers
     ''' Both back buttons are hidden because the first page returns to its offer lists here.
     ''' </summary>
     Private Sub BackButton2_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
-        Me.BackButton2.Visibility = Windows.Visibility.Collapsed
-        Me.BackButton.Visibility = Windows.Visibility.Collapsed
+        Me.BackButton2.Visibility = Visibility.Collapsed
+        Me.BackButton.Visibility = Visibility.Collapsed
         ' Index 1 is the updates and libraries text tab, not the offer tab at index 0.
         Me.MainTab.SelectedIndex = 1
         Me.LoadOfferT()

@@ -71,17 +71,17 @@ Partial Public Class SS
     ''' selection leaves it unchanged.
     ''' </summary>
     Private Sub SpecialityComboSelectionChanged(sender As Object, e As SelectionChangedEventArgs)
-        Dim Reestere As String = DDB.Generals.mRelaise(Mit(6866))
+        Dim Reestere As String = DDB.Generals.mRelaise.ReadValue(Mit(6866))
         If Reestere IsNot Nothing AndAlso Reestere IsNot String.Empty Then
             ' Writes only when the selection equals the stored value, so this rewrites the same
             ' value and never replaces it.
             If sender.SelectedValue = CInt(Reestere) Then
-                DDB.Generals.mRelaise(Mit(6866)) = CStr(sender.SelectedValue)
+                DDB.Generals.mRelaise.WriteValue(Mit(6866), CStr(sender.SelectedValue))
             End If
             Exit Sub
         End If
 
-        DDB.Generals.mRelaise(Mit(6866)) = CStr(sender.SelectedValue)
+        DDB.Generals.mRelaise.WriteValue(Mit(6866), CStr(sender.SelectedValue))
     End Sub
 
     Private Sub DiagnosticGroupBox_GotMouseCapture(sender As Object, e As MouseEventArgs)
@@ -96,7 +96,7 @@ Partial Public Class SS
         If EF.GetValue = 214 Then Exit Sub
         ' Runs only when the stored speciality already equals the selection, so a differing choice
         ' is ignored here.
-        If DDB.Generals.mRelaise(Mit(6866)) = ClinicSpecialityCombo.SelectedValue Then
+        If DDB.Generals.mRelaise.ReadValue(Mit(6866)) = ClinicSpecialityCombo.SelectedValue Then
             Dim MainId As Integer = 1
             ' Only the Mit(32054) case updates data; every other case just falls through to
             ' storing the value below.
@@ -145,7 +145,7 @@ Partial Public Class SS
                 Case Mit(32103)
             End Select
 
-            DDB.Generals.mRelaise(Mit(6866)) = CStr(ClinicSpecialityCombo.SelectedValue)
+            DDB.Generals.mRelaise.WriteValue(Mit(6866), CStr(ClinicSpecialityCombo.SelectedValue))
         End If
     End Sub
 
@@ -157,7 +157,7 @@ Partial Public Class SS
         If Not IsNothing(TreatGroupCombo.SelectedValue) Then
             ' CInt throws if the selected value is not numeric. The value is stored as a string.
             Dim Reestere = CInt(TreatGroupCombo.SelectedValue)
-            DDB.Generals.mRelaise(Mit(32108)) = CStr(Reestere)
+            DDB.Generals.mRelaise.WriteValue(Mit(32108), CStr(Reestere))
         End If
     End Sub
 

@@ -7,7 +7,7 @@ Imports SOLMENO
 Partial Public Class SearchBox
 	Inherits RadDropDownButton
 
-	Public Shared ReadOnly TreatmentsProperty As DependencyProperty = DependencyProperty.Register("", GetType(Boolean), GetType(toggleButton), New PropertyMetadata(True))
+	Public Shared ReadOnly TreatmentsProperty As DependencyProperty = DependencyProperty.Register("Treatments_or_diag", GetType(Boolean), GetType(SearchBox), New PropertyMetadata(True))
 
 	Public Sub New()
 

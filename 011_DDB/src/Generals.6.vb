@@ -496,6 +496,11 @@ Partial Public Class Generals
         MotionBlurredZoomTransition = 2
         RollTransition = 3
         WaveTransition = 4
+        Sideway = 5
+        Fade = 6
+        ZoomFade = 7
+        Rotation = 8
+        UpDown = 9
     End Enum
     Enum InvoiceDocumentType
         Invoice = 1

@@ -16,6 +16,10 @@ Public Class OfferV
         PRO = 1
         Clinic
         Center
+        ' The same tiers under the offer screen's names (its Advanced, Clinic and Center buttons).
+        Advanced = PRO
+        [Case] = Clinic
+        Treat = Center
     End Enum
 
 
@@ -276,6 +280,41 @@ Public Class OfferV
             Return _centerDevProgramChecked
         End Get
     End Property
+    ''' <summary>The tier the offer screen picked: SelectedOffer under the screen's name.</summary>
+    Public Property TypeOfOffers As OfferType
+        Get
+            Return SelectedOffer
+        End Get
+        Set(value As OfferType)
+            SelectedOffer = value
+        End Set
+    End Property
+
+    ''' <summary>The rooms of the offer screen's add buttons, 1 to 5: treatment room, clinic, reception, accounting, X-ray.</summary>
+    Private Shared ReadOnly PosRooms As Generals.RoomTypo() = {Generals.RoomTypo.TreatmentRoom, Generals.RoomTypo.TreatmentRoom,
+        Generals.RoomTypo.Reception, Generals.RoomTypo.Accountant, Generals.RoomTypo.X_RayRoom}
+    Private _availablePOS As Integer
+    ''' <summary>The add button last pressed; its room is added to the selected tier.</summary>
+    Public Property AvailablePOS As Integer
+        Get
+            Return _availablePOS
+        End Get
+        Set(value As Integer)
+            _availablePOS = value
+            If value >= 1 AndAlso value <= PosRooms.Length Then AddRoom(PosRooms(value - 1))
+        End Set
+    End Property
+
+    ''' <summary>The rooms the offer screen lists under its three tiers and removes with their X button.</summary>
+    Public ReadOnly Property BlackList As New ObservableCollection(Of R)
+    Public ReadOnly Property RedList As New ObservableCollection(Of R)
+    Public ReadOnly Property GoldList As New ObservableCollection(Of R)
+
+    ''' <summary>A new offer, its room names in the current language.</summary>
+    Public Shared Function LoadOfferType() As OfferV
+        Return New OfferV
+    End Function
+
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
     Private Sub NotifyPropertyChanged(<CallerMemberName> Optional ByVal name As String = "")
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(name))

@@ -103,6 +103,13 @@ Namespace Telerik.Windows.Controls
         Public Property EmptyText As String
         Public Property ClearSelectionButtonContent As Object
         Public Property ClearSelectionButtonVisibility As Visibility = Visibility.Collapsed
+
+        Public Event DropDownClosing As EventHandler
+
+        Protected Overrides Sub OnDropDownClosed(e As EventArgs)
+            RaiseEvent DropDownClosing(Me, e)
+            MyBase.OnDropDownClosed(e)
+        End Sub
     End Class
 
     Public Class RadComboBoxItem
