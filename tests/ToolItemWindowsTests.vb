@@ -39,17 +39,4 @@ Public Class ToolItemWindowsTests
         Assert.True(app.IsDeleted)
         Assert.NotNull(app.DateDeleted)
     End Sub
-
-    <Fact>
-    Public Sub ConvertersComputeRoundingMarginsPartsAndLengths()
-        Assert.Equal(12.35D, ConverterMath.RoundDecimal("12.345", Nothing))
-        Assert.Equal(12.3D, ConverterMath.RoundDecimal(12.345, 1))
-        Assert.Equal(80.0, ConverterMath.Constrain(100, 20))
-        Assert.Equal(0.0, ConverterMath.Constrain(10, 20))
-        Assert.True(ConverterMath.IsSame(DayOfWeek.Monday, "monday"))
-        Assert.Equal("Open", ConverterMath.CaptionPart("File | Open | Close", 1))
-        Assert.Equal("", ConverterMath.CaptionPart("File", 3))
-        Assert.Equal("a-b-", ConverterMath.Concatenate({"a", "b", Nothing}, "-"))
-        Assert.Equal(0, ConverterMath.TextLength(Nothing))
-    End Sub
 End Class

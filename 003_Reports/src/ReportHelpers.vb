@@ -13,13 +13,6 @@ Friend Module ReportMessages
     End Sub
 End Module
 
-Public Module ReportWindows
-    ''' <summary>Opens the prescription window that 008 PrescriptionForm has filled.</summary>
-    Public Sub PereReport(report As PersReport)
-        report.Show()
-    End Sub
-End Module
-
 ''' <summary>How a report's period is filled (007 Pxfinan: by month).</summary>
 Public Enum FillType
     DATE_MONTH

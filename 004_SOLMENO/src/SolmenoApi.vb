@@ -1,6 +1,6 @@
 ''' <summary>
-''' The helpers that the other parts call as SOLMENO.SError, SOLMENO.SLanguage, SOLMENO.ToString and
-''' SOLMENO.ToInt, and the hidden-string name CDS that Countries reads.
+''' The helpers that the other parts call as SOLMENO.SError, SOLMENO.SLanguage and SOLMENO.ToString,
+''' and the hidden-string name CDS that Countries reads.
 ''' </summary>
 Public Module SolmenoApi
     ''' <summary>The text that the logs keep for an exception: its message and, when there is one, the inner one.</summary>
@@ -18,12 +18,6 @@ Public Module SolmenoApi
     Public Function ToString(x As Object) As String
         If x Is Nothing OrElse IsDBNull(x) Then Return ""
         Return x.ToString()
-    End Function
-
-    ''' <summary>The number a value holds, 0 when it holds none.</summary>
-    Public Function ToInt(x As Object) As Integer
-        Dim n As Integer
-        Return If(Integer.TryParse(ToString(x).Trim(), n), n, 0)
     End Function
 
     Friend Function CDS(n As Integer) As String

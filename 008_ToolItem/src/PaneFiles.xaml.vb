@@ -10,11 +10,6 @@ Public Class PaneFiles
         InitializeComponent()
     End Sub
 
-    ''' <summary>Opens the pane on a patient's files: the pane's data is that patient's key.</summary>
-    Public Sub NewPane(patient As Object)
-        DataContext = patient
-    End Sub
-
     ''' <summary>The pane lists the files of the folder that it is given as its data.</summary>
     Private Sub PaneFiles_DataContextChanged(sender As Object, e As DependencyPropertyChangedEventArgs) Handles Me.DataContextChanged
         Dim folder = TryCast(DataContext, IO.DirectoryInfo)

@@ -44,9 +44,6 @@ Public Module PaneHelpers
     Public Function RetWord(n As Integer, arabic As Object, english As Object) As String
         Return StringTable.Lookup(n)
     End Function
-    Public Function GetRes(key As String) As String
-        Return StringTable.Lookup(key)
-    End Function
     Public Function GetTranslatedMessageLocalizedFrom(key As String, Optional detail As String = "") As String
         Return StringTable.Lookup(key) & detail
     End Function
@@ -187,13 +184,10 @@ Public Module PaneHelpers
         Return Generals.dbs.Drugs().Where(Function(d) (anywhere AndAlso (d.GenericName.ToLower().Contains(term) OrElse d.PackageName.ToLower().Contains(term))) OrElse
                                               d.GenericName.ToLower().StartsWith(term) OrElse d.PackageName.ToLower().StartsWith(term)).ToList()
     End Function
-    ''' <summary>The ICD entries ticked in the library.</summary>
-    Public ReadOnly Property SelectedIcdItems As New ObservableCollection(Of Object)
+    ''' <summary>An ICD entry ticked or unticked in the library; nothing keeps the choice.</summary>
     Public Sub SelectIcdItem(item As Object)
-        If Not SelectedIcdItems.Contains(item) Then SelectedIcdItems.Add(item)
     End Sub
     Public Sub UnselectIcdItem(item As Object)
-        SelectedIcdItems.Remove(item)
     End Sub
 #End Region
 
@@ -585,9 +579,6 @@ Public NotInheritable Class AppUser
     Public Function ToVisibility(allowed As Boolean) As Visibility
         Return If(allowed, Visibility.Visible, Visibility.Collapsed)
     End Function
-    Public Function GetVisibility(allowed As Boolean) As Visibility
-        Return ToVisibility(allowed)
-    End Function
 End Class
 Public NotInheritable Class UserRights
     Public Property CanBackup As Boolean
@@ -624,12 +615,7 @@ Public NotInheritable Class StrEH
     End Function
 End Class
 
-''' <summary>The part's log (DDB.Generals.SaveToLog) under the names other files call it.</summary>
-Public NotInheritable Class SimpleLogger
-    Public Shared Sub AddLog(n As Integer, text As String, methodName As String)
-        Generals.SaveToLog(n, text, methodName)
-    End Sub
-End Class
+''' <summary>The part's log (DDB.Generals.SaveToLog) under the name other files call it.</summary>
 Public NotInheritable Class DebLog
     Public Shared Sub WriteToLogFile(n As Integer, text As String)
         Generals.SaveToLog(n, text)
@@ -895,14 +881,6 @@ Public NotInheritable Class Managment
             Return If(DDB.Generals.CurrentLanguage = DDB.Generals.ProgramLanguage.Arabic, arabic, english)
         End Function
     End Class
-    Public NotInheritable Class SepiarToolLists
-        ''' <summary>The program language as a number (0: Arabic).</summary>
-        Public Shared ReadOnly Property CurrentLanguage As Integer
-            Get
-                Return DDB.Generals.CurrentLanguage
-            End Get
-        End Property
-    End Class
     Public NotInheritable Class Events
         Public Enum logtype
             UserEdit = 2
@@ -998,7 +976,7 @@ Public NotInheritable Class PlanMVC
     End Function
 End Class
 
-''' <summary>The signed-in user's display settings and the panes that follow them.</summary>
+''' <summary>The signed-in user's display settings.</summary>
 Public NotInheritable Class XUSR
     Public Shared ReadOnly Property Current As New XUSR
     Public Shared ReadOnly Property ClinicLanguage As ProgramLanguage
@@ -1006,29 +984,20 @@ Public NotInheritable Class XUSR
             Return Generals.CurrentLanguage
         End Get
     End Property
-    ''' <summary>The panes to tell when the language or the theme changes.</summary>
-    Public ReadOnly LanguageListeners As New List(Of Object)
-    Public ReadOnly ThemeListeners As New List(Of Object)
-    Public ReadOnly Theme2Listeners As New List(Of Object)
 End Class
 
+''' <summary>Nothing registers the panes for language or theme changes, nor lists the open ones: the removals have nothing to remove.</summary>
 Public NotInheritable Class Utils
-    ''' <summary>The panes that are open.</summary>
-    Public Shared ReadOnly OpenPanes As New List(Of Object)
     Public Shared Sub SetString(target As TextBlock, text As String)
         target.Text = text
     End Sub
     Public Shared Sub RemoveChangeLanguageHandler(pane As Object, user As XUSR)
-        user.LanguageListeners.Remove(pane)
     End Sub
     Public Shared Sub RemoveChangeThemeHandler(pane As Object, user As XUSR)
-        user.ThemeListeners.Remove(pane)
     End Sub
     Public Shared Sub RemoveChangeTheme2Handler(pane As Object, user As XUSR)
-        user.Theme2Listeners.Remove(pane)
     End Sub
     Public Shared Sub RemovePaneFromWindows(pane As Object)
-        OpenPanes.Remove(pane)
     End Sub
 End Class
 

@@ -15,11 +15,6 @@ Partial Public Class Generals
 
     ''' <summary>The LAN sync sender that the view models share.</summary>
     Public Shared ReadOnly Property getsync As New SyncData
-    Public Shared ReadOnly Property SyncDB As SyncData
-        Get
-            Return getsync
-        End Get
-    End Property
 
     ''' <summary>Sends a change of row rowid of file nFile to the other clients.</summary>
     Public Shared Sub sync_add(commando As Commando, nFile As Integer, rowid As Object, updateType As UpdateType, Optional audience As Integer? = Nothing)

@@ -18,10 +18,6 @@ Partial Public Class NotificationModel
         Return _updateFiles
     End Function
 
-    ''' <summary>Which start-up loads are done (the main window loads them one after another).</summary>
-    Public Property IsInfectedItemsLoaded As Boolean
-    Public Property IsTreatmentNamesLoaded As Boolean
-    Public Property IsPatientsLoaded As Boolean
     ''' <summary>Shows a message in the notification area.</summary>
     Public Sub ShowMessage(text As String)
         RequestNotification = text

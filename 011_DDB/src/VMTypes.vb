@@ -89,14 +89,3 @@ Friend NotInheritable Class AppSettings
     Public Shared zdbsetCurrency As Integer
 End Class
 
-
-''' <summary>A count of unread messages as the badge shows it: nothing when there are none.</summary>
-Public Class MessageCounterConverter
-    Implements IValueConverter
-    Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IValueConverter.Convert
-        Return If(value Is Nothing OrElse CInt(value) <= 0, "", CStr(value))
-    End Function
-    Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IValueConverter.ConvertBack
-        Return Binding.DoNothing
-    End Function
-End Class
