@@ -260,8 +260,11 @@ Public Module PaneHelpers
     Public Function GetMainWindow() As Window
         Return Application.Current?.MainWindow
     End Function
-    ''' <summary>The finance view model of a window: one per window, made on first use.</summary>
+    ''' <summary>The finance view model of a window: one per window, made on first use and again once disposed.</summary>
     Public Function Getdb(main As Object) As FinanceV
+        Dim vm = FinanceModels.GetValue(main, Function(k) New FinanceV)
+        If vm.dbx IsNot Nothing Then Return vm
+        FinanceModels.Remove(main)
         Return FinanceModels.GetValue(main, Function(k) New FinanceV)
     End Function
     ''' <summary>True once the element's first load is over (it has been unloaded once); False while it shows for the first time.</summary>

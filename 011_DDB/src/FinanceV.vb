@@ -12,6 +12,7 @@ Partial Public Class FinanceV
     Public Sub Dispose()
         If Not dbx Is Nothing Then
             dbx.Dispose()
+            dbx = Nothing
         End If
         GC.SuppressFinalize(Me)
     End Sub
