@@ -10,7 +10,7 @@ Public Class ChartTests
         Inherits DDB1Entities
         Public ReadOnly Stored As New List(Of Bias)
         Public Saves As Integer
-        Private ReadOnly _bias As New ListSet(Stored)
+        Private ReadOnly _bias As New ListSet(Of Bias)(Stored)
         Public Sub New()
             MyBase.New("Data Source=none")
         End Sub
@@ -24,40 +24,6 @@ Public Class ChartTests
         Public Overrides Function SaveChanges() As Integer
             Saves += 1
             Return 0
-        End Function
-    End Class
-
-    Private Class ListSet
-        Inherits System.Data.Entity.DbSet(Of Bias)
-        Implements IQueryable(Of Bias)
-        Private ReadOnly _items As List(Of Bias)
-        Public Sub New(items As List(Of Bias))
-            _items = items
-        End Sub
-        Public Overrides Function Add(entity As Bias) As Bias
-            _items.Add(entity)
-            Return entity
-        End Function
-        Private ReadOnly Property ElementType As Type Implements IQueryable.ElementType
-            Get
-                Return GetType(Bias)
-            End Get
-        End Property
-        Private ReadOnly Property Expression As System.Linq.Expressions.Expression Implements IQueryable.Expression
-            Get
-                Return _items.AsQueryable().Expression
-            End Get
-        End Property
-        Private ReadOnly Property Provider As IQueryProvider Implements IQueryable.Provider
-            Get
-                Return _items.AsQueryable().Provider
-            End Get
-        End Property
-        Private Function GetEnumeratorOfT() As IEnumerator(Of Bias) Implements IEnumerable(Of Bias).GetEnumerator
-            Return _items.GetEnumerator()
-        End Function
-        Private Function GetEnumeratorPlain() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _items.GetEnumerator()
         End Function
     End Class
 

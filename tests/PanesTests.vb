@@ -10,9 +10,9 @@ Public Class PanesTests
     <DbConfigurationType(GetType(DDBDbConfiguration))>
     Private Class MemDb
         Inherits DDB1Entities
-        Public ReadOnly FinanceRows As New MemSet(Of Finance)
-        Public ReadOnly Headers As New MemSet(Of FiscalHeader)
-        Public ReadOnly Findings As New MemSet(Of DDB.Bias)
+        Public ReadOnly FinanceRows As New ListSet(Of Finance)
+        Public ReadOnly Headers As New ListSet(Of FiscalHeader)
+        Public ReadOnly Findings As New ListSet(Of DDB.Bias)
         Public Sub New()
             MyBase.New("Data Source=none")
         End Sub
@@ -40,43 +40,12 @@ Public Class PanesTests
         Public Overrides Function [Set](Of T As Class)() As DbSet(Of T)
             ' The base constructor asks for the sets before the lists exist.
             If FinanceRows Is Nothing Then Return MyBase.Set(Of T)()
-            Dim rows As New MemSet(Of T)
+            Dim rows As New ListSet(Of T)
             rows.Rows.AddRange(FinanceRows.Rows.OfType(Of T)())
             Return rows
         End Function
         Public Overrides Function SaveChanges() As Integer
             Return 0
-        End Function
-    End Class
-
-    Private Class MemSet(Of T As Class)
-        Inherits DbSet(Of T)
-        Implements IQueryable(Of T)
-        Public ReadOnly Rows As New List(Of T)
-        Public Overrides Function Add(entity As T) As T
-            Rows.Add(entity)
-            Return entity
-        End Function
-        Private ReadOnly Property ElementType As Type Implements IQueryable.ElementType
-            Get
-                Return GetType(T)
-            End Get
-        End Property
-        Private ReadOnly Property Expression As Linq.Expressions.Expression Implements IQueryable.Expression
-            Get
-                Return Rows.AsQueryable().Expression
-            End Get
-        End Property
-        Private ReadOnly Property Provider As IQueryProvider Implements IQueryable.Provider
-            Get
-                Return Rows.AsQueryable().Provider
-            End Get
-        End Property
-        Private Function GetEnumeratorOfT() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
-            Return Rows.GetEnumerator()
-        End Function
-        Private Function GetEnumeratorPlain() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Rows.GetEnumerator()
         End Function
     End Class
 

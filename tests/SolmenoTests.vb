@@ -22,36 +22,6 @@ Public Class SolmenoTests
         End Property
     End Class
 
-    Private Class ListSet(Of T As Class)
-        Inherits System.Data.Entity.DbSet(Of T)
-        Implements IQueryable(Of T)
-        Private ReadOnly _q As IQueryable(Of T)
-        Public Sub New(items As List(Of T))
-            _q = items.AsQueryable()
-        End Sub
-        Private ReadOnly Property ElementType As Type Implements IQueryable.ElementType
-            Get
-                Return _q.ElementType
-            End Get
-        End Property
-        Private ReadOnly Property Expression As System.Linq.Expressions.Expression Implements IQueryable.Expression
-            Get
-                Return _q.Expression
-            End Get
-        End Property
-        Private ReadOnly Property Provider As IQueryProvider Implements IQueryable.Provider
-            Get
-                Return _q.Provider
-            End Get
-        End Property
-        Private Function GetEnumeratorOfT() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
-            Return _q.GetEnumerator()
-        End Function
-        Private Function GetEnumeratorPlain() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _q.GetEnumerator()
-        End Function
-    End Class
-
     <Fact>
     Public Sub PaymentSettlesTheSmallestChargesFirstAndPaysTheNextInPart()
         Dim saved As DDB1Entities = Generals.db
