@@ -113,6 +113,7 @@ Partial Public Class sOutlook
             If Not IsNothing(ApList) Then
 
                 'Chnage appointment to send = true
+                Dim dbsavechanges As SyncData = NewChangesSet()
                 For Each Ap In ApList
                     ' Nothing and False both mean no reminder has gone out yet. Multi resends even
                     ' to appointments already marked.
@@ -125,7 +126,7 @@ Partial Public Class sOutlook
                             Ap.A_pvt_SMS = True
                             error_append = True
                             'Track Appointment modification
-                            Call New SyncData().Command(Commando.Update_Send_Reminder, 6, Ap.Id, UpdateType.Updated, "", 0)
+                            dbsavechanges.Command(Commando.Update_Send_Reminder, 6, Ap.Id, UpdateType.Updated, "", 0)
                         End If
                     End If
                 Next
@@ -552,6 +553,10 @@ Partial Public Class sOutlook
             End If
         End If
     End Sub
+    ' The sender that records (and sends to the other stations) the changes of one pass.
+    Private Function NewChangesSet() As SyncData
+        Return New SyncData()
+    End Function
     Private Sub SaveSendRemind(LIST_OF_AP As List(Of DatabaseAppointments))
         For Each nsr In LIST_OF_AP
             If db.Entry(nsr).State = EntityState.Modified Then

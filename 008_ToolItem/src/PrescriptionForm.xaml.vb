@@ -203,6 +203,8 @@ Partial Public Class PrescriptionForm
                 EnableARabic()
             Case Generals.ProgramLanguage.English
                 EnableEnglish()
+            Case Generals.ProgramLanguage.bangeno
+                EnableBangeno()
             Case Generals.ProgramLanguage.German
                 EnableGerman()
         End Select

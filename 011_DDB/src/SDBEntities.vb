@@ -1,4 +1,5 @@
 Imports System.Data.Entity
+Imports System.Data.Entity.Infrastructure
 
 ''' <summary>
 ''' Context of the dictionaries database, mapped code first like DDB1Entities. Only the sets
