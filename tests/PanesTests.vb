@@ -1,9 +1,8 @@
 Imports System.Collections.ObjectModel
 Imports System.Data.Entity
-Imports System.Net
 Imports DDB
 
-''' <summary>The jobs of 008_ToolItem's panes whose rules run without WPF: paychecks, the SMS password, statistics, the log lock.</summary>
+''' <summary>The jobs of 008_ToolItem's panes whose rules run without WPF: paychecks, statistics, the log lock.</summary>
 <Collection("Generals state")>
 Public Class PanesTests
     ''' <summary>A main context whose finance rows, fiscal headers and findings are lists in memory; saving stores nothing more.</summary>
@@ -80,36 +79,6 @@ Public Class PanesTests
         Finally
             Generals.IPMask = stations
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub SmsPasswordSavedAsTheSettingsScreenSavesItIsTheOneSentToTheGateway()
-        Dim port As Integer
-        Using probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
-            probe.Start()
-            port = CType(probe.LocalEndpoint, IPEndPoint).Port
-        End Using
-        Using gateway As New HttpListener()
-            gateway.Prefixes.Add("http://localhost:" & port & "/")
-            gateway.Start()
-            Dim received = gateway.GetContextAsync().ContinueWith(
-                Function(t)
-                    Dim q = t.Result.Request.QueryString
-                    t.Result.Response.Close()
-                    Return q
-                End Function)
-            Dim saved As S1 = Generals.Settings
-            ' As SS saves it (Al_SS, txtPassword2_PasswordChanged).
-            Dim stored As String = ToolItem.StrEH.Encrypt("s3cret!", Mid(ToolItem.PaneHelpers.EncryptionKey, 3, 15), "")
-            Generals.Settings = New S1 With {.SMSInterop = True, .smsUrl = "http://localhost:" & port, .misc1 = "jameelonweb", .smsUsername = "clinic", .smsPassword = stored}
-            Try
-                Call New SOLMENO.sSMS().SendMessage("test", "0501234567")
-                Assert.NotEqual("s3cret!", stored)
-                Assert.Equal("s3cret!", received.Result("password"))
-            Finally
-                Generals.Settings = saved
-            End Try
-        End Using
     End Sub
 
     <Fact>

@@ -76,7 +76,7 @@ Public Class SyncTests
     End Sub
 
     <Fact>
-    Public Sub SmsReachesTheGatewayWithTheNumberAsGetMobileNoFormatsIt()
+    Public Sub SmsReachesTheGatewayWithTheNumberAsGetMobileNoFormatsItAndThePasswordAsTheSettingsKeepIt()
         Dim port As Integer
         Using probe As New TcpListener(IPAddress.Loopback, 0)
             probe.Start()
@@ -84,11 +84,15 @@ Public Class SyncTests
         End Using
         Dim saved As S1 = Generals.Settings
         Using gateway As New SmsGateway.Gateway("http://localhost:" & port & "/")
-            Generals.Settings = New S1 With {.SMSInterop = True, .smsUrl = "http://localhost:" & port, .misc1 = "jameelonweb", .smsUsername = "clinic"}
+            ' The password as the settings screen stores it (Al_SS, txtPassword2_PasswordChanged).
+            Dim stored As String = ToolItem.StrEH.Encrypt("s3cret!", Mid(ToolItem.PaneHelpers.EncryptionKey, 3, 15), "")
+            Generals.Settings = New S1 With {.SMSInterop = True, .smsUrl = "http://localhost:" & port, .misc1 = "jameelonweb", .smsUsername = "clinic", .smsPassword = stored}
             Try
                 Assert.True(SOLMENO.sSMS.GetInstance().Send("see you", "0501234567"))
                 Assert.Equal("01234567", gateway.Messages.Single().Numbers)
                 Assert.Equal("see you", gateway.Messages.Single().Text)
+                Assert.NotEqual("s3cret!", stored)
+                Assert.Equal("s3cret!", gateway.Messages.Single().Password)
             Finally
                 Generals.Settings = saved
             End Try

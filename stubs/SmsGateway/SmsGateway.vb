@@ -14,6 +14,7 @@ Public Class Gateway
         Public Property Text As String
         Public Property Sender As String
         Public Property User As String
+        Public Property Password As String
     End Class
 
     Private ReadOnly listener As New HttpListener()
@@ -61,10 +62,10 @@ Public Class Gateway
             Select Case path.ToLowerInvariant()
                 Case "/api/sendsms.php"
                     If f("numbers") Is Nothing Then Return CStr(Balance)
-                    Messages.Add(New Sms With {.Numbers = f("numbers"), .Text = f("message"), .Sender = f("sender"), .User = f("username")})
+                    Messages.Add(New Sms With {.Numbers = f("numbers"), .Text = f("message"), .Sender = f("sender"), .User = f("username"), .Password = f("password")})
                 Case "/gateway_api/gateway_api.php"
                     If f("method") = "getpoints" Then Return CStr(Balance)
-                    Messages.Add(New Sms With {.Numbers = f("numbers"), .Text = f("message"), .Sender = f("sender"), .User = f("user")})
+                    Messages.Add(New Sms With {.Numbers = f("numbers"), .Text = f("message"), .Sender = f("sender"), .User = f("user"), .Password = f("pass")})
                 Case Else
                     If Not body.Contains("&sender=") Then Return CStr(Balance)
                     Messages.Add(New Sms With {.Text = body})
