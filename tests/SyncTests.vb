@@ -120,6 +120,7 @@ Public Class SyncTests
     Public Sub NetworkStatusComesFromTheNetworkCheck()
         ' The check's hosts are hidden texts, empty here, so it finds no internet: a flag left set is not believed.
         Generals.internet = True
+        Generals.CheckNetwork()
         Assert.NotEqual(Generals.NetworkStatus.InternetAvailable, Generals.GetNetworkStatus())
     End Sub
 End Class

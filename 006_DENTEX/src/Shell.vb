@@ -180,7 +180,7 @@ Public Module Shell
 #Region "Network, ports and database"
     Public CurrentNetworkStatus As NetworkStatus
     Public Function CheckNetworkStatus() As Task(Of NetworkStatus)
-        Return Task.Run(Function() GetNetworkStatus())
+        Return Task.Run(Function() Generals.CheckNetwork())
     End Function
     ''' <summary>(local network, internet) for the main window's status button.</summary>
     Public Async Function CheckNetworkAsync() As Task(Of (Boolean, Boolean))

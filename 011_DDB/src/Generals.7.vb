@@ -421,11 +421,15 @@ Partial Public Class Generals
     Public Shared m_FileNo As String
     ''' <summary>The logged-in user's record.</summary>
     Public Shared m_LoggedUser As Object
-    ''' <summary>No network, a network without internet, or internet: the network check sets the internet flag.</summary>
+    ''' <summary>No network, a network without internet, or internet (the internet flag, which CheckNetwork sets).</summary>
     Public Shared Function GetNetworkStatus() As NetworkStatus
         If Not NetworkChecker.IsLocalNetworkAvailable() Then Return NetworkStatus.Disconnected
-        internet = Task.Run(Function() NetworkChecker.HasInternetAccessAsync()).Result
         Return If(internet, NetworkStatus.InternetAvailable, NetworkStatus.ConnectedNoInternet)
+    End Function
+    ''' <summary>The program's network check: NetworkChecker's internet test sets the internet flag, and the status follows.</summary>
+    Public Shared Function CheckNetwork() As NetworkStatus
+        internet = NetworkChecker.IsLocalNetworkAvailable() AndAlso Task.Run(Function() NetworkChecker.HasInternetAccessAsync()).Result
+        Return GetNetworkStatus()
     End Function
 
     Enum ICDVersion

@@ -72,13 +72,13 @@ Partial Public Class NotificationModel
     End Function
 
     Private Shared Function GetNetworkStatusAsync() As Task(Of Generals.NetworkStatus)
-        Return Task.Run(Function() GetNetworkStatus())
+        Return Task.Run(Function() Generals.CheckNetwork())
     End Function
 
     ''' <summary>(a network is up, the internet is reachable).</summary>
     Private Shared Function CheckConnectionAsync() As Task(Of (Boolean, Boolean))
         Return Task.Run(Function()
-                            Dim status = GetNetworkStatus()
+                            Dim status = Generals.CheckNetwork()
                             Return (status <> Generals.NetworkStatus.Disconnected, status = Generals.NetworkStatus.InternetAvailable)
                         End Function)
     End Function
