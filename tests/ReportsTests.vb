@@ -31,4 +31,22 @@ Public Class ReportsTests
         ' The string table ships empty, so only the figures remain: remaining, paid, count, total.
         Assert.Equal("3002003500", Reports.pxInvoice.BalanceText(payment))
     End Sub
+
+    <Fact>
+    Public Sub FinanceReportTakesEnglishCultureAndKeepsTheThreadsForGerman()
+        Dim saved = CultureInfo.CurrentCulture, savedUi = CultureInfo.CurrentUICulture
+        Try
+            CultureInfo.CurrentCulture = New CultureInfo("de-DE")
+            DDB.Generals.CurrentLang = DDB.Generals.ProgramLanguage.German
+            Dim report As New Reports.FinanceAllInComs
+            Assert.Equal("de-DE", CultureInfo.CurrentUICulture.Name)
+            DDB.Generals.CurrentLang = DDB.Generals.ProgramLanguage.English
+            report = New Reports.FinanceAllInComs
+            Assert.Equal("en-GB", CultureInfo.CurrentUICulture.Name)
+        Finally
+            DDB.Generals.CurrentLang = 0
+            CultureInfo.CurrentCulture = saved
+            CultureInfo.CurrentUICulture = savedUi
+        End Try
+    End Sub
 End Class

@@ -73,8 +73,8 @@ Partial Public Class FinanceAllInComs
         netTotal = 0
         Dim culture As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Dim arr As String() = New String(3) {culture.Name, "en-GB", "fr-FR", "it-IT"}
-        ' ProgramLanguage must be 0 to 3, or indexing arr throws.
-        Dim newculture As New CultureInfo(arr(Generals.CurrentLang))
+        ' English, French and Italian index arr from 1 to 3; any other language (IndexOf's -1) takes 0, the thread's culture.
+        Dim newculture As New CultureInfo(arr(Array.IndexOf({Generals.ProgramLanguage.English, Generals.ProgramLanguage.French, Generals.ProgramLanguage.Italian_}, Generals.CurrentLang) + 1))
         ' Only the UI culture changes. Number and date formats stay with the thread's current
         ' culture.
         System.Threading.Thread.CurrentThread.CurrentCulture = culture
