@@ -7,7 +7,7 @@ Partial Class Appointments
         Dim currentCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
         Dim cultureNames As String() = {currentCulture.ToString(), "ar-SA", "en-US", "fr-FR"}
         Dim reportCulture As System.Globalization.CultureInfo
-        reportCulture = New System.Globalization.CultureInfo(cultureNames(DDB.Generals.CurrentLang))
+        reportCulture = New System.Globalization.CultureInfo(cultureNames(ReportLanguage(GPL.Arabic, GPL.English, GPL.French)))
         System.Threading.Thread.CurrentThread.CurrentCulture = reportCulture
         System.Threading.Thread.CurrentThread.CurrentUICulture = reportCulture
         Try

@@ -130,11 +130,10 @@ Partial Public Class DoctorShare2
                                     My.Resources.PersianFarsi,
                                     My.Resources.EnglishUS}
 
-        ' ProgramLanguage picks an index into StartupLanguage. 0 keeps the startup culture's name,
-        ' and 1 to 3 take names from resources. Any other value throws IndexOutOfRangeException. A
-        ' resource string that is not a valid culture name throws CultureNotFoundException.
+        ' English takes the EnglishUS name from resources (no program language is Persian); any other language keeps
+        ' the startup culture's name. A resource string that is not a valid culture name throws CultureNotFoundException.
         Dim ReportsCulture As CultureInfo =
-        New CultureInfo(StartupLanguage(CInt(CurrentLang)))
+        New CultureInfo(StartupLanguage(ReportLanguage(GPL.None, GPL.None, GPL.English)))
         ' Only the UI culture switches to the report language, so resource lookups follow
         ' ProgramLanguage. Number and date formatting stay on the startup culture.
         Threading.Thread.CurrentThread.CurrentCulture = StartupCulture

@@ -115,10 +115,9 @@ Partial Public Class DoctorTreatShare
     Public Sub New()
         InitializeComponent()
         Dim oldCulture As CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
-        ' Generals.CurrentLang indexes this array, so it must be 0 to 3 or an
-        ' IndexOutOfRangeException is thrown. Index 0 reuses the current culture's LCID.
+        ' Greek, French and German take their LCIDs; any other language reuses the current culture's.
         Dim cultures() As Integer = {oldCulture.LCID, 1032, 1036, 1031}
-        Dim temCult As New CultureInfo(cultures(Generals.CurrentLang))
+        Dim temCult As New CultureInfo(cultures(ReportLanguage(GPL.Greek, GPL.French, GPL.German)))
         ' CurrentCulture gets back its own earlier value, so number and date formatting keep the
         ' thread's culture. Only the UI culture below changes, and the change stays on the thread
         ' after this constructor returns.

@@ -59,10 +59,9 @@ Public Class Expenses
     Public Sub New()
         InitializeComponent()
         Dim ci As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        ' Indexed by CurrentLang. Index 0 keeps the current culture name. A value outside 0
-        ' to 3 throws here, outside the Try, so construction fails.
+        ' English, Arabic and French take their cultures; any other language keeps the current culture name.
         Dim arrChange() As String = {ci.Name, "en-US", "ar-EG", "fr-FR"}
-        Dim CI_new As New Globalization.CultureInfo(arrChange(CurrentLang))
+        Dim CI_new As New Globalization.CultureInfo(arrChange(ReportLanguage(GPL.English, GPL.Arabic, GPL.French)))
         ' CurrentCulture is put back to its own value, so number and date formatting keep the
         ' thread's culture. Only CurrentUICulture follows the language setting.
         Threading.Thread.CurrentThread.CurrentCulture = ci

@@ -73,8 +73,8 @@ Partial Public Class FinanceAllInComs
         netTotal = 0
         Dim culture As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Dim arr As String() = New String(3) {culture.Name, "en-GB", "fr-FR", "it-IT"}
-        ' English, French and Italian index arr from 1 to 3; any other language (IndexOf's -1) takes 0, the thread's culture.
-        Dim newculture As New CultureInfo(arr(Array.IndexOf({Generals.ProgramLanguage.English, Generals.ProgramLanguage.French, Generals.ProgramLanguage.Italian_}, Generals.CurrentLang) + 1))
+        ' English, French and Italian take their cultures; any other language keeps the thread's.
+        Dim newculture As New CultureInfo(arr(ReportLanguage(GPL.English, GPL.French, GPL.Italian_)))
         ' Only the UI culture changes. Number and date formats stay with the thread's current
         ' culture.
         System.Threading.Thread.CurrentThread.CurrentCulture = culture

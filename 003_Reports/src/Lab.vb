@@ -8,9 +8,8 @@ Partial Class Lab
         InitializeComponent()
         Dim curca As Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
         Dim langlist() As String = {curca.Name, "el-GR", "en-US", "fr-FR"}
-        ' Language 0 keeps the thread's culture, and 1 to 3 pick el-GR, en-US or fr-FR. Any
-        ' other value throws here, outside the Try.
-        Dim ci As New System.Globalization.CultureInfo(langlist(DDB.Generals.CurrentLang))
+        ' Greek, English and French take el-GR, en-US or fr-FR; any other language keeps the thread's culture.
+        Dim ci As New System.Globalization.CultureInfo(langlist(ReportLanguage(GPL.Greek, GPL.English, GPL.French)))
         ' CurrentCulture is set back to itself, so dates and N2 amounts keep the thread's
         ' formatting. Only the UI culture follows the language setting.
         System.Threading.Thread.CurrentThread.CurrentCulture = curca

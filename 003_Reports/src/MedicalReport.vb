@@ -46,9 +46,8 @@ Partial Public Class MedicalReport
         Dim oldCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
         Dim arr() As String = {oldCulture.ToString, My.Resources.Culture1, My.Resources.Culture2, My.Resources.Culture3}
 
-        ' The ProgramLanguage enum value indexes arr, so position 0 keeps the thread's own culture
-        ' name and 1 to 3 pick a resource culture.
-        newCulture = New System.Globalization.CultureInfo(arr(CInt(DDB.Generals.CurrentLang)))
+        ' English, French and Spanish pick a resource culture; any other language keeps the thread's own culture name.
+        newCulture = New System.Globalization.CultureInfo(arr(ReportLanguage(GPL.English, GPL.French, GPL.Spanish)))
         ' Only the UI culture switches, so labels follow the program language while dates and
         ' numbers keep the thread's formatting culture.
         System.Threading.Thread.CurrentThread.CurrentCulture = oldCulture

@@ -12,11 +12,10 @@ Partial Public Class PrescriptionReport
         InitializeComponent()
 
         Dim currentCi = System.Threading.Thread.CurrentThread.CurrentCulture
-        ' Indexed by Generals.CurrentLang: 0 keeps the thread's culture, 1–3 pick a fixed one;
-        ' other values throw here, outside the Try.
+        ' Arabic, English and French take a fixed culture; any other language keeps the thread's.
         Dim ci = {currentCi.Name, "ar-SA", "en-US", "fr-FR"}
 
-        Dim newCi As New System.Globalization.CultureInfo(ci(Generals.CurrentLang))
+        Dim newCi As New System.Globalization.CultureInfo(ci(ReportLanguage(GPL.Arabic, GPL.English, GPL.French)))
         ' Only the UI culture changes; dates and numbers still format with the thread's original
         ' culture.
         System.Threading.Thread.CurrentThread.CurrentCulture = currentCi

@@ -20,11 +20,9 @@ Partial Public Class PxPayements
         Paid = Nothing
         InitializeComponent()
         Dim initCulture As Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
-        ' The array is indexed by ProgramLanguage. Entry 0 keeps the thread's own culture name,
-        ' and 1 to 3 pick fixed cultures. Any value outside 0 to 3 throws here, before the Try, so
-        ' the constructor fails rather than reaching the error report below.
+        ' Arabic, English and French pick fixed cultures; any other language keeps the thread's own culture name.
         Dim strArrayForArabic() As String = {initCulture.Name, "ar-SA", "en-US", "fr-FR"}
-        newCulture = New System.Globalization.CultureInfo(strArrayForArabic(DDB.Generals.CurrentLang))
+        newCulture = New System.Globalization.CultureInfo(strArrayForArabic(ReportLanguage(GPL.Arabic, GPL.English, GPL.French)))
         System.Threading.Thread.CurrentThread.CurrentCulture = initCulture
         ' Only the UI culture follows the program language. CurrentCulture stays as the thread had
         ' it, so number and date formatting are not switched to the chosen language.

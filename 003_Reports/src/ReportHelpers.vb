@@ -35,3 +35,13 @@ Namespace CommonUi
         End Function
     End Class
 End Namespace
+
+Friend Module ReportCultures
+    ''' <summary>
+    ''' The index of a report's culture list for the program's language: its place, from 1, among the languages that the
+    ''' list's entries after the first name; 0, the thread's own culture, for any other language.
+    ''' </summary>
+    Public Function ReportLanguage(ParamArray languages() As GPL) As Integer
+        Return Array.IndexOf(languages, Generals.CurrentLang) + 1
+    End Function
+End Module

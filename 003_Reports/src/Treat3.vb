@@ -22,9 +22,8 @@ Partial Public Class Treat3
             currentCulture.Name,
             My.Resources.en, My.Resources.fr, My.Resources.ar
         }
-        ' CurrentLang picks the culture: 0 keeps the current UI culture's name and 1 to 3 take names
-        ' from resources; any other value throws here.
-        Dim specificculture As New System.Globalization.CultureInfo(cultureNames(CurrentLang))
+        ' English, French and Arabic take names from resources; any other language keeps the current culture's name.
+        Dim specificculture As New System.Globalization.CultureInfo(cultureNames(ReportLanguage(GPL.English, GPL.French, GPL.Arabic)))
         System.Threading.Thread.
             CurrentThread.CurrentUICulture = currentCulture
         System.Threading.Thread.

@@ -46,9 +46,8 @@ Partial Public Class inCome1
         InitializeComponent()
         Dim culture1 As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
         Dim cultureInfoNames As String() = New String() {culture1.ToString(), Cultures.FRcul, Cultures.ENcul, Cultures.SPcul}
-        ' ProgramLanguage must be 0 to 3. Index 0 keeps the current culture, and other values
-        ' throw before the Try block.
-        Dim cultureInfo As New System.Globalization.CultureInfo(cultureInfoNames(CurrentLang))
+        ' French, English and Spanish take their cultures; any other language keeps the current culture.
+        Dim cultureInfo As New System.Globalization.CultureInfo(cultureInfoNames(ReportLanguage(GPL.French, GPL.English, GPL.Spanish)))
         ' Only the UI culture follows ProgramLanguage. The thread keeps its current culture for
         ' formatting numbers and dates.
         System.Threading.Thread.CurrentThread.CurrentCulture = culture1
