@@ -58,4 +58,36 @@ Public Class DDBCoreTests
         Assert.Equal("1 234 567.5", 1234567.5D.ToStringPlus(" ", CultureInfo.InvariantCulture))
         Assert.Equal("-12", (-12D).ToStringPlus(" ", CultureInfo.InvariantCulture))
     End Sub
+
+    Private Class SettingsDb
+        Inherits DDB1Entities
+        Public ReadOnly Stored As New ListSet(Of S1)
+        Public Sub New()
+            MyBase.New("Data Source=none")
+        End Sub
+        Public Overrides Property Settings2 As System.Data.Entity.DbSet(Of S1)
+            Get
+                Return Stored
+            End Get
+            Set(value As System.Data.Entity.DbSet(Of S1))
+            End Set
+        End Property
+    End Class
+
+    <Fact>
+    Public Sub SettingsAreTheStoredRowOnceTheDatabaseIsOpen()
+        Dim savedDb As DDB1Entities = Generals.db, saved As S1 = Generals.Settings
+        Try
+            Generals.db = New SettingsDb()
+            Assert.Equal(New TimeSpan(9, 0, 0), Generals.Settings.WorkHourFrom)
+            Dim db As New SettingsDb()
+            Dim row As New S1 With {.Id = 4, .OpeningTime = New TimeSpan(8, 0, 0)}
+            db.Stored.Rows.Add(row)
+            Generals.db = db
+            Assert.Same(row, Generals.Settings)
+        Finally
+            Generals.db = savedDb
+            Generals.Settings = saved
+        End Try
+    End Sub
 End Class

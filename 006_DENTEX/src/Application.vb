@@ -36,6 +36,7 @@ Partial Public Class Application
         DDB.Generals.CurrentCulture = detectedLanguage.Name
         Generals.MainDirectory = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         Generals.SoftwareUpdateDir = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), My.Application.Info.ProductName, "Update")
+        System.IO.Directory.CreateDirectory(Generals.SoftwareUpdateDir)
         ' WPF elements format bindings with their Language property, which does not follow the
         ' thread culture on its own. OverrideMetadata on FrameworkElement may be called only
         ' once per process, and only elements created afterwards pick it up. That is why it

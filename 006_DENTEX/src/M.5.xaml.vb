@@ -86,7 +86,7 @@ Partial Public Class M
         NetworkStatusBtn.IsEnabled = True
     End Sub
 
-    Private Async Sub ActivationWorker_DoWork(sender As Object, e As DoWorkEventArgs) Handles _activationWorker.DoWork
+    Private Async Sub ActivationWorker_DoWork(sender As Object, e As DoWorkEventArgs)
         Dim licence As Mouse1 = Generals.Mouse
         e.Result = Await licence.GetActivationStateAsync()
     End Sub

@@ -314,6 +314,10 @@ Partial Public Class M
     Private Sub OpenNetBook()
         UsersTreeBtn.IsChecked = True
     End Sub
+    ''' <summary>The tree's three buttons show in Opstree the patients, the scheduler's appointments or the workers.</summary>
+    Private Sub TreeListChecked(sender As Object, e As RoutedEventArgs)
+        CType(Resources("PeopleProvider"), ObjectDataProvider).ObjectInstance = If(sender Is MyAppsRadioButton, CObj(Schedule.DbAppointments), If(sender Is UsersTreeBtn, CObj(DataCollections.PeopleView.Workers), DataCollections.PeopleView.Patiants))
+    End Sub
     Private Function _DisplayCustomerDetailes() As Boolean
         Call New CustomerService().ShowDialog()
         Return True

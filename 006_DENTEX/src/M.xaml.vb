@@ -79,8 +79,6 @@ Partial Public Class M
     ''' CancelAsync on it would throw.
     ''' </summary>
     Friend WithEvents _outLookSyncWorker As BackgroundWorker = New BackgroundWorker() 'outlook
-    ''' <summary>Checks the loaded licence package in the background (ActivationWorker_DoWork).</summary>
-    Friend WithEvents _activationWorker As BackgroundWorker = New BackgroundWorker()
 
     ''' <summary>
     ''' ReadOnly only stops the field from being replaced; entries can still be added or removed.

@@ -187,10 +187,10 @@ Public Module Shell
         Dim s As NetworkStatus = Await CheckNetworkStatus()
         Return (s <> NetworkStatus.Disconnected, s = NetworkStatus.InternetAvailable)
     End Function
-    ''' <summary>The version type: 214 is a station that works on the server machine's database.</summary>
+    ''' <summary>The version type as a number, "0" while no licence package is loaded: 214 is a station that works on the server machine's database.</summary>
     Public ReadOnly Property ConnectionType As String
         Get
-            Return Backg.VersionType
+            Return CStr(Generals.CurrentVersionType)
         End Get
     End Property
     Public ReadOnly Property AppVersion As String

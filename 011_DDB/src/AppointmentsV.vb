@@ -500,16 +500,22 @@ Partial Public Class AppointmentsV
         Dim afterClosingFrom, afterClosingTo As DateTime
         Dim afterClosingSlot As Slot
         ' Opening, break and closing times come from Generals.Settings, and only the outer
-        ' bounds are passed in.
+        ' bounds are passed in. A slot is made only where its times are set.
         beforeOpeningFrom = New DateTime(Now.Year, Now.Month, Now.Day, dayStart.Hours, dayStart.Minutes, dayStart.Seconds)
-        beforeOpeningTo = New DateTime(Now.Year, Now.Month, Now.Day, Generals.Settings.OpeningTime.Value.Hours, Generals.Settings.OpeningTime.Value.Minutes, Generals.Settings.OpeningTime.Value.Seconds)
-        beforeOpeningSlot = CreateSlot(beforeOpeningFrom, beforeOpeningTo)
-        breakFrom = New DateTime(Now.Year, Now.Month, Now.Day, Generals.Settings.BreakStart.Value.Hours, Generals.Settings.BreakStart.Value.Minutes, Generals.Settings.BreakStart.Value.Seconds)
-        breakTo = New DateTime(Now.Year, Now.Month, Now.Day, Generals.Settings.BreakEnd.Value.Hours, Generals.Settings.BreakEnd.Value.Minutes, Generals.Settings.BreakEnd.Value.Seconds)
-        breakSlot = CreateBreakSlot(breakFrom, breakTo)
-        afterClosingFrom = New DateTime(Now.Year, Now.Month, Now.Day, Generals.Settings.ClosingTime.Value.Hours, Generals.Settings.ClosingTime.Value.Minutes, Generals.Settings.ClosingTime.Value.Seconds)
-        afterClosingTo = New DateTime(Now.Year, Now.Month, Now.Day, dayEnd.Hours, dayEnd.Minutes, dayEnd.Seconds)
-        afterClosingSlot = CreateSlot(afterClosingFrom, afterClosingTo)
+        If Generals.Settings.OpeningTime.HasValue Then
+            beforeOpeningTo = New DateTime(Now.Year, Now.Month, Now.Day, Generals.Settings.OpeningTime.Value.Hours, Generals.Settings.OpeningTime.Value.Minutes, Generals.Settings.OpeningTime.Value.Seconds)
+            beforeOpeningSlot = CreateSlot(beforeOpeningFrom, beforeOpeningTo)
+        End If
+        If Generals.Settings.BreakStart.HasValue AndAlso Generals.Settings.BreakEnd.HasValue Then
+            breakFrom = New DateTime(Now.Year, Now.Month, Now.Day, Generals.Settings.BreakStart.Value.Hours, Generals.Settings.BreakStart.Value.Minutes, Generals.Settings.BreakStart.Value.Seconds)
+            breakTo = New DateTime(Now.Year, Now.Month, Now.Day, Generals.Settings.BreakEnd.Value.Hours, Generals.Settings.BreakEnd.Value.Minutes, Generals.Settings.BreakEnd.Value.Seconds)
+            breakSlot = CreateBreakSlot(breakFrom, breakTo)
+        End If
+        If Generals.Settings.ClosingTime.HasValue Then
+            afterClosingFrom = New DateTime(Now.Year, Now.Month, Now.Day, Generals.Settings.ClosingTime.Value.Hours, Generals.Settings.ClosingTime.Value.Minutes, Generals.Settings.ClosingTime.Value.Seconds)
+            afterClosingTo = New DateTime(Now.Year, Now.Month, Now.Day, dayEnd.Hours, dayEnd.Minutes, dayEnd.Seconds)
+            afterClosingSlot = CreateSlot(afterClosingFrom, afterClosingTo)
+        End If
         _specialSlots = New ObservableCollection(Of Slot)
         If beforeOpeningSlot IsNot Nothing Then
             _specialSlots.Add(beforeOpeningSlot)

@@ -374,14 +374,15 @@ Partial Public Class Generals
     ''' <summary>Raised when the scheduler must reload its appointments.</summary>
     Public Shared Event Refresh As EventHandler
     Private Shared _settings As S1
-    ''' <summary>The clinic's settings row; the defaults of Settings.SettingContent until one is loaded.</summary>
+    Private Shared _settingsDb As DDB1Entities
+    ''' <summary>The clinic's settings row: the stored one (Settings2) once the database is open, the defaults of Settings.SettingContent while none is.</summary>
     Public Shared Property Settings As S1
         Get
-            If _settings Is Nothing Then _settings = New Global.DDB.Settings().SettingContent()
+            If _settings Is Nothing OrElse _settingsDb IsNot db Then _settingsDb = db : _settings = If(db?.Settings2.FirstOrDefault(), New Global.DDB.Settings().SettingContent())
             Return _settings
         End Get
         Set(value As S1)
-            _settings = value
+            _settings = value : _settingsDb = db
         End Set
     End Property
     ''' <summary>The workers of the main database; empty while it is not connected.</summary>
