@@ -77,6 +77,7 @@ Partial Public Class DMF
         VisibleColumnIndex = PXOPSDATA.PDXNC
         TM1.PatientId = VisibleColumnIndex
         TM1.TrtPlan = Nothing
+        TM1.BiasCollection = PXOPSDATA.PatientChart.Bias
         TM2.BiasCollection = PXOPSDATA.PatientChart.Bias
         TM2.DHBiasCollection = PXOPSDATA.DenHistory.Items
         TM2.PatientId = VisibleColumnIndex

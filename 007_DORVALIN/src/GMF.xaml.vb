@@ -15,6 +15,8 @@ Public Class GMF
     Public Sub New()
         InitializeComponent()
         AddHandler Me.Loaded, AddressOf GMF_Loaded
+        ' The patient's view model told of its (re)loaded sections: the lists are read again.
+        AddHandler GMH.DataReloaded, Sub() GMF_Loaded(Nothing, Nothing)
     End Sub
 
     ''' <summary>Takes the patient's view model from the DataContext: its last plan and its entry list.</summary>

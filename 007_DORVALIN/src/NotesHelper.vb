@@ -7,7 +7,8 @@ Public Class NotesHelper
         End Sub
         Public ReadOnly Property ImagePath As String
             Get
-                Return Pic.PPath
+                ' A stored relative path is under MyDir, as opening the picture reads it (DMF).
+                Return If(IO.Path.IsPathFullyQualified(Pic.PPath), Pic.PPath, DDB.Generals.MyDir & Pic.PPath)
             End Get
         End Property
         Public Property DocumentDeletedDate As Date?

@@ -326,6 +326,9 @@ Partial Public Class PPane
             ' loaded under as the text argument.
             If NewPpl Then
                 LocComm.Command(Generals.Commando.People, 2, Px.PersonId, Generals.UpdateType.Add, "", 0)
+                ' The card's model was loaded while the new patient had no Id, so its sections have
+                ' no context yet: it is loaded again now that the patient has one.
+                If Content.DataContext.PatientChart.Context Is Nothing Then Content.DataContext.LoadAllData(Nothing)
             Else
                 Nav(316)
                 LocComm.Command(Generals.Commando.People, 2, Px.PersonId, Generals.UpdateType.Replace, MyFnum.ToString, 0)

@@ -70,12 +70,17 @@ Partial Public Class Pxfinan
         End If
     End Sub
     ''' <summary>A payment dropped on DropGrid while the tab shows a patient (no account loaded) opens
-    ''' in PXPay for editing, for that patient, as a double click on the grid does.</summary>
-    Private Sub patientacc_Grid_OnElementDrop(sender As Object, e As Telerik.Windows.DragDrop.DragEventArgs)
+    ''' in PXPay for editing, for that patient, with the findings and transactions a double click on
+    ''' the grid hands it, read from the patient's account loaded as RefreshData loads it.</summary>
+    Private Async Sub patientacc_Grid_OnElementDrop(sender As Object, e As Telerik.Windows.DragDrop.DragEventArgs)
         Dim payment = TryCast(e.Data.GetData(GetType(DDB.TreatPayment)), DDB.TreatPayment)
         If payment Is Nothing OrElse Not ToolItem.CurrentUserRights.CanModifyPayment Then Return
-        Dim win As New ToolItem.PXPay With {.Patient = CType(DataContext, DDB.Patiants), .DataContext = payment, .LoadingData = DDB.Generals.PaymentStatus.Editing_Payment}
+        Dim acc As New SOLMENO.PXVM With {.Person = CType(DataContext, DDB.Patiants)}
+        Await acc.FillData(0)
+        Await acc.FillData(3)
+        Dim win As New ToolItem.PXPay With {.Patient = CType(DataContext, DDB.Patiants), .DataContext = payment, .PayBias = acc.BiasAccount.Bias_Data.Where(Function(b) b.Status < 4 OrElse b.Status Is Nothing).AsEnumerable(), .PayWorker = acc.Services.PaymentService, .LoadingData = DDB.Generals.PaymentStatus.Editing_Payment, .BindedCollection = acc.Treatment_Data.ToList()}
         If win.ShowDialog() = True Then MSGB.OkDialog(2330)
+        acc.Dispose()
     End Sub
 
     Private Sub Financial_File_UnLoaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Unloaded

@@ -233,15 +233,11 @@ Partial Public Class TM
                                 ' of the path name (T11_2 is tooth 11). MissingTooth_Click reads
                                 ' characters 2 and 3 of the same name instead.
                                 Dim diagBIAS = CInt(BiasPath.Name.Substring(1, 2))
-                                Dim BiasType = GetChartBiasType(diagBIAS)
-                                Dim index = 0
-                                ' An existing element of the same chart type is reused, choosing
-                                ' the highest Id. A new bias is added only when none exists.
-                                Dim originalBias = ChartElements.Where(Function(c) c.Type = BiasType).OrderByDescending(Function(p) p.Id).FirstOrDefault()
+                                ' The newest finding of the tooth dropped on takes the treatment;
+                                ' with none, a new finding on that tooth does (as TmAdv's drop).
+                                Dim originalBias = ChartElements.Where(Function(c) c.TOOTHID = diagBIAS).OrderByDescending(Function(p) p.Id).FirstOrDefault()
                                 If originalBias Is Nothing Then
-                                    ' With index fixed at 0, the new bias is always built from
-                                    ' ChartBias(0).
-                                    LiasonBiasAndTreatment(ThisTreatment, create_new_bias(ChartBias(index), CType(e.Options.DropPoint, Point).X, CType(e.Options.DropPoint, Point).Y, ReturnIndex(ThisTreatment)))
+                                    LiasonBiasAndTreatment(ThisTreatment, create_new_bias("0", CType(e.Options.DropPoint, Point).X, CType(e.Options.DropPoint, Point).Y, ReturnIndex(ThisTreatment)))
                                 Else
                                     LiasonBiasAndTreatment(ThisTreatment, originalBias)
                                 End If

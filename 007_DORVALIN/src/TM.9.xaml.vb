@@ -87,11 +87,6 @@ Partial Public Class TM
         Return If(d Is Nothing, "", CStr(d.InfectionTypes1Id))
     End Function
 
-    ''' <summary>The type of the newest finding the chart shows on the tooth (Nothing when it shows none).</summary>
-    Private Function GetChartBiasType(tooth As Integer) As String
-        Return ChartElements.Where(Function(b) b.TOOTHID = tooth).OrderByDescending(Function(b) b.Id).Select(Function(b) b.Type).FirstOrDefault()
-    End Function
-
     ''' <summary>The scale a treatment's marker takes: its SYRTCONTRL, the control the menu hands to BuildXtraData.</summary>
     Private Function ReturnIndex(t As Treatment1) As Integer
         Return CInt(If(t.SYRTCONTRL, 0))

@@ -147,7 +147,7 @@ Partial Public Class TmAdv
 
                 ' Resets the tooth's canvas and ellipse opacity and clears slots 1 to 6 before new
                 ' bindings are applied.
-                UpdateNineCellLayout(CInt(tooth))
+                UpdateNineCellLayout(tooth)
                 'Setting the Next Set Display row...
 
                 'If It is a Canin Display
@@ -294,7 +294,7 @@ Partial Public Class TmAdv
 
     End Sub
 
-    Private Sub UpdateNineCellLayout(un As Integer)
+    Private Sub UpdateNineCellLayout(un As String)
         Try
 
             Dim rec = TryCast(FindName("Can" & un), Canvas)

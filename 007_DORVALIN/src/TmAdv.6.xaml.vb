@@ -104,7 +104,6 @@ Partial Public Class TmAdv
     ''' <summary>Stores a new finding for the patient, redraws and tells the owner.</summary>
     Friend Sub Insbiting(b As DDB.Bias)
         UpdateTreatmentattachment(b)
-        Pxopsviewmodel.DB.Set(Of DDB.Bias)().Add(b)
         Pxopsviewmodel.DB.SaveChanges()
         RefreshChart(TrtPlan)
         RaiseEvent BiasAdded(Me, EventArgs.Empty)
