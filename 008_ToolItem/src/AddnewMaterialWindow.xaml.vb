@@ -10,7 +10,7 @@ Public Class AddnewMaterialWindow
     ''' <summary>
     ''' The material to edit; the caller sets it before ShowDialog.
     ''' </summary>
-    Public Property CurrentSelectedMaterail As DDB.MAT
+    Public Property CurrentSelectedMaterail As Object
 
     Public Sub New()
         InitializeComponent()

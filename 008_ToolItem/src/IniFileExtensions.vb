@@ -1,7 +1,7 @@
 Imports System.Runtime.CompilerServices
 
 ''' <summary>
-''' Reading and writing one key of an ini file whose path is the string (e.g. mRelaise), through
+''' Reading and writing one value under the registry key that the string names (e.g. mRelaise), through
 ''' GetIni/WriteIni.
 ''' </summary>
 Public Module IniFileExtensions

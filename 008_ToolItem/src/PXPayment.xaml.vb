@@ -438,13 +438,12 @@ Partial Public Class PXPay
             Dim invoice As Invoice = New Invoice() With {.Trx = tempTransactions, .DataContext = MyPayment, .Editing = CBool(LoadingData), .CoveredItems = PayBias, .PrintMe = True}
 
             invoice.ShowDialog()
-            ' UpdateOrInsertPayment is Async Sub, so control returns here as soon as it reaches
-            ' its first Await.
+            ' The save closes the window itself, after its checks.
             If invoice.DialogResult Then
                 UpdateOrInsertPayment()
+            Else
+                Me.DialogResult = invoice.DialogResult
             End If
-
-            Me.DialogResult = invoice.DialogResult
 
         Catch ex As Exception
         End Try

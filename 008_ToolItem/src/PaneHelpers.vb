@@ -338,22 +338,13 @@ Public Module PaneHelpers
 #End Region
 
 #Region "Ini files"
-    ''' <summary>The value of key in an ini file of key=value lines; "" when the file or the key is missing.</summary>
+    ''' <summary>The value named key under the program's registry key (file is mRelaise); "" when missing.</summary>
     Public Function GetIni(file As String, key As String) As String
-        If Not IO.File.Exists(file) Then Return ""
-        For Each line In IO.File.ReadAllLines(file)
-            Dim i As Integer = line.IndexOf("="c)
-            If i > 0 AndAlso line.Substring(0, i).Trim().Equals(key, StringComparison.OrdinalIgnoreCase) Then Return line.Substring(i + 1).Trim()
-        Next
-        Return ""
+        Return file.ReadValue(key)
     End Function
-    ''' <summary>Sets key to value in an ini file of key=value lines (adds the line, or the file, when missing).</summary>
+    ''' <summary>Stores value as key under the program's registry key (file is mRelaise).</summary>
     Public Sub WriteIni(file As String, key As String, value As String)
-        Dim lines As New List(Of String)
-        If IO.File.Exists(file) Then lines.AddRange(IO.File.ReadAllLines(file))
-        Dim i As Integer = lines.FindIndex(Function(l) l.Contains("=") AndAlso l.Substring(0, l.IndexOf("="c)).Trim().Equals(key, StringComparison.OrdinalIgnoreCase))
-        If i < 0 Then lines.Add(key & "=" & value) Else lines(i) = key & "=" & value
-        IO.File.WriteAllLines(file, lines)
+        file.WriteValue(key, value)
     End Sub
 #End Region
 

@@ -420,12 +420,12 @@ Partial Public Class PaymentForWorkerWindow
     End Sub
     ''' <summary>
     ''' The clinic's income of the chosen month (MonthCombo, 1 to 12) and year (the year button):
-    ''' the amounts of the treatment payments made then.
+    ''' the amounts of the treatment payments made then (deleted ones left out); 0 when none.
     ''' </summary>
     Private Function GetClinicMonthIncome() As Decimal
         Dim month As Integer = MonthCombo.SelectedIndex + 1
         Dim year As Integer = CInt(Val(YearSelectorDropButton.Content))
-        Return Generals.db.Finances.OfType(Of TreatPayment)().Where(Function(p) p.Fdate.Value.Month = month AndAlso p.Fdate.Value.Year = year).Sum(Function(p) If(p.Famount, 0D))
+        Return If(Generals.db.Finances.OfType(Of TreatPayment)().Where(Function(p) p.Fdate.Value.Month = month AndAlso p.Fdate.Value.Year = year AndAlso (p.Deleted Is Nothing OrElse p.Deleted = False)).Sum(Function(p) p.Famount), 0D)
     End Function
 
     ''' <summary>

@@ -15,7 +15,7 @@ Public Module SearchLists
     End Property
 End Module
 
-''' <summary>One key of the program's ini file (mRelaise), read and written through GetIni/WriteIni.</summary>
+''' <summary>One value under the program's registry key (mRelaise), read and written through GetIni/WriteIni.</summary>
 Public Module AppIni
     Public Function LoadValueFromAPPINI(file As String, key As String) As String
         Return GetIni(file, key)

@@ -41,8 +41,6 @@ Partial Public Class ZSickLeave
 
             radWatermarkTextBox_ICD.ItemsSource = dbs.ICD_Dictionary1.ToList()
 
-            SetPageForLanguage()
-
             radWatermarkTextBox_HawehNumb.ItemsSource = Generals.db.Patiants
             radWatermarkTextBox_Patiant.ItemsSource = Generals.db.Patiants
             radWatermarkTextBox_PersFileNumb.ItemsSource = Generals.db.People
@@ -52,6 +50,8 @@ Partial Public Class ZSickLeave
             radWatermarkTextBox_HawehNumb.SelectedItem = Patiant
             radWatermarkTextBox_Patiant.SelectedItem = Patiant
             radWatermarkTextBox_PersFileNumb.SelectedItem = Patiant
+
+            SetPageForLanguage()
 
         Catch ex As Exception
             ' Failures are only reported; the window stays open with whatever was set before the

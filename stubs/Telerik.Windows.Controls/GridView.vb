@@ -67,6 +67,39 @@ Namespace Telerik.Windows.Data
         Inherits AggregateFunction
     End Class
 
+    ''' <summary>The grid's rows: its ItemCollection, save that on a bound grid Remove takes the row out of the source collection.</summary>
+    Public Class DataItemCollection
+        Implements IEnumerable
+
+        Private ReadOnly _grid As ItemsControl
+
+        Friend Sub New(grid As ItemsControl)
+            _grid = grid
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _grid.Items.Count
+            End Get
+        End Property
+
+        Public Sub Remove(item As Object)
+            If _grid.ItemsSource Is Nothing Then _grid.Items.Remove(item) Else CType(_grid.ItemsSource, IList).Remove(item)
+        End Sub
+
+        Public Sub Clear()
+            _grid.Items.Clear()
+        End Sub
+
+        Public Sub Refresh()
+            _grid.Items.Refresh()
+        End Sub
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return CType(_grid.Items, IEnumerable).GetEnumerator()
+        End Function
+    End Class
+
     Friend Module PropertyPath
         ''' <summary>Reads a dotted property path (a.b.c) from an item; Nothing when a step is missing.</summary>
         Function Read(item As Object, path As String) As Object
@@ -107,6 +140,7 @@ Namespace Telerik.Windows.Controls.GridView
     ''' The grid: a DataGrid with Telerik's settings, filter descriptors that really filter, Telerik's
     ''' selection and delete events, and export of the shown rows.
     ''' </summary>
+    <Markup.ContentProperty("Columns")>
     Public Class GridViewDataControl
         Inherits DataGrid
 
@@ -122,6 +156,9 @@ Namespace Telerik.Windows.Controls.GridView
 
         ''' <summary>The selected rows as Telerik gives them; adding or removing here selects or unselects rows.</summary>
         Public Shadows ReadOnly Property SelectedItems As New ObservableCollection(Of Object)
+
+        ''' <summary>The rows as Telerik gives them.</summary>
+        Public Shadows ReadOnly Property Items As New DataItemCollection(Me)
 
         Public ReadOnly Property FilterDescriptors As New FilterDescriptorCollection()
         Public ReadOnly Property SortDescriptors As New DescriptorCollection()
@@ -197,9 +234,9 @@ Namespace Telerik.Windows.Controls.GridView
 
         Private Sub ApplyFilters()
             If FilterDescriptors.Count = 0 Then
-                Items.Filter = Nothing
+                MyBase.Items.Filter = Nothing
             Else
-                Items.Filter = Function(item) FilterDescriptors.All(Function(d) d.Matches(item))
+                MyBase.Items.Filter = Function(item) FilterDescriptors.All(Function(d) d.Matches(item))
             End If
         End Sub
 
@@ -285,7 +322,7 @@ Namespace Telerik.Windows.Controls.GridView
 
         ''' <summary>Writes the shown rows (or options.Items) as an HTML table.</summary>
         Public Sub Export(stream As Stream, options As GridViewExportOptions)
-            Dim columns = Me.Columns.OfType(Of GridViewColumn)().Where(Function(c) c.IsVisible).OrderBy(Function(c) c.DisplayIndex).ToList()
+            Dim columns = Me.Columns.Where(Function(c) c.Visibility = Visibility.Visible).OrderBy(Function(c) c.DisplayIndex).ToList()
             Dim sb As New StringBuilder("<table>")
             If options.ShowColumnHeaders Then
                 sb.Append("<tr>")
@@ -297,7 +334,8 @@ Namespace Telerik.Windows.Controls.GridView
             For Each item In If(options.Items, Me.Items.Cast(Of Object)())
                 sb.Append("<tr>")
                 For Each c In columns
-                    sb.Append("<td>").Append(Net.WebUtility.HtmlEncode(c.GetText(item))).Append("</td>")
+                    Dim text = If(TypeOf c Is GridViewColumn, CType(c, GridViewColumn).GetText(item), c.OnCopyingCellClipboardContent(item)?.ToString())
+                    sb.Append("<td>").Append(Net.WebUtility.HtmlEncode(text)).Append("</td>")
                 Next
                 sb.Append("</tr>")
             Next

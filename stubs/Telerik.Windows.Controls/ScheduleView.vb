@@ -1,6 +1,7 @@
 ' Stands in for Telerik UI for WPF (Telerik.Windows.Controls, ScheduleView): resources, categories,
 ' time markers and a plain RadScheduleView control that holds its appointments source.
 Imports System.Collections.Specialized
+Imports System.Windows.Data
 Imports System.Windows.Input
 Imports Telerik.Windows.Controls.ScheduleView
 
@@ -285,13 +286,6 @@ Namespace Telerik.Windows.Controls
             End Get
         End Property
 
-        Public ReadOnly Property Occurrences As IList(Of IOccurrence)
-            Get
-                If AppointmentsSource Is Nothing Then Return New List(Of IOccurrence)
-                Return AppointmentsSource.OfType(Of IOccurrence)().ToList()
-            End Get
-        End Property
-
         ''' <summary>Adds the appointment to the appointments source and returns it.</summary>
         Public Function CreateAppointment(appointment As IAppointment) As IAppointment
             Dim list = TryCast(AppointmentsSource, IList)
@@ -330,21 +324,22 @@ Namespace Telerik.Windows.Controls
             If e.Key = Key.Delete AndAlso SelectedAppointment IsNot Nothing Then e.Handled = Remove(SelectedAppointment)
             MyBase.OnKeyDown(e)
         End Sub
-    End Class
 
-    ''' <summary>Decides what a drag over the schedule may do; derived classes override the checks.</summary>
-    Public Class ScheduleViewDragDropBehavior
-        Public Overridable Function CanDrop(state As DragDropState) As Boolean
-            Return True
-        End Function
-
-        Public Overridable Function CanResize(state As DragDropState) As Boolean
-            Return True
-        End Function
-
-        Public Overridable Function ConvertDraggedData(data As Object) As IEnumerable(Of IOccurrence)
-            Return TryCast(data, IEnumerable)?.OfType(Of IOccurrence)()
-        End Function
+        ''' <summary>A double click on an appointment begins its edit in a plain editor of its subject, body and times; closing the editor commits it.</summary>
+        Protected Overrides Sub OnMouseDoubleClick(e As MouseButtonEventArgs)
+            MyBase.OnMouseDoubleClick(e)
+            Dim appointment = TryCast(TryCast(ContainerFromElement(TryCast(e.OriginalSource, DependencyObject)), ListBoxItem)?.Content, IAppointment)
+            If appointment Is Nothing OrElse IsReadOnly OrElse Not BeginEdit(appointment) Then Return
+            Dim fields As New StackPanel With {.MinWidth = 240}
+            For Each field In {"Subject", "Body", "Start", "End"}
+                Dim box As New TextBox()
+                box.SetBinding(TextBox.TextProperty, New Binding(field) With {.Source = appointment, .UpdateSourceTrigger = UpdateSourceTrigger.PropertyChanged})
+                fields.Children.Add(box)
+            Next
+            Dim editor As New Window With {.Content = fields, .Owner = Window.GetWindow(Me), .SizeToContent = SizeToContent.WidthAndHeight}
+            editor.ShowDialog()
+            Commit()
+        End Sub
     End Class
 
 End Namespace

@@ -8,12 +8,8 @@ Namespace Telerik.Windows.Controls.ScheduleView
         ReadOnly Property [End] As DateTime
     End Interface
 
-    Public Interface IOccurrence
-        Inherits IDateSpan
-    End Interface
-
     Public Interface IAppointment
-        Inherits IOccurrence
+        Inherits IDateSpan
         Property Subject As String
         ReadOnly Property Resources As IList
     End Interface
@@ -194,32 +190,6 @@ Namespace Telerik.Windows.Controls.ScheduleView
                 Resources.Add(r)
             Next
         End Sub
-
-        ''' <summary>True when the appointment's time meets this slot or one of its daily repeats.</summary>
-        Public Function CanDrop(appointment As IAppointment) As Boolean
-            Dim p = RecurrencePattern
-            If p Is Nothing OrElse p.Frequency <> RecurrenceFrequency.Daily Then Return Overlaps(Start, [End], appointment)
-            Dim interval = Math.Max(1, p.Interval)
-            Dim first = Math.Max(0, CInt(Math.Floor((appointment.Start - [End]).TotalDays / interval)))
-            Dim last = CInt(Math.Floor((appointment.End - Start).TotalDays / interval))
-            If p.MaxOccurrences.HasValue Then last = Math.Min(last, p.MaxOccurrences.Value - 1)
-            For k = first To last
-                If Overlaps(Start.AddDays(k * interval), [End].AddDays(k * interval), appointment) Then Return True
-            Next
-            Return False
-        End Function
-
-        Private Shared Function Overlaps(from As DateTime, [to] As DateTime, span As IDateSpan) As Boolean
-            Return span.Start < [to] AndAlso span.End > from
-        End Function
-    End Class
-
-    ''' <summary>What a drag over the schedule carries and where it would land.</summary>
-    Public Class DragDropState
-        Public Property Data As IEnumerable
-        Public Property Source As Object
-        Public Property Target As RadScheduleView
-        Public Property AllowedSlots As IEnumerable(Of Slot) = New List(Of Slot)
     End Class
 
 End Namespace
