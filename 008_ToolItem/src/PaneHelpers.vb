@@ -888,7 +888,10 @@ Public NotInheritable Class WorkersComponent
         Get
             If _workers Is Nothing AndAlso Generals.db IsNot Nothing Then
                 Generals.db.Workers.Load()
-                _workers = Generals.db.Workers.Local
+                ' The users pane's list: a member added to it joins the context; one taken out of it (deactivated, PaneUsers)
+                ' only leaves the list, where taking it out of the context's Local would delete its row.
+                _workers = New ObservableCollection(Of Worker)(Generals.db.Workers.Local)
+                AddHandler _workers.CollectionChanged, Sub(s, e) If e.NewItems IsNot Nothing Then Generals.db.Workers.AddRange(e.NewItems.Cast(Of Worker)())
             End If
             Return _workers
         End Get
