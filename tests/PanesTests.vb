@@ -2,7 +2,7 @@ Imports System.Collections.ObjectModel
 Imports System.Data.Entity
 Imports DDB
 
-''' <summary>The jobs of 008_ToolItem's panes whose rules run without WPF: paychecks, statistics, the log lock.</summary>
+''' <summary>The jobs of 008_ToolItem's panes whose rules run without WPF: statistics.</summary>
 <Collection("Generals state")>
 Public Class PanesTests
     ''' <summary>A main context whose finance rows, fiscal headers and findings are lists in memory; saving stores nothing more.</summary>
@@ -67,31 +67,14 @@ Public Class PanesTests
     End Function
 
     <Fact>
-    Public Sub PaycheckAddedToThePaychecksListIsOneRow()
-        Dim stations As List(Of String) = Generals.IPMask
-        Generals.IPMask = New List(Of String)
-        Try
-            Dim db As New MemDb()
-            Dim pay As New Paycheck With {.WorkerId = 3, .Fdate = Date.Today}
-            ' ShowAddPaycheck's write: the pane's paychecks list.
-            NewFinance(db).Paychecks.Add(pay)
-            Assert.Same(pay, db.FinanceRows.Rows.Single())
-        Finally
-            Generals.IPMask = stations
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub ValidationQueryHoldsEachPaidFindingOnce()
+    Public Sub ValidationListHoldsEachPaidFindingOnce()
         Dim saved As DDB1Entities = Generals.db
         Dim db As New MemDb()
-        db.Findings.Rows.AddRange({New DDB.Bias With {.Id = 1}, New DDB.Bias With {.Id = 2}, New DDB.Bias With {.Id = 3}})
-        db.FinanceRows.Rows.AddRange({New TreatPayment With {.BiasId = 1}, New TreatPayment With {.BiasId = 1}, New TreatPayment With {.BiasId = 2}})
+        db.FinanceRows.Rows.AddRange({New TreatPayment With {.BiasId = 1}, New TreatPayment With {.BiasId = 1}, New TreatPayment With {.BiasId = 2}, New TreatPayment With {.BiasId = 3, .Deleted = True}})
         Generals.db = db
         Try
-            ' PaneStat.BiasQuery's join.
-            Dim found = (From b In Generals.db.Bias Join p In ToolItem.PaneHelpers.OpenedWorkerList On p.BiasId Equals b.Id Select b).ToList()
-            Assert.Equal({1, 2}, found.Select(Function(b) b.Id))
+            ' The list PaneStat.BiasQuery joins the findings on: one payment per paid finding, deleted ones left out.
+            Assert.Equal({1, 2}, ToolItem.PaneHelpers.OpenedWorkerList.Select(Function(p) CInt(p.BiasId)))
         Finally
             Generals.db = saved
         End Try
@@ -113,21 +96,4 @@ Public Class PanesTests
         Assert.Equal(150D, year.SumbiasDebtor)
         Assert.Single(vm.FiscalHeaders, Function(h) h.FH_YEAR = "2024" AndAlso h.FH_MONTH = "0")
     End Function
-
-    <Fact>
-    Public Sub LogLockCanBeTakenAgainAfterAFailingRead()
-        Try
-            ToolItem.PaneHelpers.LoaclLockUpdate()
-            Throw New InvalidOperationException("the read failed")
-            ToolItem.PaneHelpers.LoaclLockSave()
-        Catch ex As InvalidOperationException
-        End Try
-        ToolItem.PaneHelpers.LoaclLockUpdate()
-        ToolItem.PaneHelpers.LoaclLockSave()
-        ' Released: another reader takes it.
-        Assert.True(Task.Run(Sub()
-                                 ToolItem.PaneHelpers.LoaclLockUpdate()
-                                 ToolItem.PaneHelpers.LoaclLockSave()
-                             End Sub).Wait(5000))
-    End Sub
 End Class

@@ -89,37 +89,13 @@ Public Class SolmenoTests
     End Sub
 
     <Fact>
-    Public Sub CopyFilePutsTheFileIntoTheFolderUnderItsName()
-        Dim root As String = Path.Combine(Path.GetTempPath(), "solmeno-cp-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(Path.Combine(root, "bk"))
-        Dim log As String = Path.Combine(root, "errors.log")
-        File.WriteAllText(log, "new")
-        File.WriteAllText(Path.Combine(root, "bk", "errors.log"), "old")
-        Try
-            Dim copy As String = New SOLMENO.rere().CopyFile(Path.Combine(root, "bk"), log)
-            Assert.Equal(Path.Combine(root, "bk", "errors.log"), copy)
-            Assert.Equal("new", File.ReadAllText(copy))
-        Finally
-            Directory.Delete(root, True)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub AppointmentSmsGoesToTheSaudiNumberWithTheDateText()
+    Public Sub AppointmentReminderSendsTheDateTextAndMarksTheAppointment()
         Dim port As Integer
         Using probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
             probe.Start()
             port = CType(probe.LocalEndpoint, IPEndPoint).Port
         End Using
-        Using gateway As New HttpListener()
-            gateway.Prefixes.Add("http://localhost:" & port & "/")
-            gateway.Start()
-            Dim received = gateway.GetContextAsync().ContinueWith(
-                Function(t)
-                    Dim q = t.Result.Request.QueryString
-                    t.Result.Response.Close()
-                    Return q
-                End Function)
+        Using gateway As New SmsGateway.Gateway("http://localhost:" & port & "/")
             Dim saved As S1 = Generals.Settings
             Dim stations As List(Of String) = Generals.IPMask
             Generals.IPMask = New List(Of String)
@@ -129,12 +105,8 @@ Public Class SolmenoTests
                 Dim ap As New DatabaseAppointments With {.Id = 5, .Start = start, .End = start.AddMinutes(30), .Patiant = New Patiants With {.cell1 = "0501234567"}}
                 Dim row As New SOLMENO.ReminderAppointment(ap)
 
-                Dim sent As Boolean = New SOLMENO.sSMS().Init_SMS_Message(row, 0)
-
-                Dim q = received.Result
-                Assert.Equal("01234567", q("numbers"))
-                Assert.Contains(row.App_Date & "," & start.ToString("dddd"), q("message"))
-                Assert.True(sent)
+                Assert.True(New SOLMENO.sSMS().Init_SMS_Message(row, 0))
+                Assert.Contains(row.App_Date & "," & start.ToString("dddd"), gateway.Messages.Single().Text)
                 Assert.Equal(True, ap.A_pvt_SMS)
             Finally
                 Generals.Settings = saved

@@ -31,12 +31,4 @@ Public Class ToolItemWindowsTests
         Assert.False(added.PCpaid)
         Assert.Equal(4, CInt(added.fsubtype))
     End Sub
-
-    <Fact>
-    Public Sub DeletingAnAppointmentOnlyMarksIt()
-        Dim app As New DatabaseAppointments
-        Assert.True(New ToolItem.Classes.SharedFunctions().DeleteAppointment(app))
-        Assert.True(app.IsDeleted)
-        Assert.NotNull(app.DateDeleted)
-    End Sub
 End Class

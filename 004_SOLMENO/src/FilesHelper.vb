@@ -238,12 +238,6 @@ Public Class FilesHelper
     Public Function GetImageName(Optional Pathee As String = "", Optional MultiSelect As Boolean = True, Optional pId As Integer = Nothing) As Object
         Return AddNewPic(Pathee, MultiSelect, pId)
     End Function
-    Public Function DupPicFile(Optional Pathee As String = "", Optional MultiSelect As Boolean = True, Optional pId As Integer = Nothing) As Object
-        Return AddNewPic(Pathee, MultiSelect, pId)
-    End Function
-    Public Sub UpsertPic(collection As Object, pica As Object, Optional PersonId As Integer = Nothing, Optional AppointmentId As Integer = Nothing)
-        CopyFromAnd_AddToCollection(collection, pica, PersonId, AppointmentId)
-    End Sub
     Public Sub SaveImage(collection As Object, pica As Object, Optional PersonId As Integer = Nothing, Optional AppointmentId As Integer = Nothing)
         CopyFromAnd_AddToCollection(collection, pica, PersonId, AppointmentId)
     End Sub

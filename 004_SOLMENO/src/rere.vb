@@ -570,9 +570,4 @@ Public Class rere
   Public Function SaveBackup(ByVal backupFileName As String) As Boolean
     Return BackupToFileName(backupFileName, A.DVI.S(17548))
   End Function
-  Public Function CopyFile(ByVal dir As String, ByVal fileName As String) As String
-    Dim f As String = IO.Path.Combine(dir, IO.Path.GetFileName(fileName))
-    IO.File.Copy(fileName, f, True)
-    Return f
-  End Function
 End Class

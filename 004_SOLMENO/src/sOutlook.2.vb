@@ -14,11 +14,6 @@ Partial Public Class sOutlook
         End Get
     End Property
 
-    ''' <summary>Mails the reminder of one appointment to its patient (target 1) or doctor.</summary>
-    Public Function OpenCloseOutlook(ByVal ap As DatabaseAppointments, ByVal target As Integer, Optional ByVal multi As Boolean = False) As Boolean
-        Return SendMail(New ReminderAppointment(ap), target, multi)
-    End Function
-
     Private Shared Function SendMailAppointment(times As String, startTime As String, endTime As String, noteEnd As String, sendTo As String, sendFrom As String) As Boolean
         Dim AppOutlook As New Microsoft.Office.Interop.Outlook.Application
         Dim mail As Microsoft.Office.Interop.Outlook._MailItem = AppOutlook.CreateItem(Microsoft.Office.Interop.Outlook.OlItemType.olMailItem)

@@ -32,25 +32,6 @@ Partial Public Class PaneIntercome : Inherits Telerik.Windows.Controls.RadPane
             CurrentUser = value
         End Set
     End Property
-    ''' <summary>The colleague this pane talks to: the Worker the pane was opened on.</summary>
-    Public ReadOnly Property WorkerLink As DDB.Worker
-        Get
-            Return TryCast(If(Audi, DataContext), DDB.Worker)
-        End Get
-    End Property
-    Public ReadOnly Property Wguid As Guid
-        Get
-            Return If(WorkerLink Is Nothing, Guid.Empty, WorkerLink.GUID)
-        End Get
-    End Property
-    ''' <summary>Set when a message arrived while no intercom pane was active.</summary>
-    Public Shared Property NewMessages As Integer
-    ''' <summary>The colleague's record in the caller's worker list.</summary>
-    Public Property CW As Object
-    ''' <summary>Opens the pane on a colleague (a Worker).</summary>
-    Public Sub NewPane(colleague As Object)
-        DataContext = colleague
-    End Sub
 #Region "InitilizeComponents"
 
     Public Sub New()

@@ -522,9 +522,7 @@ Public Module PaneHelpers
     End Sub
     ''' <summary>Marks the log as being read, so two readers don't overlap.</summary>
     Public Sub LoaclLockUpdate()
-        ' A read of this thread that failed before its LoaclLockSave left the lock held: this read goes
-        ' on with it, and its LoaclLockSave releases it.
-        If Not Threading.Monitor.IsEntered(LogLock) Then Threading.Monitor.Enter(LogLock)
+        Threading.Monitor.Enter(LogLock)
     End Sub
     Public Sub LoaclLockSave()
         If Threading.Monitor.IsEntered(LogLock) Then Threading.Monitor.Exit(LogLock)

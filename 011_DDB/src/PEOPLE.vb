@@ -346,16 +346,6 @@ Public Class People
             Return PersonId
         End Get
     End Property
-    Public ReadOnly Property PeopleId As Integer
-        Get
-            Return PersonId
-        End Get
-    End Property
-    Public ReadOnly Property IDPeople As Integer
-        Get
-            Return PersonId
-        End Get
-    End Property
     Public ReadOnly Property FullName As String
         Get
             Return name

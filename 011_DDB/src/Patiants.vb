@@ -45,11 +45,6 @@ Partial Public Class Patiants
             Return DocId
         End Get
     End Property
-    Public ReadOnly Property Name_Patiant As String
-        Get
-            Return name
-        End Get
-    End Property
     Public Property CurrDebtId As Nullable(Of Integer)
     Public Property pfile As String
     Public Property pBirthDate As Nullable(Of Date)

@@ -43,7 +43,6 @@ Public Class SAppointment
     Public Property Tags As String
     Public Property RepeatInfo As String
     Public Property ExternalId As String
-    Public Property AppType As Integer?
     Public Property AdminResourceId As Integer?
     Public Property id_Service_Provider As Integer?
     ''' <summary>The room resource chosen (its RoomName is stored).</summary>

@@ -52,9 +52,6 @@ Public Class SDBEntities
     Public Function Drugs() As DbSet(Of Drug1)
         Return Drug1Set
     End Function
-    Public Function MainICDs() As DbSet(Of MainICD)
-        Return MainICD
-    End Function
     Public Function InfectionTypes() As DbSet(Of InfectionTypes1)
         Return InfectionTypes1
     End Function

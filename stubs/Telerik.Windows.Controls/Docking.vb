@@ -10,7 +10,6 @@ Namespace Telerik.Windows.Controls
         Inherits ItemsControl
 
         Public Shared ReadOnly InitialSizeProperty As DependencyProperty = DependencyProperty.RegisterAttached("InitialSize", GetType(Size), GetType(RadDocking))
-        Public Shared ReadOnly SplitWidthProperty As DependencyProperty = DependencyProperty.RegisterAttached("SplitWidth", GetType(Double), GetType(RadDocking))
 
         Public Shared Function GetInitialSize(element As DependencyObject) As Size
             Return CType(element.GetValue(InitialSizeProperty), Size)
@@ -18,14 +17,6 @@ Namespace Telerik.Windows.Controls
 
         Public Shared Sub SetInitialSize(element As DependencyObject, value As Size)
             element.SetValue(InitialSizeProperty, value)
-        End Sub
-
-        Public Shared Function GetSplitWidth(element As DependencyObject) As Double
-            Return CDbl(element.GetValue(SplitWidthProperty))
-        End Function
-
-        Public Shared Sub SetSplitWidth(element As DependencyObject, value As Double)
-            element.SetValue(SplitWidthProperty, value)
         End Sub
     End Class
 

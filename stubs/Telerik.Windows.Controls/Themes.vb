@@ -55,9 +55,7 @@ Namespace Telerik.Windows.Controls
             HighContrast
         End Enum
 
-        Public Shared ReadOnly Property Palette As New Office2019Palette()
         Public Shared Property CurrentVariation As ColorVariation
-        Public Property TransparentBackgroundColor As Color
 
         Public Shared Sub LoadPreset(variation As ColorVariation)
             CurrentVariation = variation
@@ -70,9 +68,7 @@ Namespace Telerik.Windows.Controls
             Dark
         End Enum
 
-        Public Shared ReadOnly Property Palette As New FluentPalette()
         Public Shared Property CurrentVariation As ColorVariation
-        Public Property TransparentBackgroundColor As Color
 
         Public Shared Sub LoadPreset(variation As ColorVariation)
             CurrentVariation = variation

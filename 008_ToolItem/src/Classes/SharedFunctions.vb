@@ -351,45 +351,6 @@ Partial Public Class SharedFunctions
             Return False
         End Try
     End Function
-    ''' <summary>
-    ''' Soft-deletes the patient with their treatments, payments, appointments and pictures
-    ''' (DeletePX_and_Related_stuff); the caller saves.
-    ''' </summary>
-    Public Function DeletePatient(pxi As Patiants) As Boolean
-        Return CBool(DeletePX_and_Related_stuff(pxi))
-    End Function
-
-    ''' <summary>
-    ''' Soft-deletes one appointment (IsDeleted and DateDeleted, as for a patient's appointments);
-    ''' the caller saves.
-    ''' </summary>
-    Public Function DeleteAppointment(app As DatabaseAppointments) As Boolean
-        app.IsDeleted = True
-        app.DateDeleted = Now
-        Return True
-    End Function
-    ''' <summary>
-    ''' Prints a cash bill (Bill) or a lab's bill (Labs) as one page listing its fields; True when
-    ''' it was sent to the printer.
-    ''' </summary>
-    Public Function PrintCashBill(bill As Bill) As Boolean
-        Return PrintFields(bill, "Bill")
-    End Function
-    Public Function PrintLabBill(lab As Labs) As Boolean
-        Return PrintFields(lab, "Lab")
-    End Function
-    Private Function PrintFields(item As Object, title As String) As Boolean
-        Dim dialog As New PrintDialog()
-        If dialog.ShowDialog() <> True Then Return False
-        Dim page As New StackPanel With {.Margin = New Thickness(48)}
-        For Each p In item.GetType().GetProperties().Where(Function(x) x.PropertyType.IsValueType OrElse x.PropertyType Is GetType(String))
-            page.Children.Add(New TextBlock With {.Text = p.Name & ": " & CStr(p.GetValue(item))})
-        Next
-        page.Measure(New Size(dialog.PrintableAreaWidth, dialog.PrintableAreaHeight))
-        page.Arrange(New Rect(page.DesiredSize))
-        dialog.PrintVisual(page, title)
-        Return True
-    End Function
 
     Public Function DeleteCompany_and_Related_stuff(pxi As Company)
         pxi.Deleted = True
