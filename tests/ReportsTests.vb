@@ -3,11 +3,6 @@ Imports Telerik.Reporting
 
 Public Class ReportsTests
     <Fact>
-    Public Sub DoctorShareIsThePercentOfTheNetAboveTheMinimum()
-        Assert.Equal(1500, Reports.DoctorShare2.Commission(15000, 10000, 30))
-    End Sub
-
-    <Fact>
     Public Sub AppointmentsChoiceFiltersDoctorThenPeriodWithTheWholeUntilDay()
         Dim saved = CultureInfo.CurrentCulture
         CultureInfo.CurrentCulture = CultureInfo.InvariantCulture

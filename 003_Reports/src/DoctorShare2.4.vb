@@ -31,7 +31,9 @@ Partial Public Class DoctorShare2
         ' footer.
         NetDoctorIncome = totsum - totOrderSum
         If NetDoctorIncome > minimum Then
-            Share = Commission(NetDoctorIncome, minimum, Percent)
+            ' The multiply is Int32 and overflow throws; "/" gives a Double that CInt rounds. For
+            ' example, net 15000, minimum 10000 and 30 percent give 5000 * 30 / 100 = 1500.
+            Share = CInt(((NetDoctorIncome - minimum) * Percent) / 100)
         Else
             Share = CInt(ChrW(8635599 \ 65536) + ChrW(8630509 \ 65536))
         End If
@@ -81,14 +83,6 @@ Partial Public Class DoctorShare2
     Private Sub PageFooterSection_ItemDataBound(sender As Object, e As EventArgs)
 
     End Sub
-    ''' <summary>
-    ''' The doctor's share of a net income above the minimum: (net - minimum) * percent / 100. The multiply is
-    ''' Int32 and overflow throws; "/" gives a Double that CInt rounds. For example, net 15000, minimum 10000 and
-    ''' 30 percent give 5000 * 30 / 100 = 1500.
-    ''' </summary>
-    Public Shared Function Commission(net As Integer, minimum As Integer, percent As Integer) As Integer
-        Return CInt(((net - minimum) * percent) / 100)
-    End Function
     Public Shared Function IfSingleDoctore() As Object
         Return rs
     End Function

@@ -7,9 +7,9 @@ Friend Module ReportMessages
         MessageBox.Show(text & extra, CStr(code))
     End Sub
 
-    ''' <summary>Writes text, with its message code, to the program's trace log.</summary>
+    ''' <summary>Writes text, with its message code, to the program's log.</summary>
     Public Sub WriteLog(code As Integer, text As String, extra As String)
-        Trace.WriteLine(CStr(code) & ": " & text & extra)
+        Generals.SaveToLog(code, text, extra)
     End Sub
 End Module
 

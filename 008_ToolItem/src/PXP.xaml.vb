@@ -17,17 +17,17 @@ Public Class PXP
     Private Sub Window_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         Lang()
 
-        Dim workers As New ObservableCollection(Of DDB.Worker)(Generals.db.Workers.ToList())
+        Dim workers As ObservableCollection(Of DDB.Worker) = DDB.GeneralExtensions.GetAllWorkers()
 
         ' The combo shows Key (worker name) and yields Value (worker id) as SelectedValue, so
         ' workers with the same name stay apart only by id.
-        Dim list As List(Of KeyValuePair(Of String, Integer)) = workers.Select(Function(w) New KeyValuePair(Of String, Integer)(w.name, w.PersonId)).ToList()
+        Dim list As List(Of KeyValuePair(Of String, Integer)) = workers.Select(Function(w) New KeyValuePair(Of String, Integer)(w.GetName(), w.GetId())).ToList()
 
         RadComboBox3.ItemsSource = list
         ' A description already set before loading is kept; only an empty box gets the default
         ' text.
         If TextBox2.Text = "" Then
-            TextBox2.Text = If(Generals.CurrentLanguage > 0, "Payment for a group of payments", "Pagamento de um grupo de pagamentos")
+            TextBox2.Text = If(Managment.SepiarToolLists.CurrentLanguage > 0, "Payment for a group of payments", "Pagamento de um grupo de pagamentos")
             TextBox2.Focus()
             ' Selecting the default text lets the user's first keystroke replace it.
             TextBox2.SelectAll()
@@ -57,7 +57,7 @@ Public Class PXP
 
     Private Sub Lang()
         ' A language value outside 0 to 3 leaves the XAML default labels and layout direction.
-        Select Case Generals.CurrentLanguage
+        Select Case Managment.SepiarToolLists.CurrentLanguage
             Case 0
                 Arabic()
             Case 1
@@ -72,54 +72,54 @@ Public Class PXP
     Friend Sub Arabic()
         ' Each language sets FlowDirection explicitly, so only Arabic mirrors the layout.
         FlowDirection = FlowDirection.RightToLeft
-        Label1.Text = StringTable.Lookup(51062)
-        Label6.Text = StringTable.Lookup(51079)
-        Label4.Text = StringTable.Lookup(51096)
-        Label7.Text = StringTable.Lookup(51109)
-        Me.Header = StringTable.Lookup(51128)
-        RadButton1.Content = StringTable.Lookup(37880)
-        RadButton2.Content = StringTable.Lookup(37891)
-        Label2.Text = StringTable.Lookup(51149)
-        Label3.Text = StringTable.Lookup(51164)
+        Label1.Text = DDB.Generals.GetString(51062)
+        Label6.Text = DDB.Generals.GetString(51079)
+        Label4.Text = DDB.Generals.GetString(51096)
+        Label7.Text = DDB.Generals.GetString(51109)
+        Me.Header = DDB.Generals.GetString(51128)
+        RadButton1.Content = DDB.Generals.GetString(37880)
+        RadButton2.Content = DDB.Generals.GetString(37891)
+        Label2.Text = DDB.Generals.GetString(51149)
+        Label3.Text = DDB.Generals.GetString(51164)
     End Sub
 
     Friend Sub French()
         FlowDirection = FlowDirection.LeftToRight
-        Label1.Text = StringTable.Lookup(51187)
-        Label6.Text = StringTable.Lookup(38148)
-        Label4.Text = StringTable.Lookup(51200)
-        Label7.Text = StringTable.Lookup(51209)
-        Me.Header = StringTable.Lookup(51232)
-        RadButton1.Content = StringTable.Lookup(34122)
-        RadButton2.Content = StringTable.Lookup(34127)
-        Label2.Text = StringTable.Lookup(38053)
-        Label3.Text = StringTable.Lookup(49812)
+        Label1.Text = DDB.Generals.GetString(51187)
+        Label6.Text = DDB.Generals.GetString(38148)
+        Label4.Text = DDB.Generals.GetString(51200)
+        Label7.Text = DDB.Generals.GetString(51209)
+        Me.Header = DDB.Generals.GetString(51232)
+        RadButton1.Content = DDB.Generals.GetString(34122)
+        RadButton2.Content = DDB.Generals.GetString(34127)
+        Label2.Text = DDB.Generals.GetString(38053)
+        Label3.Text = DDB.Generals.GetString(49812)
     End Sub
 
     Friend Sub Portuguese()
         FlowDirection = FlowDirection.LeftToRight
-        Label1.Text = StringTable.Lookup(51187)
-        Label6.Text = StringTable.Lookup(51259)
-        Label4.Text = StringTable.Lookup(51268)
-        Label7.Text = StringTable.Lookup(51281)
-        Me.Header = StringTable.Lookup(51312)
-        RadButton1.Content = StringTable.Lookup(34122)
-        RadButton2.Content = StringTable.Lookup(38092)
-        Label2.Text = StringTable.Lookup(38157)
-        Label3.Text = StringTable.Lookup(50077)
+        Label1.Text = DDB.Generals.GetString(51187)
+        Label6.Text = DDB.Generals.GetString(51259)
+        Label4.Text = DDB.Generals.GetString(51268)
+        Label7.Text = DDB.Generals.GetString(51281)
+        Me.Header = DDB.Generals.GetString(51312)
+        RadButton1.Content = DDB.Generals.GetString(34122)
+        RadButton2.Content = DDB.Generals.GetString(38092)
+        Label2.Text = DDB.Generals.GetString(38157)
+        Label3.Text = DDB.Generals.GetString(50077)
     End Sub
 
     Friend Sub Spanish()
         FlowDirection = FlowDirection.LeftToRight
-        Label1.Text = StringTable.Lookup(51347)
-        Label6.Text = StringTable.Lookup(51360)
-        Label4.Text = StringTable.Lookup(51365)
-        Label7.Text = StringTable.Lookup(51376)
-        Me.Header = StringTable.Lookup(51407)
-        RadButton1.Content = StringTable.Lookup(34122)
-        RadButton2.Content = StringTable.Lookup(38178)
-        Label2.Text = StringTable.Lookup(38261)
-        Label3.Text = StringTable.Lookup(50421)
+        Label1.Text = DDB.Generals.GetString(51347)
+        Label6.Text = DDB.Generals.GetString(51360)
+        Label4.Text = DDB.Generals.GetString(51365)
+        Label7.Text = DDB.Generals.GetString(51376)
+        Me.Header = DDB.Generals.GetString(51407)
+        RadButton1.Content = DDB.Generals.GetString(34122)
+        RadButton2.Content = DDB.Generals.GetString(38178)
+        Label2.Text = DDB.Generals.GetString(38261)
+        Label3.Text = DDB.Generals.GetString(50421)
     End Sub
 
 
@@ -145,4 +145,15 @@ Public Class PXP
     ''' The lab payment being edited.
     ''' </summary>
     Public Property OrderPayment As LabPayment
+End Class
+
+Partial Public Class Managment
+    ''' <summary>The language PXP's texts follow: the program's.</summary>
+    Public NotInheritable Class SepiarToolLists
+        Public Shared ReadOnly Property CurrentLanguage As ProgramLanguage
+            Get
+                Return DDB.Generals.CurrentLanguage
+            End Get
+        End Property
+    End Class
 End Class

@@ -218,17 +218,17 @@ Public Class ToothViewport
                                 End If
                             End If
                         Else
-                            ShowError(76, StringTable.Lookup("RES_Policy"), "")
+                            ShowMessage(76, GloIpad.RES_Policy, "")
                         End If
                     Else
-                        ShowError(79, StringTable.Lookup("RES_Error"), "")
+                        ShowMessage(79, GloIpad.RES_Error, "")
                     End If
                 Else
-                    ShowError(82, StringTable.Lookup("RES_Treatment"), "")
+                    ShowMessage(82, GloIpad.RES_Treatment, "")
                 End If
             Catch ex As Exception
-                LogError(0, ex.Message, Reflection.MethodBase.GetCurrentMethod().Name)
-                ShowError(88, StringTable.Lookup("RES_Error") & ex.Message & StringTable.Lookup("bias_enabled") & Bias.ID.ToString(), "")
+                LerrorsInstance.LogErrors(ex, Reflection.MethodBase.GetCurrentMethod().Name)
+                ShowMessage(88, GloIpad.RES_Error & ex.Message & GloIpad.ResourceManager.GetString("bias_enabled") & Bias.ID.ToString(), "")
             End Try
 
         End If
@@ -334,8 +334,8 @@ Public Class ToothViewport
 
 
                     Catch ex As Exception
-                        LogError(0, ex.Message, Reflection.MethodBase.GetCurrentMethod().Name)
-                        ShowError(74, ex.Message & StringTable.Lookup("is_not_present_in_the_policy_due_to_the_reason") & path & StringTable.Lookup("the_object_is_from_object") & Bias.ID.ToString(), "")
+                        LerrorsInstance.LogErrors(ex, Reflection.MethodBase.GetCurrentMethod().Name)
+                        ShowMessage(74, ex.Message & GloIpad.ResourceManager.GetString("is_not_present_in_the_policy_due_to_the_reason") & path & GloIpad.ResourceManager.GetString("the_object_is_from_object") & Bias.ID.ToString(), "")
                     End Try
 
                 End If
@@ -395,4 +395,28 @@ Public Class ToothViewport
 
     End Sub
 
+    ''' <summary>Shows message number n: its text and the extra after it.</summary>
+    Private Sub ShowMessage(n As Integer, text As String, extra As String)
+        MessageBox.Show(text & extra, CStr(n))
+    End Sub
+    Private Shared ReadOnly LerrorsInstance As New Lerrors
+
+End Class
+
+''' <summary>ToothViewport's error log: each error goes to the program's log.</summary>
+Public NotInheritable Class Lerrors
+    Public Sub LogErrors(ex As Exception, methodName As String)
+        Generals.SaveToLog(0, ex.Message, methodName)
+    End Sub
+End Class
+
+''' <summary>ToothViewport's texts by name, from the one string table.</summary>
+Public NotInheritable Class GloIpad
+    Public Shared ReadOnly Property RES_Policy As String = StringTable.Lookup(NameOf(RES_Policy))
+    Public Shared ReadOnly Property RES_Error As String = StringTable.Lookup(NameOf(RES_Error))
+    Public Shared ReadOnly Property RES_Treatment As String = StringTable.Lookup(NameOf(RES_Treatment))
+    Public Shared ReadOnly Property ResourceManager As New GloIpad
+    Public Function GetString(name As String) As String
+        Return StringTable.Lookup(name)
+    End Function
 End Class

@@ -41,6 +41,10 @@ Partial Public Class Generals
         Dim s = StringTable.Lookup(text)
         Return If(s = "", text, s)
     End Function
+    ''' <summary>The hidden text number n, from the string table.</summary>
+    Public Shared Function GetString(n As Integer) As String
+        Return StringTable.Lookup(n)
+    End Function
     Public Shared Function IsImageFile(extension As String) As Boolean
         Return {".jpg", ".jpeg", ".png", ".bmp", ".gif", ".tif", ".tiff"}.Contains(LCase(extension))
     End Function

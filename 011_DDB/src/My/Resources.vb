@@ -16,13 +16,13 @@ Namespace My.Resources
         End Property
     End Module
 
-    ''' <summary>Labels of the bill types.</summary>
+    ''' <summary>Labels of the bill types (string-table entries).</summary>
     Friend Module MasterSheet
-        Friend Const Telecom As String = "Telecom"
-        Friend Const Water As String = "Water"
-        Friend Const Electricity As String = "Electricity"
-        Friend Const Rent As String = "Rent"
-        Friend Const Refurbishment As String = "Refurbishment"
+        Friend ReadOnly Property Telecom As String = StringTable.Lookup(NameOf(Telecom))
+        Friend ReadOnly Property Water As String = StringTable.Lookup(NameOf(Water))
+        Friend ReadOnly Property Electricity As String = StringTable.Lookup(NameOf(Electricity))
+        Friend ReadOnly Property Rent As String = StringTable.Lookup(NameOf(Rent))
+        Friend ReadOnly Property Refurbishment As String = StringTable.Lookup(NameOf(Refurbishment))
     End Module
 
     ''' <summary>Message texts (string-table entries).</summary>
