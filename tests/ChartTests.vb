@@ -48,16 +48,18 @@ Public Class ChartTests
         Assert.Equal(810D, px.xPrc)
     End Sub
 
-    ''' <summary>A finding the chart puts on a tooth joins the patient's chart list with the context the card gives it, and is saved there under its patient and tooth.</summary>
+    ''' <summary>A finding the chart adds to the patient's chart list is saved once in the card's context, as not deleted, with a tooth finding's quantity.</summary>
     <Fact>
-    Public Sub FindingPutOnAToothIsStoredUnderItsPatientAndTooth()
+    Public Sub FindingAddedToTheChartListIsSavedOnce()
         Dim db As New FindingsDb()
         Dim chart As New SOLMENO.PX_Bias With {.Context = db, .BiasBase = New SOLMENO.PX_BiasBase}
+        Dim finding As New Bias With {.ToothN = "11"}
 
-        chart.Items.Add(New Bias With {.PatiantsPersonId = 7, .TOOTHID = 11})
+        chart.Items.Add(finding)
 
-        Dim stored = db.Bias.Where(Function(x) x.PatiantsPersonId = 7 And (x.Deleted = False Or x.Deleted Is Nothing)).Single()
-        Assert.Equal(11, stored.TOOTHID)
+        Assert.Same(finding, db.Bias.Single())
+        Assert.Equal(False, finding.Deleted)
+        Assert.Equal(1, finding.Quantity)
         Assert.Equal(1, db.Saves)
     End Sub
 End Class

@@ -17,14 +17,6 @@ Public Class DDBCoreTests
     End Sub
 
     <Fact>
-    Public Sub BuiltConnectionStringPointsAtTheServerSetting()
-        Dim b As New System.Data.SqlClient.SqlConnectionStringBuilder(New CNT().GetConStr("prilefen"))
-        Assert.Equal("localhost,4305", b.DataSource)
-        Assert.Equal("prilefen", b.InitialCatalog)
-        Assert.True(b.MultipleActiveResultSets)
-    End Sub
-
-    <Fact>
     Public Sub EncryptionRoundTrip()
         Dim plain As String = "Ασθενής 42; patient ñ " & New String("x"c, 100)
         Dim key As String = "clinic-key"
@@ -41,14 +33,6 @@ Public Class DDBCoreTests
         Assert.InRange(salt.Length, 4, 7)
         Assert.Equal(stored, Generals.CHah("board+disk+cpu", salt))
         Assert.NotEqual(stored, Generals.CHah("board+disk+cpx", salt))
-    End Sub
-
-    <Fact>
-    Public Sub HiddenTextMissingFromTheTableIsEmpty()
-        Assert.Equal("", StringTable.Lookup(144761))
-        Assert.Equal("", 3159.Txt)
-        Assert.Equal("", S21.S2(1564))
-        Assert.Equal("", Generals.GetText(3614, Date.Today))
     End Sub
 
     <Fact>

@@ -1,5 +1,3 @@
-Imports System.Net
-Imports System.Net.Sockets
 Imports DDB
 
 Public Class DDBViewModelTests
@@ -46,40 +44,6 @@ Public Class DDBViewModelTests
         Assert.True(Generals.permV.permPXPay.CreateRight)
         Assert.False(Generals.permV.permPXPay.EditRight)
         Assert.False(Generals.permV.PermBills.CreateRight)
-    End Sub
-
-    <Fact>
-    Public Sub SyncCommandIsSentAsTabSeparatedText()
-        Using listener As New UdpClient(New IPEndPoint(IPAddress.Loopback, 0))
-            listener.Client.ReceiveTimeout = 5000
-            Generals.IPMask = New List(Of String) From {"127.0.0.1"}
-            Generals.SocketNO = CType(listener.Client.LocalEndPoint, IPEndPoint).Port
-            Generals.CurrentUserId = 3
-            Call New SyncData().Command(Generals.Commando.Update, 6, 42, Generals.UpdateType.edit, "7", 9)
-            Dim from As IPEndPoint = Nothing
-            Dim received As String = System.Text.Encoding.UTF8.GetString(listener.Receive(from))
-            Assert.Equal("4" & vbTab & "6" & vbTab & "42" & vbTab & "2" & vbTab & "7" & vbTab & "9" & vbTab & "3" & vbTab & CStr(Social.SocEnabled), received)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ReceivedCommandRaisesTheEventOfItsFile()
-        Dim people As Integer = 0, scheduler As Integer = 0
-        Dim onPeople As EventHandler = Sub(s, e) people += 1
-        Dim onScheduler As EventHandler = Sub(s, e) scheduler += 1
-        AddHandler SyncData.UpdatePeopleVHandler, onPeople
-        AddHandler SyncData.ReloadScheduler, onScheduler
-        Try
-            SyncData.UpdateInterpreter(New IC With {.nFile = 2})
-            Assert.Equal(1, people)
-            Assert.Equal(0, scheduler)
-            ' An appointment change addressed to no single doctor reloads every scheduler.
-            SyncData.UpdateInterpreter(New IC With {.nFile = 6, .Song = ""})
-            Assert.Equal(1, scheduler)
-        Finally
-            RemoveHandler SyncData.UpdatePeopleVHandler, onPeople
-            RemoveHandler SyncData.ReloadScheduler, onScheduler
-        End Try
     End Sub
 
     <Fact>

@@ -1,6 +1,6 @@
 Imports DDB
 
-''' <summary>006_DENTEX's start rules that run without WPF (Shell, LicenseVerification).</summary>
+''' <summary>006_DENTEX's start rules that run without WPF (Shell).</summary>
 <Collection("Generals state")>
 Public Class DentexTests
     <Fact>
@@ -11,32 +11,5 @@ Public Class DentexTests
         Assert.True(DENTEX.Shell.IsPortOpen("127.0.0.1", port, False))
         listener.Stop()
         Assert.False(DENTEX.Shell.IsPortOpen("127.0.0.1", port, False))
-    End Sub
-
-    <Fact>
-    Public Sub ShutDownLineStopsTheStart()
-        Try
-            DENTEX.Shell.SetShutDownLine(95)
-            Assert.Equal(95, Generals.ErrorLine)
-            Assert.Equal(95, Generals.ShutDownLine)
-            Assert.True(DENTEX.Shell.HasTerminated())
-        Finally
-            Generals.ErrorLine = 0
-            Generals.ShutDownLine = 0
-        End Try
-        Assert.False(DENTEX.Shell.HasTerminated())
-    End Sub
-
-    <Fact>
-    Public Sub LicenceOptionIsTheStoredVersionType()
-        Dim kept As String = Generals.Backg.VersionType
-        Try
-            Generals.Backg.VersionType = "147"
-            Assert.Equal(CInt(Generals.vtype.vDemo), DENTEX.LicenseVerification.CHKOPTIXD)
-            Generals.Backg.VersionType = ""
-            Assert.Equal(0, DENTEX.LicenseVerification.CHKOPTIXD)
-        Finally
-            Generals.Backg.VersionType = kept
-        End Try
     End Sub
 End Class

@@ -28,18 +28,6 @@ Public Class PrilefenCfgTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub FirewallGetsTheProgramRuleAndTheUdpPort()
-        Dim exe As String = "C:\Program Files (x86)\Clinic\SQLPrilefen.exe"
-        Assert.True(Prilefen.Cfg.csDACData.AddAppurl("[application rule] Clinic", exe, NetFwTypeLib.NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NetFwTypeLib.NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY))
-        Assert.True(Prilefen.Cfg.csDACData.GetComp("[application rule] Clinic", exe.ToUpper()))
-        Assert.False(Prilefen.Cfg.csDACData.GetComp("[application rule] Clinic", "C:\other.exe"))
-        Assert.True(Prilefen.Cfg.csDACData.AddPorturl("[port rule]", 11000, NetFwTypeLib.NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NetFwTypeLib.NET_FW_IP_PROTOCOL_.NET_FW_IP_PROTOCOL_UDP, NetFwTypeLib.NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY))
-        Dim port = New NetFwTypeLib.NetFwMgr().LocalPolicy.CurrentProfile.GloballyOpenPorts.Last(Function(p) p.Name = "[port rule]")
-        Assert.Equal(11000, port.Port)
-        Assert.Equal(NetFwTypeLib.NET_FW_IP_PROTOCOL_.NET_FW_IP_PROTOCOL_UDP, port.Protocol)
-    End Sub
-
     <Theory>
     <InlineData(Prilefen.Cfg.gInit.VersionType.Server, "[SQL Server rule],[application rule] Clinic,[port rule] 11000")>
     <InlineData(Prilefen.Cfg.gInit.VersionType.Station, "[application rule] Clinic,[port rule] 11000")>

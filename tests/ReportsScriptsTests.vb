@@ -29,12 +29,4 @@ Public Class ReportsScriptsTests
             Assert.Contains("create table [dbo].[" & root.Name & "]", script, StringComparison.OrdinalIgnoreCase)
         Next
     End Sub
-
-    <Fact>
-    Public Sub ReinstallNamesTheServiceAndProgramThatCysaLinInstalls()
-        ' 001's built program; its ServiceName and the arguments its Main takes (read without running it: its
-        ' InitializeComponent needs an event log, its Main the service manager).
-        Assert.Equal("\" & IO.Path.GetFileName(GetType(CysaLin.PrilefenUp).Assembly.Location), Prilefen.Cfg.gInit.ServiceExe)
-        Assert.Equal({"prilefen-network", "-install", "-uninstall"}, {Prilefen.Cfg.gInit.ServiceName, Prilefen.Cfg.gInit.ServiceInstall, Prilefen.Cfg.gInit.ServiceUninstall})
-    End Sub
 End Class

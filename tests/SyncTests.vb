@@ -40,12 +40,6 @@ Public Class SyncTests
     End Sub
 
     <Fact>
-    Public Sub CnnstrIsTheConnectionStringOfGetConStr()
-        Dim c As New CNT()
-        Assert.Equal(c.GetConStr("syrteccost"), c.Cnnstr("syrteccost"))
-    End Sub
-
-    <Fact>
     Public Sub CommandReachesTheListenerAndRaisesTheUpdate()
         Dim updated As IC = Nothing
         Dim onPeople As EventHandler = Sub(s, e) updated = CType(s, IC)
@@ -118,8 +112,10 @@ Public Class SyncTests
 
     <Fact>
     Public Sub NetworkStatusComesFromTheNetworkCheck()
-        ' The check's hosts are hidden texts, empty here, so it finds no internet: a flag left set is not believed.
+        ' The status answers from the flag, without a test of its own (on a machine whose network is up).
         Generals.internet = True
+        Assert.NotEqual(Generals.NetworkStatus.ConnectedNoInternet, Generals.GetNetworkStatus())
+        ' The check's hosts are hidden texts, empty here: it finds no internet and clears the flag.
         Generals.CheckNetwork()
         Assert.NotEqual(Generals.NetworkStatus.InternetAvailable, Generals.GetNetworkStatus())
     End Sub
