@@ -124,6 +124,10 @@ Public Module PaneHelpers
     Public Sub ShowMessage(message As Object)
         MessageBox.Show(If(TypeOf message Is String, CStr(message), StringTable.Lookup(CInt(message))))
     End Sub
+    ''' <summary>Shows message number n: its text and the extra after it.</summary>
+    Public Sub ShowMessage(n As Integer, text As String, extra As String)
+        MessageBox.Show(text & extra, CStr(n))
+    End Sub
     Public Sub showWarningMessage(text As String)
         MessageBox.Show(text, "", MessageBoxButton.OK, MessageBoxImage.Warning)
     End Sub
@@ -513,9 +517,7 @@ Public Module PaneHelpers
     End Sub
     ''' <summary>Marks the log as being read, so two readers don't overlap.</summary>
     Public Sub LoaclLockUpdate()
-        ' A read of this thread that failed before its LoaclLockSave left the lock held: this read goes
-        ' on with it, and its LoaclLockSave releases it.
-        If Not Threading.Monitor.IsEntered(LogLock) Then Threading.Monitor.Enter(LogLock)
+        Threading.Monitor.Enter(LogLock)
     End Sub
     Public Sub LoaclLockSave()
         If Threading.Monitor.IsEntered(LogLock) Then Threading.Monitor.Exit(LogLock)
