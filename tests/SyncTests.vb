@@ -83,7 +83,7 @@ Public Class SyncTests
             port = CType(probe.LocalEndpoint, IPEndPoint).Port
         End Using
         Dim saved As S1 = Generals.Settings
-        Using gateway As New SmsGateway.Gateway("http://localhost:" & port & "/")
+        Using gateway As New SmsGateway.Gateway("http://localhost:" & port & "/", 10)
             ' The password as the settings screen stores it (Al_SS, txtPassword2_PasswordChanged).
             Dim stored As String = ToolItem.StrEH.Encrypt("s3cret!", Mid(ToolItem.PaneHelpers.EncryptionKey, 3, 15), "")
             Generals.Settings = New S1 With {.SMSInterop = True, .smsUrl = "http://localhost:" & port, .misc1 = "jameelonweb", .smsUsername = "clinic", .smsPassword = stored}
@@ -93,6 +93,9 @@ Public Class SyncTests
                 Assert.Equal("see you", gateway.Messages.Single().Text)
                 Assert.NotEqual("s3cret!", stored)
                 Assert.Equal("s3cret!", gateway.Messages.Single().Password)
+                ' Each message the gateway accepts lowers the credit it started from.
+                Assert.True(SOLMENO.sSMS.GetInstance().Send("see you again", "0501234567"))
+                Assert.Equal(8, gateway.Balance)
             Finally
                 Generals.Settings = saved
             End Try
@@ -122,5 +125,32 @@ Public Class SyncTests
         Generals.internet = True
         Generals.CheckNetwork()
         Assert.NotEqual(Generals.NetworkStatus.InternetAvailable, Generals.GetNetworkStatus())
+    End Sub
+
+    <Fact>
+    Public Sub WorkerUpdateReachesTheWorkersListWithTheWorkersId()
+        ' PeopleV.WorkersUpdateChanged, hung on UpdatePeopleVHandler, finds the worker by the IC's ICId.
+        Dim updated As IC = Nothing
+        Dim onPeople As EventHandler = Sub(s, e) updated = CType(s, IC)
+        AddHandler SyncData.UpdatePeopleVHandler, onPeople
+        Try
+            SendToAnotherStation(7, 3, Sub() Call New SyncData().Command(Generals.Commando.Update, 2, 42, Generals.UpdateType.edit, "", 0))
+            Assert.Equal(42, updated.ICId)
+        Finally
+            RemoveHandler SyncData.UpdatePeopleVHandler, onPeople
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SchedulerNoticesAreEnglishUnlessTheProgramIsGerman()
+        Dim saved = Generals.CurrentLang
+        Try
+            Generals.CurrentLang = Generals.ProgramLanguage.English
+            Assert.Equal(0, Generals.LangId)
+            Generals.CurrentLang = Generals.ProgramLanguage.German
+            Assert.NotEqual(0, Generals.LangId)
+        Finally
+            Generals.CurrentLang = saved
+        End Try
     End Sub
 End Class

@@ -121,7 +121,7 @@ Partial Public Class sOutlook
         Friend Const Minutes As String = "Minutes"
         Friend Const Hours As String = "Hours"
         Friend Const Days As String = "Days"
-        Friend Const _OutlookApplication As String = "Microsoft.Office.Interop.Outlook.Application"
+        Friend Const _OutlookApplication As String = "Outlook.Application"
         Friend Shared ReadOnly _AP_APPOINTMENT As String = DDB.StringTable.Lookup(NameOf(_AP_APPOINTMENT))
         Friend Shared ReadOnly _AP_ATTRIBUTE As String = DDB.StringTable.Lookup(NameOf(_AP_ATTRIBUTE))
         Friend Shared ReadOnly _Appointment_ As String = DDB.StringTable.Lookup(NameOf(_Appointment_))

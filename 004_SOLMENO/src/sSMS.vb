@@ -298,9 +298,9 @@ Partial Public Class sSMS
 
         Try
             Dim jw_request As Net.HttpWebRequest = Net.WebRequest.Create(jw_BaseUrl)
-            jw_request.Method = "POST"
+            jw_request.Method = ""
             Dim byteArray As Byte() = Encoding.UTF8.GetBytes(jw_postData)
-            jw_request.ContentType = "application/x-www-form-urlencoded"
+            jw_request.ContentType = ""
             jw_request.ContentLength = byteArray.Length
             Dim dataStream As System.IO.Stream = jw_request.GetRequestStream()
             dataStream.Write(byteArray, 0, byteArray.Length)
@@ -425,9 +425,9 @@ Partial Public Class sSMS
     End Function
 
     Public Function dooSendMessage(ByVal username As String, ByVal password As String, ByVal msg As String, ByVal sender As String, ByVal numbers As String) As String
-        Dim request As Net.HttpWebRequest = Net.WebRequest.Create(Connection.SystemInfo.GatewayUrl)
-        request.Method = "POST"
-        request.ContentType = "application/x-www-form-urlencoded"
+        Dim request As Net.HttpWebRequest = Net.WebRequest.Create("")
+        request.Method = ""
+        request.ContentType = ""
         Dim postData As String = "" & QueryValue(username) & "&pass=" & QueryValue(password) & "" & QueryValue(numbers) & "&sender=" & QueryValue(sender) & "" & QueryValue(msg) & ""
         request.ContentLength = postData.Length
         Dim writer As New System.IO.StreamWriter(request.GetRequestStream(), Encoding.ASCII)
@@ -472,9 +472,9 @@ Partial Public Class sSMS
     End Function
 
     Private Function doo_GetBalance(ByVal userName As String, ByVal password As String) As Object
-        Dim request As Net.HttpWebRequest = Net.WebRequest.Create(Connection.SystemInfo.GatewayUrl)
-        request.Method = "POST"
-        request.ContentType = "application/x-www-form-urlencoded"
+        Dim request As Net.HttpWebRequest = Net.WebRequest.Create("")
+        request.Method = ""
+        request.ContentType = ""
         Dim postData As String = "" & QueryValue(userName) & "&pass=" & QueryValue(password)
         request.ContentLength = postData.Length
         Dim writer As New System.IO.StreamWriter(request.GetRequestStream(), Encoding.ASCII)
@@ -527,9 +527,9 @@ Partial Public Class sSMS
 
     Private Function doo_SenderRequest(ByVal requestType As Integer, ByVal userName As String, ByVal password As String, ByVal sender As String) As Object
         Dim postData As String = ""
-        Dim request As Net.HttpWebRequest = Net.WebRequest.Create(Connection.SystemInfo.GatewayUrl)
-        request.Method = "POST"
-        request.ContentType = "application/x-www-form-urlencoded"
+        Dim request As Net.HttpWebRequest = Net.WebRequest.Create("")
+        request.Method = ""
+        request.ContentType = ""
         If requestType = 1 Then
             postData = "" & QueryValue(userName) & "&pass=" & QueryValue(password) & "&sender=" & QueryValue(sender) & ""
         Else

@@ -154,9 +154,8 @@ Public Class HealthCareViewModel
         ' messages appear in the order the query returns them.
         Dim lst = DDB.Generals.db.ICs.Where(Function(x) (x.audience = DDB.Generals.CurrentUserId AndAlso x.Singer = Audience.PersonId) OrElse (x.audience = Audience.PersonId AndAlso x.Singer = DDB.Generals.CurrentUserId)).ToList()
         For Each h In lst
-            ' Rows addressed to the current user are shown under ClientAuthor; all others are
-            ' shown under BotAuthor.
-            Dim issinger = (h.audience = DDB.Generals.CurrentUserId)
+            ' Rows the current user sent are shown under ClientAuthor; the colleague's under BotAuthor.
+            Dim issinger = (h.Singer = DDB.Generals.CurrentUserId)
             If issinger Then
                 Me.Items.Add(New TextMessage(ClientAuthor, h.Message, h.Cni))
             Else

@@ -32,7 +32,7 @@ Partial Public Class PaneOther
     ''' If no language matches, the headers keep their XAML defaults.
     ''' </summary>
     Private Sub SelectLngText()
-        Select Case DDB.Generals.LangId
+        Select Case DDB.Generals.LngId
             Case DDB.Generals.ProgramLanguage.Albanian
                 SelectALBText()
             Case DDB.Generals.ProgramLanguage.English

@@ -80,7 +80,7 @@ Partial Public Class AppointmentsV
         If Not DesignerProperties.GetIsInDesignMode(New DependencyObject()) Then
             ' These shared events keep a reference to this instance while the handlers are
             ' attached.
-            AddHandler Generals.Refresh, AddressOf Process_Refresh
+            AddHandler SyncData.ReloadScheduler, AddressOf Process_Refresh
             AddHandler DatabaseAppointments.Refresh, AddressOf Process_Refresh2
             _loaded = New DelegateCommand(AddressOf loadAppointment)
             _buttonLoaded = New DelegateCommand(AddressOf fillButtonContents)

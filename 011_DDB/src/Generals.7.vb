@@ -357,10 +357,16 @@ Partial Public Class Generals
     Public Shared UsedClinicId As Integer
     ''' <summary>File extension of the logo and flag images.</summary>
     Public Const LG_Exten As String = ".png"
-    ''' <summary>Language of the scheduler and chart texts: the language the program sets (CurrentLang), as a number.</summary>
-    Public Shared ReadOnly Property LangId As Integer
+    ''' <summary>The program's language (CurrentLang), as PaneOther compares it with ProgramLanguage.</summary>
+    Public Shared ReadOnly Property LngId As ProgramLanguage
         Get
             Return CurrentLang
+        End Get
+    End Property
+    ''' <summary>Language of the scheduler's notices: 0 (English) unless the program's language is German.</summary>
+    Public Shared ReadOnly Property LangId As Integer
+        Get
+            Return If(CurrentLang = ProgramLanguage.German, 1, 0)
         End Get
     End Property
     Public Shared Property prLang As ProgramLanguage
@@ -371,8 +377,6 @@ Partial Public Class Generals
             CurrentLang = value
         End Set
     End Property
-    ''' <summary>Raised when the scheduler must reload its appointments.</summary>
-    Public Shared Event Refresh As EventHandler
     Private Shared _settings As S1
     ''' <summary>The clinic's settings row; the defaults of Settings.SettingContent until one is loaded.</summary>
     Public Shared Property Settings As S1

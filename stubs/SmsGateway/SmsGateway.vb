@@ -1,6 +1,7 @@
 ' Stand-in for the SMS gateway that 004_SOLMENO's sSMS sends through, the HTTP server whose address is
-' the settings' smsUrl. It answers only the requests sSMS makes, as sSMS reads the answers (a message
-' sent: an empty answer; a balance: the number of messages left), and keeps each message it is sent.
+' the settings' smsUrl. It answers only the requests of sSMS that reach it (those whose method, content type
+' and address are not hidden texts), as sSMS reads the answers (a message sent: an empty answer; a balance: the
+' number of messages left), and keeps each message it is sent; each one lowers the credit it started from.
 Imports System.Collections.Specialized
 Imports System.IO
 Imports System.Net
@@ -21,10 +22,11 @@ Public Class Gateway
     ''' <summary>The messages sent, in the order they came.</summary>
     Public ReadOnly Property Messages As New List(Of Sms)
     ''' <summary>The account's balance (messages left), as a balance request answers it.</summary>
-    Public Property Balance As Integer = 100
+    Public ReadOnly Property Balance As Integer
 
-    ''' <summary>Serves at url (e.g. http://localhost:8090/) until disposed.</summary>
-    Public Sub New(url As String)
+    ''' <summary>Serves at url (e.g. http://localhost:8090/) until disposed, with credit messages to send.</summary>
+    Public Sub New(url As String, credit As Integer)
+        Balance = credit
         listener.Prefixes.Add(url.TrimEnd("/"c) & "/")
         listener.Start()
         Task.Run(AddressOf Serve)
@@ -46,7 +48,7 @@ Public Class Gateway
                 End Using
                 fields.Add(Web.HttpUtility.ParseQueryString(body))
             End If
-            Dim bytes = Text.Encoding.UTF8.GetBytes(Answer(ctx.Request.Url.AbsolutePath, fields, body))
+            Dim bytes = Text.Encoding.UTF8.GetBytes(Answer(ctx.Request.Url.AbsolutePath, fields))
             ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
             ctx.Response.Close()
         Loop
@@ -54,21 +56,17 @@ Public Class Gateway
 
     ''' <summary>
     ''' /API/sendsms.php: a send when it names numbers, else the balance. /gateway_api/gateway_api.php:
-    ''' method sendmessage or getpoints. The root (the form gateway): a send when the form names a
-    ''' sender, else the balance; its field names are not known, so its whole form is kept as the text.
+    ''' method getpoints, the balance.
     ''' </summary>
-    Private Function Answer(path As String, f As NameValueCollection, body As String) As String
+    Private Function Answer(path As String, f As NameValueCollection) As String
         SyncLock Messages
             Select Case path.ToLowerInvariant()
                 Case "/api/sendsms.php"
                     If f("numbers") Is Nothing Then Return CStr(Balance)
                     Messages.Add(New Sms With {.Numbers = f("numbers"), .Text = f("message"), .Sender = f("sender"), .User = f("username"), .Password = f("password")})
+                    _Balance -= 1
                 Case "/gateway_api/gateway_api.php"
                     If f("method") = "getpoints" Then Return CStr(Balance)
-                    Messages.Add(New Sms With {.Numbers = f("numbers"), .Text = f("message"), .Sender = f("sender"), .User = f("user"), .Password = f("pass")})
-                Case Else
-                    If Not body.Contains("&sender=") Then Return CStr(Balance)
-                    Messages.Add(New Sms With {.Text = body})
             End Select
             Return ""
         End SyncLock
@@ -79,11 +77,11 @@ Public Class Gateway
     End Sub
 End Class
 
-''' <summary>Runs the gateway at the address given (default http://localhost:8090/) and prints each message.</summary>
+''' <summary>Runs the gateway at the address given (default http://localhost:8090/) with the credit given (default 100) and prints each message.</summary>
 Public Module Program
     Public Sub Main(args As String())
         Dim url As String = If(args.Length > 0, args(0), "http://localhost:8090/")
-        Using g As New Gateway(url)
+        Using g As New Gateway(url, If(args.Length > 1, CInt(args(1)), 100))
             Console.WriteLine("SMS gateway stand-in at " & url & "; Enter ends it.")
             Console.ReadLine()
             For Each m In g.Messages

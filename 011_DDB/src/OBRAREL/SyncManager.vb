@@ -30,7 +30,7 @@ Public Module SyncManager
 
     ''' <summary>
     ''' Receives what SyncData.Command broadcasts (tab-separated: commando, table, row id, update type, song,
-    ''' audience, sender id, session), makes each an IC (misc2 the patient the song names) and hands it
+    ''' audience, sender id, session), makes each an IC (the row id also as ICId and FK_Appointment_ID, misc2 the patient the song names) and hands it
     ''' to SyncData on the UI thread: the interpreter, then, for a command from another station, the
     ''' update interpreter that raises the screens' events.
     ''' </summary>
@@ -40,7 +40,7 @@ Public Module SyncManager
             Try
                 Dim f = System.Text.Encoding.UTF8.GetString(udpServer.Receive(ep)).Split(CChar(vbTab))
                 If f.Length < 8 Then Continue Do
-                Dim ic As New IC With {.SongStatus = CInt(Val(f(0))), .nFile = CInt(Val(f(1))), .nRow = CInt(Val(f(2))), .The_CRUD_Method = CInt(Val(f(3))),
+                Dim ic As New IC With {.SongStatus = CInt(Val(f(0))), .nFile = CInt(Val(f(1))), .nRow = CInt(Val(f(2))), .ICId = CInt(Val(f(2))), .FK_Appointment_ID = CInt(Val(f(2))), .The_CRUD_Method = CInt(Val(f(3))),
                     .Song = f(4), .misc2 = CInt(Val(f(4))), .audience = CInt(Val(f(5))), .Singer = CInt(Val(f(6))), .St = f(7), .MessTime = Now}
                 Dim handOn As System.Threading.SendOrPostCallback = Sub(o) If SyncData.Commands_interpreter(ic) Then SyncData.UpdateInterpreter(ic)
                 If uiContext Is Nothing Then handOn(Nothing) Else uiContext.Send(handOn, Nothing)
