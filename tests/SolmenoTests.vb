@@ -95,7 +95,7 @@ Public Class SolmenoTests
             probe.Start()
             port = CType(probe.LocalEndpoint, IPEndPoint).Port
         End Using
-        Using gateway As New SmsGateway.Gateway("http://localhost:" & port & "/")
+        Using gateway As New SmsGateway.Gateway("http://localhost:" & port & "/", 1)
             Dim saved As S1 = Generals.Settings
             Dim stations As List(Of String) = Generals.IPMask
             Generals.IPMask = New List(Of String)

@@ -64,7 +64,7 @@ Public Class PXVM
             End If
             _loadRelativeDataCommand = New DelegateCommand(AddressOf LoadRelativeData)
             _loadAllDataCommand = New DelegateCommand(AddressOf LoadAllData)
-            AddHandler SyncData.UpdatePersonVHandler, AddressOf Process_RefreshRelay
+            AddHandler ITMS.SyncDataClass.RefreshPxFromOutside, AddressOf Process_RefreshRelay
             AddHandler ITMS.SyncDataClass.PaymentUpdated, AddressOf SyncDataClass_PaymentUpdated
         End If
     End Sub
@@ -75,7 +75,7 @@ Public Class PXVM
     ''' Dispose through a ViewModelBase reference runs the base method, not this one.
     ''' </summary>
     Public Shadows Sub Dispose()
-        RemoveHandler SyncData.UpdatePersonVHandler, AddressOf Process_RefreshRelay
+        RemoveHandler ITMS.SyncDataClass.RefreshPxFromOutside, AddressOf Process_RefreshRelay
         RemoveHandler ITMS.SyncDataClass.PaymentUpdated, AddressOf SyncDataClass_PaymentUpdated
         GC.SuppressFinalize(Me)
     End Sub
@@ -633,7 +633,7 @@ Public Class PXVM
     End Sub
 
     ''' <summary>
-    ''' Handler for SyncData.UpdatePersonVHandler. Notifications are ignored until IsLoaded is True, which
+    ''' Handler for RefreshPxFromOutside. Notifications are ignored until IsLoaded is True, which
     ''' LoadAllData sets once the card is loaded. They are also ignored unless misc2 (the patient) equals this patient's
     ''' Pxpeople_Id.
     ''' </summary>

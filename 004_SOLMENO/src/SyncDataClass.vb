@@ -11,6 +11,12 @@ Friend Class SyncDataClass
         RaiseEvent PaymentUpdated(trtPlanId, EventArgs.Empty)
     End Sub
 
+    ''' <summary>Raised with the IC of a person's update received from another station (SyncData.UpdatePersonVHandler).</summary>
+    Public Shared Event RefreshPxFromOutside As EventHandler
+    Shared Sub New()
+        AddHandler SyncData.UpdatePersonVHandler, Sub(s, e) RaiseEvent RefreshPxFromOutside(s, e)
+    End Sub
+
     Public Shared Function Pxpeople_Id(p As People) As Integer
         Return If(p Is Nothing, 0, p.PersonId)
     End Function
