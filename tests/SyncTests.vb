@@ -47,6 +47,8 @@ Public Class SyncTests
         Try
             SendToAnotherStation(7, 3, Sub() Call New SyncData().Command(Generals.Commando.Update, 2, 42, Generals.UpdateType.edit, "15", 0))
             Assert.Equal(42, updated.nRow)
+            ' PeopleV.WorkersUpdateChanged, hung on UpdatePeopleVHandler, finds the worker by the IC's ICId.
+            Assert.Equal(42, updated.ICId)
             Assert.Equal(15, updated.misc2)
         Finally
             RemoveHandler SyncData.UpdatePeopleVHandler, onPeople
@@ -121,20 +123,6 @@ Public Class SyncTests
         ' The check's hosts are hidden texts, empty here: it finds no internet and clears the flag.
         Generals.CheckNetwork()
         Assert.NotEqual(Generals.NetworkStatus.InternetAvailable, Generals.GetNetworkStatus())
-    End Sub
-
-    <Fact>
-    Public Sub WorkerUpdateReachesTheWorkersListWithTheWorkersId()
-        ' PeopleV.WorkersUpdateChanged, hung on UpdatePeopleVHandler, finds the worker by the IC's ICId.
-        Dim updated As IC = Nothing
-        Dim onPeople As EventHandler = Sub(s, e) updated = CType(s, IC)
-        AddHandler SyncData.UpdatePeopleVHandler, onPeople
-        Try
-            SendToAnotherStation(7, 3, Sub() Call New SyncData().Command(Generals.Commando.Update, 2, 42, Generals.UpdateType.edit, "", 0))
-            Assert.Equal(42, updated.ICId)
-        Finally
-            RemoveHandler SyncData.UpdatePeopleVHandler, onPeople
-        End Try
     End Sub
 
     <Fact>
