@@ -43,6 +43,7 @@ Public Class DDBCoreTests
         Assert.Equal("-12", (-12D).ToStringPlus(" ", CultureInfo.InvariantCulture))
     End Sub
 
+    <System.Data.Entity.DbConfigurationType(GetType(DDBDbConfiguration))>
     Private Class SettingsDb
         Inherits DDB1Entities
         Public ReadOnly Stored As New ListSet(Of S1)

@@ -29,8 +29,10 @@ Public Class ReportsTests
 
     <Fact>
     Public Sub FinanceReportTakesEnglishCultureAndKeepsTheThreadsForGerman()
-        Dim saved = CultureInfo.CurrentCulture, savedUi = CultureInfo.CurrentUICulture
+        Dim saved = CultureInfo.CurrentCulture, savedUi = CultureInfo.CurrentUICulture, savedDir = DDB.Generals.LocalDir
         Try
+            ' The report logs what it can't load here (the logo) under the program's folder, which the start sets.
+            DDB.Generals.LocalDir = IO.Path.Combine(IO.Path.GetTempPath(), "reportstests")
             CultureInfo.CurrentCulture = New CultureInfo("de-DE")
             DDB.Generals.CurrentLang = DDB.Generals.ProgramLanguage.German
             Dim report As New Reports.FinanceAllInComs
@@ -40,6 +42,7 @@ Public Class ReportsTests
             Assert.Equal("en-GB", CultureInfo.CurrentUICulture.Name)
         Finally
             DDB.Generals.CurrentLang = 0
+            DDB.Generals.LocalDir = savedDir
             CultureInfo.CurrentCulture = saved
             CultureInfo.CurrentUICulture = savedUi
         End Try
