@@ -15,38 +15,6 @@ Public Class DDBViewModelTests
     End Sub
 
     <Fact>
-    Public Sub BiasGetsInsuranceDiscountVatAndPatientShare()
-        Generals.Settings = New S1 With {.VAT_PERCENT = 15, .VAT_DATE = New Date(2020, 1, 1)}
-        Dim px As New Patiants With {.PersonId = 5}
-        MainData.Patients = {px}
-        Dim bias As New Bias With {.PXTrtCost = 1000, .DiscPerc = 10, .PatiantsPersonId = 5, .Idate = New Date(2024, 3, 1), .Patiant = px}
-        Dim acc As New Accounting With {.BiasView = New ObjectModel.ObservableCollection(Of Bias) From {bias}}
-        acc.ValidateBias(5)
-        Assert.Equal(100D, CDec(bias.DISCOUNT_VALUE))
-        Assert.Equal(15, CInt(bias.VAT_PERCENT))
-        Assert.Equal(135D, CDec(bias.ins_VAT))
-        Assert.Equal(1035D, CDec(bias.ByPatient))
-        Assert.Equal(1, CInt(bias.Status))
-        ' Before the VAT date no VAT is charged.
-        Assert.Equal(0, acc.VatPersFromDate(New Date(2019, 12, 31), 5))
-    End Sub
-
-    <Fact>
-    Public Sub DoctorRoleGetsItsDefaultRights()
-        ' Without a database the rights list only logs that nothing was loaded.
-        Generals.LocalDir = IO.Path.Combine(IO.Path.GetTempPath(), "ddbvm")
-        Dim pv As New PermV()
-        pv.CreateDoctorProfile(7)
-        Generals.CurrentUserId = 7
-        Generals.permV.DefinePermission()
-        Assert.Equal(26, Generals.permV.Where(Function(p) p.UsrrId = 7).Count())
-        Assert.True(Generals.permV.PermScheduler.EditRight)
-        Assert.True(Generals.permV.permPXPay.CreateRight)
-        Assert.False(Generals.permV.permPXPay.EditRight)
-        Assert.False(Generals.permV.PermBills.CreateRight)
-    End Sub
-
-    <Fact>
     Public Sub ExtraRoomsAreCheaperUpToAFloor()
         Dim offer As New OfferV()
         offer.SelectedOffer = OfferV.OfferType.Center

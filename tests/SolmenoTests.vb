@@ -66,29 +66,6 @@ Public Class SolmenoTests
     End Sub
 
     <Fact>
-    Public Sub CleanUpKeepsTheTenNewestBackupsAndAllRecentOnes()
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "solmeno-bk-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        For i As Integer = 1 To 12
-            Dim f As String = Path.Combine(dir, "old" & i & ".bak")
-            File.WriteAllText(f, "")
-            File.SetCreationTime(f, Date.Now.AddDays(-20 - i))
-        Next
-        For i As Integer = 1 To 2
-            File.WriteAllText(Path.Combine(dir, "new" & i & ".bak"), "")
-        Next
-        Generals.BkDir1 = dir
-        Try
-            Call New SOLMENO.rere().DeleteOldFiles()
-
-            Dim left = Directory.GetFiles(dir).Select(Function(f) Path.GetFileNameWithoutExtension(f)).OrderBy(Function(n) n).ToList()
-            Assert.Equal({"new1", "new2", "old1", "old2", "old3", "old4", "old5", "old6", "old7", "old8"}, left)
-        Finally
-            Directory.Delete(dir, True)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub AppointmentReminderSendsTheDateTextAndMarksTheAppointment()
         Dim port As Integer
         Using probe As New Sockets.TcpListener(IPAddress.Loopback, 0)

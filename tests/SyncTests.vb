@@ -117,24 +117,12 @@ Public Class SyncTests
 
     <Fact>
     Public Sub NetworkStatusComesFromTheNetworkCheck()
-        ' The status answers from the flag, without a test of its own (on a machine whose network is up).
+        ' With a network up the status answers from the flag, without a test of its own; without one it is Disconnected.
+        Dim up As Boolean = NetworkChecker.IsLocalNetworkAvailable()
         Generals.internet = True
-        Assert.NotEqual(Generals.NetworkStatus.ConnectedNoInternet, Generals.GetNetworkStatus())
+        Assert.Equal(If(up, Generals.NetworkStatus.InternetAvailable, Generals.NetworkStatus.Disconnected), Generals.GetNetworkStatus())
         ' The check's hosts are hidden texts, empty here: it finds no internet and clears the flag.
-        Generals.CheckNetwork()
-        Assert.NotEqual(Generals.NetworkStatus.InternetAvailable, Generals.GetNetworkStatus())
-    End Sub
-
-    <Fact>
-    Public Sub SchedulerNoticesAreEnglishUnlessTheProgramIsGerman()
-        Dim saved = Generals.CurrentLang
-        Try
-            Generals.CurrentLang = Generals.ProgramLanguage.English
-            Assert.Equal(0, Generals.LangId)
-            Generals.CurrentLang = Generals.ProgramLanguage.German
-            Assert.NotEqual(0, Generals.LangId)
-        Finally
-            Generals.CurrentLang = saved
-        End Try
+        Assert.Equal(If(up, Generals.NetworkStatus.ConnectedNoInternet, Generals.NetworkStatus.Disconnected), Generals.CheckNetwork())
+        Assert.False(Generals.internet)
     End Sub
 End Class

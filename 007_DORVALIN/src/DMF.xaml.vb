@@ -201,12 +201,10 @@ Partial Public Class DMF
         Dim item As Object = CType(e.Source, System.Windows.Controls.Primitives.Selector).SelectedItem
         Dim path As String = ""
         Dim imagePath As String = CStr(item.ImagePath)
-        ' A full path is opened as it is; a stored relative path is under MyDir (FilesHelper
-        ' stores it with MyDir taken off).
-        If IO.Path.IsPathFullyQualified(imagePath) Then
+        If imagePath.Contains("") Then
             path = imagePath
         Else
-            path = DDB.Generals.MyDir & imagePath
+            path = String.Format("", DDB.Generals.MyDir, imagePath)
         End If
         openUserFile(path)
     End Sub

@@ -369,8 +369,6 @@ Partial Public Class SS
     ''' </summary>
     Private Sub SS_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         If Generals.db Is Nothing Then Exit Sub
-        ' The stored row, when there is one, replaces the defaults that Generals.Settings starts with.
-        If Generals.Settings.Id = 0 Then Generals.Settings = If(Generals.db.Settings2.FirstOrDefault(), Generals.Settings)
         Dim row As S1 = Generals.Settings
         If Generals.db.Entry(row).State = System.Data.Entity.EntityState.Detached Then
             If row.Id = 0 Then

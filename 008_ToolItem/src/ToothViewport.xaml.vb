@@ -99,7 +99,7 @@ Public Class ToothViewport
     ''' missing tooth number each show their own message and mark nothing.
     ''' </summary>
     Public Sub LoadTooth()
-        If Generals.ApplicationType = ClinicTypes.Ortho Then
+        If BDSType = ClinicTypes.Ortho Then
 
             Try
                 If Not (Bias Is Nothing) Then
@@ -107,11 +107,11 @@ Public Class ToothViewport
                     ' added.
                     ContentGrid.Children.Clear()
                     If (Bias.Isfullmouth Is Nothing) OrElse (Not Bias.Isfullmouth) Then
-                        If Not (Bias.ToothN Is Nothing) Then
+                        If Not (Bias.ToothNumber Is Nothing) Then
                             ' Tooth 7 becomes "07", giving the key "Teeth07". FindResource throws
                             ' when the key is absent, and the Catch below logs it and shows
                             ' message 88.
-                            Dim path As String = CStr(Bias.ToothN)
+                            Dim path As String = CStr(Bias.ToothNumber)
                             If Len(path) = 1 Then
                                 path = "0" & path
                             End If
@@ -129,11 +129,11 @@ Public Class ToothViewport
                             ' children.
                             Dim MyToothStringList As New ArrayList()
 
-                            Dim btm = MyToothStringList.Add(Bias.S1)
-                            Dim ltm = MyToothStringList.Add(Bias.S2)
-                            Dim rtm = MyToothStringList.Add(Bias.S3)
-                            Dim ttm = MyToothStringList.Add(Bias.S4)
-                            Dim trtm = MyToothStringList.Add(Bias.S5)
+                            Dim btm = MyToothStringList.Add(Bias.BottomTooth)
+                            Dim ltm = MyToothStringList.Add(Bias.LeftToothMaster)
+                            Dim rtm = MyToothStringList.Add(Bias.RightToothMaster)
+                            Dim ttm = MyToothStringList.Add(Bias.TopTooth)
+                            Dim trtm = MyToothStringList.Add(Bias.TreatmentTypeNumberCode)
 
                             ' Resets every surface so that marks from an earlier load do not
                             ' remain.
@@ -242,7 +242,7 @@ Public Class ToothViewport
         If Not (Bias Is Nothing) Then
             ContentGrid.Children.Clear()
 
-            Dim path As String = CStr(Bias.ToothN)
+            Dim path As String = CStr(Bias.ToothNumber)
             If Len(path) = 1 Then
                 path = "0" & path
             End If
@@ -255,7 +255,7 @@ Public Class ToothViewport
 
 
             If Not (Bias.Isfullmouth = True) Then
-                If Not (Bias.ToothN Is Nothing) Then
+                If Not (Bias.ToothNumber Is Nothing) Then
                     Try
                         If Len(path) = 1 Then
                             path = "0" & path
@@ -263,11 +263,11 @@ Public Class ToothViewport
 
                         Dim MyToothStringList As New ArrayList()
 
-                        Dim btm = MyToothStringList.Add(Bias.S1)
-                        Dim ltm = MyToothStringList.Add(Bias.S2)
-                        Dim rtm = MyToothStringList.Add(Bias.S3)
-                        Dim ttm = MyToothStringList.Add(Bias.S4)
-                        Dim trtm = MyToothStringList.Add(Bias.S5)
+                        Dim btm = MyToothStringList.Add(Bias.BottomTooth)
+                        Dim ltm = MyToothStringList.Add(Bias.LeftToothMaster)
+                        Dim rtm = MyToothStringList.Add(Bias.RightToothMaster)
+                        Dim ttm = MyToothStringList.Add(Bias.TopTooth)
+                        Dim trtm = MyToothStringList.Add(Bias.TreatmentTypeNumberCode)
 
                         For Each pnts As Shapes.Path In mainSVG.Children
 
@@ -358,34 +358,34 @@ Public Class ToothViewport
                     Case 1
                         ' Nothing or False turns into True, and True turns into Nothing, never
                         ' False. Loading therefore treats a cleared surface as unset.
-                        If (Not Bias.S1) Or (Bias.S1 Is Nothing) Then
-                            Bias.S1 = True
+                        If (Not Bias.BottomTooth) Or (Bias.BottomTooth Is Nothing) Then
+                            Bias.BottomTooth = True
                         Else
-                            Bias.S1 = Nothing
+                            Bias.BottomTooth = Nothing
                         End If
                     Case 2
-                        If (Not Bias.S2) Or (Bias.S2 Is Nothing) Then
-                            Bias.S2 = True
+                        If (Not Bias.LeftToothMaster) Or (Bias.LeftToothMaster Is Nothing) Then
+                            Bias.LeftToothMaster = True
                         Else
-                            Bias.S2 = Nothing
+                            Bias.LeftToothMaster = Nothing
                         End If
                     Case 3
-                        If (Not Bias.S3) Or (Bias.S3 Is Nothing) Then
-                            Bias.S3 = True
+                        If (Not Bias.RightToothMaster) Or (Bias.RightToothMaster Is Nothing) Then
+                            Bias.RightToothMaster = True
                         Else
-                            Bias.S3 = Nothing
+                            Bias.RightToothMaster = Nothing
                         End If
                     Case 4
-                        If (Not Bias.S4) Or (Bias.S4 Is Nothing) Then
-                            Bias.S4 = True
+                        If (Not Bias.TopTooth) Or (Bias.TopTooth Is Nothing) Then
+                            Bias.TopTooth = True
                         Else
-                            Bias.S4 = Nothing
+                            Bias.TopTooth = Nothing
                         End If
                     Case 5
-                        If (Not Bias.S5) Or (Bias.S5 Is Nothing) Then
-                            Bias.S5 = True
+                        If (Not Bias.TreatmentTypeNumberCode) Or (Bias.TreatmentTypeNumberCode Is Nothing) Then
+                            Bias.TreatmentTypeNumberCode = True
                         Else
-                            Bias.S5 = Nothing
+                            Bias.TreatmentTypeNumberCode = Nothing
                         End If
                 End Select
                 Call ScaleImage()
@@ -396,6 +396,13 @@ Public Class ToothViewport
     End Sub
 
     Private Shared ReadOnly LerrorsInstance As New Lerrors
+
+    ''' <summary>The program's clinic type (Generals.ApplicationType); LoadTooth draws only for Ortho.</summary>
+    Private ReadOnly Property BDSType As ClinicTypes
+        Get
+            Return Generals.ApplicationType
+        End Get
+    End Property
 
 End Class
 

@@ -189,6 +189,61 @@ Partial Public Class Bias
             Itreatment = value
         End Set
     End Property
+    ''' <summary>The tooth (ToothN) and its five surfaces (S1…S5) under the names ToothViewport reads.</summary>
+    <NotMapped>
+    Public Property ToothNumber As String
+        Get
+            Return ToothN
+        End Get
+        Set(value As String)
+            ToothN = value
+        End Set
+    End Property
+    <NotMapped>
+    Public Property BottomTooth As Boolean?
+        Get
+            Return S1
+        End Get
+        Set(value As Boolean?)
+            S1 = value
+        End Set
+    End Property
+    <NotMapped>
+    Public Property LeftToothMaster As Boolean?
+        Get
+            Return S2
+        End Get
+        Set(value As Boolean?)
+            S2 = value
+        End Set
+    End Property
+    <NotMapped>
+    Public Property RightToothMaster As Boolean?
+        Get
+            Return S3
+        End Get
+        Set(value As Boolean?)
+            S3 = value
+        End Set
+    End Property
+    <NotMapped>
+    Public Property TopTooth As Boolean?
+        Get
+            Return S4
+        End Get
+        Set(value As Boolean?)
+            S4 = value
+        End Set
+    End Property
+    <NotMapped>
+    Public Property TreatmentTypeNumberCode As Boolean?
+        Get
+            Return S5
+        End Get
+        Set(value As Boolean?)
+            S5 = value
+        End Set
+    End Property
 End Class
 
 Partial Public Class InfectionItems1

@@ -7,7 +7,7 @@ Public Class lawdbEntities
     '~~~~~~~~~~~~~~~~~~~~~~~~~
 
     Public Sub New()
-        MyBase.New(New CNT().GetConnectionString("lawdbEntities"))
+        MyBase.New("")
     End Sub
 
     ''' <summary>
