@@ -1,6 +1,47 @@
 Imports DDB
 
 Public Class DDBViewModelTests
+    ''' <summary>A main context whose appointments are a list in memory; saving stores nothing more.</summary>
+    <System.Data.Entity.DbConfigurationType(GetType(DDBDbConfiguration))>
+    Private Class AppointmentsDb
+        Inherits DDB1Entities
+        Public Sub New()
+            MyBase.New("Data Source=none")
+            DatabaseAppointments = New ListSet(Of DatabaseAppointments)
+        End Sub
+        Public Overrides Function SaveChangesAsync(cancellationToken As Threading.CancellationToken) As Task(Of Integer)
+            Return Task.FromResult(0)
+        End Function
+    End Class
+
+    ''' <summary>The scheduler's AppointmentCreated (a double click on a free place) reaches the view model's command, which stores the row.</summary>
+    <Fact>
+    Public Sub AppointmentCreatedInTheSchedulerIsStored()
+        ' The view model's constructor reaches WPF: it is made without it and given its context, its list and the command that constructor gives.
+        Dim vm = CType(Runtime.CompilerServices.RuntimeHelpers.GetUninitializedObject(GetType(AppointmentsV)), AppointmentsV)
+        Dim db As New AppointmentsDb()
+        vm.Dbx = db
+        vm.DbAppointments = New ObjectModel.ObservableCollection(Of DatabaseAppointments)
+        vm.AppointmentCreated = New Telerik.Windows.Controls.DelegateCommand(CType([Delegate].CreateDelegate(GetType(Action(Of Object)), vm, "createdAppointment"), Action(Of Object)))
+        Dim savedType = Generals.CurrentUserType
+        Generals.CurrentUserType = Generals.UserType.Doctor
+        Generals.CurrentUserId = 7
+        ' The sync that follows the save logs when it cannot send.
+        Generals.LocalDir = IO.Path.Combine(IO.Path.GetTempPath(), "ddbvm")
+        Try
+            Dim appt As New SAppointment With {.Subject = "Check-up", .Start = New Date(2030, 5, 6, 10, 0, 0), .[End] = New Date(2030, 5, 6, 11, 0, 0)}
+            Dim args As New Telerik.Windows.Controls.AppointmentCreatedEventArgs(appt)
+            vm.AppointmentCreated.Execute(args)
+            Dim row = CType(db.DatabaseAppointments, ListSet(Of DatabaseAppointments)).Rows.Single()
+            Assert.Equal(appt.Start, row.StartDateTime)
+            Assert.Equal("Check-up", row.DescriptionLine)
+            Assert.Equal("7", row.DoctorResourceID)
+            Assert.True(args.Cancel)
+        Finally
+            Generals.CurrentUserType = savedType
+        End Try
+    End Sub
+
     <Fact>
     Public Sub LicenceRefusesAPackageWhoseCodeDoesNotMatch()
         Mouse1.Backage = "package-key"

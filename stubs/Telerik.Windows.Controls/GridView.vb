@@ -149,6 +149,11 @@ Namespace Telerik.Windows.Controls.GridView
         Private _showColumnHeaders As Boolean = True
         Private _rowIndicatorVisibility As Visibility = Visibility.Visible
 
+        ' Telerik's grid shows no blank new row unless asked; WPF's DataGrid shows one by default.
+        Shared Sub New()
+            CanUserAddRowsProperty.OverrideMetadata(GetType(GridViewDataControl), New FrameworkPropertyMetadata(False))
+        End Sub
+
         Public Sub New()
             AddHandler FilterDescriptors.CollectionChanged, Sub() ApplyFilters()
             AddHandler SelectedItems.CollectionChanged, Sub() SelectFromList()

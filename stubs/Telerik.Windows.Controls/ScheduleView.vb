@@ -325,11 +325,23 @@ Namespace Telerik.Windows.Controls
             MyBase.OnKeyDown(e)
         End Sub
 
-        ''' <summary>A double click on an appointment begins its edit in a plain editor of its subject, body and times; closing the editor commits it.</summary>
+        ''' <summary>
+        ''' A double click on an appointment begins its edit in a plain editor of its subject, body and times; closing the editor commits it.
+        ''' A double click on a free place makes a new item of the source's item type for the next hour of today (this stand-in lays out
+        ''' no time slots), edits it in the same editor, and on close creates it through CreateAppointment.
+        ''' </summary>
         Protected Overrides Sub OnMouseDoubleClick(e As MouseButtonEventArgs)
             MyBase.OnMouseDoubleClick(e)
             Dim appointment = TryCast(TryCast(ContainerFromElement(TryCast(e.OriginalSource, DependencyObject)), ListBoxItem)?.Content, IAppointment)
-            If appointment Is Nothing OrElse IsReadOnly OrElse Not BeginEdit(appointment) Then Return
+            Dim isNew = appointment Is Nothing AndAlso TypeOf AppointmentsSource Is IList
+            If isNew AndAlso Not IsReadOnly Then
+                Dim source = AppointmentsSource.GetType().GetInterfaces().FirstOrDefault(Function(i) i.IsGenericType AndAlso i.GetGenericTypeDefinition() Is GetType(IEnumerable(Of )))
+                Dim item As Object = Activator.CreateInstance(If(source?.GetGenericArguments()(0), GetType(Appointment)))
+                item.Start = Date.Today.AddHours(Date.Now.Hour + 1)
+                item.End = item.Start.AddHours(1)
+                appointment = item
+            End If
+            If appointment Is Nothing OrElse IsReadOnly OrElse Not (isNew OrElse BeginEdit(appointment)) Then Return
             Dim fields As New StackPanel With {.MinWidth = 240}
             For Each field In {"Subject", "Body", "Start", "End"}
                 Dim box As New TextBox()
@@ -338,7 +350,7 @@ Namespace Telerik.Windows.Controls
             Next
             Dim editor As New Window With {.Content = fields, .Owner = Window.GetWindow(Me), .SizeToContent = SizeToContent.WidthAndHeight}
             editor.ShowDialog()
-            Commit()
+            If isNew Then CreateAppointment(appointment) Else Commit()
         End Sub
     End Class
 
