@@ -37,8 +37,9 @@ Public Class CardTests
             model.Person = px
             px.PersonId = 7
 
-            model.LoadAllData(Nothing)
-            Assert.True(Threading.SpinWait.SpinUntil(Function() model.IsLoaded AndAlso Not model.IsBusy, 10000))
+            ' PPane waits for the load's end, as here, before the tab's handlers use the context.
+            Assert.True(model.LoadAllData(Nothing).Wait(10000))
+            Assert.True(model.IsLoaded AndAlso Not model.IsBusy)
             Assert.Same(db, model.PatientChart.Context)
             Assert.Same(db, model.Pic.Context)
             Assert.Same(db, model.History.Context)

@@ -390,9 +390,10 @@ Public Class PXVM
     ''' Same busy handling as LoadRelativeData; errors are logged with code 251. As Pxfinan loads
     ''' the account (FillData(0), then the payments), stage 0 builds BiasBase from the patient's
     ''' findings before LoadAllData2 loads the sections and payments and recalculates the figures.
-    ''' Once loaded, the model is marked loaded and every name the card binds is notified.
+    ''' Once loaded, the model is marked loaded and every name the card binds is notified. The
+    ''' returned task ends with the load, so a caller can wait for it (PPane after the first save).
     ''' </summary>
-    Public Async Sub LoadAllData(param As Object)
+    Public Async Function LoadAllData(param As Object) As Task
         Try
             If IsBusy = False Then
                 If Person IsNot Nothing Then
@@ -409,7 +410,7 @@ Public Class PXVM
         Catch ex As Exception
             SyncDataClass.AddSystemLog(251, "PxVM.cs/LoadAllData Function" & ex.Message, "")
         End Try
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Loads every section in one pass, whatever the Loaded flags say, and sets none of them. Each

@@ -326,9 +326,6 @@ Partial Public Class PPane
             ' loaded under as the text argument.
             If NewPpl Then
                 LocComm.Command(Generals.Commando.People, 2, Px.PersonId, Generals.UpdateType.Add, "", 0)
-                ' The card's model was loaded while the new patient had no Id, so its sections have
-                ' no context yet: it is loaded again now that the patient has one.
-                If Content.DataContext.PatientChart.Context Is Nothing Then Content.DataContext.LoadAllData(Nothing)
             Else
                 Nav(316)
                 LocComm.Command(Generals.Commando.People, 2, Px.PersonId, Generals.UpdateType.Replace, MyFnum.ToString, 0)
@@ -348,6 +345,12 @@ Partial Public Class PPane
             End If
             Generals.db.LOGS.Add(New LOG With {.Luser = CStr(Generals.CurrentUserId), .Laction = maskuser, .Ltarget = CStr(Px.PersonId), .Ldate = Date.Now})
             Generals.db.SaveChanges()
+            ' The card's model was loaded while the new patient had no Id, so its sections have no
+            ' context yet: it is loaded again now that the patient and its log row are saved. Its
+            ' awaits go on on the pool while this thread waits for its end, so the context is never
+            ' used by both at once and the tab's Loaded handlers, which run later, see the new model.
+            Dim model As SOLMENO.PXVM = Content.DataContext
+            If NewPpl AndAlso model.PatientChart.Context Is Nothing Then Task.Run(Function() model.LoadAllData(Nothing)).Wait()
             If TypeOf Px Is Patiants Then
                 CheckDuplicateNames(Px)
             End If

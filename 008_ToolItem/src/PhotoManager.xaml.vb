@@ -35,6 +35,13 @@ Public Class PhotoManager
         Me.RadGridViewGPics.ItemsSource = Pic
 
     End Sub
+    ''' <summary>A list given after Loaded (the card's model loaded again) is the one worked on from then on.</summary>
+    Private Sub PhotoManager_DataContextChanged(sender As Object, e As DependencyPropertyChangedEventArgs) Handles Me.DataContextChanged
+        If IsLoaded AndAlso Me.DataContext IsNot Nothing Then
+            Pic = Me.DataContext
+            Me.RadGridViewGPics.ItemsSource = Pic
+        End If
+    End Sub
     Sub loading_picdaty()
         ' Only this person's pictures that are not flagged as deleted are listed.
         Pic = New ObservableCollection(Of DDB.Pic)(From v In db.Pics Where v.PersonId = PersonIdyy And (v.Deleted = False Or v.Deleted = Nothing) Select v)
