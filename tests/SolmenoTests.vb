@@ -89,6 +89,22 @@ Public Class SolmenoTests
     End Sub
 
     <Fact>
+    Public Sub RemindersReadTheStoredAppointmentsBeforeTheSchedulerLoads()
+        Dim saved As DDB1Entities = Generals.db
+        Dim kept As New DatabaseAppointments With {.Id = 1}, gone As New DatabaseAppointments With {.Id = 2, .Deleted = True}
+        Generals.db = New WorkersDb() With {.DatabaseAppointments = New ListSet(Of DatabaseAppointments)(New List(Of DatabaseAppointments) From {kept, gone})}
+        ' The view model's constructor wires WPF, which the tests cannot load: it is made without it, holding
+        ' the empty list that the constructor gives it and that only the scheduler's load fills.
+        Dim schedule = CType(Runtime.CompilerServices.RuntimeHelpers.GetUninitializedObject(GetType(AppointmentsV)), AppointmentsV)
+        schedule.DbAppointments = New ObjectModel.ObservableCollection(Of DatabaseAppointments)
+        Try
+            Assert.Equal({kept}, SOLMENO.ListAppointments(schedule))
+        Finally
+            Generals.db = saved
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AppointmentReminderSendsTheDateTextAndMarksTheAppointment()
         Dim port As Integer
         Using probe As New Sockets.TcpListener(IPAddress.Loopback, 0)

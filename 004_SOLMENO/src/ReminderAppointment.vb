@@ -80,7 +80,7 @@ Public Module ReminderAppointments
     ''' <summary>The appointments that are not deleted: the scheduler's when it has loaded them, else the database's.</summary>
     <Runtime.CompilerServices.Extension>
     Public Function ListAppointments(v As DDB.AppointmentsV) As List(Of DatabaseAppointments)
-        Dim apps As IEnumerable(Of DatabaseAppointments) = If(v.DbAppointments, CType(Generals.db.DatabaseAppointments, IEnumerable(Of DatabaseAppointments)))
+        Dim apps As IEnumerable(Of DatabaseAppointments) = If(v.IsLoaded, v.DbAppointments, CType(Generals.db.DatabaseAppointments, IEnumerable(Of DatabaseAppointments)))
         Return apps.Where(Function(a) Not a.Deleted.GetValueOrDefault()).ToList()
     End Function
 End Module

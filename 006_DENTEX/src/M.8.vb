@@ -91,7 +91,7 @@ Partial Public Class M
     Private _schedule As AppointmentsV
     Private ReadOnly Property Schedule As AppointmentsV
         Get
-            If _schedule Is Nothing Then _schedule = New AppointmentsV()
+            If _schedule Is Nothing Then _schedule = New AppointmentsV() : AddHandler _schedule.PropertyChanged, AddressOf ScheduleListChanged
             Return _schedule
         End Get
     End Property
@@ -317,6 +317,10 @@ Partial Public Class M
     ''' <summary>The tree's three buttons show in Opstree the patients, the scheduler's appointments or the workers.</summary>
     Private Sub TreeListChecked(sender As Object, e As RoutedEventArgs)
         CType(Resources("PeopleProvider"), ObjectDataProvider).ObjectInstance = If(sender Is MyAppsRadioButton, CObj(Schedule.DbAppointments), If(sender Is UsersTreeBtn, CObj(DataCollections.PeopleView.Workers), DataCollections.PeopleView.Patiants))
+    End Sub
+    ''' <summary>The scheduler's load replaces its list: the tree showing the appointments takes the new one.</summary>
+    Private Sub ScheduleListChanged(sender As Object, e As PropertyChangedEventArgs)
+        If e.PropertyName = NameOf(AppointmentsV.DbAppointments) AndAlso MyAppsRadioButton.IsChecked Then TreeListChecked(MyAppsRadioButton, Nothing)
     End Sub
     Private Function _DisplayCustomerDetailes() As Boolean
         Call New CustomerService().ShowDialog()

@@ -139,6 +139,7 @@ Partial Public Class AppointmentsV
                     ' Both loads are awaited before Appointments is replaced as a whole. The
                     ' setter raises PropertyChanged so bindings pick up the new collection.
                     Appointments = New ObservableCollection(Of SAppointment)(Await InitSchedule.Init(Await GetDbAppointmentsForSpanAsync(_ispan), TimeMarkers, Categories))
+                    OnPropertyChanged(NameOf(DbAppointments))
                     CreateSpecialSlots(DayStartTime, DayEndTime)
                     IsLoaded = True
                 Else
@@ -180,8 +181,8 @@ Partial Public Class AppointmentsV
                 If Dbx IsNot Nothing Then
                     ' Assigning the WithEvents field re-wires DbAppointments_CollectionChanged
                     ' to the new list, so each Add below raises it, and rows with a non-zero
-                    ' Id are not inserted there. No PropertyChanged is raised for
-                    ' DbAppointments.
+                    ' Id are not inserted there. Reload raises PropertyChanged for
+                    ' DbAppointments once the list is filled.
                     _dbAppointments = New ObservableCollection(Of DatabaseAppointments)
                     Dbx.Configuration.LazyLoadingEnabled = True
                     If span IsNot Nothing Then
