@@ -1,22 +1,27 @@
 Imports DDB
 
 Public Class DDBViewModelTests
-    ''' <summary>A main context whose appointments are a list in memory; saving stores nothing more.</summary>
+    ''' <summary>A main context whose appointments and settings are lists in memory; a save ends later than its call and gives new rows their Id.</summary>
     <System.Data.Entity.DbConfigurationType(GetType(DDBDbConfiguration))>
     Private Class AppointmentsDb
         Inherits DDB1Entities
         Public Sub New()
             MyBase.New("Data Source=none")
             DatabaseAppointments = New ListSet(Of DatabaseAppointments)
+            Settings2 = New ListSet(Of S1)(New List(Of S1) From {New S1 With {.DefaultApp = 3}})
         End Sub
-        Public Overrides Function SaveChangesAsync(cancellationToken As Threading.CancellationToken) As Task(Of Integer)
-            Return Task.FromResult(0)
+        Public Overrides Async Function SaveChangesAsync(cancellationToken As Threading.CancellationToken) As Task(Of Integer)
+            Await Task.Delay(50)
+            For Each row In CType(DatabaseAppointments, ListSet(Of DatabaseAppointments)).Rows.Where(Function(a) a.Id = 0)
+                row.Id = 41
+            Next
+            Return 1
         End Function
     End Class
 
     ''' <summary>The scheduler's AppointmentCreated (a double click on a free place) reaches the view model's command, which stores the row.</summary>
     <Fact>
-    Public Sub AppointmentCreatedInTheSchedulerIsStored()
+    Public Async Function AppointmentCreatedInTheSchedulerIsStored() As Task
         ' The view model's constructor reaches WPF: it is made without it and given its context, its list and the command that constructor gives.
         Dim vm = CType(Runtime.CompilerServices.RuntimeHelpers.GetUninitializedObject(GetType(AppointmentsV)), AppointmentsV)
         Dim db As New AppointmentsDb()
@@ -28,19 +33,31 @@ Public Class DDBViewModelTests
         Generals.CurrentUserId = 7
         ' The sync that follows the save logs when it cannot send.
         Generals.LocalDir = IO.Path.Combine(IO.Path.GetTempPath(), "ddbvm")
+        Dim savedDb = Generals.db
         Try
+            ' The scheduler's load reads the settings row before its first appointment.
+            Generals.db = db
+            Dim settings = Generals.Settings
             Dim appt As New SAppointment With {.Subject = "Check-up", .Start = New Date(2030, 5, 6, 10, 0, 0), .[End] = New Date(2030, 5, 6, 11, 0, 0)}
             Dim args As New Telerik.Windows.Controls.AppointmentCreatedEventArgs(appt)
             vm.AppointmentCreated.Execute(args)
+            For wait = 1 To 100
+                If args.Cancel Then Exit For
+                Await Task.Delay(20)
+            Next
             Dim row = CType(db.DatabaseAppointments, ListSet(Of DatabaseAppointments)).Rows.Single()
             Assert.Equal(appt.Start, row.StartDateTime)
             Assert.Equal("Check-up", row.DescriptionLine)
             Assert.Equal("7", row.DoctorResourceID)
+            Assert.Equal(appt.Start.AddMinutes(40), row.EndDateTime)
             Assert.True(args.Cancel)
+            ' The item carries the row's Id, which the save gave after the collection handler had returned.
+            Assert.Equal(41, appt.ID)
         Finally
             Generals.CurrentUserType = savedType
+            Generals.db = savedDb
         End Try
-    End Sub
+    End Function
 
     <Fact>
     Public Sub LicenceRefusesAPackageWhoseCodeDoesNotMatch()

@@ -107,33 +107,8 @@ Partial Public Class M
 
 
                 Dim iNumOfApp As Nullable(Of Byte) = DBSettings.FindNumOfApp()
+                ' Its mapping to XDefaultApp stands in Generals.SetDefaultApp, which the build runs when the settings row loads.
 
-                Select Case True
-
-
-                    ' A missing (Nothing) value matches no case, so XDefaultApp keeps its previous
-                    ' value. Index 0 gives 15; from index 1 upward the value is (index + 1) * 10,
-                    ' e.g. 2 gives 30 and 8 gives 90.
-                    Case iNumOfApp = 0
-                        Generals.XDefaultApp = 15
-                    Case iNumOfApp = 1
-                        Generals.XDefaultApp = 20
-                    Case iNumOfApp = 2
-                        Generals.XDefaultApp = 30
-                    Case iNumOfApp = 3
-                        Generals.XDefaultApp = 40
-                    Case iNumOfApp = 4
-                        Generals.XDefaultApp = 50
-                    Case iNumOfApp = 5
-                        Generals.XDefaultApp = 60
-                    Case iNumOfApp = 6
-                        Generals.XDefaultApp = 70
-                    Case iNumOfApp = 7
-                        Generals.XDefaultApp = 80
-                    Case iNumOfApp = 8
-                        Generals.XDefaultApp = 90
-
-                End Select
 
                 Dim iSoundRep As Integer = DBSettings.FindSoundNumOfRep()
                 Select Case True

@@ -676,8 +676,9 @@ Partial Public Class AppointmentsV
                         Generals.CloseActiveFile(ActiveFile)
                         ActiveFile = 0
                     End If
-                    ' The database Id is copied back so later edits and deletes find the row
-                    ' by ID.
+                    ' The database Id is copied back, once the insert's save has ended, so later
+                    ' edits and deletes find the row by ID.
+                    Await _addSave
                     appt.ID = dbApp.Id
                     param.Cancel = True
                 End If
@@ -1020,6 +1021,9 @@ Partial Public Class AppointmentsV
 
 #Region "EventHandler"
 
+    ''' <summary>The save of the last inserted row, which createdAppointment waits for before it copies the row's Id.</summary>
+    Private _addSave As Task(Of Integer) = Task.FromResult(0)
+
     ''' <summary>
     ''' IsBusy stays True across the awaited saves until every item is handled. Meanwhile
     ''' Process_Refresh queues its updates and the loads refuse to run.
@@ -1034,7 +1038,8 @@ Partial Public Class AppointmentsV
                         ' are left alone.
                         If added.Id = 0 Then
                             Dim entity As DatabaseAppointments = Dbx.DatabaseAppointments.Add(added)
-                            Dim saved As Integer = Await Dbx.SaveChangesAsync()
+                            _addSave = Dbx.SaveChangesAsync()
+                            Dim saved As Integer = Await _addSave
                             Sync_Appointment(added, Generals.UpdateType.add, Generals.NotificationType.None, 0)
                         End If
                     Next

@@ -379,16 +379,45 @@ Partial Public Class Generals
     End Property
     Private Shared _settings As S1
     Private Shared _settingsDb As DDB1Entities
-    ''' <summary>The clinic's settings row: the stored one (Settings2) once the database is open, the defaults of Settings.SettingContent while none is.</summary>
+    ''' <summary>The clinic's settings row: the stored one (Settings2) once the database is open, the defaults of Settings.SettingContent while none is. Loading it sets XDefaultApp.</summary>
     Public Shared Property Settings As S1
         Get
-            If _settings Is Nothing OrElse _settingsDb IsNot db Then _settingsDb = db : _settings = If(db?.Settings2.FirstOrDefault(), New Global.DDB.Settings().SettingContent())
+            If _settings Is Nothing OrElse _settingsDb IsNot db Then _settingsDb = db : _settings = If(db?.Settings2.FirstOrDefault(), New Global.DDB.Settings().SettingContent()) : SetDefaultApp(_settings.DefaultApp)
             Return _settings
         End Get
         Set(value As S1)
             _settings = value : _settingsDb = db
         End Set
     End Property
+    ''' <summary>Sets the default length of a new appointment from the settings' DefaultApp index.</summary>
+    Friend Shared Sub SetDefaultApp(iNumOfApp As Nullable(Of Byte))
+        Select Case True
+
+
+            ' A missing (Nothing) value matches no case, so XDefaultApp keeps its previous
+            ' value. Index 0 gives 15; from index 1 upward the value is (index + 1) * 10,
+            ' e.g. 2 gives 30 and 8 gives 90.
+            Case iNumOfApp = 0
+                Generals.XDefaultApp = 15
+            Case iNumOfApp = 1
+                Generals.XDefaultApp = 20
+            Case iNumOfApp = 2
+                Generals.XDefaultApp = 30
+            Case iNumOfApp = 3
+                Generals.XDefaultApp = 40
+            Case iNumOfApp = 4
+                Generals.XDefaultApp = 50
+            Case iNumOfApp = 5
+                Generals.XDefaultApp = 60
+            Case iNumOfApp = 6
+                Generals.XDefaultApp = 70
+            Case iNumOfApp = 7
+                Generals.XDefaultApp = 80
+            Case iNumOfApp = 8
+                Generals.XDefaultApp = 90
+
+        End Select
+    End Sub
     ''' <summary>The workers of the main database; empty while it is not connected.</summary>
     Public Shared ReadOnly Property AllWorkers As List(Of Worker)
         Get
