@@ -35,7 +35,7 @@ Public Class DDBViewModelTests
         Generals.LocalDir = IO.Path.Combine(IO.Path.GetTempPath(), "ddbvm")
         Dim savedDb = Generals.db
         Try
-            ' The scheduler's load reads the settings row before its first appointment.
+            ' The start (M.StartSession) loads the settings row before any pane opens.
             Generals.db = db
             Dim settings = Generals.Settings
             Dim appt As New SAppointment With {.Subject = "Check-up", .Start = New Date(2030, 5, 6, 10, 0, 0), .[End] = New Date(2030, 5, 6, 11, 0, 0)}

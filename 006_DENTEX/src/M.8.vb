@@ -166,10 +166,12 @@ Partial Public Class M
     ''' <summary>
     ''' Loads once, with the database connected, the shared lists that the panes and the patient card
     ''' read (patients and staff, treatment names, diagnosis items), gives the tree's provider the
-    ''' patients, and notes whether Outlook can be used (sOutlook's own check).
+    ''' patients, and notes whether Outlook can be used (sOutlook's own check). The settings row
+    ''' (and with it XDefaultApp) is loaded first, before any pane can open.
     ''' </summary>
     Private Async Sub StartSession()
         Try
+            Me.ApplySettings(CurrentSettings)
             OutlookIsReady = New SOLMENO.sOutlook().checkOutlook()
             CType(Resources("PeopleProvider"), ObjectDataProvider).ObjectInstance = DataCollections.PeopleView.Patiants
             Await DataCollections.PeopleView.Source()
