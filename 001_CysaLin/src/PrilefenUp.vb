@@ -24,6 +24,8 @@ Public Class PrilefenUp
 
     Private ErrCode As Integer = 0
 
+    Private testModeBusy As Integer = 0
+
     Private gBeginUp As Boolean = False
     Public Property Sleeped As Integer
     Public Property Result As Boolean
@@ -89,8 +91,10 @@ Public Class PrilefenUp
     <MTAThread()>
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Shared Sub Main(ByVal args() As String)
-        Dim service As New PrilefenUp()
-        service.OnStart(New String() {0})
+        If Environment.UserInteractive AndAlso args.Length = 0 Then
+            Dim service As New PrilefenUp()
+            service.OnStart(New String() {0})
+        End If
 
         Dim ServicesToRun() As System.ServiceProcess.ServiceBase
 
@@ -135,7 +139,7 @@ Public Class PrilefenUp
         LogEvent("path:" & Path.GetDirectoryName(System.Reflection.Assembly.GetEntryAssembly.Location))
         WriteToFileOfDirect(117, "Start" & Assembly.GetExecutingAssembly.GetName().Name & ":" & Assembly.GetExecutingAssembly.GetName().Version.ToString())
 
-        Call TestMode()
+        Call RunTestModeOnce()
 
     End Sub
     Private Sub SetupTimer()
@@ -182,6 +186,7 @@ Public Class PrilefenUp
                 ApplicationName = "Dentex"
                 If dentexStage = 1 Then
                     Do While dentexStage <> 4
+                        Dim prevStage = dentexStage
                         Select Case dentexStage
                             Case 1
                                 GetCurrentVersion(ApplicationName)
@@ -216,7 +221,7 @@ Public Class PrilefenUp
                                 End If
                         End Select
 
-                        If ErrCode = 357 Then
+                        If ErrCode = 357 OrElse dentexStage = prevStage Then
                             Exit Do
                         End If
                     Loop
@@ -232,6 +237,7 @@ Public Class PrilefenUp
                 If clinicStage = 1 Then
 
                     Do While clinicStage <> 4
+                        Dim prevStage = clinicStage
                         Select Case clinicStage
                             Case 1
                                 GetCurrentVersion(ApplicationName)
@@ -265,7 +271,7 @@ Public Class PrilefenUp
                                 Else
                                 End If
                         End Select
-                        If ErrCode = 357 Then
+                        If ErrCode = 357 OrElse clinicStage = prevStage Then
                             Exit Do
                         End If
                     Loop
@@ -451,6 +457,7 @@ Public Class PrilefenUp
                     Dim created As Boolean = CreateUpdateDir()
                 End If
             Catch ex As Exception
+                WriteToFileOfDirect(357, ex.ToString)
                 GracefulExit(357) ''we need to make sure that update file is updated by the server. so raise not 0.
             End Try
         End If
@@ -748,6 +755,17 @@ Public Class PrilefenUp
     End Sub
 
     Private Sub restartTimer_Tick(sender As Object, e As ElapsedEventArgs)
-        TestMode()
+        RunTestModeOnce()
+    End Sub
+
+    Private Sub RunTestModeOnce()
+        If System.Threading.Interlocked.CompareExchange(testModeBusy, 1, 0) <> 0 Then
+            Exit Sub
+        End If
+        Try
+            TestMode()
+        Finally
+            System.Threading.Interlocked.Exchange(testModeBusy, 0)
+        End Try
     End Sub
 End Class
