@@ -27,8 +27,14 @@ Partial Class Appointments
                     Me.PictureBox1.Value = System.IO.File.ReadAllBytes(DDB.Generals.LogoPath)
                 End If
             Else
-                Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()
-                Me.PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+                Using logo As System.Drawing.Bitmap = My.Resources.Logo
+                    Dim hBitmap As IntPtr = logo.GetHbitmap()
+                    Try
+                        Me.PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+                    Finally
+                        DeleteObject(hBitmap)
+                    End Try
+                End Using
                 Me.PictureBox1.Style.Color = System.Drawing.Color.White
             End If
             PictureBox1.Sizing = Telerik.Reporting.Drawing.ImageSizeMode.Normal
@@ -38,6 +44,8 @@ Partial Class Appointments
         End Try
 
     End Sub
+
+    Private Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
 
     Private Sub InitializeComponent()
 
@@ -362,7 +370,8 @@ Partial Class Appointments
         formattingRule2.Filters.Add(New Telerik.Reporting.Filter("=Fields.End", Telerik.Reporting.FilterOperator.GreaterThan, "=Now()"))
         formattingRule2.Style.Color = System.Drawing.Color.Blue
         formattingRule2.Style.Font.Bold = True
-        formattingRule3.Filters.Add(New Telerik.Reporting.Filter("=Fields.Start", Telerik.Reporting.FilterOperator.Like, "=Now()"))
+        formattingRule3.Filters.Add(New Telerik.Reporting.Filter("=Fields.Start", Telerik.Reporting.FilterOperator.GreaterOrEqual, "=Today()"))
+        formattingRule3.Filters.Add(New Telerik.Reporting.Filter("=Fields.Start", Telerik.Reporting.FilterOperator.LessThan, "=AddDays(Today(), 1)"))
         formattingRule3.Style.Font.Bold = True
         Me.startDataTextBox.ConditionalFormatting.AddRange(New Telerik.Reporting.Drawing.FormattingRule() {formattingRule1, formattingRule2, formattingRule3})
         Me.startDataTextBox.Format = "{0:g}"
@@ -384,7 +393,8 @@ Partial Class Appointments
         formattingRule5.Filters.Add(New Telerik.Reporting.Filter("=Fields.End", Telerik.Reporting.FilterOperator.GreaterThan, "=Now()"))
         formattingRule5.Style.Color = System.Drawing.Color.Blue
         formattingRule5.Style.Font.Bold = True
-        formattingRule6.Filters.Add(New Telerik.Reporting.Filter("=Fields.Start", Telerik.Reporting.FilterOperator.Like, "=Now()"))
+        formattingRule6.Filters.Add(New Telerik.Reporting.Filter("=Fields.Start", Telerik.Reporting.FilterOperator.GreaterOrEqual, "=Today()"))
+        formattingRule6.Filters.Add(New Telerik.Reporting.Filter("=Fields.Start", Telerik.Reporting.FilterOperator.LessThan, "=AddDays(Today(), 1)"))
         formattingRule6.Style.Font.Bold = True
         Me.subjectDataTextBox.ConditionalFormatting.AddRange(New Telerik.Reporting.Drawing.FormattingRule() {formattingRule4, formattingRule5, formattingRule6})
         Me.subjectDataTextBox.Location = New Telerik.Reporting.Drawing.PointU(Telerik.Reporting.Drawing.Unit.Inch(1.4R), Telerik.Reporting.Drawing.Unit.Inch(0.021R))
