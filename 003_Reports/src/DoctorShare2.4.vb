@@ -1,6 +1,7 @@
 Imports Telerik.Reporting
 Imports Telerik.Reporting.Drawing
 Imports Telerik.Reporting.Processing
+Imports System.Text.RegularExpressions
 Partial Public Class DoctorShare2
     Inherits Telerik.Reporting.Report
 
@@ -9,10 +10,10 @@ Partial Public Class DoctorShare2
         Me.txtDocname.Value = docname
         Me.txtPeriod.Value = Period
         Dim s = Period.Split("-"c)
-        ' Only the first character on each side of the dash is read, so Period must contain a dash
+        ' Only the leading digits on each side of the dash are read, so Period must contain a dash
         ' and each side must start with a digit, or this throws.
-        Dim firstMonthCode As String = s(0).Trim().Substring(0, 1)
-        Dim secondMonthCode As String = s(1).Trim().Substring(0, 1)
+        Dim firstMonthCode As String = Regex.Match(s(0).Trim(), "^\d+").Value
+        Dim secondMonthCode As String = Regex.Match(s(1).Trim(), "^\d+").Value
         ' The count is inclusive: "3...-5..." gives 5 - 3 + 1 = 3 months.
         nMonth = CInt(secondMonthCode) - CInt(firstMonthCode) + 1
 
