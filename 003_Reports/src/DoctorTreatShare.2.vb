@@ -4,8 +4,9 @@ Partial Public Class DoctorTreatShare
     Private Sub DoctorTreatShare_ItemDataBinding(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
         TextBox16.Value = Period
         TextBox1.Value = docname
+        jz = 0
+        rs = True
         If Filters.Count > 0 Then
-            rs = True
             Dim doctorName = ""
             Dim periodText = ""
             Try
@@ -56,7 +57,7 @@ Partial Public Class DoctorTreatShare
     Private Sub TextBox11_ItemDataBound(sender As Object, e As EventArgs) Handles TextBox11.ItemDataBound
         Dim Objt As Telerik.Reporting.Processing.TextBox = CType(sender, Telerik.Reporting.Processing.TextBox)
         If Not IsNothing(Objt.Value) Then
-            ' jz only grows during this report instance's rendering, so the total covers all rows
+            ' jz is reset when each rendering starts and only grows during it, so the total covers all rows
             ' bound so far.
             jz += Objt.Value
             TextBox41.Value = jz.ToString()
