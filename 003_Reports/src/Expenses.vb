@@ -56,6 +56,10 @@ Public Class Expenses
     ''' </summary>
     Public period As String = ""
 
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
+
     Public Sub New()
         InitializeComponent()
         Dim ci As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
@@ -154,6 +158,7 @@ Public Class Expenses
             Else
                 Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()
                 PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+                DeleteObject(hBitmap)
                 ' The white colour is applied only to the built-in logo.
                 PictureBox1.Style.Color = System.Drawing.Color.White
             End If
