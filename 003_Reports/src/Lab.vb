@@ -4,6 +4,8 @@ Partial Class Lab
     Public period As String = ""
     Public docname As String = ""
 
+    Private Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
+
     Public Sub New()
         InitializeComponent()
         Dim curca As Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
@@ -38,8 +40,11 @@ Partial Class Lab
 
             If String.IsNullOrEmpty(DDB.Generals.LogoPath) Then
                 Dim buffer As IntPtr
-                buffer = My.Resources.Logo.GetHbitmap()
+                Dim logo As System.Drawing.Bitmap = My.Resources.Logo
+                buffer = logo.GetHbitmap()
                 Me.PictureBox1.Value = System.Drawing.Image.FromHbitmap(buffer)
+                DeleteObject(buffer)
+                logo.Dispose()
                 Me.PictureBox1.Style.Color = System.Drawing.Color.White
             Else
                 If 1 = 0 Then
@@ -68,6 +73,7 @@ Partial Class Lab
 
         If e.Exception IsNot Nothing Then
             Dim stugg As String = e.Exception.ToString
+            WriteLog(0, "Lab: " + stugg, "")
         End If
 
     End Sub
