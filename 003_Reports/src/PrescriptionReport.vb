@@ -45,6 +45,7 @@ Partial Public Class PrescriptionReport
             Else
                 Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()
                 PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+                DeleteObject(hBitmap)
                 PictureBox1.Style.Color = System.Drawing.Color.White
             End If
             PictureBox1.Sizing = CType(3, Telerik.Reporting.Drawing.ImageSizeMode)
@@ -53,6 +54,10 @@ Partial Public Class PrescriptionReport
             ShowMessage(84, My.Resources.Error1TrapBox & vbNewLine & ex.Message & "2314" & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""), "")
         End Try
     End Sub
+
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
+    Private Shared Function DeleteObject(hObject As IntPtr) As Boolean
+    End Function
 
     Public Shared oldtouth As New ArrayList
     ''' <summary>
