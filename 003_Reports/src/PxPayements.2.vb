@@ -66,7 +66,7 @@ Partial Public Class PxPayements
                 If Not patient Is Nothing Then
                     If patient.IsMale = True Then Me.TxtPxName.Value = "الفاضل" & " / " & rPatient Else Me.TxtPxName.Value = "الفاضلة" & " / " & rPatient
                 End If
-                Me.TxtPxName.Value = "مريض خاص : " & rPatient
+                Me.TxtPrivPxName.Value = "مريض خاص : "
             End If
             Me.TxtPeriod.Value = period
 
@@ -115,10 +115,9 @@ Partial Public Class PxPayements
     Private Sub Paid_ItemDataBinding(sender As Object, e As EventArgs)
         Dim ctl = CType(sender, Telerik.Reporting.Processing.TextBox)
         Paid = CheckDecimal(ctl.Value)
-        ' CInt rounds to a whole number, with ties going to even. For example, cost 10.00 and paid
-        ' 9.60 gives 0.40, which rounds to 0 and shows "Paid". A difference outside the Integer
-        ' range throws OverflowException.
-        result = CInt(cost - Paid)
+        ' The difference is rounded away from zero to a whole number, so any amount still owed or
+        ' overpaid stays nonzero. A difference outside the Integer range throws OverflowException.
+        result = CInt(If(cost - Paid > 0, Math.Ceiling(cost - Paid), Math.Floor(cost - Paid)))
         ' A negative result means more was paid than was charged.
         If result < 0 Then
             If LoginInfo.ProgramLanguage = ProgramLanguage.English Then
