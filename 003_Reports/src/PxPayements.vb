@@ -14,6 +14,7 @@ Partial Public Class PxPayements
     Public rPatient As String = ""
     Public cost As Decimal
     Public Paid As Decimal
+    Private Declare Function DeleteObject Lib "gdi32" (ByVal hObject As IntPtr) As Boolean
     Public Sub New()
         ' Assigning Nothing to a Decimal gives 0, so both totals start at zero.
         cost = Nothing
@@ -63,8 +64,14 @@ Partial Public Class PxPayements
                     Me.PictureBox1.Value = System.Drawing.Image.FromFile(DDB.Generals.LogoPath)
                 End If
             Else
-                Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()
-                Me.PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+                Using logoBmp As System.Drawing.Bitmap = My.Resources.Logo
+                    Dim hBitmap As IntPtr = logoBmp.GetHbitmap()
+                    Try
+                        Me.PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+                    Finally
+                        DeleteObject(hBitmap)
+                    End Try
+                End Using
                 ' The transparent background is applied to the built-in logo only.
                 Me.PictureBox1.Style.BackgroundColor = System.Drawing.Color.Transparent
             End If
