@@ -10,6 +10,9 @@ Imports Prilefen.Dentex.Managment
 Partial Public Class SickLivesReport
     Public unm As String = ""
     Public sickid As Integer = 0
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
     Public pid As Integer = 0
     Public Shared Function UserName(ByVal value As Integer)
         Dim uname As String = ""
@@ -63,6 +66,7 @@ Partial Public Class SickLivesReport
         Else
             Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()
             PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+            DeleteObject(hBitmap)
             PictureBox1.Style.Color = System.Drawing.Color.Empty
         End If
         PictureBox1.Sizing = Telerik.Reporting.Drawing.ImageSizeMode.Stretch
