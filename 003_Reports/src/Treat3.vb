@@ -25,7 +25,7 @@ Partial Public Class Treat3
         ' English, French and Arabic take names from resources; any other language keeps the current culture's name.
         Dim specificculture As New System.Globalization.CultureInfo(cultureNames(ReportLanguage(GPL.English, GPL.French, GPL.Arabic)))
         System.Threading.Thread.
-            CurrentThread.CurrentUICulture = currentCulture
+            CurrentThread.CurrentUICulture = specificculture
         System.Threading.Thread.
             CurrentThread.CurrentCulture = specificculture
         ' Only case 0 sets every column caption. Cases 1 to 3 change TextBox1 alone, and the other
