@@ -68,6 +68,10 @@ Partial Public Class Treat4
     Friend WithEvents TextBox24 As Telerik.Reporting.TextBox
     Friend WithEvents SqlDataSource1 As Telerik.Reporting.SqlDataSource
     Public Shared rs As Boolean = True
+
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
     ''' <summary>
     ''' Builds the report and sets everything at construction: culture, time format, period text,
     ''' data and logo.
@@ -94,13 +98,13 @@ Partial Public Class Treat4
         Dim IGetSrv As GetSrv
         Select Case DDB.Generals.ProgramCulture
             Case DDB.Generals.ProgramLanguage.Local
-                currentTimeTextBox.Value = "MMMM yyyy hh:mm tt"
+                currentTimeTextBox.Value = "= Format('{0:MMMM yyyy hh:mm tt}', Now())"
             Case DDB.Generals.ProgramLanguage.English
-                currentTimeTextBox.Value = "MMMM yyyy hh:mm tt"
+                currentTimeTextBox.Value = "= Format('{0:MMMM yyyy hh:mm tt}', Now())"
             Case DDB.Generals.ProgramLanguage.Arabic
-                currentTimeTextBox.Value = "MMMM yyyy hh:mm tt"
+                currentTimeTextBox.Value = "= Format('{0:MMMM yyyy hh:mm tt}', Now())"
             Case DDB.Generals.ProgramLanguage.Greek
-                currentTimeTextBox.Value = "MMMM yyyy hh:mm tt"
+                currentTimeTextBox.Value = "= Format('{0:MMMM yyyy hh:mm tt}', Now())"
         End Select
 
         IGetSrv = New GetSrv()
@@ -130,6 +134,7 @@ Partial Public Class Treat4
             ' nothing prints in its place.
             Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()
             PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+            DeleteObject(hBitmap)
             PictureBox1.Style.Visible = False
         End If
 
