@@ -47,4 +47,21 @@ Public Class ReportsTests
             CultureInfo.CurrentUICulture = savedUi
         End Try
     End Sub
+
+    <Fact>
+    Public Sub InvoiceSourcesCallTheirProcedureWithOneIdEachRendering()
+        Dim savedLogo = DDB.Generals.LogoPath
+        Try
+            DDB.Generals.LogoPath = IO.Path.Combine(IO.Path.GetTempPath(), "no-logo.png")
+            Dim report As New Reports.pxInvoice
+            Dim binding = GetType(Reports.pxInvoice).GetMethod("pxInvoice_ItemDataBinding", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            binding.Invoke(report, {report, EventArgs.Empty})
+            binding.Invoke(report, {report, EventArgs.Empty})
+            Dim source = CType(report.DataSource, SqlDataSource)
+            Assert.Equal(SqlDataSourceCommandType.StoredProcedure, source.SelectCommandType)
+            Assert.Equal({"@Id"}, source.Parameters.Select(Function(p) p.Name))
+        Finally
+            DDB.Generals.LogoPath = savedLogo
+        End Try
+    End Sub
 End Class

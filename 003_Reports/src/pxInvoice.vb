@@ -84,6 +84,8 @@ Public Class pxInvoice
 
     Public piee As String = ""
 
+    Private Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
+
     Public mDiscount As Integer = 0
 
     ''' <summary>
@@ -142,6 +144,7 @@ Public Class pxInvoice
             Else
                 Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()
                 Me.PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+                DeleteObject(hBitmap)
                 ' Only the built-in logo gets a transparent colour.
                 Me.PictureBox1.Style.Color = Color.Transparent
             End If
@@ -804,14 +807,18 @@ Public Class pxInvoice
         Me.SqlDataSource1.Name = "SqlDataSource1"
         Me.SqlDataSource1.ProviderName = "System.Data.SqlClient"
         Me.SqlDataSource1.SelectCommand = "Repx_Invoice"
+        Me.SqlDataSource1.SelectCommandType = SqlDataSourceCommandType.StoredProcedure
         ' Both procedures take @Id from the report parameter "Id", not from "PayId" or the PayId
         ' field.
+        Me.SqlDataSource1.Parameters.Clear()
         Me.SqlDataSource1.Parameters.Add("@Id", DbType.Int32, "=Parameters.Id.Value")
 
         Me.SqlDataSource2.ConnectionString = mstr.GetConnString
         Me.SqlDataSource2.Name = "SqlDataSource2"
         Me.SqlDataSource2.ProviderName = "System.Data.SqlClient"
         Me.SqlDataSource2.SelectCommand = "Repx_Invoice3"
+        Me.SqlDataSource2.SelectCommandType = SqlDataSourceCommandType.StoredProcedure
+        Me.SqlDataSource2.Parameters.Clear()
         Me.SqlDataSource2.Parameters.Add("@Id", DbType.Int32, "=Parameters.Id.Value")
 
         mDiscount = 100

@@ -230,8 +230,14 @@ Namespace Telerik.Reporting
         Public Property ConnectionString As String
         Public Property ProviderName As String
         Public Property SelectCommand As String
+        Public Property SelectCommandType As SqlDataSourceCommandType
         Public ReadOnly Property Parameters As New SqlDataSourceParameterCollection
     End Class
+
+    Public Enum SqlDataSourceCommandType
+        Text
+        StoredProcedure
+    End Enum
 
     Public Enum ReportParameterType
         [Integer]
