@@ -545,7 +545,7 @@ Partial Class repGenick
         Me.Items.AddRange(New Telerik.Reporting.ReportItemBase() {Me.drGroupHeaderSection, Me.drGroupFooterSection, Me.labelsGroupHeaderSection, Me.labelsGroupFooterSection, Me.reportFooter, Me.pageFooter, Me.reportHeader, Me.detail})
         Me.Name = ""
         Me.PageSettings.Landscape = False
-        Me.PageSettings.Margins = New Telerik.Reporting.Drawing.MarginsU(Telerik.Reporting.Drawing.Unit.Cm(22.0), Telerik.Reporting.Drawing.Unit.Cm(15.0), Telerik.Reporting.Drawing.Unit.Mm(15.0), Telerik.Reporting.Drawing.Unit.Mm(20.0))
+        Me.PageSettings.Margins = New Telerik.Reporting.Drawing.MarginsU(Telerik.Reporting.Drawing.Unit.Mm(7.5), Telerik.Reporting.Drawing.Unit.Mm(7.5), Telerik.Reporting.Drawing.Unit.Mm(15.0), Telerik.Reporting.Drawing.Unit.Mm(20.0))
         Me.PageSettings.PaperKind = System.Drawing.Printing.PaperKind.A4
         Me.Style.BackgroundColor = System.Drawing.Color.White
         StyleRule1.Selectors.AddRange(New Telerik.Reporting.Drawing.ISelector() {New Telerik.Reporting.Drawing.StyleSelector("")})
