@@ -29,9 +29,9 @@ Partial Public Class repGenick
         Me.SqlDataSource3.SelectCommand = My.Resources.SQL_COMPANY
         Dim info As New DDB.S1()
         Dim dirName As String = DDB.Generals.MyDir & info.SyrLogoFileName()
-        ' MyDir and the file name are joined with &, so the built-in logo appears only when both
-        ' are empty; a named file that does not exist leaves the picture blank.
-        If Not String.IsNullOrEmpty(dirName) Then
+        ' MyDir and the file name are joined with &; the built-in logo appears when no file name
+        ' is set; a named file that does not exist leaves the picture blank.
+        If Not String.IsNullOrEmpty(info.SyrLogoFileName()) Then
 
             If System.IO.File.Exists(dirName) Then
                 PictureBox1.Value = System.Drawing.Image.FromFile(dirName)
@@ -39,11 +39,16 @@ Partial Public Class repGenick
         Else
             Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()
             PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+            DeleteObject(hBitmap)
             PictureBox1.Style.Color = System.Drawing.Color.White
         End If
         PictureBox1.Sizing = CType(1, Telerik.Reporting.Drawing.ImageSizeMode)
 
     End Sub
+
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")> _
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
 
     Public Shared Function UserName(ByVal value As Integer)
         Dim uname = ""
