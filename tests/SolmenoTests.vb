@@ -107,4 +107,20 @@ Public Class SolmenoTests
             End Try
         End Using
     End Sub
+
+    <Fact>
+    Public Sub PartPaymentCostsThePaidAmountEvenWithoutAMatchingBias()
+        Dim saved As DDB1Entities = Generals.db
+        Generals.db = New WorkersDb()
+        Dim item As New TrtTransaction With {.ToPay = 100D, .TrtID = 3, .TrtSpcl = 0D, .PrinmoPat = 10D, .TrtCost = 90D}
+        Try
+            Dim paid = New SOLMENO.AccountingPayment().DistributePayment(40D, New List(Of Bias), {item}, New TreatPayment With {.buulshitID = 9}).Result
+
+            Assert.Equal({item}, paid)
+            Assert.Equal(40D, item.PayMol)
+            Assert.Equal(30D, item.TrtCost)
+        Finally
+            Generals.db = saved
+        End Try
+    End Sub
 End Class

@@ -75,11 +75,13 @@ Public Class AccountingPayment
 
                                             trtItem.PatSpcl = Math.Round(trtItem.PayMol.Value * trtItem.TrtSpcl.Value / (trtItem.TrtSpcl.Value + 100), 2)
 
+                                            trtItem.TrtCost = trtItem.PayMol.Value - trtItem.PrinmoPat
+
                                             If tempWorkerCode > 0 Then
                                                 trtItem.wPrice = (trtItem.PayMol * tempWorkerCode) / 100
                                             End If
 
-                                            trtItem.osFromPat = biasCorrespondToThisTrtItem.OsFull_InsuranceMo.GetValueOrDefault()
+                                            trtItem.osFromPat = If(biasCorrespondToThisTrtItem?.OsFull_InsuranceMo, 0D)
 
                                             trtItem.PxpayId = thisTreatPayment.buulshitID
 
