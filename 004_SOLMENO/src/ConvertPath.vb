@@ -13,7 +13,7 @@ Public Class ConvertPath
                If Generals.DefaultDoc = 214 Then
                    If Not Generals.DebugMode Then
                        LocalDb.Generals.AddLogEntry(19019, Language.GetRestringSync(19263), Dir)
-                       Return Constants.vbNull
+                       Return Nothing
                    End If
                End If
                ' If Dir is a rooted path, Path.Combine drops the two earlier parts.
@@ -27,7 +27,7 @@ Public Class ConvertPath
 
        End If
        ' Null or empty input ends here.
-       Return Constants.vbNull
+       Return Nothing
    End Function
 
    Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IValueConverter.ConvertBack
