@@ -14,15 +14,15 @@ Public Class CpxsubtypeToCategoryUrl
                 Dim ss As String = (From x In Generals.db.PXCATs Where x.Id = Mp1 Select x.Misc2).FirstOrDefault
                 If Not String.IsNullOrWhiteSpace(ss) Then
                     Dim RevPath As String = Generals.My_MainDataPath & "\" & Generals.Productname
-                    If ss > RevPath Then ' Which means ss path is bigger than Root path on Server
-                        ' A folder that is missing throws instead of falling back to the
+                    If ss.StartsWith(RevPath, StringComparison.OrdinalIgnoreCase) Then ' Which means ss path is bigger than Root path on Server
+                        ' A folder that is missing falls back to the
                         ' placeholder.
-                        If Not (IO.Directory.Exists(ss)) Then Throw New Exception("المسار " & ss & " غير موجود تأكد من صحة المسار")
+                        If Not (IO.Directory.Exists(ss)) Then Return "/Prilefen.Dentex.Managment;component/Resources/ic_not_ava.png"
                         Return ss
                     Else
                         ' Otherwise the stored value is treated as relative to MyDir.
                         Dim MyPath As String = Generals.MyDir & "\" & ss
-                        If Not (IO.Directory.Exists(MyPath)) Then Throw New Exception("المسار " & MyPath & " غير موجود تأكد من صحة المسار ")
+                        If Not (IO.Directory.Exists(MyPath)) Then Return "/Prilefen.Dentex.Managment;component/Resources/ic_not_ava.png"
                         Return MyPath
                     End If
                 End If
