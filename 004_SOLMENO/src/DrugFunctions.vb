@@ -9,7 +9,7 @@ Public Class DrugFunctions
         Dim SResult As IEnumerable
 
         ' An empty phrase returns Nothing, not an empty sequence.
-        If Phrase Is String.Empty Then Return Nothing
+        If String.IsNullOrEmpty(Phrase) Then Return Nothing
         Phrase = Phrase.ToLower()
 
         If fUll Then
