@@ -257,7 +257,11 @@ Public Structure ObjectXMLSerializer(Of T As Class)
 
         Dim xfile As FileStream = Nothing
         Try
-            xfile = SetMembers(isolatedStorageDirectory, fileName)
+            If (isolatedStorageDirectory Is Nothing) Then
+                xfile = New FileStream(fileName, FileMode.Open)
+            Else
+                xfile = New IsolatedStorageFileStream(fileName, FileMode.Open, isolatedStorageDirectory)
+            End If
 
             Dim xBinaryFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
 
@@ -344,7 +348,7 @@ Public Structure ObjectXMLSerializer(Of T As Class)
         Else
 
             'Create file in a isolatedStorage.
-            xwriter = New StreamWriter(CType(New IsolatedStorageFileStream(fileName, FileMode.OpenOrCreate,
+            xwriter = New StreamWriter(CType(New IsolatedStorageFileStream(fileName, FileMode.Create,
                                                                            isolatedStorageDirectory), Stream))
         End If
 
@@ -413,6 +417,7 @@ Public Structure ObjectXMLSerializer(Of T As Class)
         Dim xfile As FileStream = Nothing
         Try
             xfile = SetMembers(isolatedStorageDirectory, fileName)
+            xfile.SetLength(0)
 
             Dim xBinaryFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
             'Save object to stream
@@ -982,7 +987,7 @@ Public Class InfecToEffect
     ''' <param name="parameter">The converter parameter to use.</param>
     ''' <param name="culture">The culture to use in the converter.</param>
     ''' <returns>
-    '''  Returns a drop shadow effect in the infection's color, Nothing or a default brush.
+    '''  Returns a drop shadow effect in the infection's color, Nothing or a default drop shadow effect.
     ''' </returns>
     ''' <remarks></remarks>
     Public Function Convert(value As Object, targetType As System.Type, parameter As Object,
@@ -1027,7 +1032,7 @@ Public Class InfecToEffect
         End If
 
 
-        Return DirectCast(New BrushConverter().ConvertFromString(ConfigurationsResources.STR_FF8DE56D), SolidColorBrush)
+        Return New DropShadowEffect With {.Color = DirectCast(New BrushConverter().ConvertFromString(ConfigurationsResources.STR_FF8DE56D), SolidColorBrush).Color}
 
     End Function
 
