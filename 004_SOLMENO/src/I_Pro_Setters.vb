@@ -58,7 +58,7 @@ Public Class I_Pro_Setters
 
         Else
 
-            If InfItem.I_Pro_ID Is String.Empty Then
+            If InfItem.I_Pro_ID = String.Empty Then
 
                 InfItem.I_Pro_ID = Nothing
 
@@ -98,7 +98,7 @@ Public Class I_Pro_Setters
 
         If Not InfType Is Nothing Then
 
-            If InfType.infectionitem1.Where(Function(dx) dx.I_Pro_ID = DDB.Generals.Global_Person_Id).Count() = 0 Then
+            If InfType.ExtraProperty IsNot Nothing AndAlso InfType.infectionitem1.Where(Function(dx) dx.I_Pro_ID = DDB.Generals.Global_Person_Id).Count() = 0 Then
 
                 InfType.ExtraProperty = InfType.ExtraProperty.Replace(DDB.Generals.Global_Person_Id, "")
 
@@ -135,7 +135,7 @@ Public Class I_Pro_Setters
 
             End If
 
-        ElseIf TrtItem.T_Pro_ID Is String.Empty Then
+        ElseIf TrtItem.T_Pro_ID = String.Empty Then
 
             TrtItem.T_Pro_ID = DDB.Generals.Global_Person_Id
 
@@ -172,7 +172,7 @@ Public Class I_Pro_Setters
         If TrtItem.T_Pro_ID Is Nothing Then
             Return False
         Else
-            If TrtItem.T_Pro_ID Is String.Empty Then
+            If TrtItem.T_Pro_ID = String.Empty Then
 
                 TrtItem.T_Pro_ID = Nothing
 
