@@ -29,7 +29,7 @@ Public Class PixelToCMConverter
     Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As System.Globalization.CultureInfo) As Object Implements IValueConverter.Convert
         ' Nothing is passed through unchanged rather than formatted.
         If value IsNot Nothing Then
-            Return UnitFormatter.Current.Format(CDbl(value / "PIXELS_PER_CM"))
+            Return UnitFormatter.Current.Format(CDbl(value) * 2.54 / 96)
         End If
         Return value
     End Function
