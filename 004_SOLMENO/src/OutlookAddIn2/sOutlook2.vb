@@ -72,6 +72,7 @@ Public Class sOutlook2
                 End If
 
                 buf.AppendLine("--------------------------------")
+                System.Windows.Forms.MessageBox.Show(buf.ToString())
             Catch exc As System.Runtime.InteropServices.COMException
             End Try
         Next
@@ -81,7 +82,9 @@ Public Class sOutlook2
         Dim contactsFolder As Outlook.MAPIFolder = New Outlook.Application().ActiveExplorer().Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderContacts)
         Dim items As Outlook.Items = contactsFolder.Items
         Dim count As Integer = 0
-        For Each match As Outlook.ContactItem In items
+        For Each item As Object In items
+            Dim match As Outlook.ContactItem = TryCast(item, Outlook.ContactItem)
+            If match Is Nothing Then Continue For
             ' String.Equals is an exact, case-sensitive match, so "smith" does not match "Smith".
             If match.LastName.Equals(findLastName) Then
                 ' Display(False) opens each contact without waiting for its window to close, so
