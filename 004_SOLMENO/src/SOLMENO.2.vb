@@ -87,7 +87,7 @@ Public Class PersonIdToName
                         Dim You = IntAvailableRoomsList
 
 
-                        Dim xrixx = From t In You Where t.Class1 = CDbl(CURLL) Select t.Name
+                        Dim xrixx = From t In You Where t.Class1 = Val(CURLL) Select t.Name
                         ret = xrixx.FirstOrDefault()
 
                     Else
@@ -340,7 +340,7 @@ Public Class DateFormatConverter
     Public Function Convert(ByVal value As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As CultureInfo) As Object Implements IValueConverter.Convert
         Dim apijk As Appointment = TryCast(value, Appointment)
         If apijk IsNot Nothing Then
-            Dim gts = "-from-"
+            Dim gts = "{0} - {1}"
             Return String.Format(gts, DDB.Generals.CleanTime((apijk).Start), DDB.Generals.CleanTime((apijk).[End]))
         Else
             Return Nothing
