@@ -33,7 +33,7 @@ Namespace SharedFunctions
 
             ' TickCount and dwTime both count milliseconds since boot. For example, uptime 90000
             ' and last input 85000 give 5000 ms idle.
-            Dim systemUptime As Long = Environment.TickCount
+            Dim systemUptime As Long = Environment.TickCount And &HFFFFFFFFL
             Dim lastInputTicks As Long = 0
             Dim idleTicks As Long = 0
 
@@ -45,13 +45,13 @@ Namespace SharedFunctions
             ' On failure idleTicks stays 0, so LastInputTime is now and IdleTime is zero.
             If GetLastInputInfo(lastInputInfo) Then
                 lastInputTicks = lastInputInfo.dwTime
-                idleTicks = systemUptime - lastInputTicks
+                idleTicks = (systemUptime - lastInputTicks) And &HFFFFFFFFL
             End If
 
             Return New IdleTimeInfo With {
                 .LastInputTime = DateTime.Now.AddMilliseconds(-1 * idleTicks),
                 .IdleTime = New TimeSpan(0, 0, 0, 0, CInt(idleTicks)),
-                .SystemUptimeMilliseconds = CInt(systemUptime)
+                .SystemUptimeMilliseconds = Environment.TickCount
             }
 
         End Function
