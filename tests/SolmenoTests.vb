@@ -123,4 +123,9 @@ Public Class SolmenoTests
             Generals.db = saved
         End Try
     End Sub
+
+    <Fact>
+    Public Sub NewMessageRowReadsAsNotDone()
+        Assert.False(New SOLMENO.SmilList().mDone)
+    End Sub
 End Class

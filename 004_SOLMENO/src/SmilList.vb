@@ -9,7 +9,7 @@ Public NotInheritable Class SmilList
 
     Private ReadOnly _set As HashSet(Of SmilList)
     Private ReadOnly _query As IQueryable
-    Private _mDone As String
+    Private _mDone As String = CStr(False)
     Private _hashCode As Integer
 
     Public Sub New()
