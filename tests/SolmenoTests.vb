@@ -128,4 +128,12 @@ Public Class SolmenoTests
     Public Sub NewMessageRowReadsAsNotDone()
         Assert.False(New SOLMENO.SmilList().mDone)
     End Sub
+
+    <Fact>
+    Public Sub TextLinkBecomesAWholeAnchorAndTheTextAfterItStays()
+        Dim html As String = SOLMENO.StringMethodExtensions.ToHtml("see http://clinic.example/map now")
+
+        Assert.Contains("<a href=""http://clinic.example/map"">http://clinic.example/map</a>", html)
+        Assert.EndsWith("</a> now</p>", html)
+    End Sub
 End Class

@@ -15,10 +15,10 @@ Public NotInheritable Class StringMethodExtensions
     ''' </summary>
     Private Shared ReadOnly TagOpeningString As String = "[["
     ''' <summary>
-    ''' String.Format turns the doubled braces into literal braces. Only {0} is used, so the url
+    ''' String.Format fills the single placeholder. Only {0} is used, so the url
     ''' fills both the href and the link text.
     ''' </summary>
-    Private Shared ReadOnly ExternalLinkFormat As String = "<a {{nofol}}href ="" {0}"" >{0}</a>"
+    Private Shared ReadOnly ExternalLinkFormat As String = "<a href=""{0}"">{0}</a>"
     Private Shared ReadOnly NofollowLinkFormat As String = "<a rel=""nofollow"" href=""{0}"">{0}</a>"
 
     Private Sub New()
@@ -126,7 +126,7 @@ Public NotInheritable Class StringMethodExtensions
                 ' Syntax: " http://" + url + {spaceOrEnd}
 
                 ' Determine if URL is immediately followed by a space or it's the end of the string
-                startPos = pos + 2
+                startPos = pos + 1
                 pos = s.IndexOf(" ", startPos)
                 If pos < 0 Then
                     pos = s.Length
@@ -148,7 +148,6 @@ Public NotInheritable Class StringMethodExtensions
                 ' Build and append the link's HTML
                 builder.Append(String.Format(If(nofollow, NofollowLinkFormat, ExternalLinkFormat), url, truncatedUrl))
 
-                pos += 2
             End If
 
         End While
