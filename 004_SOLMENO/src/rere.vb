@@ -102,7 +102,7 @@ Public Class rere
         If A.HWV.S(fileZip) Then
           Dim msgResult As MessageBoxResult = A.VWV.S(A.MXV.S(A.DVI.S(17557)), A.MXV.S(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
           A.KCI.S(ERR_BASE + 107, A.DVI.S(17637), "")
-          Return A.IWV.S(batchFileName)
+          Return A.IWV.S(A.NWV.S(sf))
         Else
           Return ""
         End If
@@ -250,6 +250,7 @@ Public Class rere
           Dim listfile As String() = A.FWV.S(strDir)
 
           If listfile.Length > 0 Then
+            Dim restoreFailed As Boolean = False
             For Each f In listfile
               Dim n As String = A.SWV.S(f)
               Dim ftarget As String = A.VRV.S(strDir, A.DVI.S(4995), n)
@@ -260,6 +261,7 @@ Public Class rere
                   b = True
                 Else
                   b = False
+                  restoreFailed = True
                 End If
 
               ElseIf A.MHV.S(A.DIV.S(n), A.DVI.S(18189)) Then
@@ -267,9 +269,11 @@ Public Class rere
                   b = True
                 Else
                   b = False
+                  restoreFailed = True
                 End If
               End If
             Next
+            If restoreFailed Then b = False
           End If
           Dim title As String = A.QJI.S(DDB.Generals.AppTitle, A.DVI.S(4998))
           Dim strFileSource As String = A.XRV.S(A.DVI.S(17684), mData, title)
@@ -289,7 +293,7 @@ Public Class rere
         A.LXV.S(A.MXV.S(A.DVI.S(18196)))
         Dim smsg As String = A.VRV.S(A.DVI.S(18261), A.YJI.S(ex), If(A.OCV.S(ex) IsNot Nothing, A.YJI.S(A.OCV.S(ex)), ""))
         A.KCI.S(ERR_BASE + 194, smsg, "")
-        b = True
+        b = False
 
       End Try
     End If
