@@ -91,7 +91,7 @@ Partial Public Class Application
         ElseIf OBRAREL.Generals.GetThisPCID(My.Computer.Name.ToUpper()) = "MC-200428918BC9" Then
 
             Dim clinicType As String = XMLManager.Registry.GetValue(OBRAREL.Generals.mRelaise, "ClinicType")
-            If clinicType IsNot String.Empty Then
+            If Not String.IsNullOrEmpty(clinicType) Then
                 OBRAREL.Generals.mySpeceficClinic = CType(CInt(clinicType), OBRAREL.ClinicTypes)
             Else
                 OBRAREL.Generals.mySpeceficClinic = OBRAREL.ClinicTypes.AllAmerican
@@ -262,7 +262,7 @@ Partial Public Class Application
                     InnerMsg = "-->" & currentCatchedErr.InnerException.Message
                 End If
 
-                If msg.Contains("Value can't be null") Then
+                If msg.Contains("Value cannot be null") Then
                     XMLManager.Registry.SaveValue(OBRAREL.Generals.mRelaise, "MyMessages", Generals.MyMessages)
                 End If
 
