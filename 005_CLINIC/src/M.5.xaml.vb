@@ -21,7 +21,9 @@ Partial Public Class M
         ' Setting Ready before the first Await means a call arriving while the loads are pending
         ' sees Ready and skips, so loading is not started twice.
         If DataCollections.Notification.DialoaderState <> DialoaderStates.Ready Then
+            Dim previousState = DataCollections.Notification.DialoaderState
             DataCollections.Notification.DialoaderState = DialoaderStates.Ready
+            Try
             If IsLoading Then
                 DataCollections.Notification.ShowMessage(MultiLang(CStr(IIf(Generals.CurrentLanguage = ProgramLanguage.Arabic, "جاهزية البرنامج", "System Readiness"))))
             End If
@@ -37,9 +39,13 @@ Partial Public Class M
                 DataCollections.Notification.IsPatientsLoaded = Await LoadPatientsAsync()
             End If
 
-            ' This is reached only after all three loads finish. If a load throws, the state stays
-            ' Ready.
+            ' This is reached only after all three loads finish. If a load throws, the state is
+            ' restored so a later call tries again.
             DataCollections.Notification.DialoaderState = DialoaderStates.Loaded
+            Catch ex As Exception
+                DataCollections.Notification.DialoaderState = previousState
+                DataCollections.Notification.ShowMessage(ex.Message)
+            End Try
         End If
     End Sub
 
