@@ -305,10 +305,12 @@ Partial Public Class M
 
                 Dim lck As ToolItem.Classes.SharedFunctions = New ToolItem.Classes.SharedFunctions()
                 For Each LoadingList As Object In CType(AppDate, IEnumerable)
+                    Dim itemDeleted As Boolean = False
 
                     If TryCast(LoadingList, DDB.Appointment) IsNot Nothing Then
 
-                        res = CBool(lck.DeleteAppointment(CType(LoadingList, DDB.Appointment)))
+                        itemDeleted = CBool(lck.DeleteAppointment(CType(LoadingList, DDB.Appointment)))
+                        res = itemDeleted
 
                     ElseIf TryCast(LoadingList, DDB.Patient) IsNot Nothing Then
 
@@ -323,7 +325,7 @@ Partial Public Class M
                     ElseIf TryCast(LoadingList, DDB.Company) IsNot Nothing Then
                         MessageBox.Show("")
                     End If
-                    If res Then
+                    If itemDeleted Then
 
                         ' Other sessions are told the record was deleted. Its id is read
                         ' through a late-bound property get.
@@ -496,9 +498,9 @@ Partial Public Class M
 
 
     Private Sub RadRibbonButton0_Click(sender As Object, e As RoutedEventArgs)
-        ' This reuses the first inactive pane of any type. A new PaneStat is added only when
+        ' This reuses an existing statistics pane. A new PaneStat is added only when
         ' there is none and NewInsurInfo returns False.
-        Dim StatPane = mbr.ChildrenOfType(Of Telerik.Windows.Controls.RadPane)().Where(Function(x) x.IsActive = False).FirstOrDefault
+        Dim StatPane = mbr.ChildrenOfType(Of ToolItem.PaneStat)().FirstOrDefault
         If StatPane IsNot Nothing Then
             StatPane.IsHidden = False
             StatPane.IsActive = True
