@@ -27,7 +27,7 @@ Partial Public Class M
             Dim res = LoginScreen.ShowDialog()
         End If
         If IsInDesignMode(Me) Then Return
-        Dim timerLoad As Stopwatch = New Stopwatch()
+        Dim timerLoad As Stopwatch = Stopwatch.StartNew()
         ' The full startup runs only when no restart is pending and _cntct is set; otherwise only
         ' the timing and ErrorLine are logged, and Window_ContentRendered applies the same guard.
         If Not CheckIfNeedRestart() AndAlso _cntct And Not NeedRestartWithError AndAlso Not NeedRestart Then
@@ -70,7 +70,7 @@ Partial Public Class M
         ' ContentRendered fires after the first render, so backup and background tasks start once
         ' the window is visible.
         If Not CheckIfNeedRestart() AndAlso _cntct AndAlso Not NeedRestartWithError AndAlso Not NeedRestart Then
-            Dim timerContentRendered = New Stopwatch
+            Dim timerContentRendered = Stopwatch.StartNew()
             Try
                 ' ChoiceCulture is applied only for French.
                 If (CultureIndex = ProgramLanguage.fr) Then ChoiceCulture(Culture)
