@@ -409,8 +409,8 @@ Private _radTreeViewLastSelectedItem2 As RadTreeViewItem
             If Pn.LDocTag = General.Language.Dictionary.Item(2377) & CStr(ob.PatiantGuid) Then
                 If Pn.IsSelected <> True Then
                     Pn.IsSelected = True
-                    Exit Sub
                 End If
+                Exit Sub
             End If
         Next
         NewPPxStart(CType(ob, People))
