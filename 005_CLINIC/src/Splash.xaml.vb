@@ -174,8 +174,11 @@ Partial Public Class Splash
     ''' "".
     ''' </summary>
     Function ReadKey(rKey As String) As String
-        If Registry.CurrentUser.OpenSubKey(ClinicKeyPath, True) Is Nothing Then
+        Dim TestKey As RegistryKey = Registry.CurrentUser.OpenSubKey(ClinicKeyPath, True)
+        If TestKey Is Nothing Then
             Call Registry.CurrentUser.CreateSubKey(ClinicKeyPath).Close()
+        Else
+            Call TestKey.Close()
         End If
 
         Dim RegKey As RegistryKey
