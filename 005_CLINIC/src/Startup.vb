@@ -88,7 +88,7 @@ Public Class Startup
         ' The branches are tested in order and only the first match runs. Ctrl+Shift+F10 is tested
         ' before Ctrl+Shift+Alt, and Ctrl+Shift+Alt before Ctrl+Alt+A and Ctrl+Alt+R. So holding
         ' extra modifier keys can pick an earlier branch.
-        If My.Computer.Keyboard.CtrlKeyDown Or Keyboard.IsKeyDown(Key.F3) Or Keyboard.IsKeyDown(Key.F4) Then
+        If My.Computer.Keyboard.CtrlKeyDown Or Keyboard.IsKeyDown(Key.F4) Then
             If Keyboard.IsKeyDown(Key.L) AndAlso Keyboard.IsKeyDown(Key.LeftCtrl) AndAlso Keyboard.IsKeyDown(Key.LeftShift) Then
                 Log(372, "reset session", "")
                 SetCurrentAct(GetAct(), 0)
