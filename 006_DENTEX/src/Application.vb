@@ -63,7 +63,7 @@ Partial Public Class Application
         End If
         If My.Application.Info.ProductName.ToUpper() = Get_String(9150) Then
             vl = Get_Registry_String(Generals.mRelaise, Get_String(12005))
-            If vl IsNot String.Empty Then
+            If Not String.IsNullOrEmpty(vl) Then
                 Generals.ClinicType = CInt(vl)
                 Exit Sub
             End If
