@@ -232,14 +232,16 @@ Partial Public Class M
         ' start-up returns here.
         If Not ShutDownRequested Then Exit Sub
         Try
-            ' The session is closed and awaited before the window closes. Any exception here skips
-            ' CloseApplication.
+            ' The session is closed and awaited before the window closes. Any exception here is
+            ' logged and the window still closes.
             Dim sessionState = Await CloseSessionAsync(CurrentActivID)
             ShutDownLine = 148
             DebugaerLt(201, "[14520]" & ShutDownLine.ToString(), "")
             DebugaerLt(3, "[14551]" & ShutDownRequested.ToString(), "")
             CloseApplication(Me)
         Catch ex As Exception
+            Dim errorEntry = LogException(ex, "")
+            CloseApplication(Me)
         End Try
     End Sub
 
