@@ -79,7 +79,11 @@ Namespace My
                     ' constructor that reads the same property on this thread hits the exception
                     ' above instead of recursing.
                     s_WindowBeingCreated.Add(GetType(T), Nothing)
-                    Return New T()
+                    Try
+                        Return New T()
+                    Finally
+                        s_WindowBeingCreated.Remove(GetType(T))
+                    End Try
                 Else
                     Return instance
                 End If
