@@ -159,8 +159,11 @@ Partial Public Class Splash
         Dim Registrykey As Microsoft.Win32.RegistryKey
         Dim rValue As Object
         ' The subkey is created under HKCU when missing, so the second open below finds it.
-        If Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Regpath, True) Is Nothing Then
+        Registrykey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Regpath, True)
+        If Registrykey Is Nothing Then
             Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Regpath).Close()
+        Else
+            Registrykey.Close()
         End If
         Registrykey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Regpath, True)
 
@@ -179,7 +182,7 @@ Partial Public Class Splash
             Dim setset = DDB.Generals.mRelaise.SetConfig(Konst.UserStyle, appStyleStr)
 
         End If
-        ' Only the eight names below are matched, case-sensitively. Any other stored string leaves
+        ' Only the ten names below are matched, case-sensitively. Any other stored string leaves
         ' appStyle as it was.
         Select Case appStyleStr
             Case enumstyle.office2019black.ToString
@@ -205,6 +208,10 @@ Partial Public Class Splash
                 appStyle = enumstyle.ExpressDark
             Case enumstyle.Material.ToString
                 appStyle = enumstyle.Material
+            Case enumstyle.Green.ToString
+                appStyle = enumstyle.Green
+            Case enumstyle.office2019auto.ToString
+                appStyle = enumstyle.office2019auto
 
         End Select
 
