@@ -199,6 +199,7 @@ Partial Public Class DMF
         ' item is late bound, so ImagePath is resolved at run time and the selected item must
         ' expose it.
         Dim item As Object = CType(e.Source, System.Windows.Controls.Primitives.Selector).SelectedItem
+        If item Is Nothing Then Return
         Dim path As String = ""
         Dim imagePath As String = CStr(item.ImagePath)
         If imagePath.Contains("") Then
