@@ -208,7 +208,7 @@ Partial Public Class MVB_MedHisTreeOLD
                     Dim R1 As Pers = CType(RemoveButon.DataContext, Pers)
                     R1.Archived = True
                     R1.Archived_Date = ControlsHelper.Nowdate
-                    For Each letterItem As Pers_Item In Dataview.Letters.DBpers.Join(Dataview.Letters.DBLettersNotBound, Function(p) p.PersID, Function(c) c.PersID, Function(p, c) c)
+                    For Each letterItem As Pers_Item In Dataview.Letters.DBLettersNotBound.Where(Function(c) Object.Equals(c.PersID, R1.PersID)).ToList()
                         Dataview.Letters.DBLettersNotBound.Remove(letterItem)
                     Next
                     Dataview.Letters.DBpers.Remove(CType(RemoveButon.DataContext, Pers))
