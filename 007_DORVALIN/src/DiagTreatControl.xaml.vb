@@ -29,7 +29,7 @@ Public Class DiagTreatControl
         If e.Options.Status = DragStatus.DragInProgress Then
             If e.Options.Payload IsNot Nothing Then
                 Dim clist = TryCast(e.Options.Payload, IEnumerable)
-                For Each draginfo In clist
+                For Each draginfo In If(clist, New Object() {})
                     If TryCast(draginfo, Treatment1) IsNot Nothing Then
                         Dim retainer As New TreeViewDragCue With {
                          .Text = Me.Resources(ConstStr.RadTreeViewDragCue_Text)
