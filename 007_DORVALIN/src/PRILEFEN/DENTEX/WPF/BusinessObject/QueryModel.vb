@@ -38,11 +38,11 @@ Namespace Global.PRILEFEN.DENTEX.WPF.BusinessObject
             ' This is a seed followed by one multiply-and-add per field. Field order changes the
             ' result, so swapping the two lines changes every hash. A Nothing field adds 0 through
             ' the default EqualityComparer.
-            Dim hashCode = -1420630879
-            hashCode = hashCode * -1521134295 + EqualityComparer(Of T1).[Default].GetHashCode(InfectionName)
+            Dim hashCode As Long = -1420630879
+            hashCode = (hashCode * -1521134295 + EqualityComparer(Of T1).[Default].GetHashCode(InfectionName)).GetHashCode()
             ' ID and Id are the same property, since Visual Basic names are case-insensitive.
-            hashCode = hashCode * -1521134295 + EqualityComparer(Of T2).[Default].GetHashCode(ID)
-            Return hashCode
+            hashCode = (hashCode * -1521134295 + EqualityComparer(Of T2).[Default].GetHashCode(ID)).GetHashCode()
+            Return CInt(hashCode)
         End Function
 
         Public Overloads Function Equals(other As InfectionNameQueryModel(Of T1, T2)) As Boolean _
@@ -89,10 +89,10 @@ Namespace Global.PRILEFEN.DENTEX.WPF.BusinessObject
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            Dim hashCode = 1090427547
-            hashCode = hashCode * -1521134295 + EqualityComparer(Of T1).[Default].GetHashCode(TTname)
-            hashCode = hashCode * -1521134295 + EqualityComparer(Of T2).[Default].GetHashCode(ID)
-            Return hashCode
+            Dim hashCode As Long = 1090427547
+            hashCode = (hashCode * -1521134295 + EqualityComparer(Of T1).[Default].GetHashCode(TTname)).GetHashCode()
+            hashCode = (hashCode * -1521134295 + EqualityComparer(Of T2).[Default].GetHashCode(ID)).GetHashCode()
+            Return CInt(hashCode)
         End Function
 
         Public Overloads Function Equals(other As TTnameQueryModel(Of T1, T2)) As Boolean _
@@ -133,10 +133,10 @@ Namespace Global.PRILEFEN.DENTEX.WPF.BusinessObject
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            Dim hashCode = 1998400477
-            hashCode = hashCode * -1521134295 + EqualityComparer(Of T1).[Default].GetHashCode(TreatmentName)
-            hashCode = hashCode * -1521134295 + EqualityComparer(Of T2).[Default].GetHashCode(Id)
-            Return hashCode
+            Dim hashCode As Long = 1998400477
+            hashCode = (hashCode * -1521134295 + EqualityComparer(Of T1).[Default].GetHashCode(TreatmentName)).GetHashCode()
+            hashCode = (hashCode * -1521134295 + EqualityComparer(Of T2).[Default].GetHashCode(Id)).GetHashCode()
+            Return CInt(hashCode)
         End Function
 
         Public Overloads Function Equals(other As treatmentnameQueryModel(Of T1, T2)) As Boolean _
@@ -175,10 +175,10 @@ Namespace Global.PRILEFEN.DENTEX.WPF.BusinessObject
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            Dim hashCode = -1576740112
-            hashCode = hashCode * -1521134295 + EqualityComparer(Of T1).[Default].GetHashCode(InfecTypename)
-            hashCode = hashCode * -1521134295 + EqualityComparer(Of T2).[Default].GetHashCode(Id)
-            Return hashCode
+            Dim hashCode As Long = -1576740112
+            hashCode = (hashCode * -1521134295 + EqualityComparer(Of T1).[Default].GetHashCode(InfecTypename)).GetHashCode()
+            hashCode = (hashCode * -1521134295 + EqualityComparer(Of T2).[Default].GetHashCode(Id)).GetHashCode()
+            Return CInt(hashCode)
         End Function
 
         Public Overloads Function Equals(other As InfecTypenameQueryModel(Of T1, T2)) As Boolean _
@@ -218,10 +218,10 @@ Namespace Global.PRILEFEN.DENTEX.WPF.BusinessObject
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            Dim hashCode = -1738929549
-            hashCode = hashCode * -1521134295 + EqualityComparer(Of T1).[Default].GetHashCode(Start)
-            hashCode = hashCode * -1521134295 + EqualityComparer(Of T2).[Default].GetHashCode(Id)
-            Return hashCode
+            Dim hashCode As Long = -1738929549
+            hashCode = (hashCode * -1521134295 + EqualityComparer(Of T1).[Default].GetHashCode(Start)).GetHashCode()
+            hashCode = (hashCode * -1521134295 + EqualityComparer(Of T2).[Default].GetHashCode(Id)).GetHashCode()
+            Return CInt(hashCode)
         End Function
 
         Public Overloads Function Equals(other As StartQueryModel(Of T1, T2)) As Boolean _
@@ -261,10 +261,10 @@ Namespace Global.PRILEFEN.DENTEX.WPF.BusinessObject
         End Function
 
         Public Overrides Function GetHashCode() As Integer
-            Dim hashCode = 788845665
-            hashCode = hashCode * -1521134295 + EqualityComparer(Of T1).[Default].GetHashCode(Name)
-            hashCode = hashCode * -1521134295 + EqualityComparer(Of T2).[Default].GetHashCode(Id)
-            Return hashCode
+            Dim hashCode As Long = 788845665
+            hashCode = (hashCode * -1521134295 + EqualityComparer(Of T1).[Default].GetHashCode(Name)).GetHashCode()
+            hashCode = (hashCode * -1521134295 + EqualityComparer(Of T2).[Default].GetHashCode(Id)).GetHashCode()
+            Return CInt(hashCode)
         End Function
 
         Public Overloads Function Equals(other As NameQueryModel(Of T1, T2)) As Boolean _
