@@ -84,7 +84,7 @@ Partial Public Class Pxfinan
     End Sub
 
     Private Sub Financial_File_UnLoaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Unloaded
-        If DataContext Is Nothing Then DragDropManager.RemoveDropHandler(DropGrid, New Telerik.Windows.DragDrop.DragEventHandler(AddressOf patientacc_Grid_OnElementDrop))
+        DragDropManager.RemoveDropHandler(DropGrid, New Telerik.Windows.DragDrop.DragEventHandler(AddressOf patientacc_Grid_OnElementDrop))
         ' AddressOf builds a new delegate, but it equals the one added because it targets the same
         ' method on the same instance, so the removal matches.
         RemoveHandler BBiasGrid.Recalc_Event, AddressOf PPanCalcStats
@@ -283,6 +283,7 @@ Partial Public Class Pxfinan
     Private Async Sub AddnewPaymentBtn_Click(sender As Object, e As RoutedEventArgs) Handles Addpxpaybutton.Click
 
         DDB.Generals.Inhibit_Data_Refresh = True
+        Try
         Dim sharedFunctions As New ToolItem.Classes.SharedFunctions()
 
         ' Adding needs at least one bias whose Status is below 4 or not set and which is not
@@ -328,6 +329,9 @@ Partial Public Class Pxfinan
         ' list is reloaded.
         DisplayInvoiceInPDF(NewPayment)
         ExportingReporttoPDF(NewPayment)
+        Finally
+            DDB.Generals.Inhibit_Data_Refresh = False
+        End Try
     End Sub
 
 
@@ -556,6 +560,7 @@ Partial Public Class Pxfinan
         End If
 
         ' This is reached on error, cancellation and success alike.
+        LoadRotater.Stop()
         DDB.Generals.Inhibit_Data_Refresh = False
 
     End Sub
