@@ -59,6 +59,7 @@ Partial Public Class TmAdv
         If _handlarsset Then
 
             ' DataContext must be a SOLMENO.PXVM, or CType throws.
+            If Pxopsviewmodel IsNot Nothing Then RemoveHandler Pxopsviewmodel.CurrentPxChange, AddressOf Process_Refresh
             Pxopsviewmodel = CType(DataContext, SOLMENO.PXVM)
             AddHandler Pxopsviewmodel.CurrentPxChange, AddressOf Process_Refresh
             ''1.. TO GET LIST OF ALL TREATMENT LIST WRT CASE_ID AND MODE & PROGRESS NOTE ENTRY 
@@ -145,7 +146,7 @@ Partial Public Class TmAdv
                 Dim CantTOUnscheduleIncrement = Nextsetsequence.Add(e.CantiNextSetCount)
                 Dim LingualUnscheduleIncrement = Nextsetsequence.Add(e.LingualNXtSetCount)
 
-                ' Resets the tooth's canvas and ellipse opacity and clears slots 1 to 6 before new
+                ' Resets the tooth's canvas and ellipse opacity and clears slots 1 to 7 before new
                 ' bindings are applied.
                 UpdateNineCellLayout(tooth)
                 'Setting the Next Set Display row...
@@ -313,7 +314,7 @@ Partial Public Class TmAdv
                     tr.DataContext = Nothing
                 End If
                 j += 1
-            Loop While j <= 6
+            Loop While j <= 7
         Catch ex As Exception
 
             ' Error codes are offset from the base, so this one is 210 + 32000 = 32210.
@@ -395,6 +396,7 @@ Partial Public Class TmAdv
                 Dim treatmentSelectInstance As New ToolItem.SelectBias
                 treatmentSelectInstance.SelectionBiass = bli
                 Dim resultname = treatmentSelectInstance.ShowDialog()
+                If Not Object.Equals(resultname, True) Then Exit Sub
 
                 If treatmentSelectInstance.Singleradio = True Then
                     For Each elment In bli
