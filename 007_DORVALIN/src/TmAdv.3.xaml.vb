@@ -39,9 +39,9 @@ Partial Public Class TmAdv
         DDB.Generals.Inhibit_Data_Refresh = True
         If clickedpath.Name IsNot String.Empty Then
             Try
-                ' The last character's code picks one surface flag. Codes outside 1 to 5 set
+                ' The last character picks one surface flag. Characters other than 1 to 5 set
                 ' none, and a code above 255 makes CByte throw into the Catch below.
-                Dim curVal = CByte(Asc(clickedpath.Name.Last))
+                Dim curVal = CByte(Asc(clickedpath.Name.Last)) - Asc("0"c)
                 ' Substring(0, 1) leaves a single character, so ToolType is only the first
                 ' character of the name, whatever length Mid asks for.
                 Dim ToolType As String = Mid(clickedpath.Name.Substring(0, 1), 1, 2)
@@ -127,6 +127,7 @@ Partial Public Class TmAdv
 
         ' Reached after an empty name or a caught error. The caller then gets
         ' CurrentPatientModel rather than the record built above.
+        DDB.Generals.Inhibit_Data_Refresh = False
         Return DDB.Generals.CurrentPatientModel
     End Function
 
@@ -242,6 +243,7 @@ Partial Public Class TmAdv
         clickedpath = TryCast(e.OriginalSource, Path)
         If clickedpath IsNot Nothing Then
             Map = TryCast(VisualTreeHelper.GetParent(clickedpath), Canvas)
+            If Map Is Nothing Then Exit Sub
             ' Only an opacity of exactly 0.1 gives the cannot-create caption; any other value
             ' gives the open caption.
             If Map.Opacity = 0.1 Then
@@ -279,9 +281,8 @@ Partial Public Class TmAdv
         ' A tagged canvas opens the ticket for its records. An untagged one is left to the
         ' owner through ToothSelected and DiagnosisRequested.
         If Map.Tag IsNot Nothing Then
-            ' CurrentPatientModel is passed in, so the canvas's own list is used only when
-            ' that model is Nothing.
-            Dim unsusedvar As Object = SetBiasSelect(DDB.Generals.CurrentPatientModel)
+            ' No record is passed in, so the canvas's own list is used.
+            Dim unsusedvar As Object = SetBiasSelect()
 
         Else
             RaiseEvent ToothSelected(sender, e)
