@@ -132,7 +132,7 @@ Public Class ToothTicket
         Dim files1 As New FilesHelper
         Dim TmpL = files1.GetFilesList("", True, 0)
         If TmpL IsNot Nothing Then
-            If TmpL.Text > 0 Then
+            If TmpL.Count > 0 Then
                 ' Each imported picture is tagged with this record's INT and SURFACE before it
                 ' joins PicsData.
                 For Each p1 As Pic In TmpL
@@ -253,7 +253,7 @@ Public Class ToothTicket
         Label5.Content = MsgInf(4108)
         DoctorLabel.Content = MsgInf(3764)
         TicketAppointmentLabel.Content = MsgInf(4139)
-        FlowDirection = System.Windows.FlowDirection.LeftToRight
+        FlowDirection = System.Windows.FlowDirection.RightToLeft
         System.Windows.Automation.AutomationProperties.SetName(txtblkDiscInsVal, MsgInf(4150))
         Label2525497.Content = MsgInf(4185)
         Label2441708.Content = MsgInf(4208)
