@@ -54,7 +54,7 @@ Public Class TreatmentPlanWindow
 
         StartPicker.Header = English_Resources.StartDate
         EndPicker.Header = English_Resources.EndDate
-        Me.Header = English_Resources.StartDate
+        Me.Header = English_Resources.SetupTreatmentPlan
 
         OKbtn.Content = English_Resources.Add
         CancelBtn.Content = English_Resources.Cancel
