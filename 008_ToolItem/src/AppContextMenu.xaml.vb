@@ -172,12 +172,12 @@ Public Class AppContextMenu
                 SelectedRoomIntUid = SOLMENO.ToInt(SelectedRoom.Replace("–", String.Empty))
             End If
 
-            ' The current room is left out of the list. It is matched by the Cabinet text when
-            ' that is set, otherwise by the number taken from RoomUid. A Deleted value of Nothing
+            ' The current room is left out of the list. It is matched by the number taken from
+            ' RoomUid. A Deleted value of Nothing
             ' counts as not deleted.
             If Not dbAppointements.Cabinet Is Nothing Then
                 Dim SelectedRoomUid As String = dbAppointements.Cabinet
-                Dim AllSelectedRooms As IQueryable(Of DDB.R) = From Rooms In Generals.db.Rooms Where Rooms.Id <> SelectedRoomUid AndAlso (Rooms.Deleted = False OrElse Rooms.Deleted Is Nothing)
+                Dim AllSelectedRooms As IQueryable(Of DDB.R) = From Rooms In Generals.db.Rooms Where Rooms.Id <> SelectedRoomIntUid AndAlso (Rooms.Deleted = False OrElse Rooms.Deleted Is Nothing)
 
                 For Each SelectedRoomItem As DDB.R In AllSelectedRooms
                     Dim ThumbButton As New RoomThumbButton
