@@ -30,4 +30,8 @@ Public Class AppScreen
     Private Sub Clock(sender As Object, e As EventArgs)
         ClockTB.Content = Date.Now
     End Sub
+    Private Sub AppScreen_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+        _timerClock.Stop()
+        RemoveHandler Me._timerClock.Tick, AddressOf Me.Clock
+    End Sub
 End Class
