@@ -20,9 +20,11 @@ Partial Public Class BiasGrid
         RefreshData()
     End Sub
     Public Sub PPantranslate()
-        ' Language index 0 keeps the XAML headers.
+        ' Language index 0 keeps the XAML headers; b9 has none there, so it is set here.
         If CInt(Global.Prilefen.Dentex.LanguageManager.Instance.CurrentLanguage) > 0 Then
             ArabicGrid()
+        Else
+            b9.Header = LanguageManager.Instance.GetValue(58111)
         End If
     End Sub
     Friend Sub ArabicGrid()
@@ -34,7 +36,7 @@ Partial Public Class BiasGrid
         b10.Header = LanguageManager.Instance.GetValue(11569)
         b7.Header = LanguageManager.Instance.GetValue(54307)
         b8.Header = LanguageManager.Instance.GetValue(54308)
-        ' b9 has no header in XAML, so it gets one only here.
+        ' b9 has no header in XAML, so it gets one in code.
         b9.Header = LanguageManager.Instance.GetValue(58111)
     End Sub
     Private Sub DiscountComboChanged(sender As Object, e As SelectionChangedEventArgs)
