@@ -43,8 +43,11 @@ Partial Public Class PaneIntercome : Inherits Telerik.Windows.Controls.RadPane
     Private Sub PaneIntercome_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         checkLanguage()
 
-        ' DataContext must be a DDB.Worker at this point, or CType throws.
-        Audi = CType(DataContext, DDB.Worker)
+        ' On the first load DataContext is the DDB.Worker; on a later load it is already the
+        ' HealthCareViewModel, and Audi keeps the Worker read on the first load.
+        If TypeOf DataContext Is DDB.Worker Then
+            Audi = CType(DataContext, DDB.Worker)
+        End If
 
         Dim audiId As Integer = Audi.ID
 
@@ -122,8 +125,8 @@ Partial Public Class PaneIntercome : Inherits Telerik.Windows.Controls.RadPane
 
     Friend Sub Arabic()
         radChat.ToolTip.Content = "Admin"
-        TextBlock1624064.Text = "Type something here"
-        radChat.FlowDirection = FlowDirection.LeftToRight
+        TextBlock1624064.Text = "اكتب شيئاً هنا"
+        radChat.FlowDirection = FlowDirection.RightToLeft
     End Sub
 
     Friend Sub Tigrigna()
