@@ -182,8 +182,8 @@ Partial Public Class InvoiceDesigner
     ''' </summary>
     Private Sub OnListDragInfo(ByVal sender As Object, ByVal e As DragDropEventArgs)
 
-        Dim draggedItems As IEnumerable = CType(e.Options.Payload, IEnumerable)
-        If e.Options.Status = DragStatus.DragInProgress Then
+        Dim draggedItems As IEnumerable = TryCast(e.Options.Payload, IEnumerable)
+        If e.Options.Status = DragStatus.DragInProgress AndAlso draggedItems IsNot Nothing Then
             Dim cue As New TreeViewDragCue
             cue.ItemTemplate = CType(Me.Resources(""), DataTemplate)
             cue.ItemsSource = draggedItems
@@ -483,9 +483,9 @@ Partial Public Class InvoiceDesigner
             Case DDB.Generals.ProgramLanguage.Arabic
                 InvDesARranslate()
             Case DDB.Generals.ProgramLanguage.English
-                InvDesARranslate()
+                InvDesranslate()
             Case DDB.Generals.ProgramLanguage.Turkish
-                InvDesARranslate()
+                InvDesTraslate()
         End Select
 
     End Sub
