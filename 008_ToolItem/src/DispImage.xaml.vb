@@ -53,16 +53,18 @@ Partial Public Class DispImage
             ' The format provider is chosen by the file name's extension, not by the file's
             ' content.
             Dim ext As String = Path.GetExtension(ofd.SafeFileName)
-            Dim stream As Stream = ofd.OpenFile()
+            Using stream As Stream = ofd.OpenFile()
             Dim formatProvider As Telerik.Windows.Media.Imaging.FormatProviders.IImageFormatProvider = Telerik.Windows.Media.Imaging.FormatProviders.ImageFormatProvidersManager.GetFormatProviderByExtension(ext)
 
             ' With no provider for the extension, the editor keeps its current image.
             If formatProvider Is Nothing Then
                 Dim errorMessage As New StringBuilder()
                 errorMessage.Append("The extension """).Append(ext).Append(""" is not a registered extension of any member of the FormatProviderCatalog."" and it will not be open.")
+                MessageBox.Show(errorMessage.ToString())
             Else
                 Me.ImageEditorUI.ImageEditor.Image = formatProvider.Import(stream)
             End If
+            End Using
         End If
     End Sub
     Private Sub Button_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
@@ -85,7 +87,7 @@ Partial Public Class DispImage
                 If formatProvider Is Nothing Then
                     Dim errorMessage As New StringBuilder()
                     errorMessage.Append("The extension """).Append(ext).Append(""" is not a registered extension of any member of the FormatProviderCatalog."" and it will not be open.")
-
+                    MessageBox.Show(errorMessage.ToString())
                 Else
                     ImageEditorUI.ImageEditor.Image = formatProvider.Import(stream)
                 End If
