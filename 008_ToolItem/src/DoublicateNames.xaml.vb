@@ -41,7 +41,7 @@ Public Class DoublicateNames
     ''' </summary>
     Private Sub Unchecked(sender As Object, e As RoutedEventArgs)
         Dim infomationsT As Object = CType(infoView.View, ListCollectionView)
-        infomationsT.IsCurrentAfterLastCritical = False
+        If infomationsT.IsCurrentAfterLast Then infomationsT.MoveCurrentToLast()
     End Sub
     
     ''' <summary>
