@@ -283,12 +283,12 @@ Public Class FilesManager
     End Sub
     Friend Sub EnglishLanguageNew()
         Me.FlowDirection = System.Windows.FlowDirection.LeftToRight
-        colImgPath.Header = "שם קובץ"
-        ImageDropLabel.Content = "תמונות:"
+        colImgPath.Header = "Name"
+        ImageDropLabel.Content = "Pictures:"
 
-        SelectBtn.ToolTip = "בחר/י"
+        SelectBtn.ToolTip = "Select"
         btnAddImgFromFolder.ToolTip = "Add File"
-        btnAddImgFromScanner.Content = "הוסף תמונה מסורק"
+        btnAddImgFromScanner.Content = "Add Picture From Scanner"
         btnDeleteImage.ToolTip = "Delete File"
     End Sub
 
@@ -352,13 +352,13 @@ Public Class FilesManager
 
                         If gImg Then
                             ts = 3
-                            ' Overwrite is True, so a scan whose name already exists in the target
-                            ' folder replaces that file.
-                            File.Copy(Path.Combine(DDB.Generals.ScaningDir, mFileName), Path.Combine(DDB.Generals.dgPics, mFileName), True)
+                            ' The scan is stored under its numbered name. Overwrite is True, so a
+                            ' file already at that name in the target folder is replaced.
+                            File.Copy(Path.Combine(DDB.Generals.ScaningDir, mFileName), Path.Combine(DDB.Generals.dgPics, dbPicName & mFileExt), True)
                             ' The folder is made relative by removing MyDir, then the file name is
                             ' appended with no separator, so dgPics must end with one. For
-                            ' example, "C:\Clinic\Pics\" minus "C:\Clinic\" gives "Pics\a.jpg".
-                            dbPic.PicPath = DDB.Generals.dgPics.Replace(DDB.Generals.MyDir, "") & mFileName
+                            ' example, "C:\Clinic\Pics\" minus "C:\Clinic\" gives "Pics\a41.jpg".
+                            dbPic.PicPath = DDB.Generals.dgPics.Replace(DDB.Generals.MyDir, "") & dbPicName & mFileExt
 
                         Else
                             ts = 4
@@ -367,6 +367,7 @@ Public Class FilesManager
                         End If
 
 
+                        dbPic.OrigenalPath = dbPic.PicPath
                         AllScans.Add(dbPic)
                         MaxGimel += 1
                     End If
