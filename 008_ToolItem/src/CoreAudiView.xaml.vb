@@ -64,6 +64,15 @@ Partial Public Class PaneIntercome : Inherits Telerik.Windows.Controls.RadPane
 
     End Sub
 
+    ''' <summary>
+    ''' The view model leaves the shared message event here; the next Loaded makes a new one that
+    ''' subscribes again.
+    ''' </summary>
+    Private Sub PaneIntercome_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+        Dim vm As HealthCareViewModel = TryCast(DataContext, HealthCareViewModel)
+        If vm IsNot Nothing AndAlso vm.UnloadedCommand IsNot Nothing Then vm.UnloadedCommand.Execute(Nothing)
+    End Sub
+
     Private Sub chat_Loaded(sender As Object, e As RoutedEventArgs)
         Dim chat As RadChat = CType(sender, RadChat)
 

@@ -126,8 +126,8 @@ Public Class HealthCareViewModel
             End If
             BotAuthor = New Author(botName, Photo)
             Dim PhotoClient As New BitmapImage()
-            If Audience.PhotoURI IsNot Nothing Then
-                PhotoClient = New BitmapImage(New Uri(Audience.PhotoURI, UriKind.RelativeOrAbsolute))
+            If CurrentUser.PhotoURI IsNot Nothing Then
+                PhotoClient = New BitmapImage(New Uri(CurrentUser.PhotoURI, UriKind.RelativeOrAbsolute))
             Else
                 PhotoClient = New BitmapImage(New Uri(NullImage, UriKind.RelativeOrAbsolute))
             End If
@@ -150,9 +150,9 @@ Public Class HealthCareViewModel
 
     End Sub
     Private Sub LoadHistory()
-        ' Loads rows in both directions between the two people. No ordering is applied here, so
-        ' messages appear in the order the query returns them.
-        Dim lst = DDB.Generals.db.ICs.Where(Function(x) (x.audience = DDB.Generals.CurrentUserId AndAlso x.Singer = Audience.PersonId) OrElse (x.audience = Audience.PersonId AndAlso x.Singer = DDB.Generals.CurrentUserId)).ToList()
+        ' Loads rows in both directions between the two people. Rows are ordered by MessTime (the
+        ' column behind Cni), so messages appear in chronological order.
+        Dim lst = DDB.Generals.db.ICs.Where(Function(x) (x.audience = DDB.Generals.CurrentUserId AndAlso x.Singer = Audience.PersonId) OrElse (x.audience = Audience.PersonId AndAlso x.Singer = DDB.Generals.CurrentUserId)).OrderBy(Function(x) x.MessTime).ToList()
         For Each h In lst
             ' Rows the current user sent are shown under ClientAuthor; the colleague's under BotAuthor.
             Dim issinger = (h.Singer = DDB.Generals.CurrentUserId)
@@ -272,7 +272,7 @@ Public Class HealthCareViewModel
         Me.SuggestedActions.Clear()
     End Sub
     Private Sub SelectionChangeCommandExecute(ByVal obj As Object)
-
+        RemoveHandler DDB.SyncData.NewMessageReceived, New EventHandler(AddressOf DDB_NewIC)
     End Sub
 
 #Region "Typing"
