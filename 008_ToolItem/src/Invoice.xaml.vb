@@ -2,6 +2,7 @@ Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Data
 Imports System.Windows.Input
+Imports System.Windows.Markup
 Imports DDB
 Imports Prilefen.Dentex.Managment
 Imports Utilize
@@ -339,9 +340,9 @@ Partial Public Class Invoice
 
                         If value IsNot Nothing Then
 
-                            ' Only the Label branch builds a new control with the content copied
-                            ' in. The grid, TextBlock and barcode branches put the list's own
-                            ' instance into the ContentControl rather than a new one.
+                            ' The Label branch builds a new control with the content copied
+                            ' in. The grid, TextBlock and barcode branches put a serialized copy
+                            ' of the list's instance into the ContentControl.
                             If TypeOf value Is Label Then
                                 Dim ElementLabel As New Label With {.Content = value.Content, .IsHitTestVisible = False, .Foreground = Brushes.Black}
                                 ElementLabel.FlowDirection = FlowDirection.RightToLeft
@@ -349,19 +350,19 @@ Partial Public Class Invoice
                                 ic.Content = ElementLabel
                             ElseIf TypeOf value Is Telerik.Windows.Controls.RadGridView Then
                                 Dim gridView = New Telerik.Windows.Controls.RadGridView()
-                                gridView = CType(value, Telerik.Windows.Controls.RadGridView)
+                                gridView = CType(XamlReader.Parse(XamlWriter.Save(value)), Telerik.Windows.Controls.RadGridView)
                                 gridView.IsHitTestVisible = False
                                 gridView.FlowDirection = FlowDirection.RightToLeft
                                 ic.Content = gridView
                             ElseIf TypeOf value Is TextBlock Then
                                 Dim textBox = New TextBlock()
-                                textBox = CType(value, TextBlock)
+                                textBox = CType(XamlReader.Parse(XamlWriter.Save(value)), TextBlock)
                                 textBox.IsHitTestVisible = False
                                 textBox.FlowDirection = FlowDirection.RightToLeft
                                 ic.Content = textBox
                             ElseIf TypeOf value Is Telerik.Windows.Controls.RadBarcode Then
                                 Dim textBox = New Telerik.Windows.Controls.RadBarcode()
-                                textBox = CType(value, Telerik.Windows.Controls.RadBarcode)
+                                textBox = CType(XamlReader.Parse(XamlWriter.Save(value)), Telerik.Windows.Controls.RadBarcode)
                                 textBox.IsHitTestVisible = False
                                 textBox.FlowDirection = FlowDirection.RightToLeft
                                 ic.Content = textBox
