@@ -43,7 +43,7 @@ Public Class LawBk
             ClearDataBtn.Visibility = Visibility.Collapsed
         End If
 
-        ClearDataBtn.Visibility = CType(CurrentUser.ToVisibility(CurrentUser.Rights.CanBackup), Visibility)
+        If mRemotPIV <> 214 Then ClearDataBtn.Visibility = CType(CurrentUser.ToVisibility(CurrentUser.Rights.CanBackup), Visibility)
 
     End Sub
 
@@ -174,14 +174,14 @@ Public Class LawBk
     ''' </summary>
     Private Sub lstbxCurrentChanges_GotFocus(sender As Object, e As RoutedEventArgs) Handles lstbxCurrentChanges.GotFocus
 
-        Me.AddTemplatDoc.IsEnabled = True
+        Me.AddTemplatDoc.IsEnabled = (mRemotPIV <> 214)
         Me.btnLoadLastTemplet.IsEnabled = False
         Me.lstbxUserBackup.SelectedIndex = -1
 
     End Sub
     Private Sub lstbxUserBackup_GotFocus(sender As Object, e As RoutedEventArgs) Handles lstbxUserBackup.GotFocus
         Me.AddTemplatDoc.IsEnabled = False
-        Me.btnLoadLastTemplet.IsEnabled = True
+        Me.btnLoadLastTemplet.IsEnabled = CurrentUser.Rights.CanBackup AndAlso mRemotPIV <> 214
         Me.lstbxCurrentChanges.SelectedIndex = -1
 
     End Sub
@@ -240,14 +240,15 @@ Public Class LawBk
 
             Else
 
-                ' Both lists change before File.Move runs. If the move throws, the lists already
-                ' show the file as moved and alert 14147 is shown.
-                Dim retval As Integer = lstbxUserBackup.Items.Add(nameToSave)
+                ' Both lists change only after File.Move succeeds. If the move throws, the lists
+                ' stay as they were and alert 14147 is shown.
                 Dim oldPath As String = ExL8(38966) & BkDir1 & nameToSave
                 Dim NewPath As String = ExL8(38966) & BkDir2 & nameToSave
-                lstbxCurrentChanges.Items.Remove(nameToSave)
 
                 IO.File.Move(oldPath, NewPath)
+
+                Dim retval As Integer = lstbxUserBackup.Items.Add(nameToSave)
+                lstbxCurrentChanges.Items.Remove(nameToSave)
 
             End If
         Catch ex As Exception
@@ -457,6 +458,7 @@ Public Class LawBk
                 ' The backup of the current data is made before ClearAllData, so the cleared data
                 ' can be restored.
                 Dim mtxt As String = BkLocal.CreateBackup(BkDir1, ExL8(32871))
+                If String.IsNullOrEmpty(mtxt) Then Exit Sub
                 Dim Cleared As Boolean = ClearAllData()
                 ' An empty name skips SaveBackup, but the clear has already happened.
                 If Not String.IsNullOrEmpty(BackupName) Then
