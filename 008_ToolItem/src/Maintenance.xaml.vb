@@ -34,7 +34,7 @@ Partial Public Class Maintenance
                 Dim z As String = rc.ConnectionList
                 Dim s() As String = z.Split(New [Char]() {vbCrLf})
                 For Each x As String In s
-                    ListBox1.Items.Add(x.Replace(vbNullString, ""))
+                    ListBox1.Items.Add(x.Replace(vbLf, ""))
                 Next
 
             ElseIf tabControl.SelectedIndex = 1 Then
@@ -48,7 +48,7 @@ Partial Public Class Maintenance
                     Dim x As String
                     Do
                         x = myStream.ReadLine()
-                        Me.ListBox2.Items.Add(x)
+                        If x IsNot Nothing Then Me.ListBox2.Items.Add(x)
 
                     Loop Until x Is Nothing
 
@@ -66,7 +66,7 @@ Partial Public Class Maintenance
                     Dim x As String
                     Do
                         x = myStream.ReadLine()
-                        Me.ListBox3.Items.Add(x)
+                        If x IsNot Nothing Then Me.ListBox3.Items.Add(x)
 
                     Loop Until x Is Nothing
 
@@ -85,7 +85,7 @@ Partial Public Class Maintenance
         Dim z As String = DDB.sGeneralArguments.ReportCommands().GetCell
         Dim s() As String = z.Split(New [Char]() {vbCrLf})
         For Each x As String In s
-            Me.ListBoxGC.Items.Add(x.Replace(vbNullString, ""))
+            Me.ListBoxGC.Items.Add(x.Replace(vbLf, ""))
         Next
     End Sub
 
