@@ -88,7 +88,7 @@ Partial Public Class MedicalHistoryDetail
     End Sub
 
     Friend Sub Setup_English()
-        MyBase.FlowDirection = System.Windows.FlowDirection.RightToLeft
+        MyBase.FlowDirection = System.Windows.FlowDirection.LeftToRight
         DDB.Generals.LoadFonts(Me, "")
         Me.HistoryTitleTextBox.Text = ""
         Me.HistoryDiscTextBox.Text = ""
