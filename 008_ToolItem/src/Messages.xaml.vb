@@ -64,7 +64,7 @@ Public Class Msg
             ' holds its default String.Empty.
             If MessageC Is String.Empty Then MessageC = "رسالة"
             If TitleC Is String.Empty Then TitleC = "رسالة"
-            FlowDirection = FlowDirection.LeftToRight
+            FlowDirection = FlowDirection.RightToLeft
         End If
         msgContentLabel.Text = MessageC
         TitleLabel.Text = TitleC
