@@ -28,7 +28,7 @@ Public Class NeedRestartWindow
             Generals.NeedRestart = True
         End If
         If Generals.CurrentLanguage > Generals.ProgramLanguage.Arabic Then
-            FlowDirection = FlowDirection.LeftToRight
+            FlowDirection = FlowDirection.RightToLeft
             headerblock.Text = "سيتم إعادة تشغيل النظام"
             Label1.Text = "سيتم إعادة تشغيل النظام خلال"
             CountDownLabel.Text = "20"
