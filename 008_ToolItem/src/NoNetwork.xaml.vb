@@ -1,5 +1,5 @@
 Public Class NoNetwork
-    Private Sub NoNetwork_LostTouchCapture(sender As Object, e As TouchEventArgs) Handles Me.LostTouchCapture
+    Private Sub NoNetwork_LostTouchCapture(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         If DDB.Generals.CurrentLanguage Then
             Me.FlowDirection = FlowDirection.LeftToRight
             conntext.Text = "Prilefen Dentex Network Setting"
