@@ -27,7 +27,7 @@ Public Class PXP
         ' A description already set before loading is kept; only an empty box gets the default
         ' text.
         If TextBox2.Text = "" Then
-            TextBox2.Text = If(Managment.SepiarToolLists.CurrentLanguage > 0, "Payment for a group of payments", "Pagamento de um grupo de pagamentos")
+            TextBox2.Text = If(Managment.SepiarToolLists.CurrentLanguage = 2, "Pagamento de um grupo de pagamentos", "Payment for a group of payments")
             TextBox2.Focus()
             ' Selecting the default text lets the user's first keystroke replace it.
             TextBox2.SelectAll()
@@ -50,8 +50,10 @@ Public Class PXP
     Private Sub OnKeyDownHandler(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.Key = Input.Key.Return Then
             DialogResult = True
+            Close()
         ElseIf e.Key = Input.Key.Escape Then
             DialogResult = False
+            Close()
         End If
     End Sub
 
