@@ -52,11 +52,11 @@ Partial Public Class PaneBills
 
         Dim target = CType(sender, TextBlock)
 
-        ' Only ProgramLanguage.None gets the Arabic header. Arabic, English and Kurdish all fall
+        ' ProgramLanguage.None and Arabic get the Arabic header. English and Kurdish fall
         ' to the English text.
         Select Case [Operator].GetProgramLanguage
 
-            Case Generals.ProgramLanguage.None
+            Case Generals.ProgramLanguage.None, Generals.ProgramLanguage.Arabic
                 target.Text = "تفاصيل الفاتورة"
 
             Case Else
