@@ -35,10 +35,12 @@ Public Class PaneInsurance
         End If
 
         ' OpenType 1 selects the last company; any other value selects the first.
-        If OpenType = 1 Then
-            CompanyView.MoveCurrentToLast()
-        Else
-            CompanyView.MoveCurrentToFirst()
+        If CompanyView IsNot Nothing Then
+            If OpenType = 1 Then
+                CompanyView.MoveCurrentToLast()
+            Else
+                CompanyView.MoveCurrentToFirst()
+            End If
         End If
 
     End Sub
@@ -298,10 +300,10 @@ Public Class PaneInsurance
         If Me.ContractsView IsNot Nothing Then
             ContractsSettingsGrid.IsEnabled = True
 
-            ' A new contract is added only when no contract has started before today and ends
-            ' after today; both comparisons are strict, unlike the inclusive match in
+            ' A new contract is added only when no contract has started on or before today and
+            ' ends on or after today; both ends are inclusive, as in the match in
             ' Populate_currentContract.
-            If (From Val As Contract In ContractsView Where Val.ContractStartDate < Date.Today AndAlso Val.ContractEndDate > Date.Today).Count < 1 Then
+            If (From Val As Contract In ContractsView Where Val.ContractStartDate <= Date.Today AndAlso Val.ContractEndDate >= Date.Today).Count < 1 Then
 
                 Dim addcontract As Contract = CType(ContractsView.AddNew(), Contract)
                 ' year holds the view's count read after AddNew, not a calendar year.
@@ -577,7 +579,7 @@ Public Class PaneInsurance
                 cue.IsDropPossible = True
 
                 cue.UpdateLayout()
-                e.Options.DragCue = RadDragAndDropManager.GenerateVisualCue()
+                e.Options.DragCue = cue
             End If
         End If
     End Sub
@@ -592,9 +594,10 @@ Public Class PaneInsurance
                 selectedItems = source.SelectedItems.ToList()
                 e.QueryResult = selectedItems.Count > 0
                 e.Options.Payload = selectedItems
+            Else
+                e.QueryResult = False
             End If
 
-            e.QueryResult = True
             e.Handled = True
         End If
     End Sub
@@ -611,7 +614,7 @@ Public Class PaneInsurance
                 cue.IsDropPossible = True
 
                 cue.UpdateLayout()
-                e.Options.DragCue = RadDragAndDropManager.GenerateVisualCue()
+                e.Options.DragCue = cue
             End If
         End If
     End Sub
@@ -624,9 +627,10 @@ Public Class PaneInsurance
             selectedItems = source.SelectedItems.ToList()
             e.QueryResult = selectedItems.Count > 0
             e.Options.Payload = selectedItems
+        Else
+            e.QueryResult = False
         End If
 
-        e.QueryResult = True
         e.Handled = True
     End Sub
 
