@@ -75,7 +75,7 @@ Partial Public Class PaneOther
         End If
     End Sub
     Private Sub SickLeaveGridView_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles SickLeaveGridView.MouseDoubleClick
-        If sender.SelectedItems(0) Is Nothing = False Then
+        If sender.SelectedItems.Count > 0 AndAlso sender.SelectedItems(0) Is Nothing = False Then
             Dim Dlg As New ZSickLeave
             Dlg.Row = CType(sender.SelectedItems(0), DDB.SickLeave)
             Dim vm As Boolean? = Dlg.ShowDialog()
@@ -123,7 +123,7 @@ Partial Public Class PaneOther
     Private Sub btnDeleteSickLeave_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles btnDeleteSickLeave.Click
         If SickLeaveGridView.SelectedItems.Count > 0 Then
             ' No is the default button, so pressing Enter keeps the rows.
-            If MessageBox.Show(DDB.VRB.GetString("8985"), "", MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No, MessageBoxOptions.RtlReading) = MessageBoxResult.Yes Then
+            If MessageBox.Show(DDB.VRB.GetString("8985"), "", MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No, MessageBoxOptions.None) = MessageBoxResult.Yes Then
                 For Each row1 As SickLeave In SickLeaveGridView.SelectedItems
                     Dim row As SickLeave = row1
                     ' This is a soft delete: rows stay in the list, flagged and stamped with the
