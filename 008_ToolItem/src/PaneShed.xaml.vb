@@ -14,6 +14,10 @@ Partial Public Class PaneSched
     Dim CheckAppDay As DDB.AppointmentsV
 
     Dim Title As String = ""
+
+    Dim savedContent As Object
+    Dim savedHeader As Object
+    Dim savedDataContext As Object
     ''' <summary>The docking host (tool bar) that opened the pane.</summary>
     Public Property Owner As Object
     ''' <summary>The doctor the pane was opened on.</summary>
@@ -40,6 +44,12 @@ Partial Public Class PaneSched
     End Sub
 
     Private Sub appoint_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+
+        If Me.Content Is Nothing AndAlso Not savedContent Is Nothing Then
+            Me.Content = savedContent
+            Me.Header = savedHeader
+            Me.DataContext = savedDataContext
+        End If
 
         ' On a matching server OS nothing below runs: no texts, no grouping state, no doctor list.
         If My.Computer.Info.OSFullName.ToString.Contains(STRTBL.WinServerSring) Then Exit Sub
@@ -100,6 +110,9 @@ Partial Public Class PaneSched
     End Sub
 
     Private Sub PaneSched_Unloaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Unloaded
+        savedContent = Me.Content
+        savedHeader = Me.Header
+        savedDataContext = Me.DataContext
         Me.Content = Nothing
         Me.Header = Nothing
         Me.DataContext = Nothing
@@ -130,7 +143,7 @@ Partial Public Class PaneSched
         ' Nothing is refetched while loading or read-only. IsBusy is cleared first so the fetch is
         ' not treated as already running.
         If RadScheduler1.IsLoading = False And RadScheduler1.IsReadOnly = False Then
-            CheckAppDay.IsBusy = False
+            If Not CheckAppDay Is Nothing Then CheckAppDay.IsBusy = False
             Call GetExternalApp(RadScheduler1)
         End If
 
@@ -138,7 +151,7 @@ Partial Public Class PaneSched
 
     Public Sub Process_Refresh()
         If RadScheduler1.IsLoading = False And RadScheduler1.IsReadOnly = False Then
-            CheckAppDay.IsBusy = False
+            If Not CheckAppDay Is Nothing Then CheckAppDay.IsBusy = False
             Call GetExternalApp(RadScheduler1)
         End If
 
@@ -354,7 +367,7 @@ Partial Public Class PaneSched
 
         ' With no appointments the toggle unchecks itself after 3 seconds, which raises
         ' PrintButton_Unchecked and empties the transition control.
-        If CheckAppDay.Appointments.Count > 0 Then
+        If Not CheckAppDay Is Nothing AndAlso CheckAppDay.Appointments.Count > 0 Then
             Dim _reports As New Reports.GeneralReportViewer()
 
             ' The report covers the date range currently shown by the scheduler.
@@ -387,7 +400,7 @@ Partial Public Class PaneSched
             Dim docid As Object = groupheader.Name.ResourceName
             Dim wdetails = (From WO In AppData.Workers Where WO.ProId = docid).FirstOrDefault
 
-            If CheckAppDay.Appointments.Where(Function(appoint) appoint.Resources.Contains(CType(groupheader.Name, IResource))).Count > 0 Then
+            If Not CheckAppDay Is Nothing AndAlso CheckAppDay.Appointments.Where(Function(appoint) appoint.Resources.Contains(CType(groupheader.Name, IResource))).Count > 0 Then
 
                 ' IsPrinting is set before checking PrintButton. Checking it raises
                 ' PrintButton_Checked, which shows the whole-clinic report, so the doctor report
