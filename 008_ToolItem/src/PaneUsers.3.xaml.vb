@@ -276,7 +276,7 @@ Partial Public Class PaneUsers
             Dim confirmText = CNFPWBOX.Text
             Dim repeatText = UserPHFORCH.Text
 
-            If newPassword = "" Or confirmText = "" Or repeatText = "" Or confirmText <> repeatText Then
+            If newPassword = "" Or confirmText = "" Or repeatText = "" Or confirmText <> repeatText Or confirmText <> newPassword Then
                 MessageBoxes.Warning(Managment.Generals.AEU("Try Again", ""))
                 Return
             End If
