@@ -158,10 +158,9 @@ Partial Public Class PaneUsers
                         ' set to False below.
                         Dim SelectedIsActive As Boolean? = selectedWorker.ActiveStatus = 0
                         If SelectedIsActive Then
-                            ' Or evaluates both sides. With three workers the check passes because
-                            ' there is more than one. With a single worker it passes only if that
-                            ' worker is active.
-                            If IsActiveUsersCounter = AllUsersCounter Or AllUsersCounter > 1 Then
+                            ' The check passes only while another worker besides the selected one
+                            ' stays active.
+                            If WorkerCol.Any(Function(x) x IsNot Nothing AndAlso x IsNot selectedWorker AndAlso x.IsActive = True) Then
                                 ' The account is removed first, and its return value is ignored,
                                 ' so the worker is deactivated whatever it reports.
                                 SafeGuard_DeleteAccount()
