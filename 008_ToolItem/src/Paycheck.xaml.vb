@@ -18,7 +18,7 @@ Partial Public Class PanePaychecks
         ' db is read again on every Loaded, because Unloaded disposes the Getdb instance.
         db = Getdb(GetMain(Me))
         If Not FirstTimeLoaded(Me) Then TransactionPane_Visibility(Me, DB_PaymentNum(GetDBPath(), DB_CurrentPeriod(DBConnection(GetDBPath()))) <> 0)
-        ui_NewPaycheckImage_Visibility(Me, CType(DB_PaymentNum(GetDBPath(), DB_CurrentPeriod(DBConnection(GetDBPath()))), Visibility))
+        ui_NewPaycheckImage_Visibility(Me, If(DB_PaymentNum(GetDBPath(), DB_CurrentPeriod(DBConnection(GetDBPath()))) = 0, Visibility.Visible, Visibility.Collapsed))
         Grid28.Visibility = Paycheck_GradientText_Visibility(DBConnection(GetDBPath()))
         Border19.Visibility = Paycheck_GradientText1_Visibility(DBConnection(GetDBPath()))
         YearSelectorDropButton.Content = Now.Year
@@ -87,7 +87,7 @@ Partial Public Class PanePaychecks
         If RadGridView6.SelectedItem IsNot Nothing Then
             Dim selectedPaycheck As DDB.Paycheck = CType(RadGridView6.SelectedItem, DDB.Paycheck)
             ' No is the default button, so the delete only goes ahead on an explicit Yes.
-            If MessageBox.Show(TranslateText("Are you sure you want to delete this paycheck?"), TranslateText("Delete"), MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No, MessageBoxOptions.RtlReading) = MessageBoxResult.No Then
+            If MessageBox.Show(TranslateText("Are you sure you want to delete this paycheck?"), TranslateText("Delete"), MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No, If(IsLanguageRightToLeft(Me), MessageBoxOptions.RtlReading, MessageBoxOptions.None)) = MessageBoxResult.No Then
                 Return
             End If
             selectedPaycheck.IsDeleted = True
@@ -118,7 +118,7 @@ Partial Public Class PanePaychecks
                 RadGridView6.Items.Refresh()
             End If
         Catch ex As Exception
-            Dim st As Object = CObj(ex) & ""
+            Dim st As Object = ex.ToString() & ""
             ErrorSmallText_Show(app_ErrorMessage(2565))
         End Try
     End Sub
