@@ -69,7 +69,7 @@ Public Class PrescriptionGrid
         With __Pers
             .PX_id = Me.PXIIID
             .Dated = Now
-            .Pres_Num = CStr(PrescriptIons.Count + 1)
+            .Pres_Num = CStr(If(PrescriptIons?.Count, 0) + 1)
         End With
 
 
@@ -83,7 +83,9 @@ Public Class PrescriptionGrid
             Generals.Inhibit_Data_Refresh = True
 
             If .DialogResult = True Then
-                Me.PrescriptIons.Add(__Pers)
+                If Me.PrescriptIons IsNot Nothing Then
+                    Me.PrescriptIons.Add(__Pers)
+                End If
                 ' The prescription is stored first, so that it has the Id its items take.
                 Generals.db.Pers.Add(__Pers)
                 Generals.db.SaveChanges()
@@ -118,7 +120,9 @@ Public Class PrescriptionGrid
                 ' the grid.
                 _Pers.Deleted = True
                 _Pers.Deleted_Date = Now
-                Dim __add = PrescriptIons.Remove(_Pers)
+                If PrescriptIons IsNot Nothing Then
+                    Dim __add = PrescriptIons.Remove(_Pers)
+                End If
             Next
             Generals.db.SaveChanges()
             Me.PersSetDataGrid.Items.Refresh()
