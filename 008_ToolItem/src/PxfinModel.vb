@@ -97,7 +97,7 @@ Partial Public Class PxfinModel
         ' The loads run on a thread-pool thread, so the UI stays responsive while they block.
         Return Await Task.Run(Function()
 
-                                  _selectedDoctorId = b
+                                  If b IsNot Nothing AndAlso b <> "NONE" Then _selectedDoctorId = b
                                   LoadDoxWithTreats()
                                   LoadActivePatients()
                                   LoadTreatPayments()
@@ -124,10 +124,11 @@ Partial Public Class PxfinModel
                 ic.AmountPaid = 0
             Next
         End If
-        ' A tick does not call LoadModel; it handles queued items once, then stops, even with an
-        ' empty queue.
+        ' A tick handles queued items once, then stops, even with an empty queue, and runs the
+        ' refresh that was waiting.
         _queue.Clear()
         _processRefreshTimer.Stop()
+        LoadModel()
     End Sub
 
     Public Property DoxWithTreats As ObservableCollection(Of DoctorWithCurrentTreatments)
@@ -170,9 +171,11 @@ Partial Public Class PxfinModel
         ' Each call replaces Dbf with a new context and raises PropertyChanged. The connection is
         ' opened explicitly, so Entity Framework leaves it open rather than opening and closing it
         ' per query.
+        Dim previous As DDB1Entities = _dbf
         Dbf = New DDB1Entities
         Dbf.Database.Connection.ConnectionString = cnt.GetConnectionString("CONNECTION_NAME")
         Dbf.Database.Connection.Open()
+        If previous IsNot Nothing Then previous.Dispose()
     End Sub
 
 
