@@ -80,6 +80,9 @@ Partial Public Class SQLInstallation
         Dim SqlComamnd As String
         SqlComamnd = setupfolder & MyTxt(52188)
         e.Result = RunCommandCom(SqlComamnd, setuparguments)
+        If Install_SQL_Worker.CancellationPending Then
+            e.Cancel = True
+        End If
     End Sub
 
 
@@ -352,6 +355,7 @@ Partial Public Class SQLInstallation
             Dim result = msg.ShowDialog()
             If Not msg.DialogResult Then
                 e.Cancel = True
+                Exit Sub
             End If
             Me.Install_SQL_Worker.CancelAsync()
             Me.DialogResult = False
@@ -399,12 +403,19 @@ Partial Public Class SQLInstallation
     Public Function RunCommandCom(ByVal filename As String, ByVal arguments As String)
         Dim p As Process
         Try
-            ' The worker thread blocks until the process exits, and only exit code 0 gives True.
+            ' The worker thread blocks until the process exits, and the process is stopped if the
+            ' worker is cancelled. Only exit code 0 gives True.
             ' If the start fails, or Process.Start returns Nothing and WaitForExit throws, the
             ' exception is caught, logged with code 52 and returns False.
             p = Process.Start(filename, arguments)
-            p.WaitForExit()
-            Return p.ExitCode = 0
+            Using p
+                Do Until p.WaitForExit(1000)
+                    If Install_SQL_Worker.CancellationPending Then
+                        p.Kill()
+                    End If
+                Loop
+                Return p.ExitCode = 0
+            End Using
         Catch ex As Exception
             Generals.CFLOG_EVENTS_DB(52, filename & MyTxt(30447) & ex.ToString, "")
             Return False
