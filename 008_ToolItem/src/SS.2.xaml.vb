@@ -40,7 +40,7 @@ Partial Public Class SS
         AlertsPanel.IsEnabled = CurrentUser.Alerts.CanEdit
         BillingPanel.IsEnabled = CurrentUser.Billing.CanEdit
         TreatmentsPanel.IsEnabled = CurrentUser.Treatments.CanEdit
-        LabelsPanel.IsEnabled = CurrentUser.Labels.CanView
+        LabelsPanel.IsEnabled = CurrentUser.Labels.CanEdit
         ClinicalGrid.IsEnabled = CurrentUser.Clinical.CanEdit
         ClinicalButtons.IsEnabled = CurrentUser.Clinical.CanEdit
         ' Only administrators can use the admin and users panels.
@@ -422,8 +422,8 @@ Partial Public Class SS
                                 caption = GetRes("3546")
                         End Select
                         ' The prompt defaults to No, so pressing Enter keeps the treatment.
-                        Dim mess = MessageBox.Show(caption, msgText, System.Windows.MessageBoxButton.YesNo, System.Windows.MessageBoxImage.Question,
-                           MessageBoxResult.No, MessageBoxOptions.RtlReading)
+                        Dim mess = MessageBox.Show(msgText, caption, System.Windows.MessageBoxButton.YesNo, System.Windows.MessageBoxImage.Question,
+                           MessageBoxResult.No, If(CurrentLanguage = ProgramLanguage._Arabic, MessageBoxOptions.RtlReading, MessageBoxOptions.None))
                         If mess = MessageBoxResult.Yes Then
                             dbs.Treatments1.Remove(trt)
                             dbs.SaveChanges()
@@ -457,8 +457,8 @@ Partial Public Class SS
                     caption = GetRes("3546")
             End Select
             ' The prompt defaults to No.
-            Dim mess = MessageBox.Show(caption, msgText, System.Windows.MessageBoxButton.YesNo,
-                                       System.Windows.MessageBoxImage.Question, MessageBoxResult.No, MessageBoxOptions.RtlReading)
+            Dim mess = MessageBox.Show(msgText, caption, System.Windows.MessageBoxButton.YesNo,
+                                       System.Windows.MessageBoxImage.Question, MessageBoxResult.No, If(CurrentLanguage = ProgramLanguage._Arabic, MessageBoxOptions.RtlReading, MessageBoxOptions.None))
             If mess = MessageBoxResult.Yes Then
                 ' The item is taken from the clicked element's DataContext and is removed and
                 ' saved at once after a Yes.
