@@ -66,10 +66,11 @@ Partial Public Class SS
                                 StSTR = "Folder of Treatment not exist please open treatment before add image ES"
                         End Select
                         ERBOX(StSTR)
+                        Continue For
                     End If
                     ' Existence is tested on the source file, not the copy. When the pictures
-                    ' folder is missing, FLeCOP still holds the source path, so the record points
-                    ' at the original file.
+                    ' folder is missing, the file is skipped before this point, so no record
+                    ' points at the original file.
                     If LF.FLEXIST(U1) > 0 Then
                         ' MyDir is stripped from every occurrence in the path before storing it.
                         ' The picture is attached to the treatment currently selected in
@@ -128,6 +129,7 @@ Partial Public Class SS
                                 StXSTR = "Folder of Treatment not exist "
                         End Select
                         ERBOX(StXSTR)
+                        Continue For
                     End If
                     If LF.FLEXIST(U1) > 0 Then
                         ' The picture goes to the infection currently selected in
@@ -183,9 +185,9 @@ Partial Public Class SS
                         Case DDB.Generals.ProgramLanguage.Spanish
                             Str = "Voy a eliminar este tratamiento ... ¿desea eliminar todos los dientes relacionados con este tratamiento?"
                     End Select
-                    ' Only English shows the localized Str. Every other language shows the fixed
+                    ' Every language except Arabic shows the localized Str. Arabic shows the fixed
                     ' Arabic text below.
-                    If SLL = DDB.Generals.ProgramLanguage.English Then
+                    If SLL <> DDB.Generals.ProgramLanguage.Arabic Then
                         ERBOX(Str)
                     Else
                         ERBOX("سوف أقوم بحذف هذا العلاج .. هل تريد حذف كافة الأسنان والآسنان المرتبطة بهذا العلاج ؟")
