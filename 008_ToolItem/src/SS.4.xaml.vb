@@ -106,7 +106,7 @@ Partial Public Class SS
                     If ITU_UserInfo.IsFullScreen Then
                         _TreatTypes = dbs.TreatTypes1.Where(Function(x) x.CDTClinic = "CDT_A").ToList
                     Else
-                        _TreatTypes = dbs.TreatTypes1.Where(Function(x) x.CDTClinic = "CDT_B" AndAlso x.CDTClinic Is Nothing And x.iPro_ID.Contains(ClinicType)).ToList
+                        _TreatTypes = dbs.TreatTypes1.Where(Function(x) (x.CDTClinic = "CDT_B" OrElse x.CDTClinic Is Nothing) And x.iPro_ID.Contains(ClinicType)).ToList
                     End If
 
                     ' Keep this order: index 0 holds treatment types and index 1 holds diagnosis
