@@ -422,7 +422,7 @@ Partial Public Class SS
                     End Select
                     ' The default button is No, so pressing Enter or closing the box keeps the
                     ' group.
-                    If MessageBox.Show(title, ques, MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No) = MessageBoxResult.Yes Then
+                    If MessageBox.Show(ques, title, MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No) = MessageBoxResult.Yes Then
 
                         ' The lists reload only after the transaction commits, so a refused or
                         ' rolled-back delete leaves the screen as it was.
@@ -445,7 +445,7 @@ Partial Public Class SS
     ''' <summary>
     ''' Runs the two statements in one transaction and commits only when the second one changes at
     ''' least one row. When it changes none, the transaction is rolled back and the function ends
-    ''' without a Return, so it yields False. A thrown error is rolled back and also gives False.
+    ''' without a Return, so it yields False. A thrown error is rolled back and passed on to the caller.
     ''' </summary>
     Private Function Delindtype(p As Integer) As Boolean
         Dim connection As New DDB.CNT()
@@ -476,7 +476,7 @@ Partial Public Class SS
                 End If
             Catch ex As Exception
                 trn.Rollback()
-                Return False
+                Throw
 
             End Try
 
