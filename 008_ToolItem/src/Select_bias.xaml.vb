@@ -84,8 +84,8 @@ Partial Public Class SelectBias
         End If
     End Sub
     Private Sub Unchecked(ByVal sender As Object, ByVal e As RoutedEventArgs)
-        ' This clears the view's current item, which need not be the row that was unticked.
-        Me.thisCoBiases.View.CurrentItem.IsSelected = False
+        ' This clears the item of the row whose box was unticked.
+        CType(e.OriginalSource, FrameworkElement).DataContext.IsSelected = False
     End Sub
 
     Private Sub buttonOK_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles buttonOK.Click
