@@ -93,27 +93,27 @@ Partial Public Class PaneStorage
         End If
     End Sub
     Friend Sub LanguageSetupEnglish()
-        MatnoColumn.Header = "تخزين"
-        MatnameColumn.Header = "Order No"
-        DefPriceColumn.Header = "Patient Name"
-        DefLabColumn.Header = "Doctor Name"
+        MatnoColumn.Header = "Material No"
+        MatnameColumn.Header = "Material Name"
+        DefPriceColumn.Header = "Default Price"
+        DefLabColumn.Header = "Default Cost"
         AddMatOrderTb.Text = "New Order"
         RescentTab.Header = "Rescent Orders"
         NotPaidTab.Header = "Closed Orders"
         AllTab.Header = "Add Order"
     End Sub
     Friend Sub LanguageSetupFrench()
-        MatnoColumn.Header = "تخزين"
-        MatnameColumn.Header = "Order No"
-        DefPriceColumn.Header = "Nom du patient"
-        DefLabColumn.Header = "Nom de medecin"
+        MatnoColumn.Header = "N° du matériel"
+        MatnameColumn.Header = "Nom du matériel"
+        DefPriceColumn.Header = "Prix par défaut"
+        DefLabColumn.Header = "Coût par défaut"
         AddMatOrderTb.Text = "New Order"
     End Sub
     Friend Sub LanguageSetupArabic()
-        MatnoColumn.Header = "تخزين"
-        MatnameColumn.Header = "Order No"
-        DefPriceColumn.Header = "اسم المريض"
-        DefLabColumn.Header = "اسم الدكتور"
+        MatnoColumn.Header = "رقم المادة"
+        MatnameColumn.Header = "اسم المادة"
+        DefPriceColumn.Header = "السعر الافتراضي"
+        DefLabColumn.Header = "التكلفة الافتراضية"
         AddMatOrderTb.Text = "New Order"
     End Sub
 #End Region
@@ -156,6 +156,7 @@ Partial Public Class PaneStorage
             ' No is the default button, and any answer other than Yes leaves the list as it was.
             If MessageBox.Show(CText(9140), CText(77009), MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No, MessageBoxOptions.RtlReading) = MessageBoxResult.No Then Exit Sub
             Dim Removed = VM.AvailableMaterials.Remove(ID)
+            ViewMaterialsGrid()
         Catch ex As Exception
             Log(288, "StorageTab  2" & ex.ToString, "")
         End Try
@@ -164,6 +165,8 @@ Partial Public Class PaneStorage
 #End Region
     Private Sub MaterialGrid_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles MaterialGrid.MouseDoubleClick
         Dim NewMat = New AddnewMaterialWindow() With {.CurrentSelectedMaterail = e.Source}
+        NewMat.Close()
+        If MaterialGrid.SelectedItem Is Nothing Then Exit Sub
 
         Dim AddW = New AddnewMaterialWindow() With {.CurrentSelectedMaterail = MaterialGrid.SelectedItem}
         Dim Result = AddW.ShowDialog
