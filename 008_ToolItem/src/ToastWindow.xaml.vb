@@ -42,7 +42,7 @@ Public Class ToastWindow
 
         ' تحديد الموقع في أسفل اليمين
         Me.Left = SystemParameters.WorkArea.Width - Me.Width - 10
-        Me.Top = SystemParameters.WorkArea.Height - Me.ActualHeight - 10
+        AddHandler Me.Loaded, Sub(s, e) Me.Top = SystemParameters.WorkArea.Height - Me.ActualHeight - 10
 
         ' ضبط الوقت ليغلق النافذة لاحقًا
         timer = New DispatcherTimer()
