@@ -134,6 +134,7 @@ Inherits Telerik.Windows.Controls.RadButton
     Private Sub TransButton_MouseEnter(sender As Object, e As System.Windows.Input.MouseEventArgs) Handles Me.MouseEnter, Me.MouseEnter
 
         isMouseInside = True
+        ExitTimer.Stop()
         EnterTimer.Start()
 
     End Sub
