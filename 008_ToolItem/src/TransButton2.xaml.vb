@@ -102,7 +102,7 @@ Inherits UserControl
     Private Sub ExitTimer_Tick(sender As Object, e As EventArgs) Handles ExitTimer.Tick
 
         If thisExit = False Then
-            ' ExitTimer only stops after replacing shown back content. Otherwise it keeps ticking
+            ' ExitTimer stops after replacing shown back content, or on re-entry. Otherwise it keeps ticking
             ' every 3 s.
             If SubTextAppered Then
                 Me.TransContent.Content = Me.Resources("FrontContent")
@@ -116,6 +116,7 @@ Inherits UserControl
     Private Sub TransButton_MouseEnter(sender As Object, e As System.Windows.Input.MouseEventArgs) Handles Me.MouseEnter, Me.MouseEnter
 
         isMouseInside = True
+        ExitTimer.Stop()
         EnterTimer.Start()
 
     End Sub
