@@ -11,13 +11,14 @@ Public Class ValueMsg
     Public Property ReturnValue As Decimal
 
     Private Sub AmountTextBox_PreviewTextInput(sender As System.Object, e As System.Windows.Input.TextCompositionEventArgs) Handles AmountTextBox.PreviewTextInput
-        e.Handled = IsTextAllowed(e.Text)
+        e.Handled = Not IsTextAllowed(e.Text)
     End Sub
 
     Private Sub OkayBtn_Click(sender As Object, e As RoutedEventArgs) Handles OkayBtn.Click
         ' CInt rounds, so this check sees the rounded value while ReturnValue keeps the typed one:
-        ' "0.4" is refused, "2.5" returns 2.5. Empty text makes the conversion throw.
-        If CInt(AmountTextBox.Text) > 0 Then
+        ' "0.4" is refused, "2.5" returns 2.5. Text that is not a number is refused.
+        Dim amount As Decimal
+        If Decimal.TryParse(AmountTextBox.Text, amount) AndAlso CInt(amount) > 0 Then
             Me.ReturnValue = CDec(AmountTextBox.Text)
             ' Setting DialogResult closes the window and becomes the ShowDialog result.
             Me.DialogResult = True
