@@ -41,7 +41,7 @@ Public Class smsMessage
 	Private Sub Window_Loaded(sender As Object, e As RoutedEventArgs)
 
 		' The line appends to any existing label content and is not passed through fixString.
-		lblSmsTo.Content &= "Sending SMS to " & nam & "at" & Recp
+		lblSmsTo.Content &= "Sending SMS to " & nam & " at " & Recp
 		Me.CloseBtn.Content = LanguageMuncipulator.fixString("Close")
 		Me.btnCancel.Content = LanguageMuncipulator.fixString("Cancel")
 	End Sub
