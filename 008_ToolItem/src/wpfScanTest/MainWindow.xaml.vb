@@ -44,11 +44,12 @@ Partial Public Class MainWindow
         Catch e As ScannerException
 
             ' ScannerService wraps COM failures in ScannerException, including
-            ' ScannerNotFoundException. Any other exception is only written to an attached
-            ' debugger.
+            ' ScannerNotFoundException. Any other exception is written to an attached
+            ' debugger and shown to the user.
             ShowInfo("Scan Failed! No Device was Found.")
         Catch ex As Exception
-            Debugger.Log(42, "Scan Failed! Error is: " & ex.ToString, "")
+            Debugger.Log(42, "", "Scan Failed! Error is: " & ex.ToString)
+            ShowInfo("Scan Failed! Error is: " & ex.Message)
         End Try
     End Sub
 
@@ -65,7 +66,7 @@ Partial Public Class MainWindow
             .Content = thumb,
             .Width = Double.NaN,
             .Height = Double.NaN,
-            .Name = "image" & My.Settings.LastImageNumber
+            .Name = "image" & (My.Settings.LastImageNumber - 1)
         }
         AddHandler thumbButton.Click, New RoutedEventHandler(AddressOf Thumbnail_Click)
         Me.ThumbnailStackPanel.Children.Add(thumbButton)
