@@ -12,7 +12,7 @@ Public Class AppointmentTooltipTemplateSelector
 
         ' Only a "Rooms" resource type gets the room template; every other type falls back to the
         ' doctor template.
-        If elem.ResourceType = "Rooms" Then
+        If elem IsNot Nothing AndAlso elem.ResourceType = "Rooms" Then
             Return RoomTemplatey
         Else
             Return DoctorTemplatey
