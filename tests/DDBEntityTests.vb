@@ -28,4 +28,11 @@ Public Class DDBEntityTests
         ' Paychecks point at their worker through the existing WorkerId column, no generated one.
         Assert.DoesNotContain("Worker_PersonId", store)
     End Sub
+
+    <Fact>
+    Public Sub ChoosingATreatmentForAFindingMarksItPlanned()
+        Dim finding As New Bias With {.Infection = 3}
+        finding.Itreatment = 12
+        Assert.Equal(1, finding.BStatus)
+    End Sub
 End Class

@@ -62,13 +62,13 @@ Public Class Bias
             Return _Itreatment
         End Get
         Set(ByVal value As Nullable(Of Integer))
-            _Itreatment = value
             If (value Is Nothing And Not Me.Infection Is Nothing) Then
                 Me.BStatus = 4
             End If
             If (Not value Is Nothing And Me.Itreatment Is Nothing) Then
                 Me.BStatus = 1
             End If
+            _Itreatment = value
             OnPropertyChanged()
         End Set
     End Property
