@@ -74,7 +74,7 @@ Partial Public Class CNT
         Dim UserId As Integer = -1
 
         Using conSql As SqlConnection = SqlSys(GetConStr(CnStr))
-            Dim SqlString As String = "Select top (1) * from UserRecords "
+            Dim SqlString As String = "Select * from UserRecords "
             Try
                 conSql.Open()
                 Using cmdsql As New SqlCommand(SqlString, conSql)
@@ -158,7 +158,7 @@ Partial Public Class CNT
                 File.Delete(TestFile)
             End If
 
-            Dim sw As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(TestFile, True)
+            Using sw As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(TestFile, True)
             'Write a line of text 
             Dim arr As ArrayList = VisitsDeletedReport()
             sw.WriteLine(NewS("Emp", 30) & NewS("Visit", 10) & "Date")
@@ -173,6 +173,7 @@ Partial Public Class CNT
             ' force the filesystem to create the file.
             ' Flush() is good for large files though.
             sw.Close()
+            End Using
             Dim proces As System.Diagnostics.Process = New System.Diagnostics.Process
             proces.StartInfo = New System.Diagnostics.ProcessStartInfo("Notepad", TestFile)
             proces.Start()
@@ -236,10 +237,10 @@ Partial Public Class CNT
     Public Function GClean() As String
         Dim sb As String = "Size (Kb)" & vbCrLf
         Dim CurrentProcess As String = Process.GetCurrentProcess().ProcessName
-        Dim counter As PerformanceCounter = New PerformanceCounter("Process",
+        Using counter As PerformanceCounter = New PerformanceCounter("Process",
                                         "Working Set - Private",
                                         CurrentProcess)
-        Dim counter1 As PerformanceCounter = New PerformanceCounter("Process",
+        Using counter1 As PerformanceCounter = New PerformanceCounter("Process",
                                         "Private Bytes",
                                         CurrentProcess)
         sb &= "Working set:" & counter.NextValue() / 1024 & vbCrLf
@@ -253,6 +254,8 @@ Partial Public Class CNT
 
         sb &= "Working set:" & counter.NextValue / 1024 & vbCrLf
         sb &= "Private bytes:" & counter1.NextValue & vbCrLf
+        End Using
+        End Using
 
         Return sb
     End Function
@@ -275,7 +278,7 @@ Partial Public Class CNT
                 File.Delete(strFile)
             End If
 
-            Dim sw As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, True)
+            Using sw As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(strFile, True)
             Dim b As Int64 = GC.GetTotalMemory(True)
 
 
@@ -313,8 +316,10 @@ Partial Public Class CNT
 
             sw.Close()
             Return strFile
+            End Using
 
         Catch ex As Exception
+            WriteErrorToLog(mn + 335, ex.Message)
         End Try
 
         Return strFile
@@ -416,7 +421,7 @@ Partial Public Class CNT
 
         For Each asm In AppDomain.CurrentDomain.GetAssemblies
             sb = CStr(i) & "--- "
-            If asm.Location.Contains("DVRP") Or asm.Location.Contains("primes") Then
+            If Not asm.IsDynamic AndAlso (asm.Location.Contains("DVRP") Or asm.Location.Contains("primes")) Then
                 sb &= asm.Location & vbCrLf
 
             Else
@@ -484,7 +489,7 @@ Partial Public Class CNT
             Using tcpClient = New TcpClient()
                 Dim result = tcpClient.BeginConnect(serverIP.Trim(), port, Nothing, Nothing)
                 Dim success = result.AsyncWaitHandle.WaitOne(timeoutMs)
-                If success Then
+                If success AndAlso tcpClient.Connected Then
                     Return True
                 Else
                     Return False
@@ -511,7 +516,7 @@ Partial Public Class CNT
                 Dim output As String = proc.StandardOutput.ReadToEnd()
                 proc.WaitForExit()
 
-                Dim match As Match = Regex.Match(output, "Signal Quality\s*:\s*(\d+)%")
+                Dim match As Match = Regex.Match(output, "Signal\s*:\s*(\d+)%")
                 If match.Success Then
 
                     Return Integer.Parse(match.Groups(1).Value)
