@@ -75,7 +75,7 @@ Public Class ChartDataSeriesGenerator
                 Dim paid As Integer = 0
                 Dim payments = TrtTf.GetPaymentsAll(_fins).Where(Function(p As TreatPayment) p.DateDG.HasValue AndAlso (p.DateDG.Value.Year = selYear And p.DateDG.Value.Month = monthNo))
                 For Each payment As TreatPayment In payments
-                    If payment.CostN.Value <> 0 Then
+                    If payment.CostN.HasValue AndAlso payment.CostN.Value <> 0 Then
                         paid = CInt(paid + payment.CostN.Value)
                     End If
                 Next
