@@ -27,6 +27,8 @@ Public Class CheckDataBase
             Catch ex As Exception
                 WriteTextToLogFile(code + 20, "Get datebase list Exception ", "")
 
+            Finally
+                dbCommand.Connection.Dispose()
             End Try
 
         End Using
@@ -50,6 +52,8 @@ Public Class CheckDataBase
                 WriteTextToLogFile(code + 35, "drop database  ", "")
             Catch ex As Exception
                 WriteTextToLogFile(code + 37, "drop database  ", "")
+            Finally
+                dbCommand.Connection.Dispose()
             End Try
         End Using
     End Sub
