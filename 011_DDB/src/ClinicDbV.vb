@@ -31,7 +31,7 @@ Public Class PicV
                     ' Only items whose Pref is 0 queue a sync add. Adding an item with a nonzero
                     ' Pref queues nothing.
                     If in_.Pref = 0 Then
-                        Dim repo As Pic = Generals.db.Pics.Find(in_)
+                        Dim repo As Pic = Generals.db.Pics.Local.FirstOrDefault(Function(p) p Is in_)
 
                         LM.GetRegMsg(30)
                         ' The clinic id is passed only when PClnID has a value. Otherwise the
@@ -114,14 +114,14 @@ Public Class S1V
                 Case Specialized.NotifyCollectionChangedAction.Add
                     For Each in_ As S1 In e.NewItems
                         If in_.Pref = 0 Then
-                            Dim repo As S1 = Generals.db.Settings2.Find(in_)
+                            Dim repo As S1 = Generals.db.Settings2.Local.FirstOrDefault(Function(p) p Is in_)
                             is_Dirty = True
                         End If
                     Next
                 Case Specialized.NotifyCollectionChangedAction.Replace
                     For i As Long = 0 To e.OldItems.Count - 1
-                        Dim repo As S1 = Generals.db.Settings2.Find(e.OldItems(i))
-                        Dim repn As S1 = Generals.db.Settings2.Find(e.NewItems(i))
+                        Dim repo As S1 = Generals.db.Settings2.Local.FirstOrDefault(Function(p) p Is e.OldItems(i))
+                        Dim repn As S1 = Generals.db.Settings2.Local.FirstOrDefault(Function(p) p Is e.NewItems(i))
                     Next
                 Case Specialized.NotifyCollectionChangedAction.Move
                 Case Specialized.NotifyCollectionChangedAction.Reset
@@ -225,7 +225,7 @@ Public Class SickNPersV
             Case Specialized.NotifyCollectionChangedAction.Add
                 For Each in_ As Pers In e.NewItems
                     If in_.Pref = 0 Then
-                        Dim repo As Pers = Generals.db.Prescriptions.Find(in_)
+                        Dim repo As Pers = Generals.db.Prescriptions.Local.FirstOrDefault(Function(p) p Is in_)
 
                         LM.GetRegMsg(72)
                         ' A sync add is queued only when PC_FRID is above 0. With 0 or less, the
@@ -261,14 +261,14 @@ Public Class SickNPersV
                     ' Pref 0 is the only case that sets is_Dirty. Replace, Move and Reset never
                     ' raise the message.
                     If in_.Pref = 0 Then
-                        Dim repo As Pers_Item = Generals.db.Prescription_Items.Find(in_)
+                        Dim repo As Pers_Item = Generals.db.Prescription_Items.Local.FirstOrDefault(Function(p) p Is in_)
                         is_Dirty = True
                     End If
                 Next
             Case Specialized.NotifyCollectionChangedAction.Replace
                 For i As Long = 0 To e.OldItems.Count - 1
-                    Dim repo As Pers_Item = Generals.db.Prescription_Items.Find(e.OldItems(i))
-                    Dim repn As Pers_Item = Generals.db.Prescription_Items.Find(e.NewItems(i))
+                    Dim repo As Pers_Item = Generals.db.Prescription_Items.Local.FirstOrDefault(Function(p) p Is e.OldItems(i))
+                    Dim repn As Pers_Item = Generals.db.Prescription_Items.Local.FirstOrDefault(Function(p) p Is e.NewItems(i))
                 Next
             Case Specialized.NotifyCollectionChangedAction.Move
             Case Specialized.NotifyCollectionChangedAction.Reset
@@ -286,7 +286,7 @@ Public Class SickNPersV
                     ' Removing a sick leave queues nothing and raises no message. Only adds with
                     ' Pref 0 do.
                     If in_.Pref = 0 Then
-                        Dim repo As SickLeave = Generals.db.SickLeaves.Find(in_)
+                        Dim repo As SickLeave = Generals.db.SickLeaves.Local.FirstOrDefault(Function(p) p Is in_)
                         is_Dirty = True
                     End If
                 Next
