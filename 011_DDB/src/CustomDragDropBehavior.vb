@@ -10,7 +10,7 @@ Public Class CustomDragDropBehavior
     Public Overrides Function CanDrop(ByVal state As DragDropState) As Boolean
         Return state.Data _
         .OfType(Of IAppointment)().Where(Function(x) Not state.Target.Occurrences.Contains(x)) _
-        .All(Function(a) state.AllowedSlots.All(Function(c) Not CanDrop(a, c)))
+        .All(Function(a) state.AllowedSlots.All(Function(c) CanDrop(a, c)))
     End Function
 
     Public Overrides Function ConvertDraggedData(ByVal data As Object) As IEnumerable(Of IOccurrence)
