@@ -67,6 +67,7 @@ Partial Public Class FinanceV
             HndSelectChartModeCommand(Nothing)
         Catch ex As Exception
             _Logger.Error(43, "" & [Error].CatchError(ex), "")
+            _busy = False
         End Try
     End Sub
 
@@ -87,6 +88,7 @@ Partial Public Class FinanceV
             Await BillsStatistics()
         Catch ex As Exception
             _Logger.Error(77, "" & [Error].CatchError(ex), "")
+            _busy = False
         End Try
     End Sub
 
@@ -99,7 +101,11 @@ Partial Public Class FinanceV
     Private Async Sub LoadChecks()
         If _busy Then Exit Sub
         _busy = True
-        Dim loaded = Await LoadPaycheckData()
+        Try
+            Dim loaded = Await LoadPaycheckData()
+        Catch ex As Exception
+            _Logger.Error(0, "" & [Error].CatchError(ex), "")
+        End Try
         _busy = False
     End Sub
 
@@ -311,6 +317,7 @@ Partial Public Class FinanceV
         End Get
         Set(value As ObservableCollection(Of TreatPayment))
             _Tps = value
+            _propertyChanged("TreatPayments")
         End Set
     End Property
 
