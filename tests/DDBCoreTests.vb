@@ -75,4 +75,17 @@ Public Class DDBCoreTests
             Generals.Settings = saved
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TypedDateTakesEverySeparatorAtOnce()
+        Dim saved = CultureInfo.CurrentCulture, savedDir = Generals.LocalDir
+        Try
+            Generals.LocalDir = IO.Path.Combine(IO.Path.GetTempPath(), "ddbcore")
+            CultureInfo.CurrentCulture = CultureInfo.InvariantCulture
+            Assert.Equal(#2024-03-05#, Generals.Str2Date("05|03,2024"))
+        Finally
+            Generals.LocalDir = savedDir
+            CultureInfo.CurrentCulture = saved
+        End Try
+    End Sub
 End Class

@@ -160,6 +160,7 @@ Partial Public Class Generals
             If ExitCode = 99 Then
                 MessageCode = 2916
                 MessageStr = "Backup failed"
+                AddApplError(MessageCode, MessageStr & CR & _workTimestr & " Line[" & ErrorLine, "")
                 Exit Sub
             End If
 
@@ -216,8 +217,8 @@ Partial Public Class Generals
         ElseIf dt.Contains(FixedRes) Then
             KaD = dt.Replace(FixedRes, MyNewdel)
         End If
-        If dt.Contains(Myfield) Then KaD = dt.Replace(Myfield, MyNewdel)
-        If dt.Contains(MyspecD) Then KaD = dt.Replace(MyspecD, MyNewdel)
+        If KaD.Contains(Myfield) Then KaD = KaD.Replace(Myfield, MyNewdel)
+        If KaD.Contains(MyspecD) Then KaD = KaD.Replace(MyspecD, MyNewdel)
 
         ' The input must match one of these 18 formats exactly under the MyLanguage culture.
         Dim SK As String() = New String(17) {EntDY, EntDY4Gr, EntMonth, EntMonth4Gr, LongMYear,
@@ -288,6 +289,7 @@ Partial Public Class Generals
                 stage = 1
                 sqlcom.CommandText = "CHECKPOINT"
                 _result = sqlcom.ExecuteNonQuery()
+                DoClose(sqlcom.Connection)
 
             End Using
 
@@ -359,6 +361,7 @@ Partial Public Class Generals
                 stage = 1
                 sqlcom.CommandText = "CHECKPOINT"
                 _result = sqlcom.ExecuteNonQuery()
+                DoClose(sqlcom.Connection)
 
             End Using
 
@@ -421,6 +424,7 @@ Partial Public Class Generals
                 stage = 1
                 sqlcom.CommandText = "CHECKPOINT"
                 _result = sqlcom.ExecuteNonQuery()
+                DoClose(sqlcom.Connection)
 
             End Using
 
@@ -565,6 +569,7 @@ Partial Public Class Generals
                 End Using
             End If
         Catch ex As Exception
+            AddApplError(3718, "Repair Tool could not be run. " & ErrMsg(ex), "")
             Return False
         End Try
 
