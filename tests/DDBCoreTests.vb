@@ -88,4 +88,19 @@ Public Class DDBCoreTests
             CultureInfo.CurrentCulture = saved
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SavingWithoutADatabaseGivesUpAtOnce()
+        Dim savedDb As DDB1Entities = Generals.db, savedDir = Generals.LocalDir
+        Try
+            Generals.LocalDir = IO.Path.Combine(IO.Path.GetTempPath(), "ddbcore")
+            Generals.db = Nothing
+            Dim save = Task.Run(Function() Generals.SaveAsync(1))
+            Assert.True(save.Wait(5000))
+            Assert.False(save.Result)
+        Finally
+            Generals.db = savedDb
+            Generals.LocalDir = savedDir
+        End Try
+    End Sub
 End Class

@@ -55,6 +55,7 @@ Partial Public Class Generals : Inherits ViewModelBase : Implements INotifyPrope
             Catch ex As Exception
                 updated = True
                 MyLog(3323, ErUpdating.txt & lineNumber.ToString() & " AppViewClientWin in AppView, " & ex.Message())
+                Exit Do
             End Try
         Loop While updated
         If updated = True Then MyLog(3123, ErUpdating.txt & lineNumber & "  AppViewClientWin, ")
@@ -70,6 +71,7 @@ Partial Public Class Generals : Inherits ViewModelBase : Implements INotifyPrope
             Try
                 If db Is Nothing Then
                     updated = True
+                    Exit Do
                 Else
                     Dim zzz = db.SaveChangesAsync()
                     Await zzz
@@ -84,11 +86,12 @@ Partial Public Class Generals : Inherits ViewModelBase : Implements INotifyPrope
                 updated = True
             Catch ex As Exception
                 updated = True
-                Recordmsg(ErUpdating.txt & " " & icInfo.St & ex.Message(), 3323)
+                Recordmsg(ErUpdating.txt & " " & If(icInfo Is Nothing, "", icInfo.St) & ex.Message(), 3323)
+                Exit Do
             End Try
         Loop While updated
         If updated Then
-            Recordmsg(ErUpdating.txt & " " & icInfo.St, 3123)
+            Recordmsg(ErUpdating.txt & " " & If(icInfo Is Nothing, "", icInfo.St), 3123)
         End If
         Return False
     End Function
@@ -339,16 +342,20 @@ Partial Public Class Generals : Inherits ViewModelBase : Implements INotifyPrope
             If GetNetworkStatus() = NetworkStatus.InternetAvailable Then
                 Dim request As WebRequest = WebRequest.Create(String.Format("", "", "", msg))
                 Try
-                    Dim responseStream As Stream = request.GetResponse().GetResponseStream()
-                    Dim reader As New StreamReader(responseStream)
-                    Dim line As String = ""
-                    Dim response As New StringBuilder()
-                    While line IsNot Nothing
-                        line = reader.ReadLine()
-                        If line IsNot Nothing Then
-                            response.Append(line)
-                        End If
-                    End While
+                    Using webResponse As WebResponse = request.GetResponse()
+                        Using responseStream As Stream = webResponse.GetResponseStream()
+                            Using reader As New StreamReader(responseStream)
+                                Dim line As String = ""
+                                Dim response As New StringBuilder()
+                                While line IsNot Nothing
+                                    line = reader.ReadLine()
+                                    If line IsNot Nothing Then
+                                        response.Append(line)
+                                    End If
+                                End While
+                            End Using
+                        End Using
+                    End Using
                 Catch ex As Exception
                     MyLog(3423, "" & ex.Message)
                 End Try
