@@ -110,11 +110,12 @@ Partial Public Class Generals
             ' If cUpdate is still True here, the third attempt failed too.
             If cUpdate Then
                 WriteErrorLog(3379, "UpdatePX " & IntStr(pid) & " : not saved", "")
+                Return False
             End If
+            Return True
         End If
-        ' True is returned on every path, including when db is Nothing or all attempts failed, so
-        ' it does not report whether the save happened.
-        Return True
+        ' False is returned when db is Nothing, and also above when all attempts failed.
+        Return False
     End Function
 
     ''' <summary>
