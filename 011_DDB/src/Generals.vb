@@ -417,15 +417,16 @@ Partial Public Class Generals
 
     Public Shared ConnRas As Boolean
     ''' <summary>
-    ''' Reports True only when the dbs context tracks entries in the Added or Modified state, so
-    ''' pending deletions alone return False. If reading the change tracker throws, the error is
+    ''' Reports True when the dbs context tracks entries in the Added, Modified or Deleted state.
+    ''' If reading the change tracker throws, the error is
     ''' logged and False is returned, which callers cannot tell apart from "nothing to save".
     ''' </summary>
     Public Shared Function dbsHasUnsavedChanges() As Boolean
         Dim isPx As Boolean
         Try
             isPx = dbs.ChangeTracker.Entries().Any(Function(e) e.State = EntityState.Added _
-                                                   Or e.State = EntityState.Modified)
+                                                   Or e.State = EntityState.Modified _
+                                                   Or e.State = EntityState.Deleted)
         Catch ex As Exception
             CFLOG_EVENTS_DB(419, SYOZ_ERROR_X & CF_GET_EXEPTION_MESSAGE(ex), "")
         End Try
@@ -558,7 +559,7 @@ Partial Public Class Generals
     ''' start the program is caught and returns False.
     ''' </summary>
     Public Shared Function ShellandWait(ByVal ProcessPath As String) As Boolean
-        Dim myprocess As Process
+        Dim myprocess As Process = Nothing
         Dim p As Integer
         Try
             myprocess = New Process()
@@ -575,6 +576,8 @@ Partial Public Class Generals
             End If
         Catch
             Return False
+        Finally
+            If myprocess IsNot Nothing Then myprocess.Dispose()
         End Try
     End Function
 
