@@ -60,7 +60,7 @@ Public Class InfectionTypes1V
                     Case ClinicTypes.Pedic
                         varquery = From InfectionTypes1 As InfectionTypes1 In dbs.InfectionTypes1
                                    Where (InfectionTypes1.Chapter_Codes_Range = "59386") AndAlso
-                                   (InfectionTypes1.Chapter_Codes_Range = Nothing)
+                                   InfectionTypes1.iPro_ID.Contains(ClinicType)
                     Case ClinicTypes.Optic
                         Dim vfirstsys As ICD_Dictionary1 = (From ICD_Dictionary1 In dbs.ICD_Dictionary1
                                                             Where ICD_Dictionary1.Sys_Codes_Range.Contains("59401") _
