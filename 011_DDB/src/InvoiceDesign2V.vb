@@ -79,7 +79,8 @@ Public Class InvoiceDesign2V
     Private Sub LoadElements(ByVal designId As Object)
         ' This queries the database, so only stored elements of the design appear, not ones added
         ' but not yet saved.
-        Dim elements As Object = db.InvoiceElements.Where(Function(x) x.InvoiceDesignId = designId).ToList()
+        Dim id = AsTypeOf(Function(e As InvoiceElement) e.InvoiceDesignId, designId)
+        Dim elements As Object = db.InvoiceElements.Where(Function(x) x.InvoiceDesignId = id).ToList()
 
         InvoiceElementCollection.Clear()
 
@@ -87,6 +88,10 @@ Public Class InvoiceDesign2V
             InvoiceElementCollection.Add(element)
         Next
     End Sub
+
+    Private Shared Function AsTypeOf(Of T)(ByVal selector As Func(Of InvoiceElement, T), ByVal value As Object) As T
+        Return CType(value, T)
+    End Function
 
 
 #Region " Property changer "
