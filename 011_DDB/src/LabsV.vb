@@ -205,7 +205,7 @@ Public Class LabsV
     End Property
     Private WithEvents _mat As New Telerik.Windows.Data.RadObservableCollection(Of MAT)()
     ''' <summary>
-    ''' Changes are batched, and SaveChangesAsync runs once per event, only when n is set.
+    ''' Changes are batched, and SaveChanges runs once per event, only when n is set.
     ''' </summary>
     Private Async Sub MatsX(sender As Object, e As System.Collections.Specialized.NotifyCollectionChangedEventArgs) Handles _mat.CollectionChanged
         If dbx Is Nothing Then
@@ -238,7 +238,7 @@ Public Class LabsV
                     Next
             End Select
             If n Then
-                Dim qid As Integer = Await dbx.SaveChangesAsync()
+                Dim qid As Integer = dbx.SaveChanges()
 
             End If
         End If
@@ -257,7 +257,7 @@ Public Class LabsV
             ' The join runs over the in-memory OrderItems. An order with two items for this
             ' patient comes out twice, for example order 5 with items A and B, and Distinct keeps
             ' a single order 5.
-            LabOrders = New RadObservableCollection(Of LabOrder)((From oi In OrderItems Join lo In dbx.LabOrders On oi.LabOrderCode Equals lo.Code Select lo).Distinct().ToList())
+            LabOrders = New RadObservableCollection(Of LabOrder)((From oi In OrderItems Join lo In dbx.LabOrders On oi.LabOrderCode Equals lo.Code Where lo.Deleted = False OrElse lo.Deleted Is Nothing Select lo).Distinct().ToList())
             LabPayments = New RadObservableCollection(Of LabPayment)((From lo In LabOrders Join lp In dbx.Finances.OfType(Of LabPayment)() On lo.Code Equals lp.LabOrderCode Select lp).Where(Function(x) Not x.Deleted OrElse x.Deleted Is Nothing).ToList())
         End If
     End Sub
@@ -270,8 +270,13 @@ Public Class LabsV
         End If
 
         _busy = True
-        Await LoadAll()
-        _busy = False
+        Try
+            Await LoadAll()
+        Catch ex As Exception
+            System.Diagnostics.Debug.WriteLine("Load labs " & ex.Message)
+        Finally
+            _busy = False
+        End Try
     End Sub
     Private _busy As Boolean = False
 
