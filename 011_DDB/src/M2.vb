@@ -26,10 +26,10 @@ Public Class TreatType1V
             Dim FileNo As String = m_FileNo
 
             Dim retv1 As Object
-            If m_LoggedUser.clsClinic Then
+            If m_LoggedUser IsNot Nothing AndAlso m_LoggedUser.clsClinic Then
                 retv1 = From m As TreatType1 In dbs.TreatType1
                         Where
-                       m.CDTClinic = "0" AndAlso
+                       m.CDTClinic IsNot Nothing AndAlso m.CDTClinic = 1 AndAlso
                                            m.Treatment1.Any(Function(k) k.iPro_ID.Contains(FileNo))
             Else
                 retv1 = From m As TreatType1 In dbs.TreatType1
