@@ -380,6 +380,7 @@ Partial Public Class Mouse1
                 Dim Cmd As MySqlCommand = New MySqlCommand("SendHistoryLog", Con)
                 Try
                     With Cmd
+                        .CommandType = CommandType.StoredProcedure
                         AddParam(.Parameters, 3569, MySqlDbType.VarChar, RUserId)
                         AddParam(.Parameters, 3580, MySqlDbType.VarChar, Generals.UserPrilefenId)
                         AddParam(.Parameters, 3601, MySqlDbType.VarChar, GetText(3614, Now))
@@ -415,6 +416,7 @@ Partial Public Class Mouse1
                 Dim Cmd As MySqlCommand = New MySqlCommand("SendHistoryLog", Con)
                 Try
                     With Cmd
+                        .CommandType = CommandType.StoredProcedure
                         AddParam(.Parameters, 3569, MySqlDbType.VarChar, RUserId)
                         AddParam(.Parameters, 3580, MySqlDbType.VarChar, Generals.UserPrilefenId)
                         AddParam(.Parameters, 3601, MySqlDbType.VarChar, GetText(3614, Now))
@@ -757,14 +759,16 @@ Partial Public Class Mouse1
                     SaveChanges(911)
                 Else
                     Dim mac As M2 = ReBuildStatEntity()
-                    Dim mac2 As M2 = RStatEntity()
+                    Dim mac2 As M2 = If(mac, RStatEntity())
                     mac2.ServerinUse_Time = Now
                     mac2.ServerInUse = False
                     mac2.UserFinId = UserPrilefenId
                     mac2.IsLastVersion = False
                     mac2.ServerInUse = False
                     mac2.ServerinUse_Time = Now
-                    Dim saveNewItem = dbst.M2.Add(mac2)
+                    If IsNothing(mac) Then
+                        Dim saveNewItem = dbst.M2.Add(mac2)
+                    End If
                     SaveChanges(679)
                 End If
 
