@@ -97,7 +97,12 @@ Public Class NetworkChecker
             request.Credentials = CredentialCache.DefaultNetworkCredentials
 
             ' Any response counts as access. An error status throws and yields False.
-            Using Response As WebResponse = Await request.GetResponseAsync()
+            Dim responseTask = request.GetResponseAsync()
+            If Await Task.WhenAny(responseTask, Task.Delay(PING_TIMEOUT)) IsNot responseTask Then
+                request.Abort()
+                Return False
+            End If
+            Using Response As WebResponse = Await responseTask
                 Return True
             End Using
         Catch ex As Exception
