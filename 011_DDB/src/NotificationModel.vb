@@ -411,8 +411,9 @@ Partial Public Class NotificationModel
     Private Function PrepareInstall() As Boolean
         Dim prepared As Boolean = False
         Dim setupFile As String = SoftwareUpdateDir & Gmydrs(9775) & AppTitle & Gmydrs(8372)
-        ' The timer is stopped before any check, so a failed preparation also leaves automatic
-        ' checking off.
+        ' The timer is stopped before any check, and a failed preparation restarts it if it was
+        ' running.
+        Dim timerWasRunning As Boolean = RelayTimer.IsEnabled
         RelayTimer.Stop()
         If File.Exists(setupFile) Then
             Try
@@ -440,6 +441,9 @@ Partial Public Class NotificationModel
             Catch ex As Exception
                 DoCloseBusy(LINE_DDB_BASE + 87, Gmydrs(9861) & AddX(ex), "")
             End Try
+        End If
+        If Not prepared AndAlso timerWasRunning Then
+            RelayTimer.Start()
         End If
         Return prepared
     End Function
@@ -673,7 +677,9 @@ Partial Public Class NotificationModel
                 End Try
             End If
             ' NotifyUpdate mirrors whether a downloaded update is waiting to be installed.
-            CurrentSettings.NotifyUpdate = UpdateDownloaded
+            If CurrentSettings IsNot Nothing Then
+                CurrentSettings.NotifyUpdate = UpdateDownloaded
+            End If
             ' When no update is waiting, including when offline, checking resumes every 33
             ' minutes. After a successful download the timer stays stopped.
             If Not UpdateDownloaded Then
