@@ -14,6 +14,7 @@ Public Class MyNetworkHelper
     Private Shared invocationBlocked As Boolean = False
     ' Define a shared variable to track the status of InternetAvailable task and invocation 
     Private Shared blockTask As Boolean = False
+    Private Shared ReadOnly blockTaskLock As New Object
     Public Shared MyNetwork As Generals.NetworkStatus = Generals.NetworkStatus.Disconnected
     Public Shared lastInternetStatus As Boolean = True
 
@@ -26,12 +27,18 @@ Public Class MyNetworkHelper
                                   ' blockTask is shared, so this guard spans every caller and
                                   ' instance. The Finally block clears it, so a failed check does
                                   ' not leave later checks blocked.
-                                  If Not blockTask Then
-                                      blockTask = True
+                                  Dim acquired As Boolean = False
+                                  SyncLock blockTaskLock
+                                      If Not blockTask Then
+                                          blockTask = True
+                                          acquired = True
+                                      End If
+                                  End SyncLock
+                                  If acquired Then
                                       Dim oTimer As New Stopwatch
                                       Try
                                           If NetworkInterface.GetIsNetworkAvailable() Then
-                                              Dim ping As Ping = New Ping()
+                                              Using ping As Ping = New Ping()
                                               Dim host As String = "www.google.com"
                                               Dim buffer(31) As Byte
                                               Dim timeout As Integer = 10000
@@ -54,6 +61,7 @@ Public Class MyNetworkHelper
                                                       Exit For
                                                   End If
                                               Next
+                                              End Using
                                           End If
                                       Catch ex As Exception
                                       Finally
