@@ -10,8 +10,11 @@ Public Class Reg
     ''' a missing value reads as an empty string.
     ''' </summary>
     Public Shared Function readSubKey(ByVal mrelaise As String, ByVal rKey As String) As String
-        If Microsoft.Win32.Registry.CurrentUser.OpenSubKey(mrelaise, True) Is Nothing Then
+        Dim eKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(mrelaise, True)
+        If eKey Is Nothing Then
             Microsoft.Win32.Registry.CurrentUser.CreateSubKey(mrelaise).Close()
+        Else
+            eKey.Close()
         End If
         Dim mKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(mrelaise, True)
         Readsubkey = mKey.GetValue(rKey, "").ToString
@@ -23,8 +26,11 @@ Public Class Reg
     ''' returned.
     ''' </summary>
     Public Shared Function CreateSubKey(ByVal mRelaise As String, ByVal KeyName As String, ByVal KeyValue As String) As Boolean
-        If Microsoft.Win32.Registry.CurrentUser.OpenSubKey(mRelaise, True) Is Nothing Then
+        Dim eKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(mRelaise, True)
+        If eKey Is Nothing Then
             Microsoft.Win32.Registry.CurrentUser.CreateSubKey(mRelaise).Close()
+        Else
+            eKey.Close()
         End If
         If KeyValue Is Nothing = False Then
             Dim mKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(mRelaise, True)
