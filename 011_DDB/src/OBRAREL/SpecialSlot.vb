@@ -36,10 +36,12 @@ Imports Telerik.Windows.Controls.RadialMenu
                 Me.DocXname = ss.DocXname
                 Me.RoomXname = ss.RoomXname
                 MyBase.CopyFrom(ss)
-                ' Resources are added after the base copy, one for each name that is not Nothing.
-                If Me.DocXname IsNot Nothing Then Me.Resources.Add(ResourceValue(Me.DocXname, "Doctor"))
-                If Me.RoomXname IsNot Nothing Then Me.Resources.Add(ResourceValue(Me.RoomXname, "Room"))
+                ' Resources are added after the base copy, one for each name that is not Nothing and not already present.
+                If Me.DocXname IsNot Nothing AndAlso Not Me.Resources.Contains(ResourceValue(Me.DocXname, "Doctor")) Then Me.Resources.Add(ResourceValue(Me.DocXname, "Doctor"))
+                If Me.RoomXname IsNot Nothing AndAlso Not Me.Resources.Contains(ResourceValue(Me.RoomXname, "Room")) Then Me.Resources.Add(ResourceValue(Me.RoomXname, "Room"))
                 'WHAT WE NEED TO USE IT FOR FILTERING
+            Else
+                MyBase.CopyFrom(other)
             End If
         End Sub
 
