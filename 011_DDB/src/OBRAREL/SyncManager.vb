@@ -15,16 +15,17 @@ Public Module SyncManager
 
         CheckUIThread()
         Try
-            Running = True
             uiContext = System.Threading.SynchronizationContext.Current
-            ' A port already in use throws here; the Catch drops it and the caller gets no signal.
+            ' A port already in use throws here, before Running is set, so a listener already running goes on; the Catch logs it.
             udpServer = New System.Net.Sockets.UdpClient(port)
+            Running = True
             udpServer.Client.SetSocketOption(System.Net.Sockets.SocketOptionLevel.Socket, System.Net.Sockets.SocketOptionName.ReuseAddress, True)
             ' Background thread, so it does not keep the process alive at exit.
             udpListenerThread = New System.Threading.Thread(Sub() ListenForSyncMessages(Nothing))
             udpListenerThread.IsBackground = True
             udpListenerThread.Start()
         Catch ex As Exception
+            SaveToLog(5561, ex.Message, NameOf(StartUdpSyncListener))
         End Try
     End Sub
 
