@@ -21,7 +21,8 @@ Public Class ToastHelper
             .Text = message,
             .FontSize = 16,
             .Padding = New Thickness(10),
-            .TextWrapping = TextWrapping.Wrap
+            .TextWrapping = TextWrapping.Wrap,
+            .Foreground = System.Windows.Media.Brushes.White
         }
 
         toastWindow.Content = textBlock
