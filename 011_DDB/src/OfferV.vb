@@ -233,6 +233,7 @@ Public Class OfferV
     Public Property ClinicDevProgramValue As Decimal
         Set(value As Decimal)
             _clinicDevProgramValue = value
+            NotifyPropertyChanged()
         End Set
         Get
             Return _clinicDevProgramValue
@@ -242,6 +243,7 @@ Public Class OfferV
     Public Property CenterDevProgramValue As Decimal
         Set(value As Decimal)
             _centerDevProgramValue = value
+            NotifyPropertyChanged()
         End Set
         Get
             Return _centerDevProgramValue
@@ -487,7 +489,7 @@ Public Class OfferV
             ' A room type not listed here leaves RoomName as Nothing.
             Select Case RoomType
                 Case Generals.RoomTypo.TreatmentRoom
-                    newr.RoomName = SterilizationRoom
+                    newr.RoomName = treatmentRoom
                 Case Generals.RoomTypo.Accountant
                     newr.RoomName = Accountant
                 Case Generals.RoomTypo.Reception
