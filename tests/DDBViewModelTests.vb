@@ -81,4 +81,14 @@ Public Class DDBViewModelTests
         Assert.Equal({75, 65, 55, 45, 45}, extras)
         Assert.Equal(CDec(offer.CenterServerValue + 75 + 65 + 55 + 45 + 45), offer.CenterOfferValue)
     End Sub
+
+    <Fact>
+    Public Sub OtherItemWithoutCostHasNoCost()
+        Dim item As New OtherItem()
+        Assert.Null(item.oCost)
+        item.oCost = 12.5D
+        Assert.Equal(12.5D, item.oCost)
+        item.oCost = Nothing
+        Assert.Null(item.oCost)
+    End Sub
 End Class

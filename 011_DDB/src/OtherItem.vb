@@ -50,15 +50,16 @@ Public Class OtherItem
 
     ''' <summary>
     ''' Backing field is text: the setter converts with CStr and the getter converts back with
-    ''' CType, so every read goes through a string-to-Decimal conversion.
+    ''' CType, so every read of a stored cost goes through a string-to-Decimal conversion.
     ''' </summary>
     Private _oCost As String
     Public Property oCost() As Nullable(Of Decimal)
         Get
+            If String.IsNullOrEmpty(_oCost) Then Return Nothing
             Return CType(_oCost, Decimal)
         End Get
         Set(ByVal value As Nullable(Of Decimal))
-            _oCost = CStr(value)
+            _oCost = If(value.HasValue, CStr(value.Value), Nothing)
             ' Raised after the field is stored so listeners reading oCost get the new value.
             NotifyPropertyChanged(NameOf(oCost))
         End Set
