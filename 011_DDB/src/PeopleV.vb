@@ -174,6 +174,7 @@ Partial Public Class PeopleV
                     ' is only reported through CheckError.
                     If Not _isSyncProcesses Then
                         _isSyncProcesses = True
+                        Try
                         If _value.MSGNOSEEN > 0 Then
                             ' This queries the database rather than the local cache, so the entity
                             ' is read from the database through the context.
@@ -227,7 +228,9 @@ Partial Public Class PeopleV
                                 End If
                             End If
                         End If
-                        _isSyncProcesses = False
+                        Finally
+                            _isSyncProcesses = False
+                        End Try
                     Else
                         CheckError(_processes + 168, "", "")
                     End If
@@ -247,7 +250,8 @@ Partial Public Class PeopleV
 
 #Region "Sync"
     ''' <summary>
-    ''' This runs on the thread pool. A worker passed in is reloaded from the database first.
+    ''' The reload runs on the thread pool and the list is rebuilt on the calling thread. A worker
+    ''' passed in is reloaded from the database first.
     ''' Nothing means the list is only rebuilt.
     ''' </summary>
     Public Async Function RefreshUsers(ByVal worker As Worker) As Task(Of Boolean)
@@ -255,26 +259,26 @@ Partial Public Class PeopleV
                                       If worker IsNot Nothing Then
                                           db.Entry(worker).Reload()
                                       End If
-                                      Dim users = _ppl.OfType(Of Worker).Where(Function(w) w.Deleted Is Nothing OrElse Not w.Deleted).OrderByDescending(Function(w) w.Status IsNot Nothing).OrderByDescending(Function(w) w.LastSeen)
-                                      For Each user As Worker In users
-                                          ' Any worker not seen for more than 5 minutes gets
-                                          ' Status 0. For example, last seen at 10:00 and
-                                          ' refreshed at 10:06 gives Status 0. The change stays in
-                                          ' memory and is not saved here.
-                                          If user.LastSeen < Now - TimeSpan.FromMinutes(5) Then
-                                              user.Status = 0
-                                          End If
-                                      Next
-                                      If users IsNot Nothing Then
-                                          ' A new collection is assigned instead of the old one
-                                          ' being refilled. WithEvents moves WorkersMemory_AddUser
-                                          ' to the new instance. Building a collection from a
-                                          ' sequence raises no Add events, so nothing is saved
-                                          ' again.
-                                          Workers = New ObservableCollection(Of Worker)(users)
-                                      End If
                                       Return True
                                   End Function)
+        Dim users = _ppl.OfType(Of Worker).Where(Function(w) w.Deleted Is Nothing OrElse Not w.Deleted).OrderByDescending(Function(w) w.Status IsNot Nothing).ThenByDescending(Function(w) w.LastSeen)
+        For Each user As Worker In users
+            ' Any worker not seen for more than 5 minutes gets
+            ' Status 0. For example, last seen at 10:00 and
+            ' refreshed at 10:06 gives Status 0. The change stays in
+            ' memory and is not saved here.
+            If user.LastSeen < Now - TimeSpan.FromMinutes(5) Then
+                user.Status = 0
+            End If
+        Next
+        If users IsNot Nothing Then
+            ' A new collection is assigned instead of the old one
+            ' being refilled. WithEvents moves WorkersMemory_AddUser
+            ' to the new instance. Building a collection from a
+            ' sequence raises no Add events, so nothing is saved
+            ' again.
+            Workers = New ObservableCollection(Of Worker)(users)
+        End If
         If done Then
             If _processTree IsNot Nothing Then
                 _processTree.Items.Refresh()
@@ -317,15 +321,15 @@ Partial Public Class PeopleV
         ' only after a drain.
         If Not _isSyncUsers Then
             ' The list is copied before iterating, so handlers that add to _syncUsersList during
-            ' the loop do not break the enumeration. The list is cleared afterwards.
+            ' the loop do not break the enumeration. The list is cleared before the loop.
             Dim lst = _syncUsersList.ToList
-            If lst.Count > 0 Then
-                For Each px As IC In lst
-                    PeopleMemory_AddUser(px, Nothing)
-                Next
-            End If
             _syncUsersList.Clear()
             _syncUsersRelayTimer.Stop()
+            If lst.Count > 0 Then
+                For Each px As IC In lst
+                    WorkersUpdateChanged(px, EventArgs.Empty)
+                Next
+            End If
         End If
     End Sub
     Private Sub MessageRelayTimer_Tick(sender As Object, e As EventArgs) Handles _messageRelayTimer.Tick
