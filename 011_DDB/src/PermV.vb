@@ -269,8 +269,9 @@ Public Class PermV
                     If MyWorkerId = -1 Then Exit Sub
                     ' For an Integer, "= Nothing" is the same as "= 0". So a result of 0 means no
                     ' worker was found and an owner account is created. If createBossProfile fails
-                    ' it also returns 0, and the settings below are then written for id 0.
+                    ' it also returns 0, and the method stops before any setting is written.
                     If MyWorkerId = Nothing Then MyWorkerId = createBossProfile()
+                    If MyWorkerId = 0 Then Exit Sub
                 Case 1
                     If IsNothing(Generals.db) Then Exit Sub
                     MyWorkerId = Gen.CurrentWorkerId
@@ -296,9 +297,14 @@ Public Class PermV
         Try
             Dim mame As String = ""
             Dim WrkrLis As ObservableCollection(Of Worker) = DentexYearlyV.WRKR_OBJECTS
-            ' Only the name "Boss" is checked. If "Boss" exists, the name is "Boss2" whether or
-            ' not a "Boss2" already exists.
+            ' "Boss" is tried first, then "Boss2", then "Boss3" and so on, until a name is found
+            ' that no existing worker uses.
             mame = CStr(IIf(IsNothing((From i In WrkrLis Where i.USER_NAME = "Boss" Select i).FirstOrDefault()), "Boss", "Boss2"))
+            Dim nameIndex As Integer = 3
+            While (From i In WrkrLis Where i.USER_NAME = mame Select i).Any()
+                mame = "Boss" & nameIndex.ToString()
+                nameIndex += 1
+            End While
             ' Both possible names start with "B", so InitialCode is always 66 here.
             Dim InitialCode As Integer = Asc(Left(mame, 1))
             ' The "{0}" in the pattern is replaced by the InitialCode digits, for example "66".
@@ -1077,8 +1083,8 @@ Public Class PermV
         Set(ByVal value As Worker)
             _SelectedItem = value
             OnPermCollectionChange(value)
-            ' The change is announced under the name "SelectedWorker", not "SelectedItem".
-            OnPropertyChanged("SelectedWorker")
+            ' The change is announced under the name "SelectedItem".
+            OnPropertyChanged("SelectedItem")
         End Set
     End Property
     ''' <summary>
