@@ -71,7 +71,7 @@ Partial Public Class UserAccounts
                 Dim mCommand As String = "select 1 from mysql.user where user = '" & Replace(account, "'", "''") & "'"
                 Dim tX As String = st(rUT(rRT(mCommand, conn)))
                 cnret(conn)
-                If tX = "Emprise" Then ReturnValue = 1
+                If tX = "1" Then ReturnValue = 1
             Catch ex As Exception
                 ReturnValue = 2
                 showStk(234 + ExNum, "Error IsLoginNameExists  " & geterrs(ex), CStr(True))
