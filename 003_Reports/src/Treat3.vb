@@ -9,6 +9,10 @@ Partial Public Class Treat3
     ''' IfSingleDoctore returns for all of them.
     ''' </summary>
     Public Shared rs As Boolean = True
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
+
     Public Sub New()
         MyBase.New()
 
@@ -67,6 +71,7 @@ Partial Public Class Treat3
         Else
             Dim photo As IntPtr = My.Resources.Logo.GetHbitmap()
             PictureBox1.Value = System.Drawing.Image.FromHbitmap(photo)
+            DeleteObject(photo)
             PictureBox1.Style.Color = System.Drawing.Color.White
         End If
         PictureBox1.Sizing = ImageSizeMode.ScaleProportional
