@@ -112,6 +112,10 @@ Partial Public Class DoctorTreatShare
     Public Period As String = ""
     Dim patint As Decimal
 
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
+
     Public Sub New()
         InitializeComponent()
         Dim oldCulture As CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
@@ -174,6 +178,7 @@ Partial Public Class DoctorTreatShare
             ' new Image from it.
             Dim db As IntPtr = My.Resources.Logo.GetHbitmap()
             PictureBox1.Value = System.Drawing.Image.FromHbitmap(db)
+            DeleteObject(db)
             ' The transparent background is set only for the fallback logo, not for a logo loaded
             ' from a file.
             PictureBox1.Style.BackgroundColor = System.Drawing.Color.Transparent
