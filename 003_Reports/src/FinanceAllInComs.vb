@@ -64,6 +64,11 @@ Partial Public Class FinanceAllInComs
     Private Sub FinanceAllInComs_ItemDataBinding(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
         TextBoxperiod.Value = period
     End Sub
+
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
+
     Public Sub New()
         MyBase.New()
         InitializeComponent()
@@ -140,6 +145,7 @@ Partial Public Class FinanceAllInComs
             Else
                 Dim teler = My.Resources.Logo.GetHbitmap()
                 PictureBox1.Value = System.Drawing.Image.FromHbitmap(teler)
+                DeleteObject(teler)
                 PictureBox1.Style.Color = System.Drawing.Color.White
             End If
             PictureBox1.Sizing = Telerik.Reporting.Drawing.ImageSizeMode.ScaleProportional
