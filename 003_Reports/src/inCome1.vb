@@ -42,6 +42,10 @@ Partial Public Class inCome1
         Public Shared ReadOnly ENcul As String = StringTable.Lookup("ENcul")
         Public Shared ReadOnly SPcul As String = StringTable.Lookup("SPcul")
     End Class
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
+
     Public Sub New()
         InitializeComponent()
         Dim culture1 As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
@@ -115,6 +119,7 @@ Partial Public Class inCome1
             Else
                 Dim hBitmap As IntPtr = My.Resources.logo.GetHbitmap()
                 PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+                DeleteObject(hBitmap)
                 PictureBox1.Style.Color = System.Drawing.Color.White
             End If
             PictureBox1.Sizing = ImageSizeMode.ScaleProportional
