@@ -657,6 +657,7 @@ Public Class Expenses
         If e.Exception.InnerException IsNot Nothing Then
             Dim error_txt As String = e.Exception.Message
         End If
+        WriteLog(0, "Expenses: " + e.Exception.ToString, "")
     End Sub
     Private Sub OnReportParametersLoaded(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
         Me.TextBoxperiod.Value = period
