@@ -186,6 +186,7 @@ Partial Public Class FinanceAllInComs
         If TryCast(e.Exception, OleDb.OleDbException) IsNot Nothing Then
             Dim str As String = e.Exception.Message
         End If
+        If e.Exception IsNot Nothing Then WriteLog(0, "FinanceAllInComs: " + e.Exception.ToString, "")
     End Sub
 
 End Class
