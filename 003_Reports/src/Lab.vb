@@ -24,6 +24,7 @@ Partial Class Lab
             Me.SqlDataSource1.Name = "SqlDataSource1"
             Me.SqlDataSource1.ProviderName = "System.Data.SqlClient"
             Me.SqlDataSource1.SelectCommand = "uspDiagramLabels"
+            Me.SqlDataSource1.SelectCommandType = Telerik.Reporting.SqlDataSourceCommandType.StoredProcedure
 
             Me.SqlDataSource1.Parameters.Add("@yy", DbType.DateTime, "=Parameters.yy.Value")
             Me.SqlDataSource1.Parameters.Add("@mm", DbType.DateTime, "=Parameters.mm.Value")
