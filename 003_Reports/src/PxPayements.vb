@@ -47,6 +47,7 @@ Partial Public Class PxPayements
             Me.SqlDataSource1.Name = "SqlDataSource1"
             Me.SqlDataSource1.ProviderName = "System.Data.SqlClient"
             Me.SqlDataSource1.SelectCommand = "GRECEIPT_VIEW_SELECT"
+            Me.SqlDataSource1.SelectCommandType = SqlDataSourceCommandType.StoredProcedure
             ' The patient id and the date range go to the stored procedure. These names must match
             ' the ones it declares.
             Me.SqlDataSource1.Parameters.Add("@ID", DbType.Int32, "=Parameters.ID.Value")
