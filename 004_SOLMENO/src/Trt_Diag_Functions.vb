@@ -9,7 +9,7 @@ Public Class Trt_Diag_Functions
     ''' an id.
     ''' </summary>
     Public Shared Function SearchTreatmentsOrDiag(Phrase As String, Optional treat_o_rdiag As Boolean = True, Optional GetById As Integer = 0) As IEnumerable
-        If Phrase Is String.Empty Then
+        If String.IsNullOrEmpty(Phrase) Then
             If GetById = 0 Then
                 Return Nothing
             End If
@@ -24,7 +24,7 @@ Public Class Trt_Diag_Functions
                 If GetById > 0 Then
                     Return (From i In DataCollections.InfectedItemsView Where i.Id = GetById Select i)
                 Else
-                    If Phrase Is String.Empty Then
+                    If String.IsNullOrEmpty(Phrase) Then
                         Return Nothing
                     End If
 
@@ -38,7 +38,7 @@ Public Class Trt_Diag_Functions
                 If GetById > 0 Then
                     Return (From p In DataCollections.TreatmentNameView Where p.ID = GetById).Select(Function(k) k)
                 Else
-                    If Phrase Is String.Empty Then
+                    If String.IsNullOrEmpty(Phrase) Then
                         Return Nothing
                     End If
                     Return (From p In DataCollections.TreatmentNameView Where ((Not p.CementationItems Is Nothing AndAlso FixArabicCharacters(FixNumerals(p.CementationItems)).Contains(Phrase)) Or (Not p.NervesItems Is Nothing AndAlso FixArabicCharacters(FixNumerals(p.NervesItems)).Contains(Phrase)))).Select(Function(k) k).Take(10).AsQueryable()
