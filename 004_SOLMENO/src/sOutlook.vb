@@ -631,7 +631,9 @@ Partial Public Class sOutlook
             nms = AppOutlook.GetNamespace("MAPI")
             nms.Logon()
             objItemsMail = nms.GetDefaultFolder(OlDefaultFolders.olFolderInbox).Items
-            For Each objChildMail As Outlook.MailItem In objItemsMail
+            For Each item As Object In objItemsMail
+                Dim objChildMail As Outlook.MailItem = TryCast(item, Outlook.MailItem)
+                If objChildMail Is Nothing Then Continue For
                 Try
                     Console.WriteLine([CONST]._Mail_From_ & GetSubject(objChildMail))
                     Console.WriteLine([CONST]._Mail_From_ & GetSenderEmailAddress(objChildMail))
