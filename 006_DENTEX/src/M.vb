@@ -410,8 +410,8 @@ Partial Public Class M
 
                         If Not CN29.IsActive Then
                             CN29.IsActive = True
-                            Return
                         End If
+                        Return
                     End If
                 Next
 
@@ -466,13 +466,12 @@ Partial Public Class M
                                           Select sd).ToList()
 
         For Each holder As PaneHolder In holders
-            ' Only an inactive matching pane ends the method. A matching pane that is already
-            ' active does not stop it, so OpenPption runs afterwards.
+            ' A matching pane ends the method; it is activated when it is not active yet.
             If holder.Header = 2794.InterfaceText() & CStr(person.PersonId) Then
                 If Not holder.IsActive Then
                     holder.IsActive = True
-                    Return
                 End If
+                Return
             End If
         Next
 
