@@ -126,12 +126,17 @@ Public Class gInit
     End Sub
 
     Public Shared Function readSubKey(ByVal mrelaise As String, ByVal rKey As String) As String
-        If Registry.CurrentUser.OpenSubKey(mrelaise, True) Is Nothing Then
+        Dim TestKey As RegistryKey = Registry.CurrentUser.OpenSubKey(mrelaise, True)
+        If TestKey Is Nothing Then
             ' The key is created when missing, so the read-only open below never returns
             ' Nothing. A missing value reads back as an empty string.
             Registry.CurrentUser.CreateSubKey(mrelaise).Close()
+        Else
+            TestKey.Close()
         End If
-        Return CType(Registry.CurrentUser.OpenSubKey(mrelaise, False).GetValue(rKey, ""), String)
+        Using ReadKey As RegistryKey = Registry.CurrentUser.OpenSubKey(mrelaise, False)
+            Return CType(ReadKey.GetValue(rKey, ""), String)
+        End Using
     End Function
 
     Public Shared Function readklmSubKey(ByVal mrelaise As String, ByVal rKey As String) As String
@@ -147,8 +152,11 @@ Public Class gInit
     End Function
 
     Public Shared Function CreateSubKey(ByVal mRelaise As String, ByVal KeyName As String, ByVal KeyValue As String) As Boolean
-        If Registry.CurrentUser.OpenSubKey(mRelaise, True) Is Nothing Then
+        Dim TestKey As RegistryKey = Registry.CurrentUser.OpenSubKey(mRelaise, True)
+        If TestKey Is Nothing Then
             Registry.CurrentUser.CreateSubKey(mRelaise).Close()
+        Else
+            TestKey.Close()
         End If
 
         ' The key under mRelaise is created even when KeyValue is Nothing. Only the value
@@ -166,8 +174,11 @@ Public Class gInit
     Public Shared Function CreateKLMSubKey(ByVal mRelaise As String, ByVal KeyName As String, ByVal KeyValue As String) As Boolean
         ' Writing under LocalMachine normally needs an elevated process. Exceptions here are
         ' not caught and reach the caller.
-        If Registry.LocalMachine.OpenSubKey(mRelaise, True) Is Nothing Then
+        Dim TestKey As RegistryKey = Registry.LocalMachine.OpenSubKey(mRelaise, True)
+        If TestKey Is Nothing Then
             Registry.LocalMachine.CreateSubKey(mRelaise).Close()
+        Else
+            TestKey.Close()
         End If
 
         If KeyValue IsNot Nothing Then
