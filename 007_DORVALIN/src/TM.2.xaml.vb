@@ -228,7 +228,7 @@ Partial Public Class TM
             DDB.Generals.Inhibit_Data_Refresh = False
 
         Catch ex As Exception
-
+            DDB.Generals.Inhibit_Data_Refresh = False
         End Try
 
         ' A Bias is always returned, even when building it failed.
