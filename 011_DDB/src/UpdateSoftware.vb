@@ -98,7 +98,9 @@ Partial Public Class UpdateSoftware
                                                                    Dim bufferSize As Integer
                                                                    Dim readCount As Integer
                                                                    Dim buffer() As Byte
-                                                                   response = CType(Await request.GetResponseAsync(), FtpWebResponse)
+                                                                   Dim responseTask = request.GetResponseAsync()
+                                                                   If Await Task.WhenAny(responseTask, Task.Delay(request.Timeout)) IsNot responseTask Then request.Abort()
+                                                                   response = CType(Await responseTask, FtpWebResponse)
                                                                    responseStream = response.GetResponseStream()
                                                                    Dim contentLength As Long = response.ContentLength
                                                                    bufferSize = 2048
