@@ -113,7 +113,7 @@ Partial Public Class TmAdv
                 mode = ChartMode.Treatment
                 TreatmentName.Visibility = Visibility.Visible
                 ModeLabel.Text = ""
-                For Each element As DDB.Bias In TrtList.Where(Function(db) db.ScheduleTreatment = Nothing)
+                For Each element As DDB.Bias In TrtList.Where(Function(db) db.ScheduleTreatment Is Nothing)
                     UpdateUnsheduledPlanDisplay(element)
                     Me.Bind_Label(element)
                 Next
