@@ -56,6 +56,10 @@ Public Class Expenses
     ''' </summary>
     Public period As String = ""
 
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
+
     Public Sub New()
         InitializeComponent()
         Dim ci As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
@@ -154,6 +158,7 @@ Public Class Expenses
             Else
                 Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()
                 PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+                DeleteObject(hBitmap)
                 ' The white colour is applied only to the built-in logo.
                 PictureBox1.Style.Color = System.Drawing.Color.White
             End If
@@ -652,6 +657,7 @@ Public Class Expenses
         If e.Exception.InnerException IsNot Nothing Then
             Dim error_txt As String = e.Exception.Message
         End If
+        WriteLog(0, "Expenses: " + e.Exception.ToString, "")
     End Sub
     Private Sub OnReportParametersLoaded(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
         Me.TextBoxperiod.Value = period

@@ -4,6 +4,8 @@ Partial Class Lab
     Public period As String = ""
     Public docname As String = ""
 
+    Private Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
+
     Public Sub New()
         InitializeComponent()
         Dim curca As Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
@@ -22,6 +24,7 @@ Partial Class Lab
             Me.SqlDataSource1.Name = "SqlDataSource1"
             Me.SqlDataSource1.ProviderName = "System.Data.SqlClient"
             Me.SqlDataSource1.SelectCommand = "uspDiagramLabels"
+            Me.SqlDataSource1.SelectCommandType = Telerik.Reporting.SqlDataSourceCommandType.StoredProcedure
 
             Me.SqlDataSource1.Parameters.Add("@yy", DbType.DateTime, "=Parameters.yy.Value")
             Me.SqlDataSource1.Parameters.Add("@mm", DbType.DateTime, "=Parameters.mm.Value")
@@ -38,8 +41,11 @@ Partial Class Lab
 
             If String.IsNullOrEmpty(DDB.Generals.LogoPath) Then
                 Dim buffer As IntPtr
-                buffer = My.Resources.Logo.GetHbitmap()
+                Dim logo As System.Drawing.Bitmap = My.Resources.Logo
+                buffer = logo.GetHbitmap()
                 Me.PictureBox1.Value = System.Drawing.Image.FromHbitmap(buffer)
+                DeleteObject(buffer)
+                logo.Dispose()
                 Me.PictureBox1.Style.Color = System.Drawing.Color.White
             Else
                 If 1 = 0 Then
@@ -68,6 +74,7 @@ Partial Class Lab
 
         If e.Exception IsNot Nothing Then
             Dim stugg As String = e.Exception.ToString
+            WriteLog(0, "Lab: " + stugg, "")
         End If
 
     End Sub

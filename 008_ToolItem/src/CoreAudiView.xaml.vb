@@ -43,8 +43,11 @@ Partial Public Class PaneIntercome : Inherits Telerik.Windows.Controls.RadPane
     Private Sub PaneIntercome_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         checkLanguage()
 
-        ' DataContext must be a DDB.Worker at this point, or CType throws.
-        Audi = CType(DataContext, DDB.Worker)
+        ' On the first load DataContext is the DDB.Worker; on a later load it is already the
+        ' HealthCareViewModel, and Audi keeps the Worker read on the first load.
+        If TypeOf DataContext Is DDB.Worker Then
+            Audi = CType(DataContext, DDB.Worker)
+        End If
 
         Dim audiId As Integer = Audi.ID
 
@@ -59,6 +62,15 @@ Partial Public Class PaneIntercome : Inherits Telerik.Windows.Controls.RadPane
         ' Worker because it was given its own DataContext first.
         DataContext = New HealthCareViewModel(Audi, CurrentUser)
 
+    End Sub
+
+    ''' <summary>
+    ''' The view model leaves the shared message event here; the next Loaded makes a new one that
+    ''' subscribes again.
+    ''' </summary>
+    Private Sub PaneIntercome_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+        Dim vm As HealthCareViewModel = TryCast(DataContext, HealthCareViewModel)
+        If vm IsNot Nothing AndAlso vm.UnloadedCommand IsNot Nothing Then vm.UnloadedCommand.Execute(Nothing)
     End Sub
 
     Private Sub chat_Loaded(sender As Object, e As RoutedEventArgs)
@@ -122,8 +134,8 @@ Partial Public Class PaneIntercome : Inherits Telerik.Windows.Controls.RadPane
 
     Friend Sub Arabic()
         radChat.ToolTip.Content = "Admin"
-        TextBlock1624064.Text = "Type something here"
-        radChat.FlowDirection = FlowDirection.LeftToRight
+        TextBlock1624064.Text = "اكتب شيئاً هنا"
+        radChat.FlowDirection = FlowDirection.RightToLeft
     End Sub
 
     Friend Sub Tigrigna()
