@@ -9,6 +9,6 @@ Partial Public Class DoctorShare2
     ''' the final payout box. Narrowing it to Friend would stop any such access from compiling.
     ''' </summary>
     Public WithEvents TextFinalPay As Telerik.Reporting.TextBox
-    ' The labels that the handlers of DoctorShare2.4.vb fill.
+    ' The labels that the handlers of DoctorShare2.Handlers.vb fill.
     Friend WithEvents txtDocname, txtPeriod, LMinimum, LPrecent, LPrimer As Telerik.Reporting.TextBox
 End Class
