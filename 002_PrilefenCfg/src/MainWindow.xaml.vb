@@ -83,7 +83,7 @@ Partial Public Class MainWindow
 
         ' Version 214 hides the firewall rows and leaves early, so the text assignment and the
         ' version 154 check below do not run for it.
-        If myVersion = 214 Then
+        If myVersion = VersionType.Station Then
             txtAddApp.Visibility = Visibility.Collapsed
             txtFirewall.Visibility = Visibility.Collapsed
             TrueImage7.Visibility = Visibility.Collapsed
@@ -93,7 +93,7 @@ Partial Public Class MainWindow
         End If
         txtAddApp.Text = "[txtAddApp]"
         ' The folder tick and the folder list are shown only for version 154.
-        If Not myVersion = 154 Then
+        If Not myVersion = VersionType.Server Then
             TrueImage6.Visibility = Visibility.Collapsed
             txtblkFolders.Visibility = Visibility.Collapsed
 
@@ -168,14 +168,14 @@ Partial Public Class MainWindow
             step1 = 1
             Dim Sync1 As New NewSharing()
 
-            If myVersion = 154 Or Myaction = 3 Then
+            If myVersion = VersionType.Server Or Myaction = 3 Then
                 killRunningProcess()
                 If Myaction = 3 Then Exit Sub
             End If
 
             Dim sfile As String
 
-            If myVersion = 214 Then
+            If myVersion = VersionType.Station Then
                 Dim path0 As String = readSubKey(mRelaise, "[release key]")
 
                 If Not String.IsNullOrEmpty(path0) Then
@@ -186,7 +186,7 @@ Partial Public Class MainWindow
 
             step1 = 2
 
-            If Not myVersion = 214 Then
+            If Not myVersion = VersionType.Station Then
                 ' Items 1 and 2 of the returned list must convert to Boolean. If they do not,
                 ' CBool throws and the log reports step 3.
                 MyFilenames = Sync1.CopyconfigFolder(Sync1.BaseDir())
@@ -203,7 +203,7 @@ Partial Public Class MainWindow
 
             step1 = 5
             ' Versions 154 and 214 also write the IBS_Setup registry value.
-            If (myVersion = 154) Or (myVersion = 214) Then
+            If (myVersion = VersionType.Server) Or (myVersion = VersionType.Station) Then
                 Dim rslt As Boolean = CreateSubKey(gInit.mRelaise, "IBS_Setup", "English")
 
             End If

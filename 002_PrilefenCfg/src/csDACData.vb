@@ -151,11 +151,11 @@ Public Module csDACData
     ' ConfigureSQL2). The two SQL steps start SQL Server first and add their rule only if it starts.
     '*******************************************************************************************
     Public Sub AddFreshRules(myVersion As Integer, SQLInstalled As Boolean, sfile As String, exePath As String, Configuresqlserver As Action, ConfigureSQL2 As Action)
-        If Not myVersion = 214 AndAlso SQLInstalled = True Then
+        If Not myVersion = gInit.VersionType.Station AndAlso SQLInstalled = True Then
             Configuresqlserver()
         End If
         AddFirewallApp(sfile, exePath)
-        If (myVersion = 154) Or (myVersion = 214) Then
+        If (myVersion = gInit.VersionType.Server) Or (myVersion = gInit.VersionType.Station) Then
             ConfigureSQL2()
         End If
     End Sub
