@@ -70,7 +70,7 @@ Public Class PrilefenUp
         SetupTimer()
         PrilefenLog.Source = "CysaLin"
         PrilefenLog.Log = "Application"
-        Dim q As Integer = ProcessAlreadyExist
+        ProcessAlreadyExist()
     End Sub
 
     'UserService overrides dispose to clean up the component list.
@@ -131,9 +131,9 @@ Public Class PrilefenUp
     Protected Overrides Sub OnStart(ByVal args As String())
         Dim serviceStatus = New ServiceStatus
         serviceStatus.dwCurrentState = ServiceState.SERVICE_START_PENDING
-        Dim ret As Boolean = SetServiceStatus(ServiceHandle, serviceStatus)
+        SetServiceStatus(ServiceHandle, serviceStatus)
         serviceStatus.dwCurrentState = ServiceState.SERVICE_RUNNING
-        ret = SetServiceStatus(ServiceHandle, serviceStatus)
+        SetServiceStatus(ServiceHandle, serviceStatus)
 
         LogEvent("Start " & Assembly.GetExecutingAssembly.GetName().Name & " ver:" & Assembly.GetExecutingAssembly.GetName().Version.ToString())
         LogEvent("path:" & Path.GetDirectoryName(System.Reflection.Assembly.GetEntryAssembly.Location))
@@ -344,7 +344,7 @@ Public Class PrilefenUp
     Private Function TestFindingUpdateFile() As Boolean
         Dim found As Boolean = False
         If ProcessAlreadyExist() Then
-            Dim Doit = CreateUpdateDir()
+            CreateUpdateDir()
             Try
                 Dim X As String = UpdateDir & "\" & xmlFile
                 If Me.DownloadFilesFromWeb(X, Trgpath) Then
@@ -369,8 +369,8 @@ Public Class PrilefenUp
 
                     WriteToFileOfDirect(242, "Unzip update file was done successfully for version:" & NewUpdateVersionInWeb.ToString)
                     Dim R As RunOperation = GetDetailFromTempUpdateFile()
-                    Dim idDone As Boolean = R.UpdateSperatedPackage(mRelease, "ID", "")
-                    Dim versionDone As Boolean = R.UpdateSperatedPackage(mRelease, "Version", NewUpdateVersionInWeb)
+                    R.UpdateSperatedPackage(mRelease, "ID", "")
+                    R.UpdateSperatedPackage(mRelease, "Version", NewUpdateVersionInWeb)
                     stage = True
 
                 End If
@@ -402,7 +402,7 @@ Public Class PrilefenUp
 
         If ProcessAlreadyExist() Then
 
-            Dim doit As Boolean = GetDetailFromTempUpdateFile().UpdateSperatedPackage(mRelease, "Entering processUpdate ", "")
+            GetDetailFromTempUpdateFile().UpdateSperatedPackage(mRelease, "Entering processUpdate ", "")
             Try
                 Dim copy As Boolean = False
                 Dim rnode As XmlNodeList
@@ -454,7 +454,7 @@ Public Class PrilefenUp
                     ProcessUpdate = True
                     ProcessUpdateFileAndChangeCurrentDir()
                 Else
-                    Dim created As Boolean = CreateUpdateDir()
+                    CreateUpdateDir()
                 End If
             Catch ex As Exception
                 WriteToFileOfDirect(357, ex.ToString)

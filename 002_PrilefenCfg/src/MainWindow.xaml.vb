@@ -63,7 +63,7 @@ Partial Public Class MainWindow
         ' must be completed before any readSubKey or CreateSubKey call.
         mRelaise = mRelaise & ApplicationName 'myLog file name
 
-        Dim CC As Integer = GetInstanceCount()
+        GetInstanceCount()
         initLogFile(ApplicationName)
         ThisVersion()
         SQLInstalled = GetSqlService() IsNot Nothing
@@ -135,7 +135,7 @@ Partial Public Class MainWindow
                 ' Update mode opens the log file after the reinstall.
                 LaunchCommandLineApp(Log1.myLogFile)
             Case 3 'log file
-                Dim cc As Boolean = gInit.Ferme(Me)
+                gInit.Ferme(Me)
                 LaunchCommandLineApp(Log1.myLogFile)
                 Exit Sub
         End Select
@@ -179,7 +179,7 @@ Partial Public Class MainWindow
                 Dim path0 As String = readSubKey(mRelaise, "[release key]")
 
                 If Not String.IsNullOrEmpty(path0) Then
-                    Dim sfileErr As String = Sync1.GetRelaises(path0, "[shared application]", "[release file]")
+                    Sync1.GetRelaises(path0, "[shared application]", "[release file]")
 
                 End If
             End If
@@ -204,7 +204,7 @@ Partial Public Class MainWindow
             step1 = 5
             ' Versions 154 and 214 also write the IBS_Setup registry value.
             If (myVersion = VersionType.Server) Or (myVersion = VersionType.Station) Then
-                Dim rslt As Boolean = CreateSubKey(gInit.mRelaise, "IBS_Setup", "English")
+                CreateSubKey(gInit.mRelaise, "IBS_Setup", "English")
 
             End If
 
@@ -224,7 +224,7 @@ Partial Public Class MainWindow
 
             ' The start result is not checked. Any exception up to here skips the rest, but the
             ' status text below is still cleared.
-            Dim started As Boolean = LoadTables.StartApplication("[shared application]")
+            LoadTables.StartApplication("[shared application]")
             step1 = 12
 
         Catch ex As Exception
@@ -260,7 +260,7 @@ Partial Public Class MainWindow
                 pi3400.WindowStyle = ProcessWindowStyle.Normal
                 ' The wait is limited to 25000 ms (25 s). Status row 6 is set to success whether
                 ' or not the program finished in that time.
-                Dim exited As Boolean = Process.Start(pi3400).WaitForExit(25000)
+                Process.Start(pi3400).WaitForExit(25000)
                 RaiseEvent Notify(True, 6)
 
             Catch ex As Exception
@@ -326,9 +326,7 @@ Partial Public Class MainWindow
     '*******************************************************************************************
     Private Sub ConfigureSQL2()
 
-        Dim debut As Boolean = startSQL(True)
-
-        If debut Then
+        If startSQL(True) Then
 
             ' If the port cannot be confirmed, the problem is logged and SQL configuration stops
             ' here. Nothing is shown on the page.
@@ -608,7 +606,7 @@ Partial Public Class MainWindow
 
     Private Sub MainWindow_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         ' This registry value is written on every close, whatever mode ran.
-        Dim bareturn As Boolean = CreateSubKey(mRelaise, "[closing key]", "[closing value]")
+        CreateSubKey(mRelaise, "[closing key]", "[closing value]")
 
     End Sub
     Private Sub MainWindow_Closed(sender As Object, e As EventArgs) Handles Me.Closed
@@ -652,8 +650,8 @@ Partial Public Class MainWindow
             ' The wait is capped at 25 s. If the process is still running, reading ExitCode below
             ' throws InvalidOperationException, which the general catch logs, and the result stays
             ' False.
-            Dim exited As Boolean = proc.WaitForExit(25000)
-            Dim fileVersion As String = GetFileVersion(filePath).ToString()
+            proc.WaitForExit(25000)
+            GetFileVersion(filePath).ToString()
             ' A non-zero exit code is not final. The result then depends on whether the service
             ' exists afterwards. For any argument other than install or uninstall, it stays False.
             If proc.ExitCode = 0 Then
@@ -732,7 +730,7 @@ Partial Public Class MainWindow
             ' InitPaths runs again because this method can be called without ContentRendered
             ' having set the folders.
             InitPaths()
-            Dim copied As Boolean = InitServiceWindows("")
+            InitServiceWindows("")
             Dim serviceName As String = gInit.ServiceName
             Dim wsPath As String = GetServiceFolder()
             If IsServiceInstalled() Then
@@ -867,11 +865,11 @@ Partial Public Class MainWindow
         ' is in MainWindow_Initialized.
         Dim dataDir As String = String.Format("{0}\{1}", Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments), gInit.ApplicationName)
         If Not Directory.Exists(dataDir) Then
-            Dim dataDirInfo As DirectoryInfo = Directory.CreateDirectory(dataDir)
+            Directory.CreateDirectory(dataDir)
         End If
         SerIwsDir = String.Format("{0}\{1}", dataDir, "[ws folder]")
         If Not Directory.Exists(SerIwsDir) Then
-            Dim wsDirInfo As DirectoryInfo = Directory.CreateDirectory(SerIwsDir)
+            Directory.CreateDirectory(SerIwsDir)
         End If
         Dim programDir As String = ""
         ' On 64-bit Windows the installed files are read from Program Files (x86). This base
@@ -887,8 +885,8 @@ Partial Public Class MainWindow
     Public Function InitServiceWindows(Optional serviceName As String = "") As Boolean
         Dim result As Boolean = False
         Try
-            Dim copied1 As Boolean = CopyServiceFile("[service file 1]")
-            Dim copied2 As Boolean = CopyServiceFile("[service file 2]")
+            CopyServiceFile("[service file 1]")
+            CopyServiceFile("[service file 2]")
         Catch ex As Exception
             AddToLog(459, getExtendedErrMess(ex))
         End Try
@@ -959,7 +957,7 @@ Partial Public Class MainWindow
                 ' True once the key is gone, whatever StopService reports.
                 key.DeleteSubKeyTree(gInit.ServiceName)
                 AddToLog(58, "[service key deleted]")
-                Dim stopped As Boolean = StopService(gInit.ServiceName)
+                StopService(gInit.ServiceName)
                 Return True
             End If
             AddToLog(896, "[service key not found]")

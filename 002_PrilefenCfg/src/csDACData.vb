@@ -167,7 +167,7 @@ Public Module csDACData
         Try
             If Not String.IsNullOrEmpty("[SQL Server rule]") Then
 
-                Dim rslt As Boolean = AddAppurl("[SQL Server rule]", gInit.SQLPath, NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY)
+                AddAppurl("[SQL Server rule]", gInit.SQLPath, NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY)
 
                 ' The outcome is decided by GetComp checking the firewall, not by the value
                 ' AddAppurl returns.
@@ -215,7 +215,7 @@ Public Module csDACData
     ' Adds the application to the firewall exceptions
     '*******************************************************************************************
     Public Sub AddFirewallApp(appName As String, appPath As String)
-        Dim added As Boolean = AddAppurl(appName, appPath, NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY)
+        AddAppurl(appName, appPath, NET_FW_SCOPE_.NET_FW_SCOPE_ALL, NET_FW_IP_VERSION_.NET_FW_IP_VERSION_ANY)
         If GetComp(appName, appPath) Then
             AddToLog(577, "[application rule added]")
             Exit Sub

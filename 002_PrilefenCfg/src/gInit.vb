@@ -77,7 +77,7 @@ Public Class gInit
     Public Shared Sub initLogFile(ByVal mapp As String)
         Try
             If Not Directory.Exists(LocalDir) Then
-                Dim di As DirectoryInfo = Directory.CreateDirectory(LocalDir)
+                Directory.CreateDirectory(LocalDir)
             End If
             ' This appends to the shared paths in place, so call initLogFile only once and
             ' only after ApplicationName is set. A second call nests the folder again.
@@ -86,15 +86,14 @@ Public Class gInit
             LogFile = LocalErDir & "ZalneLia.log"
 
             If Not Directory.Exists(LocalDir) Then
-                Dim di As DirectoryInfo = Directory.CreateDirectory(LocalDir)
+                Directory.CreateDirectory(LocalDir)
             End If
 
             If Not Directory.Exists(LocalErDir) Then
-                Dim di As DirectoryInfo = Directory.CreateDirectory(LocalErDir)
+                Directory.CreateDirectory(LocalErDir)
             End If
         Catch ex As Exception
-            Dim e As Exception = ex
-            SaveLog(25, e.Message)
+            SaveLog(25, ex.Message)
         End Try
     End Sub
 
@@ -109,7 +108,7 @@ Public Class gInit
         End If
         Dim log_Path As String = Path.GetDirectoryName(LogFile)
         If Not Directory.Exists(log_Path) Then
-            Dim di As DirectoryInfo = Directory.CreateDirectory(log_Path)
+            Directory.CreateDirectory(log_Path)
         End If
 
         Dim st As String = String.Format("{0} {1} {2} {3}", TIMEFORMAT & ":" _
@@ -194,11 +193,10 @@ Public Class gInit
     Public Shared Function CreateFolderIfNotExists(ByVal targ As String) As Boolean
         Try
             If Not Directory.Exists(targ) Then
-                Dim tDir As DirectoryInfo = Directory.CreateDirectory(targ)
+                Directory.CreateDirectory(targ)
             End If
             Return True
         Catch ex As Exception
-            Dim e As Exception = ex
             ' The folder error is logged as code 126 (31126 after the offset), and False is
             ' returned instead of throwing.
             SaveLog(126, targ & " folder couldn't be created")
