@@ -143,7 +143,7 @@ Public Class gInit
         Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey(mrelaise, False)
         ' An absent key yields an empty string and no exception.
         If regKey IsNot Nothing Then
-            Dim objValue As Object = CType(regKey.GetValue(rKey), [Object])
+            Dim objValue As Object = regKey.GetValue(rKey)
             regKey.Close()
             ResultStr = CStr(objValue.Split(""""c)(1))
         End If

@@ -78,7 +78,7 @@ Public Class Gen
         Dim ANSII As Encoding = Encoding.ASCII
         Dim LogText As String
         Dim LogLine As String = ""
-        Dim thisclass = CStr(GetType(Gen).Name)
+        Dim thisclass = GetType(Gen).Name
 
         LogText = "[" + Date.Now.ToString + "]" + " " + thisclass + " " + Message
 
