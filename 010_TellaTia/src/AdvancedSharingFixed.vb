@@ -51,13 +51,13 @@ Public Class AdvancedSharingFixed
     Public Shared Function SharePublicDocumentsFixed(folderPath As String, shareName As String) As Boolean
         ' Ensure the folder exists
         If Not Directory.Exists(folderPath) Then
-            Dim di = Directory.CreateDirectory(folderPath)
+            Directory.CreateDirectory(folderPath)
         End If
 
         Try
             AddAccessFix(folderPath)
         Catch ex As Exception
-            Dim rsl = MessageBox.Show("Error: Failed to grant access rights to sharing folder: " & vbCrLf & "Desc: " & ex.Message)
+            MessageBox.Show("Error: Failed to grant access rights to sharing folder: " & vbCrLf & "Desc: " & ex.Message)
             Return False
         End Try
 
@@ -75,7 +75,7 @@ Public Class AdvancedSharingFixed
 
         If ret = 2118 Then
             ' The share exists; delete it and try again
-            Dim delRet As Integer = NetShareDel(Nothing, shareName, 0)
+            NetShareDel(Nothing, shareName, 0)
             ret = NetShareAdd(Nothing, 2, shinfo, parmError)
         End If
 

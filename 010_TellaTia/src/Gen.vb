@@ -75,9 +75,7 @@ Public Class Gen
     End Sub
 
     Public Shared Sub SaveToLog(LineNumber As Integer, Message As String, Optional MethodName As String = "")
-        Dim ANSII As Encoding = Encoding.ASCII
         Dim LogText As String
-        Dim LogLine As String = ""
         Dim thisclass = GetType(Gen).Name
 
         LogText = "[" + Date.Now.ToString + "]" + " " + thisclass + " " + Message
@@ -114,11 +112,11 @@ Public Class Gen
                                                 "Logs",
                                                 Gen.GetAppName())
             If Not Directory.Exists(LogDir) Then
-                Dim di = Directory.CreateDirectory(LogDir) 'Creates a new log folder.
+                Directory.CreateDirectory(LogDir) 'Creates a new log folder.
             End If
             Dim MyLogDir As String = IO.Path.Combine(LogDir, "Application")
             If Not Directory.Exists(MyLogDir) Then
-                Dim di = Directory.CreateDirectory(MyLogDir)
+                Directory.CreateDirectory(MyLogDir)
             End If
             LogFile = IO.Path.Combine(MyLogDir, "logfile.txt") ' Assigns the LogFilePath variable to a new String.          
         Catch ex As Exception

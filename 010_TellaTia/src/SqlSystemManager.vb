@@ -200,8 +200,7 @@ Public Class SqlSystemManager
                     End If
                 End If
 
-                Dim result = Replace(defaultInstance, "=", "")
-                Return result
+                Return Replace(defaultInstance, "=", "")
             End Using
         End Using
     End Function
@@ -227,9 +226,8 @@ Public Class SqlSystemManager
                                 serviceValue = value.ToString()
                             End If
                         End If
-                        Dim serviceName As String = serviceValue
-                        If Not String.IsNullOrEmpty(serviceName) Then
-                            result = serviceName
+                        If Not String.IsNullOrEmpty(serviceValue) Then
+                            result = serviceValue
                         Else
                             result = $"MSSQL${instanceName}"
                         End If
@@ -247,7 +245,7 @@ Public Class SqlSystemManager
             Using svc As New ServiceController(servicename)
                 Dim wmiPath As String = $"Win32_Service.Name='{servicename}'"
                 Using service As New ManagementObject(wmiPath)
-                    Dim result As Object = service.InvokeMethod("ChangeStartMode", New Object() {"Automatic"})
+                    service.InvokeMethod("ChangeStartMode", New Object() {"Automatic"})
                 End Using
                 If svc.Status <> ServiceControllerStatus.Running Then
                     svc.Start()
