@@ -22,10 +22,10 @@ Public Class AdvancedSharingFixed
         <MarshalAs(UnmanagedType.LPWStr)> Public shi2_passwd As String
     End Structure
 
-    <DllImport("Netapi32.dll", CharSet:=CharSet.Unicode)> Private Shared Function NetShareAdd(p0 As String, p1 As Integer, ByRef p2 As SHARE_INFO_2, ByRef p3 As Integer) As Integer
+    <DllImport("Netapi32.dll", CharSet:=CharSet.Unicode)> Private Shared Function NetShareAdd(servername As String, level As Integer, ByRef buf As SHARE_INFO_2, ByRef parmErr As Integer) As Integer
     End Function
 
-    <DllImport("Netapi32.dll", CharSet:=CharSet.Unicode)> Private Shared Function NetShareDel(p0 As String, p1 As String, p2 As Integer) As Integer
+    <DllImport("Netapi32.dll", CharSet:=CharSet.Unicode)> Private Shared Function NetShareDel(servername As String, netname As String, reserved As Integer) As Integer
     End Function
 
     Private Shared Sub AddAccessFix(folderpath As String)

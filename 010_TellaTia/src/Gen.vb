@@ -19,11 +19,11 @@ Public Class Gen
                     If Prilefen Is Nothing Then
                         value = String.Empty
                     Else
-                        Dim gSettings = Prilefen.GetValue(valueName) 'registered with Inno
-                        If gSettings Is Nothing Then
+                        Dim storedValue = Prilefen.GetValue(valueName) 'registered with Inno
+                        If storedValue Is Nothing Then
                             value = String.Empty
                         Else
-                            value = CStr(gSettings)
+                            value = CStr(storedValue)
                         End If
                     End If
                     If Not String.IsNullOrWhiteSpace(value) Then

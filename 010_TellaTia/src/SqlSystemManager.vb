@@ -32,8 +32,8 @@ Public Class SqlSystemManager
             Else
 
                 ' בדיקה אם שם השירות קיים
-                Dim svcname As String = GetInstancename(instanceName)
-                If String.IsNullOrEmpty(svcname) Then
+                Dim instanceId As String = GetInstancename(instanceName)
+                If String.IsNullOrEmpty(instanceId) Then
                     WriteToFile($"ERROR: No service found relating the instance {instanceName} Exiting...")
                     SendninjaEvent(35, $"ERROR: No service found relating the instance {instanceName} Exiting...", "")
                     Return
@@ -65,9 +65,9 @@ Public Class SqlSystemManager
                     End If
                 End If
 
-                Dim instancename2 As String = GetInstancePath(svcname)
-                If Not File.Exists(instancename2) Then
-                    SendninjaEvent(65, $"ERROR: No SQLInstance found in regedit relating the instance {instancename2}", "")
+                Dim instancePath As String = GetInstancePath(instanceId)
+                If Not File.Exists(instancePath) Then
+                    SendninjaEvent(65, $"ERROR: No SQLInstance found in regedit relating the instance {instancePath}", "")
                 End If
 
                 ' 3) ריפוי
@@ -76,8 +76,8 @@ Public Class SqlSystemManager
                 EnsureServiceRunning("SQLWriter")
 
                 ' 4) כתיבת הפורטים של SQL ושירות
-                ChangeSqlServerConf(svcname, sqlPort)
-                ChangeSqlServerConf(instancename2, sqlPort, syncPort)
+                ChangeSqlServerConf(instanceId, sqlPort)
+                ChangeSqlServerConf(instancePath, sqlPort, syncPort)
                 If File.Exists(shortcutFile) Then
                     WriteToFile($"copy firewall shortcut {Gen.appname} on desktop: {shortcutFile}")
                     RunCommand($"/C copy /Y ""{shortcutFile}"" ""{Environment.GetFolderPath(Environment.SpecialFolder.CommonDesktopDirectory)}""")
@@ -260,12 +260,12 @@ Public Class SqlSystemManager
     Private Shared Sub ChangeSqlServerConf(servicename As String, sqlPort As String)
         Using baseKey = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64)
             Dim instanceKey As String = $"Microsoft SQL Server\{servicename}\MSSQLServer"
-            Using xkw As RegistryKey = baseKey.CreateSubKey($"SOFTWARE\Microsoft\{instanceKey}\SuperSocketNetLib\Tcp", True)
-                xkw.SetValue("Installed", 1, RegistryValueKind.DWord)
+            Using tcpKey As RegistryKey = baseKey.CreateSubKey($"SOFTWARE\Microsoft\{instanceKey}\SuperSocketNetLib\Tcp", True)
+                tcpKey.SetValue("Installed", 1, RegistryValueKind.DWord)
             End Using
-            Using xkw As RegistryKey = baseKey.CreateSubKey($"SOFTWARE\Microsoft\{instanceKey}\SuperSocketNetLib\Tcp\IP3", True)
-                xkw.SetValue("TcpPort", sqlPort, RegistryValueKind.String)
-                xkw.SetValue("TcpDynamicPorts", "", RegistryValueKind.String)
+            Using tcpKey As RegistryKey = baseKey.CreateSubKey($"SOFTWARE\Microsoft\{instanceKey}\SuperSocketNetLib\Tcp\IP3", True)
+                tcpKey.SetValue("TcpPort", sqlPort, RegistryValueKind.String)
+                tcpKey.SetValue("TcpDynamicPorts", "", RegistryValueKind.String)
             End Using
         End Using
     End Sub
@@ -278,14 +278,14 @@ Public Class SqlSystemManager
     End Sub
 
     Private Shared Sub ChangeSyncPort(filePath As String, syncPort As String)
-        Dim FolderMSSQL13 = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, $"{Gen.appname}.lnk")
+        Dim shortcutFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, $"{Gen.appname}.lnk")
         WriteToFile($"6.4) Changing ports in registry for {Gen.appname}")
-        WriteToFile($"6.5) Changing in SYM syncport {Gen.appname} folder: {FolderMSSQL13}")
+        WriteToFile($"6.5) Changing in SYM syncport {Gen.appname} folder: {shortcutFile}")
     End Sub
 
     Private Shared Function FindFreePort(sqlPort As Integer) As Integer
-        Dim ii = (sqlPort + 100)
-        For i As Integer = sqlPort To ii
+        Dim lastPort = (sqlPort + 100)
+        For i As Integer = sqlPort To lastPort
             If String.IsNullOrEmpty(GetSQLPortsExe(i)) Then
                 Return i
             End If
@@ -304,10 +304,10 @@ Public Class SqlSystemManager
                 }
             }
             netstat.Start()
-            Dim CMDresult As String = netstat.StandardOutput.ReadToEnd()
+            Dim netstatOutput As String = netstat.StandardOutput.ReadToEnd()
             netstat.WaitForExit()
 
-            Dim pid As Integer = GetPortPid(CMDresult, sqlPort)
+            Dim pid As Integer = GetPortPid(netstatOutput, sqlPort)
             If pid > 0 Then
                 Return Process.GetProcessById(pid).ProcessName
             End If
@@ -319,9 +319,9 @@ Public Class SqlSystemManager
     End Function
 
     ' The id of the process that holds the local port in the netstat -ano output, 0 when none does.
-    Public Shared Function GetPortPid(CMDresult As String, sqlPort As Integer) As Integer
+    Public Shared Function GetPortPid(netstatOutput As String, sqlPort As Integer) As Integer
         Dim pid As Integer
-        Dim lines = CMDresult.Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
+        Dim lines = netstatOutput.Split(New String() {Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
         For Each line In lines
             'TCP    *:8348   * LISTENING       ?
             Dim parts = line.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
@@ -374,11 +374,11 @@ Public Class SqlSystemManager
         End If
 
         ' סריקה לתהליכים פעילים בכל הפורטים
-        Dim exectly = GetSQLPortsExe(CInt(syncPort))
-        If Not String.IsNullOrEmpty(exectly) Then
-            If Not exectly.ToUpper().Contains(Gen.appname.ToUpper()) Then
+        Dim syncExe = GetSQLPortsExe(CInt(syncPort))
+        If Not String.IsNullOrEmpty(syncExe) Then
+            If Not syncExe.ToUpper().Contains(Gen.appname.ToUpper()) Then
                 portIssues.Add($"Sync Port: {syncPort}")
-                SendninjaEvent(257, $"Sync Port: {syncPort} is used by other instance than SQL2010 @ {exectly}", "")
+                SendninjaEvent(257, $"Sync Port: {syncPort} is used by other instance than SQL2010 @ {syncExe}", "")
             End If
         End If
         Return portIssues
