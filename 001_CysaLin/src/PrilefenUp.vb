@@ -346,8 +346,8 @@ Public Class PrilefenUp
         If ProcessAlreadyExist() Then
             CreateUpdateDir()
             Try
-                Dim X As String = UpdateDir & "\" & xmlFile
-                If Me.DownloadFilesFromWeb(X, Trgpath) Then
+                Dim manifestPath As String = UpdateDir & "\" & xmlFile
+                If Me.DownloadFilesFromWeb(manifestPath, Trgpath) Then
                     If TestFoundNewVersionFile() Then
                         found = True
                     End If
@@ -405,12 +405,12 @@ Public Class PrilefenUp
             GetDetailFromTempUpdateFile().UpdateSperatedPackage(mRelease, "Entering processUpdate ", "")
             Try
                 Dim copy As Boolean = False
-                Dim rnode As XmlNodeList
+                Dim fileNodes As XmlNodeList
                 Dim vXmlDoc As XmlDocument
                 vXmlDoc = New XmlDocument
                 vXmlDoc.Load(newXmlFile)
-                rnode = vXmlDoc.SelectNodes("package/file")
-                For Each i As XmlNode In rnode
+                fileNodes = vXmlDoc.SelectNodes("package/file")
+                For Each i As XmlNode In fileNodes
                     copy = False
                     Dim destFile As String = i.Attributes("name").Value
                     Dim newFile As String = i.ChildNodes(0).InnerText
@@ -427,11 +427,11 @@ Public Class PrilefenUp
                         If df > 5 Then
                             oldFile = oldFile.Substring(0, df)
                         End If
-                        Dim Xname = New Version(oldFile)
+                        Dim manifestVersion = New Version(oldFile)
 
                         Dim verInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(fulldest)
                         Dim fileVersion = New Version(verInfo.ProductMajorPart & "." & verInfo.ProductMinorPart & "." & verInfo.ProductBuildPart & "." & verInfo.ProductPrivatePart)
-                        copy = (Xname.CompareTo(fileVersion) = 1)
+                        copy = (manifestVersion.CompareTo(fileVersion) = 1)
                         If copy = False Then
                             copy = fDate > FileDateTime(fulldest)
                         End If
@@ -581,24 +581,24 @@ Public Class PrilefenUp
     End Sub
 
     Private Shared Function IfExist() As Boolean
-        Dim flg As Boolean = False
+        Dim found As Boolean = False
         Try
 
-            Dim bb As ServiceController() =
+            Dim services As ServiceController() =
                 System.ServiceProcess.ServiceController.GetServices
 
             Dim foundController As ServiceController =
-                bb.FirstOrDefault(Function(s) s.ServiceName = "prilefen-network")
+                services.FirstOrDefault(Function(s) s.ServiceName = "prilefen-network")
 
             If foundController Is Nothing Then
                 WriteToFileOfDirect(86, "No prilefen-network service found.")
             Else
-                flg = True
+                found = True
             End If
         Catch ex As Exception
             WriteToFileOfDirect(103, ex.ToString)
         End Try
-        Return flg
+        Return found
     End Function
 
     Private Shared Function IsStarted() As Boolean
@@ -619,12 +619,12 @@ Public Class PrilefenUp
     End Function
 
     Private Shared Function InitInstaller() As AssemblyInstaller
-        Dim cb As AssemblyInstaller =
+        Dim installer As AssemblyInstaller =
             New AssemblyInstaller(System.Reflection.Assembly.GetEntryAssembly.Location, Nothing)
 
         ' Enable UI
-        cb.UseNewContext = True
-        Return cb
+        installer.UseNewContext = True
+        Return installer
     End Function
 
     Private Shared Sub InstallAndStart()
@@ -639,24 +639,24 @@ Public Class PrilefenUp
         End If
 
         Try
-            Using cb As AssemblyInstaller = InitInstaller()
+            Using installer As AssemblyInstaller = InitInstaller()
 
                 ' Initialize the dictionary
                 Dim state As IDictionary = New Hashtable()
 
                 Try
                     ' Install the service
-                    cb.Install(state)
+                    installer.Install(state)
 
                     ' Commit the installation
-                    cb.Commit(state)
+                    installer.Commit(state)
 
                 Catch
                     WriteToFileOfDirect(143, "Update service could not be installed. Rolling back...")
 
                     Try
                         ' If failure was encountered, roll back...
-                        cb.Rollback(state)
+                        installer.Rollback(state)
 
                     Catch ex As Exception
                         WriteToFileOfDirect(147, "Failed to rollback the installation. Service may be in a questionable state.")
@@ -682,10 +682,10 @@ Public Class PrilefenUp
     Private Shared Sub Uninstall()
         If IfExist() Then
             Try
-                Using cb As AssemblyInstaller = InitInstaller()
+                Using installer As AssemblyInstaller = InitInstaller()
                     Dim state As IDictionary = New Hashtable()
                     Try
-                        cb.Uninstall(state)
+                        installer.Uninstall(state)
                     Catch
                         Throw
                     End Try

@@ -166,7 +166,7 @@ Partial Public Class MainWindow
             CheckSoftwareFolder()
 
             step1 = 1
-            Dim Sync1 As New NewSharing()
+            Dim sharing As New NewSharing()
 
             If myVersion = VersionType.Server Or Myaction = 3 Then
                 killRunningProcess()
@@ -179,7 +179,7 @@ Partial Public Class MainWindow
                 Dim path0 As String = readSubKey(mRelaise, "[release key]")
 
                 If Not String.IsNullOrEmpty(path0) Then
-                    Sync1.GetRelaises(path0, "[shared application]", "[release file]")
+                    sharing.GetRelaises(path0, "[shared application]", "[release file]")
 
                 End If
             End If
@@ -189,7 +189,7 @@ Partial Public Class MainWindow
             If Not myVersion = VersionType.Station Then
                 ' Items 1 and 2 of the returned list must convert to Boolean. If they do not,
                 ' CBool throws and the log reports step 3.
-                MyFilenames = Sync1.CopyconfigFolder(Sync1.BaseDir())
+                MyFilenames = sharing.CopyconfigFolder(sharing.BaseDir())
                 step1 = 3
                 RaiseEvent Notify(CBool(MyFilenames(1)), 7)
                 RaiseEvent Notify(CBool(MyFilenames(2)), 8)
@@ -218,13 +218,13 @@ Partial Public Class MainWindow
             step1 = 10
 
             cacheTimeInfo()
-            Dim LoadTables As PrilefenShared = New PrilefenShared
+            Dim launcher As PrilefenShared = New PrilefenShared
 
             step1 = 11
 
             ' The start result is not checked. Any exception up to here skips the rest, but the
             ' status text below is still cleared.
-            LoadTables.StartApplication("[shared application]")
+            launcher.StartApplication("[shared application]")
             step1 = 12
 
         Catch ex As Exception
@@ -251,16 +251,16 @@ Partial Public Class MainWindow
 
             Try
 
-                Dim pi3400 As New ProcessStartInfo()
-                pi3400.FileName = strexecuteCommand
-                With pi3400
+                Dim startInfo As New ProcessStartInfo()
+                startInfo.FileName = strexecuteCommand
+                With startInfo
                     .WorkingDirectory = Path.GetDirectoryName(.FileName)
                 End With
-                pi3400.Arguments = ""
-                pi3400.WindowStyle = ProcessWindowStyle.Normal
+                startInfo.Arguments = ""
+                startInfo.WindowStyle = ProcessWindowStyle.Normal
                 ' The wait is limited to 25000 ms (25 s). Status row 6 is set to success whether
                 ' or not the program finished in that time.
-                Process.Start(pi3400).WaitForExit(25000)
+                Process.Start(startInfo).WaitForExit(25000)
                 RaiseEvent Notify(True, 6)
 
             Catch ex As Exception
