@@ -28,13 +28,13 @@ Public Class GeneralReportViewer
         End If
         Dim rptAppoints As New Appointments
         rptAppoints.docID = DocId
-        Dim repInstOPS As New InstanceReportSource
+        Dim reportSource As New InstanceReportSource
         ' Clearing first drops any filters defined in the report itself, so only the filters
         ' added below apply.
         rptAppoints.Filters.Clear()
         rptAppoints.Filters.AddRange(Appointments.ChoiceFilters(from, until, px, doctor))
-        repInstOPS.ReportDocument = rptAppoints
-        reportviewer1.ReportSource = repInstOPS
+        reportSource.ReportDocument = rptAppoints
+        reportviewer1.ReportSource = reportSource
         reportviewer1.RefreshReport()
     End Sub
 
@@ -47,9 +47,9 @@ Public Class GeneralReportViewer
     End Sub
 
     Public Sub PatientsAppointmentAddTreatments(from As Date?, until As Date?, px As Patiants, doctor As Worker)
-        Dim MoniesReportpurameters As New InstanceReportSource
-        MoniesReportpurameters.ReportDocument = FinanceAllInComs.ForPeriod(from, until)
-        reportviewer1.ReportSource = MoniesReportpurameters
+        Dim reportSource As New InstanceReportSource
+        reportSource.ReportDocument = FinanceAllInComs.ForPeriod(from, until)
+        reportviewer1.ReportSource = reportSource
     End Sub
 
     Public Sub PatientRequestAddTreatment(from As Date?, until As Date?, px As Patiants, doctor As Worker)
@@ -65,10 +65,10 @@ Public Class GeneralReportViewer
             PxName = px.FullName
         End If
         Dim rptPxInCombo As New inCome1
-        Dim repInst As New InstanceReportSource
+        Dim reportSource As New InstanceReportSource
         ' Filters added below still reach the report because the source holds this same
         ' instance.
-        repInst.ReportDocument = rptPxInCombo
+        reportSource.ReportDocument = rptPxInCombo
         rptPxInCombo.Filters.Clear()
         If Not String.IsNullOrEmpty(PxName) Then
             ' The patient filter matches on full name, so patients who share a name are
@@ -77,7 +77,7 @@ Public Class GeneralReportViewer
         End If
         rptPxInCombo.Filters.Add(New Filter With {.Expression = A.LZY.S(3889), .Operator = FilterOperator.GreaterOrEqual, .Value = periodStart})
         rptPxInCombo.Filters.Add(New Filter With {.Expression = A.LZY.S(3889), .Operator = FilterOperator.LessThan, .Value = periodend})
-        reportviewer1.ReportSource = repInst
+        reportviewer1.ReportSource = reportSource
     End Sub
 
     Public Sub PatientAllTreatementsAddTreatments(from As Date?, until As Date?, px As Patiants, doctor As Worker)
@@ -90,13 +90,13 @@ Public Class GeneralReportViewer
         Dim periodStart As String = from.Value.ToShortDateString()
         ' A midnight until gives the until day itself, as in the finance report.
         Dim periodend As String = until.Value.AddHours(23).ToShortDateString()
-        Dim xperiod As String = periodStart & A.LZY.S(2314) & periodend
-        Dim rptExpenses As New Expenses With {.period = xperiod}
-        Dim MoniesReportpurameters As New InstanceReportSource
+        Dim periodText As String = periodStart & A.LZY.S(2314) & periodend
+        Dim rptExpenses As New Expenses With {.period = periodText}
+        Dim reportSource As New InstanceReportSource
         Dim PeriodParam1 = rptExpenses.ReportParameters.Add(A.LZY.S(3830), ReportParameterType.DateTime, periodStart)
         Dim PeriodParam2 = rptExpenses.ReportParameters.Add(A.LZY.S(3849), ReportParameterType.DateTime, periodend)
-        MoniesReportpurameters.ReportDocument = rptExpenses
-        reportviewer1.ReportSource = MoniesReportpurameters
+        reportSource.ReportDocument = rptExpenses
+        reportviewer1.ReportSource = reportSource
     End Sub
 
     Public Sub PatientTreatAddTreatements(from As Date?, until As Date?, px As Patiants, doctor As Worker)
@@ -121,14 +121,14 @@ Public Class GeneralReportViewer
                 End If
                 Dim periodStart As String = from.Value.ToShortDateString()
                 Dim periodend As String = until.Value.ToShortDateString()
-                Dim xperiod As String = periodStart & A.LZY.S(2314) & periodend ' primary parameter for the radioset according to period type
-                Dim rptMedicalDetails As New MedicalReport With {.patid = PxId, .PX = px, .period = xperiod}
-                Dim MoniesReportpurameters As New InstanceReportSource
+                Dim periodText As String = periodStart & A.LZY.S(2314) & periodend ' primary parameter for the radioset according to period type
+                Dim rptMedicalDetails As New MedicalReport With {.patid = PxId, .PX = px, .period = periodText}
+                Dim reportSource As New InstanceReportSource
                 Dim PatParam As Telerik.Reporting.ReportParameter = rptMedicalDetails.ReportParameters.Add(A.LZY.S(3916), ReportParameterType.Integer, PxId)
                 Dim PeriodParam1 = rptMedicalDetails.ReportParameters.Add(A.LZY.S(3830), ReportParameterType.DateTime, CDate(periodStart))
                 Dim PeriodParam2 = rptMedicalDetails.ReportParameters.Add(A.LZY.S(3849), ReportParameterType.DateTime, periodend)
-                MoniesReportpurameters.ReportDocument = rptMedicalDetails
-                reportviewer1.ReportSource = MoniesReportpurameters
+                reportSource.ReportDocument = rptMedicalDetails
+                reportviewer1.ReportSource = reportSource
             End If
         Catch ex As Exception
             ' Any failure, including a date string CDate cannot read, is shown to the user and

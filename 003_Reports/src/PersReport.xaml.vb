@@ -30,11 +30,11 @@ Class PersReport
         report.PatFileNum = PatFileNum
         report.PatName = PatName
         report.prsId = prescriptionId
-        Dim repS As New InstanceReportSource
+        Dim reportSource As New InstanceReportSource
         Dim DayParam As Telerik.Reporting.ReportParameter = report.ReportParameters.Add(A.LZY.S(4220), ReportParameterType.Integer, prescriptionId)
         report.ReportParameters.Add("PatId", ReportParameterType.Integer, ThisPrescription.PX_id)
-        repS.ReportDocument = report
-        ReportViewerPers.ReportSource = repS
+        reportSource.ReportDocument = report
+        ReportViewerPers.ReportSource = reportSource
         ReportViewerPers.RefreshReport()
     End Sub
 

@@ -6,7 +6,7 @@ Public Class RepInvoice
     Public PayId As Integer = 0
     Public BarcodeVal As String = ""
     Public Result As String = ""
-    Private nospace As Integer = 25000
+    Private messageCodeBase As Integer = 25000
     Public InvoiceFilePath As String = ""
     Public Property Payments As List(Of DDB.TrtTransaction)
     Public Property Payment As DDB.TreatPayment
@@ -40,15 +40,15 @@ Public Class RepInvoice
                     PymntFor = A.LZY.S(4407)
             End Select
             BarcodeVal = pxInvoice.GetQRValue(Payment)
-            Dim repParameter As New InstanceReportSource
-            Dim PyinvRep As Report = New pxInvoice With {.PayId = PayId}
-            Dim inParameter As Telerik.Reporting.ReportParameter = PyinvRep.ReportParameters.Add(A.LZY.S(4426), ReportParameterType.Integer, PayId)
+            Dim reportSource As New InstanceReportSource
+            Dim invoiceReport As Report = New pxInvoice With {.PayId = PayId}
+            Dim inParameter As Telerik.Reporting.ReportParameter = invoiceReport.ReportParameters.Add(A.LZY.S(4426), ReportParameterType.Integer, PayId)
             ' These two parameters are assigned, not added, so pxInvoice is expected to
             ' declare them. Result stays empty unless the caller set it.
-            PyinvRep.ReportParameters(A.LZY.S(4437)).Value = BarcodeVal
-            PyinvRep.ReportParameters(A.LZY.S(4462)).Value = Result
-            repParameter.ReportDocument = PyinvRep
-            ReportViewerPxInvoice.ReportSource = repParameter
+            invoiceReport.ReportParameters(A.LZY.S(4437)).Value = BarcodeVal
+            invoiceReport.ReportParameters(A.LZY.S(4462)).Value = Result
+            reportSource.ReportDocument = invoiceReport
+            ReportViewerPxInvoice.ReportSource = reportSource
             If Generals.CurrentLang = Generals.ProgramLanguage.Arabic Then
                 ReportViewerPxInvoice.FlowDirection = FlowDirection.RightToLeft
             Else
@@ -57,7 +57,7 @@ Public Class RepInvoice
             ReportViewerPxInvoice.RefreshReport()
         Catch ex As Exception
             ' The message code is 25000 + 28 = 25028.
-            ShowMessage(nospace + 28, A.LZY.S(4475) & ex.Message, "")
+            ShowMessage(messageCodeBase + 28, A.LZY.S(4475) & ex.Message, "")
         End Try
     End Sub
 End Class

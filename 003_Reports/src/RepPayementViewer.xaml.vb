@@ -25,18 +25,18 @@ Class RepPayementViewer
 
     Private Sub Window_Loaded(sender As Object, e As RoutedEventArgs)
         Dim report As Report = New Report
-        Dim reptt As New repPayement
-        reptt.worker = wrk
-        reptt.payement = pay
-        reptt.docMonthIncom = docMonthIncom
-        reptt.ClinicMonthIncom = ClinicMonthIncom
-        reptt.payor = payor
-        reptt.PayType = PayType
+        Dim paymentReport As New repPayement
+        paymentReport.worker = wrk
+        paymentReport.payement = pay
+        paymentReport.docMonthIncom = docMonthIncom
+        paymentReport.ClinicMonthIncom = ClinicMonthIncom
+        paymentReport.payor = payor
+        paymentReport.PayType = PayType
         ' The Report created above is replaced here by the repPayement instance.
-        report = reptt
-        Dim repS As New InstanceReportSource
-        repS.ReportDocument = report
-        ReportViewerPay.ReportSource = repS
+        report = paymentReport
+        Dim reportSource As New InstanceReportSource
+        reportSource.ReportDocument = report
+        ReportViewerPay.ReportSource = reportSource
         ReportViewerPay.RefreshReport()
     End Sub
 End Class
