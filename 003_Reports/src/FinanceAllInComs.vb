@@ -56,8 +56,8 @@ Partial Public Class FinanceAllInComs
         Dim periodend As String = until.Value.AddHours(23).ToShortDateString()
         Dim rptparam As New FinanceAllInComs
         rptparam.period = periodStart & A.LZY.S(2314) & periodend ' primary parameter for the radioset according to period type
-        Dim PeriodParam1 = rptparam.ReportParameters.Add(A.LZY.S(3830), Telerik.Reporting.ReportParameterType.DateTime, periodStart)
-        Dim PeriodParam2 = rptparam.ReportParameters.Add(A.LZY.S(3849), Telerik.Reporting.ReportParameterType.DateTime, periodend)
+        rptparam.ReportParameters.Add(A.LZY.S(3830), Telerik.Reporting.ReportParameterType.DateTime, periodStart)
+        rptparam.ReportParameters.Add(A.LZY.S(3849), Telerik.Reporting.ReportParameterType.DateTime, periodend)
         Return rptparam
     End Function
 

@@ -93,8 +93,8 @@ Public Class GeneralReportViewer
         Dim periodText As String = periodStart & A.LZY.S(2314) & periodend
         Dim rptExpenses As New Expenses With {.period = periodText}
         Dim reportSource As New InstanceReportSource
-        Dim PeriodParam1 = rptExpenses.ReportParameters.Add(A.LZY.S(3830), ReportParameterType.DateTime, periodStart)
-        Dim PeriodParam2 = rptExpenses.ReportParameters.Add(A.LZY.S(3849), ReportParameterType.DateTime, periodend)
+        rptExpenses.ReportParameters.Add(A.LZY.S(3830), ReportParameterType.DateTime, periodStart)
+        rptExpenses.ReportParameters.Add(A.LZY.S(3849), ReportParameterType.DateTime, periodend)
         reportSource.ReportDocument = rptExpenses
         reportviewer1.ReportSource = reportSource
     End Sub
@@ -124,9 +124,9 @@ Public Class GeneralReportViewer
                 Dim periodText As String = periodStart & A.LZY.S(2314) & periodend ' primary parameter for the radioset according to period type
                 Dim rptMedicalDetails As New MedicalReport With {.patid = PxId, .PX = px, .period = periodText}
                 Dim reportSource As New InstanceReportSource
-                Dim PatParam As Telerik.Reporting.ReportParameter = rptMedicalDetails.ReportParameters.Add(A.LZY.S(3916), ReportParameterType.Integer, PxId)
-                Dim PeriodParam1 = rptMedicalDetails.ReportParameters.Add(A.LZY.S(3830), ReportParameterType.DateTime, CDate(periodStart))
-                Dim PeriodParam2 = rptMedicalDetails.ReportParameters.Add(A.LZY.S(3849), ReportParameterType.DateTime, periodend)
+                rptMedicalDetails.ReportParameters.Add(A.LZY.S(3916), ReportParameterType.Integer, PxId)
+                rptMedicalDetails.ReportParameters.Add(A.LZY.S(3830), ReportParameterType.DateTime, CDate(periodStart))
+                rptMedicalDetails.ReportParameters.Add(A.LZY.S(3849), ReportParameterType.DateTime, periodend)
                 reportSource.ReportDocument = rptMedicalDetails
                 reportviewer1.ReportSource = reportSource
             End If

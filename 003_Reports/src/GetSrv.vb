@@ -34,7 +34,7 @@ Public Class GetSrv
                         .CommandType = CommandType.Text
                     End With
                     con.Open()
-                    Dim row = qry.ExecuteNonQuery()
+                    qry.ExecuteNonQuery()
                     con.Close()
                 Catch sqlex As SqlException
                     WriteLog(73, sqlex.Message, "")

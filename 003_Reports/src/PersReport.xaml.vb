@@ -31,7 +31,7 @@ Class PersReport
         report.PatName = PatName
         report.prsId = prescriptionId
         Dim reportSource As New InstanceReportSource
-        Dim DayParam As Telerik.Reporting.ReportParameter = report.ReportParameters.Add(A.LZY.S(4220), ReportParameterType.Integer, prescriptionId)
+        report.ReportParameters.Add(A.LZY.S(4220), ReportParameterType.Integer, prescriptionId)
         report.ReportParameters.Add("PatId", ReportParameterType.Integer, ThisPrescription.PX_id)
         reportSource.ReportDocument = report
         ReportViewerPers.ReportSource = reportSource

@@ -29,7 +29,7 @@ Public Class RepInvoice
                 Dim PatName = (From d In Generals.db.People Where d.PersonId = AccoId Select d.Name).FirstOrDefault
             End If
             Dim TotalTreatPrice As Decimal = Payment.FTotRequest.Value
-            Dim PymntForType As String = pxInvoice.BalanceText(Payment)
+            pxInvoice.BalanceText(Payment)
             ' Only methods 1 to 3 set PymntFor. Any other value leaves it as it was.
             Select Case Payment.payType
                 Case 1
@@ -42,7 +42,7 @@ Public Class RepInvoice
             BarcodeVal = pxInvoice.GetQRValue(Payment)
             Dim reportSource As New InstanceReportSource
             Dim invoiceReport As Report = New pxInvoice With {.PayId = PayId}
-            Dim inParameter As Telerik.Reporting.ReportParameter = invoiceReport.ReportParameters.Add(A.LZY.S(4426), ReportParameterType.Integer, PayId)
+            invoiceReport.ReportParameters.Add(A.LZY.S(4426), ReportParameterType.Integer, PayId)
             ' These two parameters are assigned, not added, so pxInvoice is expected to
             ' declare them. Result stays empty unless the caller set it.
             invoiceReport.ReportParameters(A.LZY.S(4437)).Value = BarcodeVal
