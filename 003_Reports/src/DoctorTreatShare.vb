@@ -176,9 +176,9 @@ Partial Public Class DoctorTreatShare
         Else
             ' The fallback logo is passed through a GDI bitmap handle, and FromHbitmap builds a
             ' new Image from it.
-            Dim db As IntPtr = My.Resources.Logo.GetHbitmap()
-            PictureBox1.Value = System.Drawing.Image.FromHbitmap(db)
-            DeleteObject(db)
+            Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()
+            PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+            DeleteObject(hBitmap)
             ' The transparent background is set only for the fallback logo, not for a logo loaded
             ' from a file.
             PictureBox1.Style.BackgroundColor = System.Drawing.Color.Transparent

@@ -54,11 +54,11 @@ Partial Public Class FinanceAllInComs
         ' The short date string drops the time, so for an until at midnight the end is the
         ' until day itself. Only an until at or after 01:00 rolls into the next day.
         Dim periodend As String = until.Value.AddHours(23).ToShortDateString()
-        Dim rptparam As New FinanceAllInComs
-        rptparam.period = periodStart & A.LZY.S(2314) & periodend ' primary parameter for the radioset according to period type
-        rptparam.ReportParameters.Add(A.LZY.S(3830), Telerik.Reporting.ReportParameterType.DateTime, periodStart)
-        rptparam.ReportParameters.Add(A.LZY.S(3849), Telerik.Reporting.ReportParameterType.DateTime, periodend)
-        Return rptparam
+        Dim financeReport As New FinanceAllInComs
+        financeReport.period = periodStart & A.LZY.S(2314) & periodend ' primary parameter for the radioset according to period type
+        financeReport.ReportParameters.Add(A.LZY.S(3830), Telerik.Reporting.ReportParameterType.DateTime, periodStart)
+        financeReport.ReportParameters.Add(A.LZY.S(3849), Telerik.Reporting.ReportParameterType.DateTime, periodend)
+        Return financeReport
     End Function
 
     Private Sub FinanceAllInComs_ItemDataBinding(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
@@ -143,9 +143,9 @@ Partial Public Class FinanceAllInComs
                     PictureBox1.Value = System.IO.File.ReadAllBytes(DDB.Generals.LogoPath)
                 End If
             Else
-                Dim teler = My.Resources.Logo.GetHbitmap()
-                PictureBox1.Value = System.Drawing.Image.FromHbitmap(teler)
-                DeleteObject(teler)
+                Dim hBitmap = My.Resources.Logo.GetHbitmap()
+                PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+                DeleteObject(hBitmap)
                 PictureBox1.Style.Color = System.Drawing.Color.White
             End If
             PictureBox1.Sizing = Telerik.Reporting.Drawing.ImageSizeMode.ScaleProportional

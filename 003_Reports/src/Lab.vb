@@ -8,19 +8,19 @@ Partial Class Lab
 
     Public Sub New()
         InitializeComponent()
-        Dim curca As Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
-        Dim langlist() As String = {curca.Name, "el-GR", "en-US", "fr-FR"}
+        Dim oldCulture As Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        Dim langlist() As String = {oldCulture.Name, "el-GR", "en-US", "fr-FR"}
         ' Greek, English and French take el-GR, en-US or fr-FR; any other language keeps the thread's culture.
         Dim ci As New System.Globalization.CultureInfo(langlist(ReportLanguage(GPL.Greek, GPL.English, GPL.French)))
         ' CurrentCulture is set back to itself, so dates and N2 amounts keep the thread's
         ' formatting. Only the UI culture follows the language setting.
-        System.Threading.Thread.CurrentThread.CurrentCulture = curca
+        System.Threading.Thread.CurrentThread.CurrentCulture = oldCulture
         ' This is set after InitializeComponent, so captions applied there used the earlier UI
         ' culture.
         System.Threading.Thread.CurrentThread.CurrentUICulture = ci
         Try
-            Dim barm3 As New GetSrv
-            Me.SqlDataSource1.ConnectionString = barm3.GetConnString
+            Dim srv As New GetSrv
+            Me.SqlDataSource1.ConnectionString = srv.GetConnString
             Me.SqlDataSource1.Name = "SqlDataSource1"
             Me.SqlDataSource1.ProviderName = "System.Data.SqlClient"
             Me.SqlDataSource1.SelectCommand = "uspDiagramLabels"
@@ -31,20 +31,20 @@ Partial Class Lab
             Me.SqlDataSource1.Parameters.Add("@dd", DbType.DateTime, "=Parameters.dd.Value")
 
 
-            Me.SqlDataSource2.ConnectionString = barm3.GetConnString
+            Me.SqlDataSource2.ConnectionString = srv.GetConnString
             Me.SqlDataSource2.Name = "SqlDataSource2"
             Me.SqlDataSource2.ProviderName = "System.Data.SqlClient"
             Me.SqlDataSource2.SelectCommand = "uspPrintCards"
 
             ' The report's own rows (SqlDataSource3) come from the program's database too.
-            Me.SqlDataSource3.ConnectionString = barm3.GetConnString
+            Me.SqlDataSource3.ConnectionString = srv.GetConnString
 
             If String.IsNullOrEmpty(DDB.Generals.LogoPath) Then
-                Dim buffer As IntPtr
+                Dim hBitmap As IntPtr
                 Dim logo As System.Drawing.Bitmap = My.Resources.Logo
-                buffer = logo.GetHbitmap()
-                Me.PictureBox1.Value = System.Drawing.Image.FromHbitmap(buffer)
-                DeleteObject(buffer)
+                hBitmap = logo.GetHbitmap()
+                Me.PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+                DeleteObject(hBitmap)
                 logo.Dispose()
                 Me.PictureBox1.Style.Color = System.Drawing.Color.White
             Else
@@ -73,8 +73,8 @@ Partial Class Lab
         e.Cancel = True
 
         If e.Exception IsNot Nothing Then
-            Dim stugg As String = e.Exception.ToString
-            WriteLog(0, "Lab: " + stugg, "")
+            Dim errorText As String = e.Exception.ToString
+            WriteLog(0, "Lab: " + errorText, "")
         End If
 
     End Sub

@@ -7,7 +7,7 @@ Partial Public Class MedicalReport
     ''' Base for this report's error codes: 23084 for setup failures, 23156 for rendering errors and
     ''' 23161 for patient-header failures.
     ''' </summary>
-    Dim recnum As Integer = 23000
+    Dim messageCodeBase As Integer = 23000
     Public cost As Decimal = 0
     Public Paid As Decimal = 0
     ''' <summary>
@@ -89,7 +89,7 @@ Partial Public Class MedicalReport
 
             ' On failure the report keeps whatever data source settings were applied before the
             ' exception.
-            WriteLog(recnum + 84, My.Resources.ErrorPrefix & ex.Message & " - " & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""), "")
+            WriteLog(messageCodeBase + 84, My.Resources.ErrorPrefix & ex.Message & " - " & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""), "")
         End Try
     End Sub
 
@@ -153,7 +153,7 @@ Partial Public Class MedicalReport
                 Me.SqlDataSource3.ProviderName = My.Resources.ProviderNames
                 Me.SqlDataSource3.SelectCommand = My.Resources.PatientQuery1 & patid.ToString() & My.Resources.PatientQuery2
             Catch ex As Exception
-                WriteLog(recnum + 161, "", "")
+                WriteLog(messageCodeBase + 161, "", "")
             End Try
         End If
     End Sub
@@ -177,7 +177,7 @@ Partial Public Class MedicalReport
 
         Next
 
-        WriteLog(recnum + 156, ex.Message & If(ex.InnerException IsNot Nothing, My.Resources.InnerErrorPrefix & ex.InnerException.Message, ""), "")
+        WriteLog(messageCodeBase + 156, ex.Message & If(ex.InnerException IsNot Nothing, My.Resources.InnerErrorPrefix & ex.InnerException.Message, ""), "")
 
 
     End Sub

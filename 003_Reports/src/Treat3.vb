@@ -69,9 +69,9 @@ Partial Public Class Treat3
                 PictureBox1.Value = System.Drawing.Image.FromFile(Generals.LogoPath)
             End If
         Else
-            Dim photo As IntPtr = My.Resources.Logo.GetHbitmap()
-            PictureBox1.Value = System.Drawing.Image.FromHbitmap(photo)
-            DeleteObject(photo)
+            Dim hBitmap As IntPtr = My.Resources.Logo.GetHbitmap()
+            PictureBox1.Value = System.Drawing.Image.FromHbitmap(hBitmap)
+            DeleteObject(hBitmap)
             PictureBox1.Style.Color = System.Drawing.Color.White
         End If
         PictureBox1.Sizing = ImageSizeMode.ScaleProportional

@@ -156,8 +156,8 @@ Partial Public Class inCome1
 
     Private Sub inCome1_ItemDataBinding(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
 
-        Dim gsrtday As String = ""
-        Dim gendday As String = ""
+        Dim startDay As String = ""
+        Dim endDay As String = ""
         Try
 
             ' With two filters the start and end dates are items 0 and 1. With three, the dates
@@ -168,7 +168,7 @@ Partial Public Class inCome1
 
                 If Not String.IsNullOrEmpty(Param.Value) Then
 
-                    gsrtday = Param.Value
+                    startDay = Param.Value
 
 
                 End If
@@ -176,7 +176,7 @@ Partial Public Class inCome1
 
                 If Not String.IsNullOrEmpty(Param1.Value) Then
 
-                    gendday = Param1.Value
+                    endDay = Param1.Value
 
 
                 End If
@@ -187,7 +187,7 @@ Partial Public Class inCome1
 
                 If Not String.IsNullOrEmpty(Param.Value) Then
 
-                    gsrtday = Param.Value
+                    startDay = Param.Value
 
 
                 End If
@@ -195,18 +195,18 @@ Partial Public Class inCome1
 
                 If Not String.IsNullOrEmpty(Param1.Value) Then
 
-                    gendday = Param1.Value
+                    endDay = Param1.Value
 
 
                 End If
             End If
             ' Any failure from here on shows LB833 and leaves TextBoxperiod unchanged.
-            Dim prgd As DateTime = CDate(gendday)
+            Dim endFilterDate As DateTime = CDate(endDay)
             ' The end filter value is treated as exclusive, so the header shows the day before it.
             ' An end value of the 10th prints as the 9th.
-            Dim endperiod As DateTime = prgd.AddDays(-1)
-            gendday = endperiod.ToShortDateString()
-            TextBoxperiod.Value = String.Concat(gsrtday, AP20, gendday)
+            Dim endperiod As DateTime = endFilterDate.AddDays(-1)
+            endDay = endperiod.ToShortDateString()
+            TextBoxperiod.Value = String.Concat(startDay, AP20, endDay)
 
 
         Catch ex As Exception
