@@ -1,10 +1,10 @@
 Partial Public Class DoctorTreatShare
     Inherits Telerik.Reporting.Report
-    Private jz As Decimal
+    Private runningTotal As Decimal
     Private Sub DoctorTreatShare_ItemDataBinding(sender As Object, e As EventArgs) Handles Me.ItemDataBinding
         TextBox16.Value = Period
         TextBox1.Value = docname
-        jz = 0
+        runningTotal = 0
         rs = True
         If Filters.Count > 0 Then
             Dim doctorName = ""
@@ -42,8 +42,8 @@ Partial Public Class DoctorTreatShare
         Return rs
     End Function
     Private Sub TextBox4_ItemDataBound(sender As Object, e As EventArgs) Handles TextBox4.ItemDataBound
-        Dim Objt As Telerik.Reporting.Processing.TextBox = CType(sender, Telerik.Reporting.Processing.TextBox)
-        If IsNothing(Objt.Value) Then Objt.Value = CommonUi.LocalizationHelper.S(41214)
+        Dim label As Telerik.Reporting.Processing.TextBox = CType(sender, Telerik.Reporting.Processing.TextBox)
+        If IsNothing(label.Value) Then label.Value = CommonUi.LocalizationHelper.S(41214)
     End Sub
     Private Sub TextBox4_Error(sender As Object, e As Telerik.Reporting.ErrorEventArgs) Handles TextBox4.Error
         ' Cancelling hides the default error output; the error is logged only when an exception is
@@ -55,12 +55,12 @@ Partial Public Class DoctorTreatShare
         End If
     End Sub
     Private Sub TextBox11_ItemDataBound(sender As Object, e As EventArgs) Handles TextBox11.ItemDataBound
-        Dim Objt As Telerik.Reporting.Processing.TextBox = CType(sender, Telerik.Reporting.Processing.TextBox)
-        If Not IsNothing(Objt.Value) Then
-            ' jz is reset when each rendering starts and only grows during it, so the total covers all rows
+        Dim label As Telerik.Reporting.Processing.TextBox = CType(sender, Telerik.Reporting.Processing.TextBox)
+        If Not IsNothing(label.Value) Then
+            ' runningTotal is reset when each rendering starts and only grows during it, so the total covers all rows
             ' bound so far.
-            jz += Objt.Value
-            TextBox41.Value = jz.ToString()
+            runningTotal += label.Value
+            TextBox41.Value = runningTotal.ToString()
         End If
     End Sub
 End Class
