@@ -21,7 +21,6 @@ Partial Public Class PrescriptionReport
         System.Threading.Thread.CurrentThread.CurrentCulture = currentCi
         System.Threading.Thread.CurrentThread.CurrentUICulture = newCi
         Try
-            Dim PanoramicRadiography = Generals.CurrentLang
             Dim gs As New GetSrv
             SqlDataSource1.ConnectionString = gs.GetConnString
             SqlDataSource1.Name = "SqlDataSource1"
