@@ -70,7 +70,7 @@ Public Class PrilefenUp
         SetupTimer()
         PrilefenLog.Source = "CysaLin"
         PrilefenLog.Log = "Application"
-        Dim q As Integer = ProcessAlreadyExist
+        ProcessAlreadyExist()
     End Sub
 
     'UserService overrides dispose to clean up the component list.
@@ -131,9 +131,9 @@ Public Class PrilefenUp
     Protected Overrides Sub OnStart(ByVal args As String())
         Dim serviceStatus = New ServiceStatus
         serviceStatus.dwCurrentState = ServiceState.SERVICE_START_PENDING
-        Dim ret As Boolean = SetServiceStatus(ServiceHandle, serviceStatus)
+        SetServiceStatus(ServiceHandle, serviceStatus)
         serviceStatus.dwCurrentState = ServiceState.SERVICE_RUNNING
-        ret = SetServiceStatus(ServiceHandle, serviceStatus)
+        SetServiceStatus(ServiceHandle, serviceStatus)
 
         LogEvent("Start " & Assembly.GetExecutingAssembly.GetName().Name & " ver:" & Assembly.GetExecutingAssembly.GetName().Version.ToString())
         LogEvent("path:" & Path.GetDirectoryName(System.Reflection.Assembly.GetEntryAssembly.Location))
@@ -344,10 +344,10 @@ Public Class PrilefenUp
     Private Function TestFindingUpdateFile() As Boolean
         Dim found As Boolean = False
         If ProcessAlreadyExist() Then
-            Dim Doit = CreateUpdateDir()
+            CreateUpdateDir()
             Try
-                Dim X As String = UpdateDir & "\" & xmlFile
-                If Me.DownloadFilesFromWeb(X, Trgpath) Then
+                Dim manifestPath As String = UpdateDir & "\" & xmlFile
+                If Me.DownloadFilesFromWeb(manifestPath, Trgpath) Then
                     If TestFoundNewVersionFile() Then
                         found = True
                     End If
@@ -369,8 +369,8 @@ Public Class PrilefenUp
 
                     WriteToFileOfDirect(242, "Unzip update file was done successfully for version:" & NewUpdateVersionInWeb.ToString)
                     Dim R As RunOperation = GetDetailFromTempUpdateFile()
-                    Dim idDone As Boolean = R.UpdateSperatedPackage(mRelease, "ID", "")
-                    Dim versionDone As Boolean = R.UpdateSperatedPackage(mRelease, "Version", NewUpdateVersionInWeb)
+                    R.UpdateSperatedPackage(mRelease, "ID", "")
+                    R.UpdateSperatedPackage(mRelease, "Version", NewUpdateVersionInWeb)
                     stage = True
 
                 End If
@@ -402,15 +402,15 @@ Public Class PrilefenUp
 
         If ProcessAlreadyExist() Then
 
-            Dim doit As Boolean = GetDetailFromTempUpdateFile().UpdateSperatedPackage(mRelease, "Entering processUpdate ", "")
+            GetDetailFromTempUpdateFile().UpdateSperatedPackage(mRelease, "Entering processUpdate ", "")
             Try
                 Dim copy As Boolean = False
-                Dim rnode As XmlNodeList
+                Dim fileNodes As XmlNodeList
                 Dim vXmlDoc As XmlDocument
                 vXmlDoc = New XmlDocument
                 vXmlDoc.Load(newXmlFile)
-                rnode = vXmlDoc.SelectNodes("package/file")
-                For Each i As XmlNode In rnode
+                fileNodes = vXmlDoc.SelectNodes("package/file")
+                For Each i As XmlNode In fileNodes
                     copy = False
                     Dim destFile As String = i.Attributes("name").Value
                     Dim newFile As String = i.ChildNodes(0).InnerText
@@ -427,11 +427,11 @@ Public Class PrilefenUp
                         If df > 5 Then
                             oldFile = oldFile.Substring(0, df)
                         End If
-                        Dim Xname = New Version(oldFile)
+                        Dim manifestVersion = New Version(oldFile)
 
                         Dim verInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(fulldest)
                         Dim fileVersion = New Version(verInfo.ProductMajorPart & "." & verInfo.ProductMinorPart & "." & verInfo.ProductBuildPart & "." & verInfo.ProductPrivatePart)
-                        copy = (Xname.CompareTo(fileVersion) = 1)
+                        copy = (manifestVersion.CompareTo(fileVersion) = 1)
                         If copy = False Then
                             copy = fDate > FileDateTime(fulldest)
                         End If
@@ -454,7 +454,7 @@ Public Class PrilefenUp
                     ProcessUpdate = True
                     ProcessUpdateFileAndChangeCurrentDir()
                 Else
-                    Dim created As Boolean = CreateUpdateDir()
+                    CreateUpdateDir()
                 End If
             Catch ex As Exception
                 WriteToFileOfDirect(357, ex.ToString)
@@ -581,24 +581,24 @@ Public Class PrilefenUp
     End Sub
 
     Private Shared Function IfExist() As Boolean
-        Dim flg As Boolean = False
+        Dim found As Boolean = False
         Try
 
-            Dim bb As ServiceController() =
+            Dim services As ServiceController() =
                 System.ServiceProcess.ServiceController.GetServices
 
             Dim foundController As ServiceController =
-                bb.FirstOrDefault(Function(s) s.ServiceName = "prilefen-network")
+                services.FirstOrDefault(Function(s) s.ServiceName = "prilefen-network")
 
             If foundController Is Nothing Then
                 WriteToFileOfDirect(86, "No prilefen-network service found.")
             Else
-                flg = True
+                found = True
             End If
         Catch ex As Exception
             WriteToFileOfDirect(103, ex.ToString)
         End Try
-        Return flg
+        Return found
     End Function
 
     Private Shared Function IsStarted() As Boolean
@@ -619,12 +619,12 @@ Public Class PrilefenUp
     End Function
 
     Private Shared Function InitInstaller() As AssemblyInstaller
-        Dim cb As AssemblyInstaller =
+        Dim installer As AssemblyInstaller =
             New AssemblyInstaller(System.Reflection.Assembly.GetEntryAssembly.Location, Nothing)
 
         ' Enable UI
-        cb.UseNewContext = True
-        Return cb
+        installer.UseNewContext = True
+        Return installer
     End Function
 
     Private Shared Sub InstallAndStart()
@@ -639,24 +639,24 @@ Public Class PrilefenUp
         End If
 
         Try
-            Using cb As AssemblyInstaller = InitInstaller()
+            Using installer As AssemblyInstaller = InitInstaller()
 
                 ' Initialize the dictionary
                 Dim state As IDictionary = New Hashtable()
 
                 Try
                     ' Install the service
-                    cb.Install(state)
+                    installer.Install(state)
 
                     ' Commit the installation
-                    cb.Commit(state)
+                    installer.Commit(state)
 
                 Catch
                     WriteToFileOfDirect(143, "Update service could not be installed. Rolling back...")
 
                     Try
                         ' If failure was encountered, roll back...
-                        cb.Rollback(state)
+                        installer.Rollback(state)
 
                     Catch ex As Exception
                         WriteToFileOfDirect(147, "Failed to rollback the installation. Service may be in a questionable state.")
@@ -682,10 +682,10 @@ Public Class PrilefenUp
     Private Shared Sub Uninstall()
         If IfExist() Then
             Try
-                Using cb As AssemblyInstaller = InitInstaller()
+                Using installer As AssemblyInstaller = InitInstaller()
                     Dim state As IDictionary = New Hashtable()
                     Try
-                        cb.Uninstall(state)
+                        installer.Uninstall(state)
                     Catch
                         Throw
                     End Try

@@ -22,10 +22,10 @@ Public Class AdvancedSharingFixed
         <MarshalAs(UnmanagedType.LPWStr)> Public shi2_passwd As String
     End Structure
 
-    <DllImport("Netapi32.dll", CharSet:=CharSet.Unicode)> Private Shared Function NetShareAdd(p0 As String, p1 As Integer, ByRef p2 As SHARE_INFO_2, ByRef p3 As Integer) As Integer
+    <DllImport("Netapi32.dll", CharSet:=CharSet.Unicode)> Private Shared Function NetShareAdd(servername As String, level As Integer, ByRef buf As SHARE_INFO_2, ByRef parmErr As Integer) As Integer
     End Function
 
-    <DllImport("Netapi32.dll", CharSet:=CharSet.Unicode)> Private Shared Function NetShareDel(p0 As String, p1 As String, p2 As Integer) As Integer
+    <DllImport("Netapi32.dll", CharSet:=CharSet.Unicode)> Private Shared Function NetShareDel(servername As String, netname As String, reserved As Integer) As Integer
     End Function
 
     Private Shared Sub AddAccessFix(folderpath As String)
@@ -51,13 +51,13 @@ Public Class AdvancedSharingFixed
     Public Shared Function SharePublicDocumentsFixed(folderPath As String, shareName As String) As Boolean
         ' Ensure the folder exists
         If Not Directory.Exists(folderPath) Then
-            Dim di = Directory.CreateDirectory(folderPath)
+            Directory.CreateDirectory(folderPath)
         End If
 
         Try
             AddAccessFix(folderPath)
         Catch ex As Exception
-            Dim rsl = MessageBox.Show("Error: Failed to grant access rights to sharing folder: " & vbCrLf & "Desc: " & ex.Message)
+            MessageBox.Show("Error: Failed to grant access rights to sharing folder: " & vbCrLf & "Desc: " & ex.Message)
             Return False
         End Try
 
@@ -75,7 +75,7 @@ Public Class AdvancedSharingFixed
 
         If ret = 2118 Then
             ' The share exists; delete it and try again
-            Dim delRet As Integer = NetShareDel(Nothing, shareName, 0)
+            NetShareDel(Nothing, shareName, 0)
             ret = NetShareAdd(Nothing, 2, shinfo, parmError)
         End If
 
