@@ -205,22 +205,22 @@ Public NotInheritable Class PrintExtensions
                                    FontSize As Integer,
                                    TextAlign As TextAlignment,
                                    Optional Plain As Boolean = False)
-        Dim pvpv = New Window
+        Dim previewWindow = New Window
         ' Plain renders the source element as it is. Otherwise a layout with a header, underlines
         ' and a grid copy is built first.
         If Plain Then
-            pvpv.Content = New DocumentViewer With
+            previewWindow.Content = New DocumentViewer With
             {.Document = GenerateFlowDocumentPlain(CType(source, FrameworkElement), New PrintDialog, Pagesize, TopOffset, FontFamily, FontSize, TextAlign)}
 
         Else
-            pvpv.Content = New DocumentViewer With
+            previewWindow.Content = New DocumentViewer With
             {.Document = GenerateFlowDocument(CType(source, FrameworkElement), New PrintDialog, Pagesize, TopOffset, FontFamily, FontSize, TextAlign)}
 
         End If
 
-        pvpv.Title = "Preview: " & CurrentSize
+        previewWindow.Title = "Preview: " & CurrentSize
         ' Blocks until the preview window is closed.
-        Dim r = pvpv.ShowDialog
+        Dim r = previewWindow.ShowDialog
     End Sub
 
 

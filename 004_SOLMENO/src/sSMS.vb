@@ -156,10 +156,10 @@ Partial Public Class sSMS
         Return textMobile
     End Function
 
-    Private Function jw_Balance(ByVal str1 As String, ByVal str2 As String) As String
+    Private Function jw_Balance(ByVal userName As String, ByVal password As String) As String
 
         Dim response As String = ""
-        Dim sendURL As String = Connection.SystemInfo.GatewayUrl & "/API/sendsms.php?username=" & QueryValue(str1) & "&password=" & QueryValue(str2)
+        Dim sendURL As String = Connection.SystemInfo.GatewayUrl & "/API/sendsms.php?username=" & QueryValue(userName) & "&password=" & QueryValue(password)
 
         Try
             response = New System.Net.WebClient().DownloadString(sendURL)
@@ -738,7 +738,7 @@ Partial Public Class sSMS
                 End If
 
                 If mobileNum > 0 Then
-                    Dim MOB As String = CStr(mobileNum)
+                    Dim MOB As String = mobileNum
 
                     If MOB <> String.Empty Then
                         Dim Message As String
