@@ -1208,7 +1208,7 @@ Public Class PXVM
                         i.Deleted = True
                         i.Deleted_Date = Date.Now
                         Dbx.SaveChanges()
-                        ITMS.SyncDataClass.AddTrtPayLog(Generals.Commando.Payments, 22, i.buulshitID, Generals.UpdateType.Deleted, CStr(i.FinLogId), 0)
+                        ITMS.SyncDataClass.AddTrtPayLog(Generals.Commando.Payments, Generals.TableCode.Finance, i.buulshitID, Generals.UpdateType.Deleted, CStr(i.FinLogId), 0)
                     Else
                         i.Deleted = True
                     End If

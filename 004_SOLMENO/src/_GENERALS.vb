@@ -46,11 +46,11 @@ Public Class PX_Pics
                         If ITMX.GlobalID.HasValue Then
                             ' The code 16 is used for both add and delete of a Pic, so the two
                             ' must stay equal.
-                            Call New SyncData().Command(Commando.DataSync, 16, ITMX.ID, UpdateType.Add_, CStr(ITMX.GlobalID.Value), 0)
+                            Call New SyncData().Command(Commando.DataSync, TableCode.Pictures, ITMX.ID, UpdateType.Add_, CStr(ITMX.GlobalID.Value), 0)
                         Else
                             ' Without a GlobalID the add is still queued, with an empty string
                             ' in its place.
-                            Call New SyncData().Command(Commando.DataSync, 16, ITMX.ID, UpdateType.Add_, "", 0)
+                            Call New SyncData().Command(Commando.DataSync, TableCode.Pictures, ITMX.ID, UpdateType.Add_, "", 0)
                         End If
                     End If
                 Next
@@ -64,9 +64,9 @@ Public Class PX_Pics
                         ITMX.Deleted_Date = Now
                         Me.Context.SaveChanges()
                         If ITMX.GlobalID.HasValue Then
-                            Call New SyncData().Command(Commando.DataSync, 16, ITMX.ID, UpdateType.Delite, CStr(ITMX.GlobalID.Value), 0)
+                            Call New SyncData().Command(Commando.DataSync, TableCode.Pictures, ITMX.ID, UpdateType.Delite, CStr(ITMX.GlobalID.Value), 0)
                         Else
-                            Call New SyncData().Command(Commando.DataSync, 16, ITMX.ID, UpdateType.Delite, "", 0)
+                            Call New SyncData().Command(Commando.DataSync, TableCode.Pictures, ITMX.ID, UpdateType.Delite, "", 0)
                         End If
                     Else
                         ITMX.Deleted = True
@@ -120,7 +120,7 @@ Public Class PX_Prescriptions
                         ' which If treats as False. Such prescriptions are saved but never
                         ' queued for sync.
                         If ITMX.GlobalID > 0 Then
-                            Call New SyncData().Command(Commando.DataSync, 14, ITMX.ID, UpdateType.Add_, CStr(ITMX.GlobalID.Value), 0)
+                            Call New SyncData().Command(Commando.DataSync, TableCode.Prescriptions, ITMX.ID, UpdateType.Add_, CStr(ITMX.GlobalID.Value), 0)
                         End If
                     End If
                 Next
@@ -130,7 +130,7 @@ Public Class PX_Prescriptions
                         ITMX.Deleted = True
                         ITMX.Deleted_Date = Now
                         Me.Context.SaveChanges()
-                        Call New SyncData().Command(Commando.DataSync, 14, ITMX.ID, UpdateType.Delite, CStr(ITMX.GlobalID.Value), 0)
+                        Call New SyncData().Command(Commando.DataSync, TableCode.Prescriptions, ITMX.ID, UpdateType.Delite, CStr(ITMX.GlobalID.Value), 0)
                     Else
                         ITMX.Deleted = True
                     End If

@@ -126,7 +126,7 @@ Partial Public Class sOutlook
                             Ap.A_pvt_SMS = True
                             error_append = True
                             'Track Appointment modification
-                            dbsavechanges.Command(Commando.Update_Send_Reminder, 6, Ap.Id, UpdateType.Updated, "", 0)
+                            dbsavechanges.Command(Commando.Update_Send_Reminder, TableCode.Appointments, Ap.Id, UpdateType.Updated, "", 0)
                         End If
                     End If
                 Next

@@ -749,7 +749,7 @@ Partial Public Class sSMS
                             CurrAppointment.SMS_Status = True
                             Init_SMS_Message = True
                             Connection.UpdateGroup()
-                            Connection.SyncManager.AddCommand(DDB.Generals.Commando.Update, 6, CurrAppointment.App_ID, DDB.Generals.UpdateType.Edit, "", 0)
+                            Connection.SyncManager.AddCommand(DDB.Generals.Commando.Update, DDB.Generals.TableCode.Appointments, CurrAppointment.App_ID, DDB.Generals.UpdateType.Edit, "", 0)
                         Else
                             Connection.SystemMessage.AddError(9814, "حدث خطأ أثناء الإرسال", "")
                         End If
