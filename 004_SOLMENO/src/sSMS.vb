@@ -327,26 +327,26 @@ Partial Public Class sSMS
     End Function
 
     Private Function GetMo(_mo As String) As Object
-        Dim _S As String = ""
+        Dim MsgResults As String = ""
         Select Case _mo
             Case "Exit"
-                _S = Connection.LanguageSys.GetMessage("تم فشل الاتصال")
+                MsgResults = Connection.LanguageSys.GetMessage("تم فشل الاتصال")
             Case "1.1"
-                _S = Connection.LanguageSys.GetMessage("خطأ في عنوان الاتصال")
+                MsgResults = Connection.LanguageSys.GetMessage("خطأ في عنوان الاتصال")
             Case "1.2"
-                _S = Connection.LanguageSys.GetMessage("رقم الجوال غير صحيح")
+                MsgResults = Connection.LanguageSys.GetMessage("رقم الجوال غير صحيح")
             Case "1.3"
-                _S = Connection.LanguageSys.GetMessage("الرسالة أكثر من 1000 رمز")
+                MsgResults = Connection.LanguageSys.GetMessage("الرسالة أكثر من 1000 رمز")
             Case "1.4"
-                _S = Connection.LanguageSys.GetMessage("يوجد رمز غير مسموح به في نص الرسالة")
+                MsgResults = Connection.LanguageSys.GetMessage("يوجد رمز غير مسموح به في نص الرسالة")
             Case "1.5"
-                _S = Connection.LanguageSys.GetMessage("اللغة غير مدعومة")
+                MsgResults = Connection.LanguageSys.GetMessage("اللغة غير مدعومة")
             Case "1.6"
-                _S = Connection.LanguageSys.GetMessage("طريقة التشفير غير صحيحة")
+                MsgResults = Connection.LanguageSys.GetMessage("طريقة التشفير غير صحيحة")
             Case Else
-                _S = Connection.LanguageSys.GetMessage("S14")
+                MsgResults = Connection.LanguageSys.GetMessage("S14")
         End Select
-        Return _S
+        Return MsgResults
     End Function
 
     Private Function Convert(ByVal text As String) As String
