@@ -146,7 +146,7 @@ Public Class AccountingPayment
     Public Function Load_TRT(ByVal bias As DDB.Bias,
                              ByVal thisTreatPayment As DDB.TreatPayment) As DDB.TrtTransaction
 
-        Dim fkm As Decimal = bias.ForeignMo
+        Dim foreignMo As Decimal = bias.ForeignMo
 
         Dim fomo As Decimal = bias.Fomo
 
@@ -195,7 +195,7 @@ Public Class AccountingPayment
                 paymentPart.PayType = 1
             End If
 
-            paymentPart.PatMo = fkm
+            paymentPart.PatMo = foreignMo
 
             paymentPart.ToPay = osFromPat
 
@@ -203,15 +203,15 @@ Public Class AccountingPayment
 
             paymentPart.PatSpcl = Math.Round(percent, 2)
 
-            ' For example, fkm 500, insurance 300 and refund 50 give a TrtCost of 150.
-            paymentPart.TrtCost = fkm - osFromInsuranceMo - osFromPat
+            ' For example, foreignMo 500, insurance 300 and refund 50 give a TrtCost of 150.
+            paymentPart.TrtCost = foreignMo - osFromInsuranceMo - osFromPat
 
             'Update also the trt item's money, (pat's part of payment)
             paymentPart.AmountFromPat = paymentPart.XrinmoPat - paymentPart.PrinmoPat
 
         Else
 
-            paymentPart.PatMo = fkm
+            paymentPart.PatMo = foreignMo
 
             paymentPart.ToPay = 0
 
