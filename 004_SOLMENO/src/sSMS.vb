@@ -156,10 +156,10 @@ Partial Public Class sSMS
         Return textMobile
     End Function
 
-    Private Function jw_Balance(ByVal str1 As String, ByVal str2 As String) As String
+    Private Function jw_Balance(ByVal userName As String, ByVal password As String) As String
 
         Dim response As String = ""
-        Dim sendURL As String = Connection.SystemInfo.GatewayUrl & "/API/sendsms.php?username=" & QueryValue(str1) & "&password=" & QueryValue(str2)
+        Dim sendURL As String = Connection.SystemInfo.GatewayUrl & "/API/sendsms.php?username=" & QueryValue(userName) & "&password=" & QueryValue(password)
 
         Try
             response = New System.Net.WebClient().DownloadString(sendURL)
@@ -327,26 +327,26 @@ Partial Public Class sSMS
     End Function
 
     Private Function GetMo(_mo As String) As Object
-        Dim _S As String = ""
+        Dim MsgResults As String = ""
         Select Case _mo
             Case "Exit"
-                _S = Connection.LanguageSys.GetMessage("تم فشل الاتصال")
+                MsgResults = Connection.LanguageSys.GetMessage("تم فشل الاتصال")
             Case "1.1"
-                _S = Connection.LanguageSys.GetMessage("خطأ في عنوان الاتصال")
+                MsgResults = Connection.LanguageSys.GetMessage("خطأ في عنوان الاتصال")
             Case "1.2"
-                _S = Connection.LanguageSys.GetMessage("رقم الجوال غير صحيح")
+                MsgResults = Connection.LanguageSys.GetMessage("رقم الجوال غير صحيح")
             Case "1.3"
-                _S = Connection.LanguageSys.GetMessage("الرسالة أكثر من 1000 رمز")
+                MsgResults = Connection.LanguageSys.GetMessage("الرسالة أكثر من 1000 رمز")
             Case "1.4"
-                _S = Connection.LanguageSys.GetMessage("يوجد رمز غير مسموح به في نص الرسالة")
+                MsgResults = Connection.LanguageSys.GetMessage("يوجد رمز غير مسموح به في نص الرسالة")
             Case "1.5"
-                _S = Connection.LanguageSys.GetMessage("اللغة غير مدعومة")
+                MsgResults = Connection.LanguageSys.GetMessage("اللغة غير مدعومة")
             Case "1.6"
-                _S = Connection.LanguageSys.GetMessage("طريقة التشفير غير صحيحة")
+                MsgResults = Connection.LanguageSys.GetMessage("طريقة التشفير غير صحيحة")
             Case Else
-                _S = Connection.LanguageSys.GetMessage("S14")
+                MsgResults = Connection.LanguageSys.GetMessage("S14")
         End Select
-        Return _S
+        Return MsgResults
     End Function
 
     Private Function Convert(ByVal text As String) As String
@@ -738,7 +738,7 @@ Partial Public Class sSMS
                 End If
 
                 If mobileNum > 0 Then
-                    Dim MOB As String = CStr(mobileNum)
+                    Dim MOB As String = mobileNum
 
                     If MOB <> String.Empty Then
                         Dim Message As String
@@ -749,7 +749,7 @@ Partial Public Class sSMS
                             CurrAppointment.SMS_Status = True
                             Init_SMS_Message = True
                             Connection.UpdateGroup()
-                            Connection.SyncManager.AddCommand(DDB.Generals.Commando.Update, 6, CurrAppointment.App_ID, DDB.Generals.UpdateType.Edit, "", 0)
+                            Connection.SyncManager.AddCommand(DDB.Generals.Commando.Update, DDB.Generals.TableCode.Appointments, CurrAppointment.App_ID, DDB.Generals.UpdateType.Edit, "", 0)
                         Else
                             Connection.SystemMessage.AddError(9814, "حدث خطأ أثناء الإرسال", "")
                         End If
