@@ -1,5 +1,5 @@
 ' Members of M that nothing calls (one handles a worker that nothing runs), moved here from Main.xaml.vb,
-' M.2.vb, M.2.xaml.vb and M.6.xaml.vb. They need DBSettings, AppGlobals, the msg resources, the
+' M.BackstageAndClosing.vb, M.LifecycleAndPermissions.vb and M.KeysAndStartup.vb. They need DBSettings, AppGlobals, the msg resources, the
 ' Outlook and UDP intercom helpers and entity columns that exist nowhere, so DENTEX.vbproj leaves
 ' this file out of the build (README).
 Partial Public Class M
