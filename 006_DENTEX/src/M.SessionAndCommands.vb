@@ -14,7 +14,7 @@ Partial Public Class M
 
 #Region "State"
     Private fullpat As Object
-    Private XaggedControl As Object = New ContentControl()
+    Private DragVisualControl As Object = New ContentControl()
     Private close_this_M As Boolean
     Private error_condition As Integer
     Private MODEAPP As Boolean
@@ -292,7 +292,7 @@ Partial Public Class M
     ''' <summary>Patient files (PaneFiles) from the library group.</summary>
     Private Sub PixRibbonButton_Click(sender As Object, e As RoutedEventArgs)
         Dim open As PaneFiles = RadDocking.ChildrenOfType(Of PaneFiles)().FirstOrDefault()
-        If open IsNot Nothing Then open.IsActive = True Else CreateFileScustManger(sender, e, New PaneFiles())
+        If open IsNot Nothing Then open.IsActive = True Else AddFilesPane(sender, e, New PaneFiles())
     End Sub
     ''' <summary>
     ''' Marks the patients deleted and takes them out of the shared patients list, whose delete
@@ -386,7 +386,7 @@ Partial Public Class M
         REPORT(n, CStr(fullpat), NameOf(InfoPatientCommand))
     End Sub
     Private Sub EditPatientCommand(win As M)
-        If win.fullpat IsNot Nothing Then win.doAOndd(win.fullpat)
+        If win.fullpat IsNot Nothing Then win.OpenItemPane(win.fullpat)
     End Sub
     Private Sub ConsultCommand(id As String)
         LoadSched()

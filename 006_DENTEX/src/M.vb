@@ -22,58 +22,58 @@ Imports System.Linq.Expressions
 Partial Public Class M
     Inherits RadRibbonWindow
 
-    Private rght As RadTreeViewItem
+    Private rightClickedItem As RadTreeViewItem
 
 #Region "Event handlers"
 
     Private Sub RadRibbonButton3_Click(sender As Object, e As RoutedEventArgs)
         ' Only one payroll pane is kept. An existing one, even if hidden, is shown and
         ' activated instead of adding another.
-        Dim loops As IEnumerable(Of PanePaychecks) = RadDocking.ChildrenOfType(Of PanePaychecks)()
+        Dim openPanes As IEnumerable(Of PanePaychecks) = RadDocking.ChildrenOfType(Of PanePaychecks)()
 
-        Dim cu As PanePaychecks = loops.FirstOrDefault()
-        If cu IsNot Nothing Then
-            cu.IsHidden = False
-            cu.IsActive = True
+        Dim openPane As PanePaychecks = openPanes.FirstOrDefault()
+        If openPane IsNot Nothing Then
+            openPane.IsHidden = False
+            openPane.IsActive = True
         Else
-            Dim lodpsnew As PanePaychecks = New PanePaychecks()
-            Dim xddd As Integer = Docgroup.Items.Add(lodpsnew)
+            Dim newPane As PanePaychecks = New PanePaychecks()
+            Dim paneIndex As Integer = Docgroup.Items.Add(newPane)
         End If
 
     End Sub
 
 
     ' open pane for files browsing
-    Private Sub CreateFileScustManger(sender As Object, e As RoutedEventArgs, docto As PaneFiles)
-        docto.DataContext = FilesData
-        Dim lodpsnews As Integer = Docgroup.Items.Add(docto)
+    Private Sub AddFilesPane(sender As Object, e As RoutedEventArgs, filesPane As PaneFiles)
+        filesPane.DataContext = FilesData
+        Dim paneIndex As Integer = Docgroup.Items.Add(filesPane)
     End Sub
 
     Private Sub RadRibbonButton00_Click(sender As Object, e As RoutedEventArgs)
-        Dim loops As IEnumerable(Of PaneUsers) = RadDocking.ChildrenOfType(Of PaneUsers)()
+        Dim openPanes As IEnumerable(Of PaneUsers) = RadDocking.ChildrenOfType(Of PaneUsers)()
 
-        Dim cu As PaneUsers = loops.FirstOrDefault()
-        If cu IsNot Nothing Then
-            cu.IsHidden = False
-            cu.IsActive = True
+        Dim openPane As PaneUsers = openPanes.FirstOrDefault()
+        If openPane IsNot Nothing Then
+            openPane.IsHidden = False
+            openPane.IsActive = True
         Else
-            Dim lodpsnew As PaneUsers = New PaneUsers()
-            Dim xddd As Integer = Docgroup.Items.Add(lodpsnew)
+            Dim newPane As PaneUsers = New PaneUsers()
+            Dim paneIndex As Integer = Docgroup.Items.Add(newPane)
         End If
 
     End Sub
 
 
     Private Sub RadRibbonButton01_Click(sender As Object, e As RoutedEventArgs)
-        Dim loops As IEnumerable(Of PaneLog) = RadDocking.ChildrenOfType(Of PaneLog)()
+        Dim openPanes As IEnumerable(Of PaneLog) = RadDocking.ChildrenOfType(Of PaneLog)()
 
-        Dim cu As PaneLog = loops.FirstOrDefault()
-        If cu IsNot Nothing Then
-            cu.IsHidden = False
-            cu.IsActive = True
+        Dim openPane As PaneLog = openPanes.FirstOrDefault()
+        If openPane IsNot Nothing Then
+            openPane.IsHidden = False
+            openPane.IsActive = True
         Else
-            Dim lodpsnew As PaneLog = New PaneLog()
-            Dim xddd As Integer = Docgroup.Items.Add(lodpsnew)
+            Dim newPane As PaneLog = New PaneLog()
+            Dim paneIndex As Integer = Docgroup.Items.Add(newPane)
         End If
 
     End Sub
@@ -81,27 +81,27 @@ Partial Public Class M
 
     Private Sub publicbtn_Click(sender As Object, e As RoutedEventArgs)
 
-        Dim loops As IEnumerable(Of PaneReport) = RadDocking.ChildrenOfType(Of PaneReport)()
-        Dim cu As PaneReport = loops.FirstOrDefault()
-        If cu IsNot Nothing Then
-            cu.IsHidden = False
-            cu.IsActive = True
+        Dim openPanes As IEnumerable(Of PaneReport) = RadDocking.ChildrenOfType(Of PaneReport)()
+        Dim openPane As PaneReport = openPanes.FirstOrDefault()
+        If openPane IsNot Nothing Then
+            openPane.IsHidden = False
+            openPane.IsActive = True
         Else
-            Dim lodpsnew As PaneReport = New PaneReport()
-            Dim xddd As Integer = Docgroup.Items.Add(lodpsnew)
+            Dim newPane As PaneReport = New PaneReport()
+            Dim paneIndex As Integer = Docgroup.Items.Add(newPane)
         End If
 
     End Sub
 
     Private Sub partners_Click(sender As Object, e As RoutedEventArgs)
-        Dim loops As IEnumerable(Of PaneStorage) = RadDocking.ChildrenOfType(Of PaneStorage)()
-        Dim cu As PaneStorage = loops.FirstOrDefault()
-        If cu IsNot Nothing Then
-            cu.IsHidden = False
-            cu.IsActive = True
+        Dim openPanes As IEnumerable(Of PaneStorage) = RadDocking.ChildrenOfType(Of PaneStorage)()
+        Dim openPane As PaneStorage = openPanes.FirstOrDefault()
+        If openPane IsNot Nothing Then
+            openPane.IsHidden = False
+            openPane.IsActive = True
         Else
-            Dim lodnew As PaneStorage = New PaneStorage()
-            Dim xddd As Integer = Docgroup.Items.Add(lodnew)
+            Dim newPane As PaneStorage = New PaneStorage()
+            Dim paneIndex As Integer = Docgroup.Items.Add(newPane)
         End If
     End Sub
 
@@ -112,15 +112,15 @@ Partial Public Class M
     Private Sub LoadSched()
         ' The schedule pane is bound to the shared Schedule object, so all views edit the same
         ' appointment collection.
-        Dim loops As PaneSched = RadDocking.ChildrenOfType(Of PaneSched)().FirstOrDefault()
-        If Not loops Is Nothing Then
-            loops.IsHidden = False
-            loops.IsActive = True
+        Dim openPane As PaneSched = RadDocking.ChildrenOfType(Of PaneSched)().FirstOrDefault()
+        If Not openPane Is Nothing Then
+            openPane.IsHidden = False
+            openPane.IsActive = True
         Else
 
-            Dim codoop As PaneSched = New PaneSched() With {.DataContext = Schedule}
+            Dim newPane As PaneSched = New PaneSched() With {.DataContext = Schedule}
 
-            Dim xddd As Integer = Docgroup.Items.Add(codoop)
+            Dim paneIndex As Integer = Docgroup.Items.Add(newPane)
         End If
     End Sub
 
@@ -215,22 +215,22 @@ Partial Public Class M
         SearchBox.Text = String.Empty
         OpenmaaPaties()
     End Sub
-    Private Sub OpenPption(andeOnloop As People, Optional NewPat As Boolean = False)
+    Private Sub AddPersonPane(person As People, Optional NewPat As Boolean = False)
 
-        fullpat = andeOnloop
+        fullpat = person
 
         ' Every call builds a new group and split container, so repeated calls stack separate
         ' panes.
-        Dim parou As RadPaneGroup = New RadPaneGroup()
-        Dim Radner As RadSplitContainer = New RadSplitContainer()
+        Dim paneGroup As RadPaneGroup = New RadPaneGroup()
+        Dim splitContainer As RadSplitContainer = New RadSplitContainer()
         Dim Pane As RadPane = New RadPane()
 
         ' Patients whose FileState differs from ActiveFileState are passed to OpenOrder
         ' instead of getting a pane, but only while RestrictOpenFiles is set.
-        If TryCast(andeOnloop, Patiants) IsNot Nothing Then
-            If andeOnloop.Deleted = False Or andeOnloop.Deleted = True Then
-                If Not CType(andeOnloop, Patiants).FileState = ActiveFileState And RestrictOpenFiles Then
-                    OpenOrder(CType(andeOnloop, Patiants))
+        If TryCast(person, Patiants) IsNot Nothing Then
+            If person.Deleted = False Or person.Deleted = True Then
+                If Not CType(person, Patiants).FileState = ActiveFileState And RestrictOpenFiles Then
+                    OpenOrder(CType(person, Patiants))
 
                     Return
                 End If
@@ -238,23 +238,23 @@ Partial Public Class M
             End If
         End If
 
-        ' The header is the lookup key. OpenPersonPane and doAOndd find an open file by
+        ' The header is the lookup key. OpenPersonPane and OpenItemPane find an open file by
         ' comparing this exact text, so changing its format makes them open duplicate panes.
         Pane = New PaneHolder With {
             .NewPpL = NewPat,
-            .DataContext = andeOnloop,
-            .Header = 2794.InterfaceText() & andeOnloop.PersonId.ToString(),
+            .DataContext = person,
+            .Header = 2794.InterfaceText() & person.PersonId.ToString(),
             .FlowDirection = If(CurrentLanguage = ProgramLanguage.Arabic, System.Windows.FlowDirection.RightToLeft, System.Windows.FlowDirection.LeftToRight)}
-        parou.AddItem(Pane, DockPosition.Top)
-        Dim xddd As Integer = Radner.Items.Add(parou)
-        Dim xdd As Integer = Ctr.Items.Add(Radner)
+        paneGroup.AddItem(Pane, DockPosition.Top)
+        Dim groupIndex As Integer = splitContainer.Items.Add(paneGroup)
+        Dim containerIndex As Integer = Ctr.Items.Add(splitContainer)
 
         FloatExpand(Pane)
 
     End Sub
 
 
-    Private Sub OpenOrder(andeOnloop As Patiants)
+    Private Sub OpenOrder(person As Patiants)
 
     End Sub
 
@@ -281,7 +281,7 @@ Partial Public Class M
 
             ' NewPatient is opened with the new-file flag so the pane treats it as unsaved.
             Dim andorx As People = DirectCast(NewPatient, People)
-            OpenPption(andorx, True)
+            AddPersonPane(andorx, True)
         Catch ex As Exception
             ExceptionCheck(ex, "")
             LogError(900, ex.Message & 1152.InterfaceText() & If(ex.InnerException Is Nothing, "", ex.InnerException.Message), "")
@@ -330,86 +330,86 @@ Partial Public Class M
     End Sub
 
 
-    Private dble As RadTreeViewItem
+    Private selectedTreeItem As RadTreeViewItem
 
 #Region "Opstree event handlers"
     Private Sub opstree_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs)
-        If dble Is Nothing Then Return
-        If dble.Level = 0 Then
-            fullpat = dble.Item
-            doAOndd(fullpat)
+        If selectedTreeItem Is Nothing Then Return
+        If selectedTreeItem.Level = 0 Then
+            fullpat = selectedTreeItem.Item
+            OpenItemPane(fullpat)
         End If
     End Sub
 
     Private Sub opstree_TouchDown(sender As Object, e As TouchEventArgs)
-        If dble Is Nothing Then Return
-        If dble.Level = 0 Then
-            fullpat = dble.Item
+        If selectedTreeItem Is Nothing Then Return
+        If selectedTreeItem.Level = 0 Then
+            fullpat = selectedTreeItem.Item
             If TryCast(fullpat, DatabaseAppointments) Is Nothing Then
                 If TryCast(fullpat, Worker) IsNot Nothing Then
 
                     ' Intercom panes are matched by reference to the worker object, giving one
                     ' pane per worker.
-                    Dim loppn As PaneIntercome = Docgroup.ChildrenOfType(Of PaneIntercome)().Where(Function(pan As PaneIntercome) pan.DataContext Is fullpat).FirstOrDefault()
+                    Dim openPane As PaneIntercome = Docgroup.ChildrenOfType(Of PaneIntercome)().Where(Function(pan As PaneIntercome) pan.DataContext Is fullpat).FirstOrDefault()
 
-                    If loppn Is Nothing Then
+                    If openPane Is Nothing Then
 
                         ' LoginUser is the first worker flagged as current. It is Nothing if
                         ' none is flagged.
-                        Dim organe As Worker = User.Workers.Where(Function(wk As Worker) wk.IsCurrentUser).FirstOrDefault()
+                        Dim loginUser As Worker = User.Workers.Where(Function(wk As Worker) wk.IsCurrentUser).FirstOrDefault()
 
-                        Dim Edddifnew As New PaneIntercome With {.DataContext = fullpat, .LoginUser = organe}
+                        Dim newPane As New PaneIntercome With {.DataContext = fullpat, .LoginUser = loginUser}
 
-                        Dim xd As Integer = Docgroup.Items.Add(Edddifnew)
+                        Dim paneIndex As Integer = Docgroup.Items.Add(newPane)
                         Return
                     End If
 
-                    loppn.IsHidden = False
-                    loppn.IsActive = True
+                    openPane.IsHidden = False
+                    openPane.IsActive = True
                     Return
                 End If
 
-                doAOndd(fullpat)
+                OpenItemPane(fullpat)
             End If
         End If
     End Sub
     ''' <summary>
     ''' Subroutine handles submethod 
     ''' </summary>
-    ''' <param name="objDoub"></param>
+    ''' <param name="item"></param>
     ''' <remarks></remarks>
-    Private Sub doAOndd(objDoub As Object)
+    Private Sub OpenItemPane(item As Object)
 
-        Dim PaneReplik As Object = objDoub
+        Dim target As Object = item
         ' The tree's current selection takes precedence over the passed object.
         If opstree.SelectedItem IsNot Nothing Then
-            PaneReplik = opstree.SelectedItem
+            target = opstree.SelectedItem
         End If
 
-        Dim loogvtoech As IEnumerable
-        Dim hhhh As List(Of Object)
+        Dim panes As IEnumerable
+        Dim holders As List(Of Object)
 
-        If PaneReplik Is Nothing = False Then
+        If target Is Nothing = False Then
 
-            loogvtoech = RadDocking.ChildrenOfType(Of RadPane)()
+            panes = RadDocking.ChildrenOfType(Of RadPane)()
 
-            If TryCast(PaneReplik, Patiants) IsNot Nothing Then
-                OpenPersonPane(PaneReplik)
+            If TryCast(target, Patiants) IsNot Nothing Then
+                OpenPersonPane(target)
                 Return
             End If
 
-            If TryCast(PaneReplik, DatabaseAppointments) IsNot Nothing Then
+            If TryCast(target, DatabaseAppointments) IsNot Nothing Then
 
-                hhhh = (From sd As Object In loogvtoech
+                holders = (From sd As Object In panes
                         Where TypeOf sd Is PaneHolder
                         Select sd).ToList()
 
-                For Each CN29 As PaneHolder In hhhh
+                For Each holder As PaneHolder In holders
                     '' check if there is an open pane
-                    If CN29.Header = 2794.InterfaceText() & CStr(PaneReplik.Patiants) Then
+                    If holder.Header = 2794.InterfaceText() & CStr(target.Patiants) Then
 
-                        If Not CN29.IsActive Then
-                            CN29.IsActive = True
+                        If Not holder.IsActive Then
+                            holder.IsActive = True
                         End If
                         Return
                     End If
@@ -418,20 +418,20 @@ Partial Public Class M
 
                 ' A linked People object is preferred. The Patiants id is used only when no
                 ' People object is linked.
-                If PaneReplik.People Is Nothing = False Then
-                    OpenPption(CType(PaneReplik.People, Patiants), False)
+                If target.People Is Nothing = False Then
+                    AddPersonPane(CType(target.People, Patiants), False)
                     Return
                 End If
 
-                If PaneReplik.Patiants Is Nothing = False Then
+                If target.Patiants Is Nothing = False Then
                     ' An id of zero or less opens nothing and logs nothing.
-                    If PaneReplik.Patiants > 0 Then
+                    If target.Patiants > 0 Then
                         '''' using linq select the required
-                        Dim Pts As Patiants = (From pn In User.Patiants
-                                               Where pn.id = PaneReplik.Patiants).FirstOrDefault()
+                        Dim patient As Patiants = (From pn In User.Patiants
+                                               Where pn.id = target.Patiants).FirstOrDefault()
 
-                        If Pts Is Nothing = False Then
-                            OpenPption(Pts, False)
+                        If patient Is Nothing = False Then
+                            AddPersonPane(patient, False)
                             Return
                         End If
                         ' The id was not found among User.Patiants, so the error is logged and
@@ -441,17 +441,17 @@ Partial Public Class M
                     End If
                 End If
 
-            ElseIf TryCast(PaneReplik, OrgnizStructure) Is Nothing Then
+            ElseIf TryCast(target, OrgnizStructure) Is Nothing Then
 
-                If TryCast(PaneReplik, Worker) IsNot Nothing Then
+                If TryCast(target, Worker) IsNot Nothing Then
                     opstree.Items.Refresh()
                     Return
                 End If
 
                 ' OrgnizStructure and OrnRol items fall through and open nothing.
-                If TryCast(PaneReplik, OrnRol) Is Nothing Then
-                    If TryCast(PaneReplik, Worker) IsNot Nothing Then
-                        OpenPersonPane(PaneReplik)
+                If TryCast(target, OrnRol) Is Nothing Then
+                    If TryCast(target, Worker) IsNot Nothing Then
+                        OpenPersonPane(target)
                     End If
                 End If
 
@@ -475,20 +475,20 @@ Partial Public Class M
             End If
         Next
 
-        OpenPption(CType(person, People), False)
+        AddPersonPane(CType(person, People), False)
     End Sub
 
     Private Sub opstree_Selected(sender As Object, e As RadRoutedEventArgs)
 
-        ' dble holds the last selected tree item. The double-click, touch and right-click
+        ' selectedTreeItem holds the last selected tree item. The double-click, touch and right-click
         ' handlers depend on it and do nothing until a selection has happened.
-        dble = TryCast(e.OriginalSource, RadTreeViewItem)
-        If dble Is Nothing = False Then
+        selectedTreeItem = TryCast(e.OriginalSource, RadTreeViewItem)
+        If selectedTreeItem Is Nothing = False Then
 
 
             ' Only top-level items are handled. Nested items leave fullpat unchanged.
-            If dble.Level = 0 Then
-                fullpat = dble.Item
+            If selectedTreeItem.Level = 0 Then
+                fullpat = selectedTreeItem.Item
 
 
                 If TryCast(fullpat, Patiants) IsNot Nothing Then
@@ -518,26 +518,26 @@ Partial Public Class M
         ' Find which treeviewitem is pressed
 
 
-        If dble Is Nothing Then Return
+        If selectedTreeItem Is Nothing Then Return
 
         ' The click usually lands on an inner element of the item template, so the loop climbs
         ' the visual tree until it reaches the enclosing RadTreeViewItem.
-        Dim Loopo As UIElement = TryCast(VisualTreeHelper.GetParent(TryCast(e.OriginalSource, UIElement)), UIElement)
-        While Loopo Is Nothing = False AndAlso TryCast(Loopo, RadTreeViewItem) Is Nothing
-            Loopo = TryCast(VisualTreeHelper.GetParent(Loopo), UIElement)
+        Dim element As UIElement = TryCast(VisualTreeHelper.GetParent(TryCast(e.OriginalSource, UIElement)), UIElement)
+        While element Is Nothing = False AndAlso TryCast(element, RadTreeViewItem) Is Nothing
+            element = TryCast(VisualTreeHelper.GetParent(element), UIElement)
 
         End While
-        rght = TryCast(Loopo, RadTreeViewItem)
+        rightClickedItem = TryCast(element, RadTreeViewItem)
 
-        If rght Is Nothing Then
+        If rightClickedItem Is Nothing Then
             Return
         End If
 
         ' Clearing the selection first leaves the right-clicked item as the only selected one,
         ' even in multi-select.
         opstree.SelectedItem = Nothing
-        rght.IsSelected = True
-        Dim selt As Boolean = rght.Focus()
+        rightClickedItem.IsSelected = True
+        Dim focused As Boolean = rightClickedItem.Focus()
 
     End Sub
     ''' <summary>
@@ -551,19 +551,19 @@ Partial Public Class M
 
             e.AllowedEffects = DragDropEffects.All
 
-            Dim Payloc As IDragPayload = DragDropPayloadManager.GeneratePayload(Nothing)
+            Dim payload As IDragPayload = DragDropPayloadManager.GeneratePayload(Nothing)
 
-            Dim rdd As Object = DirectCast(e.OriginalSource, RadTreeViewItem).Item
+            Dim draggedItem As Object = DirectCast(e.OriginalSource, RadTreeViewItem).Item
 
             ' Drop targets must read the payload with this same interface-text key.
             ' OpsTree_OnDragInitialized uses it too.
-            Payloc.SetData(3141.InterfaceText(), rdd)
+            payload.SetData(3141.InterfaceText(), draggedItem)
 
-            e.Data = Payloc
+            e.Data = payload
 
             Dim dragItem As Object = DragDropPayloadManager.GetDataFromObject(e.Data, 3141.InterfaceText())
 
-            e.DragVisual = New ContentControl With {.Content = dragItem, .ContentTemplate = TryCast(XaggedControl, DataTemplate)}
+            e.DragVisual = New ContentControl With {.Content = dragItem, .ContentTemplate = TryCast(DragVisualControl, DataTemplate)}
 
         Catch ex As Exception
             LogError(2084, ex.Message, "")
@@ -581,41 +581,41 @@ Partial Public Class M
 
                 ' The whole selection collection is dragged, not just the item under the
                 ' pointer.
-                Dim oasre As ObservableCollection(Of Object) = CType(sender, RadTreeView).SelectedItems
+                Dim selection As ObservableCollection(Of Object) = CType(sender, RadTreeView).SelectedItems
 
                 Dim payload As IDragPayload = DragDropPayloadManager.GeneratePayload(Nothing)
 
-                payload.SetData(3141.InterfaceText(), oasre)
+                payload.SetData(3141.InterfaceText(), selection)
 
                 e.Data = payload
 
-                For Each isos As Object In oasre
-                    If TryCast(isos, Patiants) IsNot Nothing Then
-                        Dim dragc = New TreeViewDragCue With {.DragTooltipContentTemplate = TryCast(Me.Resources(3158.InterfaceText()), DataTemplate)}
+                For Each item As Object In selection
+                    If TryCast(item, Patiants) IsNot Nothing Then
+                        Dim dragCue = New TreeViewDragCue With {.DragTooltipContentTemplate = TryCast(Me.Resources(3158.InterfaceText()), DataTemplate)}
 
-                        dragc.ItemsSource = oasre
+                        dragCue.ItemsSource = selection
 
-                        dragc.IsDropPossible = True
-                        dragc.UpdateLayout()
+                        dragCue.IsDropPossible = True
+                        dragCue.UpdateLayout()
                         ' Arabic layout mirrors the drag visual through a late-bound call on
-                        ' XaggedControl.
+                        ' DragVisualControl.
                         If CurrentLanguage = ProgramLanguage.Arabic Then
-                            CallByName(XaggedControl, 3189.InterfaceText(), CallType.Method, System.Windows.FlowDirection.RightToLeft)
+                            CallByName(DragVisualControl, 3189.InterfaceText(), CallType.Method, System.Windows.FlowDirection.RightToLeft)
                         End If
-                        e.DragVisual = XaggedControl
+                        e.DragVisual = DragVisualControl
 
-                    ElseIf TryCast(isos, Worker) IsNot Nothing Then
+                    ElseIf TryCast(item, Worker) IsNot Nothing Then
 
-                        Dim dragc = New TreeViewDragCue With {.DragTooltipContentTemplate = TryCast(Me.Resources(3158.InterfaceText()), DataTemplate)}
+                        Dim dragCue = New TreeViewDragCue With {.DragTooltipContentTemplate = TryCast(Me.Resources(3158.InterfaceText()), DataTemplate)}
 
-                        dragc.ItemsSource = oasre
+                        dragCue.ItemsSource = selection
 
-                        dragc.IsDropPossible = True
-                        dragc.UpdateLayout()
+                        dragCue.IsDropPossible = True
+                        dragCue.UpdateLayout()
                         If CurrentLanguage = ProgramLanguage.Arabic Then
-                            CallByName(XaggedControl, 3189.InterfaceText(), CallType.Method, System.Windows.FlowDirection.RightToLeft)
+                            CallByName(DragVisualControl, 3189.InterfaceText(), CallType.Method, System.Windows.FlowDirection.RightToLeft)
                         End If
-                        e.DragVisual = XaggedControl
+                        e.DragVisual = DragVisualControl
                     End If
                 Next
 
@@ -623,9 +623,9 @@ Partial Public Class M
 
                 Inhibit_Data_Refresh = False
 
-            Catch drd As Exception
-                ExceptionCheck(drd, "")
-                MsgBox(drd.Message)
+            Catch ex As Exception
+                ExceptionCheck(ex, "")
+                MsgBox(ex.Message)
             End Try
 
         Else
@@ -648,22 +648,22 @@ Partial Public Class M
         ' The appointment is kept in a field because the confirm dialog closes asynchronously,
         ' and OnAppointDeleted reads it later. A second click before the dialog closes
         ' replaces it.
-        APP = CType(CType(sender, Button).DataContext, DatabaseAppointments)
+        appointmentToDelete = CType(CType(sender, Button).DataContext, DatabaseAppointments)
 
         Dim props As DialogParameters = New DialogParameters()
-        props.Content = String.Format(3216.InterfaceText(), APP.Body, 3279.InterfaceText())
+        props.Content = String.Format(3216.InterfaceText(), appointmentToDelete.Body, 3279.InterfaceText())
         props.Closed = New EventHandler(Of WindowClosedEventArgs)(AddressOf OnAppointDeleted)
         props.DefaultPromptResultValue = 2
         RadWindow.Confirm(props)
     End Sub
 
-    Private APP As DatabaseAppointments
+    Private appointmentToDelete As DatabaseAppointments
     Private Sub OnAppointDeleted(sender As Object, e As WindowClosedEventArgs)
 
         ' Only an explicit confirmation removes the appointment. Cancelling or closing the
         ' dialog leaves the schedule untouched.
         If e.DialogResult = True Then
-            Dim oksffsd As Boolean = Schedule.DbAppointments.Remove(APP)
+            Dim removed As Boolean = Schedule.DbAppointments.Remove(appointmentToDelete)
         End If
 
     End Sub
