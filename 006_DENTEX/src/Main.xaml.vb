@@ -126,11 +126,11 @@ Partial Public Class M
 
     Private Sub casesbtn_Click(sender As Object, e As RoutedEventArgs)
 
-        Dim q1 As ToolItem.PaneOther = Telerik.Windows.Controls.ChildrenOfTypeExtensions. _
+        Dim openPane As ToolItem.PaneOther = Telerik.Windows.Controls.ChildrenOfTypeExtensions. _
        ChildrenOfType(Of ToolItem.PaneOther)(RadDocking).FirstOrDefault
 
 
-        Dim p As Boolean = q1 Is Nothing
+        Dim p As Boolean = openPane Is Nothing
 
 
         If Not p Then
@@ -138,12 +138,12 @@ Partial Public Class M
 
             ' Clearing IsActive and setting IsSelected brings the existing pane forward instead of
             ' adding a duplicate.
-            q1.IsActive = False
-            q1.IsSelected = True
+            openPane.IsActive = False
+            openPane.IsSelected = True
         Else
             ' Unlike statistics and insurance, this pane is added without checking the pane limit.
             Dim CasesPane As New ToolItem.PaneOther
-            Dim aaa As Integer = Docgroup.Items.Add(CasesPane)
+            Dim paneIndex As Integer = Docgroup.Items.Add(CasesPane)
 
         End If
 
@@ -155,17 +155,17 @@ Partial Public Class M
 
         ' Any pane whose runtime type is exactly mastervistype counts as open. A new pane is
         ' always a PaneStat.
-        Dim q1 = (From x In Telerik.Windows.Controls.ChildrenOfTypeExtensions.ChildrenOfType(Of Telerik.Windows.Controls.RadPane)(RadDocking)
+        Dim openPane = (From x In Telerik.Windows.Controls.ChildrenOfTypeExtensions.ChildrenOfType(Of Telerik.Windows.Controls.RadPane)(RadDocking)
               Where x.GetType Is mastervistype).FirstOrDefault
 
-        Dim p As Boolean = q1 Is Nothing
+        Dim p As Boolean = openPane Is Nothing
 
 
         If Not p Then
 
 
-            q1.IsActive = False
-            q1.IsSelected = True
+            openPane.IsActive = False
+            openPane.IsSelected = True
         Else
 
             If Not PaneLimitReached() Then
@@ -179,17 +179,17 @@ Partial Public Class M
 
     Private Sub Companyaccountingribbonbtn_Click(sender As Object, e As RoutedEventArgs)
 
-        Dim q1 As ToolItem.PaneInsurance = Telerik.Windows.Controls.ChildrenOfTypeExtensions. _
+        Dim openPane As ToolItem.PaneInsurance = Telerik.Windows.Controls.ChildrenOfTypeExtensions. _
        ChildrenOfType(Of ToolItem.PaneInsurance)(RadDocking).FirstOrDefault
 
 
-        Dim p As Boolean = q1 Is Nothing
+        Dim p As Boolean = openPane Is Nothing
 
         If Not p Then
 
 
-            q1.IsActive = False
-            q1.IsSelected = True
+            openPane.IsActive = False
+            openPane.IsSelected = True
         Else
 
             If Not PaneLimitReached() Then
@@ -204,21 +204,21 @@ Partial Public Class M
 
     Private Sub DrugsRibbonButton_Click(sender As Object, e As RoutedEventArgs)
 
-        Dim q1 As ToolItem.PaneLibrary = Telerik.Windows.Controls.ChildrenOfTypeExtensions. _
+        Dim openPane As ToolItem.PaneLibrary = Telerik.Windows.Controls.ChildrenOfTypeExtensions. _
        ChildrenOfType(Of ToolItem.PaneLibrary)(RadDocking).FirstOrDefault
 
 
-        Dim p As Boolean = q1 Is Nothing
+        Dim p As Boolean = openPane Is Nothing
 
 
         If Not p Then
 
 
-            q1.IsActive = False
-            q1.IsSelected = True
+            openPane.IsActive = False
+            openPane.IsSelected = True
         Else
-            Dim q123 As New ToolItem.PaneLibrary
-            Dim q124 As Integer = Docgroup.Items.Add(q123)
+            Dim newPane As New ToolItem.PaneLibrary
+            Dim paneIndex As Integer = Docgroup.Items.Add(newPane)
 
 
         End If
@@ -227,43 +227,43 @@ Partial Public Class M
 
         ' This searches Docgroup only, so a payments pane docked elsewhere is not found and a
         ' second one is created.
-        Dim q1 As ToolItem.PanePXPayments = Telerik.Windows.Controls.ChildrenOfTypeExtensions. _
+        Dim openPane As ToolItem.PanePXPayments = Telerik.Windows.Controls.ChildrenOfTypeExtensions. _
        FindChildByType(Of ToolItem.PanePXPayments)(Docgroup)
 
-        Dim p As Boolean = q1 Is Nothing
+        Dim p As Boolean = openPane Is Nothing
 
         If Not p Then
 
 
-            q1.IsActive = False
-            q1.IsSelected = True
+            openPane.IsActive = False
+            openPane.IsSelected = True
         Else
-            Dim ccxc As New ToolItem.PanePXPayments
-            ccxc.CardTitle = msg.m6
-            ccxc.PaneWorkingType = ToolItem.PaneWTypes.Payments
+            Dim newPane As New ToolItem.PanePXPayments
+            newPane.CardTitle = msg.m6
+            newPane.PaneWorkingType = ToolItem.PaneWTypes.Payments
 
-            Dim q132 As Integer = Docgroup.Items.Add(ccxc)
+            Dim paneIndex As Integer = Docgroup.Items.Add(newPane)
 
         End If
     End Sub
 
     Private Sub RadRibbonButton2_Click(sender As Object, e As RoutedEventArgs)
 
-        Dim q1 As ToolItem.PaneBills = Telerik.Windows.Controls.ChildrenOfTypeExtensions. _
+        Dim openPane As ToolItem.PaneBills = Telerik.Windows.Controls.ChildrenOfTypeExtensions. _
        ChildrenOfType(Of ToolItem.PaneBills)(RadDocking).FirstOrDefault
 
 
-        Dim p As Boolean = q1 Is Nothing
+        Dim p As Boolean = openPane Is Nothing
 
 
         If Not p Then
 
 
-            q1.IsActive = False
-            q1.IsSelected = True
+            openPane.IsActive = False
+            openPane.IsSelected = True
         Else
             Dim BillPane As New ToolItem.PaneBills
-            Dim BillPane1 As Integer = Docgroup.Items.Add(BillPane)
+            Dim paneIndex As Integer = Docgroup.Items.Add(BillPane)
 
         End If
     End Sub
