@@ -259,8 +259,8 @@ Public Class Startup
                 TerminateApplication(249 + TimeOutLimit, LoadResString(9941), "")
             End If
         Else
-            PortNumber = CInt(CompileAllLines(LoadResString(9984), LoadResString(10011)))
-            SocketNO = CInt(CompileAllLines(LoadResString(10020), LoadResString(10049)))
+            PortNumber = CInt(ReadRegistryValue(LoadResString(9984), LoadResString(10011)))
+            SocketNO = CInt(ReadRegistryValue(LoadResString(10020), LoadResString(10049)))
         End If
     End Sub
 
@@ -309,19 +309,19 @@ Public Class Startup
     End Function
 
     Public Function ConnectionTest() As Boolean
-        Dim Dmcx As Stopwatch = Stopwatch.StartNew
+        Dim testWatch As Stopwatch = Stopwatch.StartNew
         Dim i As Integer = 1
         Dim Result As Boolean = False
-        Dim sqlstr As CNT = GetCnt()
+        Dim connectionInfo As CNT = GetCnt()
         ' The loop bound allows a single CheckDb attempt; raising it adds retries.
         While i < 2
-            If CheckDb(sqlstr, LoadResString(7792)) Then
+            If CheckDb(connectionInfo, LoadResString(7792)) Then
                 Result = True
                 Exit While
             End If
             i += 1
         End While
-        Dmcx.Stop()
+        testWatch.Stop()
         If Not Result Then
             If ConnectionType = CStr(214) Then
                 UpdateStatusBarText(If(CurrentLanguage = ProgramLanguage.Arabic, LoadResString(10594), LoadResString(10248)))
@@ -333,13 +333,13 @@ Public Class Startup
             End If
             SetShutDownLine(822)
             SetNeedRestartWithError(True)
-            TerminateApplication(112 + TimeOutLimit, LoadResString(10980) & Dmcx.ElapsedMilliseconds & LoadResString(11110), "")
+            TerminateApplication(112 + TimeOutLimit, LoadResString(10980) & testWatch.ElapsedMilliseconds & LoadResString(11110), "")
         End If
         Return Result
     End Function
 
     Private Function TestActive() As Boolean
-        Dim btUsername As Boolean = False
+        Dim loggedIn As Boolean = False
         Try
             If _cntct Then
                 Dim DataEntryRows As IQueryable(Of Worker) = CType(Generals.db.Workers, IQueryable).OfType(Of Worker)()
@@ -347,16 +347,16 @@ Public Class Startup
                 ' ignored.
                 If DataEntryRows.Where(Function(Current_Worker As Worker) Current_Worker.UN.Length <> 0 AndAlso
                                            (Not Current_Worker.Deleted OrElse Current_Worker.Deleted Is Nothing)).Count() > 0 Then
-                    Dim aa As Logon = New Logon()
-                    aa.DbRestText = True
-                    loginscreen = aa
+                    Dim logonWindow As Logon = New Logon()
+                    logonWindow.DbRestText = True
+                    loginscreen = logonWindow
                     CallByName(loginscreen, LoadResString(11117), CallType.Method)
                     ' Tag holds the worker who logged in; Nothing means the screen closed with no
                     ' result, and any other value means the login was refused.
                     If TypeOf loginscreen.Tag Is Worker Then
                         Dim Logged As Boolean = UpdateLog(mRelaise, LoadResString(11163), CurrentUserName)
                         BusinessDialogs()
-                        btUsername = True
+                        loggedIn = True
                     ElseIf loginscreen.Tag Is Nothing Then
                         TerminateApplication(421 + TimeOutLimit, LoadResString(11174), "")
                     Else
@@ -372,18 +372,18 @@ Public Class Startup
                         TerminateApplication(428, LoadResString(11564), "")
                     End If
                     ' With no usable user accounts, startup goes on without a login screen.
-                    btUsername = True
+                    loggedIn = True
                 End If
             Else
                 TerminateApplication(436 + TimeOutLimit, LoadResString(11613), "")
                 SetShutDownLine(439)
             End If
         Catch ex As Exception
-            Dim ExcString As String = ""
-            If Not IsNothing(ex.InnerException) Then ExcString = ex.InnerException.Message
-            TerminateApplication(729 + TimeOutLimit, LoadResString(11654) & ex.Message & LoadResString(1152) & ExcString, "")
+            Dim innerMessage As String = ""
+            If Not IsNothing(ex.InnerException) Then innerMessage = ex.InnerException.Message
+            TerminateApplication(729 + TimeOutLimit, LoadResString(11654) & ex.Message & LoadResString(1152) & innerMessage, "")
         End Try
-        TestActive = btUsername
+        TestActive = loggedIn
     End Function
 
     ''' <summary>
@@ -437,32 +437,32 @@ Public Class Startup
     End Function
 
     Public Function InitializeSystemConnection() As Boolean
-        Dim ss As String = CompileAllLines(LoadResString(9984), LoadResString(10011))
-        Dim sp As String = CompileAllLines(LoadResString(10020), LoadResString(10049))
-        Dim Adc As String
+        Dim portText As String = ReadRegistryValue(LoadResString(9984), LoadResString(10011))
+        Dim socketText As String = ReadRegistryValue(LoadResString(10020), LoadResString(10049))
+        Dim hostAddress As String
         If ConnectionType <> 214 Then
-            Adc = GetHostAddress(My.Computer.Name)
+            hostAddress = GetHostAddress(My.Computer.Name)
         Else
-            Adc = GetHostAddress(Backg.ServerMachine)
+            hostAddress = GetHostAddress(Backg.ServerMachine)
         End If
         ' Both ports are probed on this machine for a local setup, or on the server machine for a
         ' remote one.
-        Dim SsDr As Boolean = IsPortOpen(Adc, CInt(ss), False)
-        Dim SpDr As Boolean = IsPortOpen(Adc, CInt(sp), False)
+        Dim portOpen As Boolean = IsPortOpen(hostAddress, CInt(portText), False)
+        Dim socketOpen As Boolean = IsPortOpen(hostAddress, CInt(socketText), False)
         ' CheckDBISRunnig writes this same log entry just before it calls here, so that path
         ' always goes into repair.
-        If Not SsDr OrElse Not SpDr OrElse ReadLog(mRelaise, LoadResString(7750)) = LoadResString(3439) Then
+        If Not portOpen OrElse Not socketOpen OrElse ReadLog(mRelaise, LoadResString(7750)) = LoadResString(3439) Then
             ' A user who is not an administrator is only warned; the repair is still attempted.
             If Not IsAdministrator() Then
                 Dim ErrMsg = MsgBox(LoadResString(11735), MsgBoxStyle.OkOnly)
             End If
             If CheckRemoteServer() Then
-                ' Ports are read again here rather than reusing ss and sp, so PortNumber and
+                ' Ports are read again here rather than reusing portText and socketText, so PortNumber and
                 ' SocketNO take the values stored after CheckRemoteServer.
-                ss = CompileAllLines(LoadResString(9984), LoadResString(10011))
-                PortNumber = CInt(ss)
-                sp = CompileAllLines(LoadResString(10020), LoadResString(10049))
-                SocketNO = CInt(sp)
+                portText = ReadRegistryValue(LoadResString(9984), LoadResString(10011))
+                PortNumber = CInt(portText)
+                socketText = ReadRegistryValue(LoadResString(10020), LoadResString(10049))
+                SocketNO = CInt(socketText)
                 ' Overwrites the log entry tested above.
                 Dim Logged As Boolean = UpdateLog(mRelaise, LoadResString(7750), LoadResString(3433))
             Else
@@ -475,31 +475,31 @@ Public Class Startup
 
     ''' <summary>
     ''' Reads the 64-bit registry view whatever the process bitness. A missing key, a missing or
-    ''' empty value, or any exception returns RlsString.
+    ''' empty value, or any exception returns defaultValue.
     ''' </summary>
-    Private Function CompileAllLines(pInMemoryString As String, RlsString As String) As String
+    Private Function ReadRegistryValue(valueName As String, defaultValue As String) As String
         Try
             Using BaseKey = Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry64)
-                Using Keyd = BaseKey.OpenSubKey(LoadResString(11966) & AppTitle)
-                    Dim Result As String = Keyd?.GetValue(pInMemoryString)?.ToString()
+                Using programKey = BaseKey.OpenSubKey(LoadResString(11966) & AppTitle)
+                    Dim Result As String = programKey?.GetValue(valueName)?.ToString()
                     If Not String.IsNullOrEmpty(Result) Then Return Result
                 End Using
             End Using
         Catch ex As Exception
         End Try
-        Return RlsString
+        Return defaultValue
     End Function
 
     Public Function IsAdministrator() As Boolean
-        Dim CurrentUsername As Boolean = False
+        Dim isAdmin As Boolean = False
         Try
             Dim identity = System.Security.Principal.WindowsIdentity.GetCurrent
             Dim principal = New System.Security.Principal.WindowsPrincipal(identity)
-            CurrentUsername = principal.IsInRole(System.Security.Principal.WindowsBuiltInRole.Administrator)
+            isAdmin = principal.IsInRole(System.Security.Principal.WindowsBuiltInRole.Administrator)
         Catch ex As Exception
-            CurrentUsername = False
+            isAdmin = False
         End Try
-        Return CurrentUsername
+        Return isAdmin
     End Function
 
     Private Async Function HandleHotKeys() As Task(Of Boolean)
