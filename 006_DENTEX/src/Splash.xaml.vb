@@ -72,13 +72,13 @@ Partial Public Class Splash
         Current = Me
 
         ' Add any initialization after the InitializeComponent() call.
-        Dim SkinclinichNamee As String = RegistryOpreation.ReadLVL1Param(BaseUtils.ParamsEnumLvel1.SkinClinic.ToString)
+        Dim clinicSkinName As String = RegistryOpreation.ReadLVL1Param(BaseUtils.ParamsEnumLvel1.SkinClinic.ToString)
         ' The SkinClinic value picks the branding. Any other value, including empty, hides both
         ' elements and keeps the default SkinName.
-        If SkinclinichNamee = SplachSkinNames.Dentex.ToString Then
+        If clinicSkinName = SplachSkinNames.Dentex.ToString Then
             SkinName = SplachSkinNames.Dentex.ToString
             Me.mgrid.Visibility = Visibility.Collapsed
-        ElseIf SkinclinichNamee = SplachSkinNames.Prilefen.ToString Then
+        ElseIf clinicSkinName = SplachSkinNames.Prilefen.ToString Then
             SkinName = SplachSkinNames.Prilefen.ToString
             Me.Dentexlogotext.Visibility = Visibility.Collapsed
 
@@ -92,10 +92,9 @@ Partial Public Class Splash
         Regpath = Konst.DENTEXREGKYSTR & SkinName
         FooterStr = ReadKey(Konst.FooterStr)
         versionStr = ReadKey(Konst.VersionStr)
-        Dim vstr = versionStr
         ' Matching is case-sensitive, and an unlisted value leaves the footer unchanged. For
         ' example, "Desk" with footer "Pro" gives "Pro Desktop".
-        Select Case vstr
+        Select Case versionStr
             Case "Desk"
                 FooterStr = FooterStr & " Desktop"
             Case "android"
