@@ -22,10 +22,10 @@ Partial Public Class Application
         ' The program's key and folders are named first: the registry reads below and the log use them.
         Generals.SetAppFolders(Info.ProductName)
         Dim args() As String = Environment.GetCommandLineArgs()
-        Dim ls As String
+        Dim launchArgument As String
         If args.Length > 1 Then
-            ls = args(1)
-            If ls = Get_String(8083) Then
+            launchArgument = args(1)
+            If launchArgument = Get_String(8083) Then
                 Generals.NeedRestart = True
             End If
         End If
@@ -77,12 +77,12 @@ Partial Public Class Application
     ''' registry. Any exception is swallowed, and Language keeps whatever it held at that point.
     ''' </summary>
     Private Sub LoadLanguage()
-        Dim ls As String
+        Dim storedLanguage As String
 
-        ls = Get_Registry_String(Generals.mRelaise, Get_String(12026))
+        storedLanguage = Get_Registry_String(Generals.mRelaise, Get_String(12026))
         Try
-            If Not String.IsNullOrEmpty(ls) Then
-                Generals.CurrentLang = CInt(ls)
+            If Not String.IsNullOrEmpty(storedLanguage) Then
+                Generals.CurrentLang = CInt(storedLanguage)
             Else
                 If String.IsNullOrEmpty(My.Settings.Language) Then
                     Generals.CurrentLang = Generals.ProgramLanguage.ru_RU
@@ -231,11 +231,11 @@ Partial Public Class Application
             dump.AppendLine(InnerException)
             dump.AppendLine(New StackTrace().ToString())
             dump.AppendLine()
-            Dim eitmp As Integer = ex.Message.IndexOf(Get_String(8536))
+            Dim separatorIndex As Integer = ex.Message.IndexOf(Get_String(8536))
             Dim err As String = ""
             ' A separator found at index 0 counts as not found, so the whole message is used.
-            If eitmp > 0 Then
-                err = ex.Message.Substring(0, eitmp)
+            If separatorIndex > 0 Then
+                err = ex.Message.Substring(0, separatorIndex)
             Else
                 err = ex.Message
             End If
