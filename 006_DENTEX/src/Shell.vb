@@ -22,7 +22,7 @@ Public Module Shell
     Public Function InterfaceText(n As Integer) As String
         Return StringTable.Lookup(n)
     End Function
-    ''' <summary>M.2's STR(n): a hidden text, not VB's Str.</summary>
+    ''' <summary>M.LifecycleAndPermissions' STR(n): a hidden text, not VB's Str.</summary>
     Public Function STR(n As Integer) As String
         Return StringTable.Lookup(n)
     End Function
