@@ -23,8 +23,8 @@ Partial Public Class M
 
     Private Sub Add_something_Click(sender As Object, e As RoutedEventArgs)
         DdbWindow.IsExpanded = False
-        Dim sender1 As String = DirectCast(sender, Telerik.Windows.Controls.RadToggleButton).Name
-        Select Case sender1
+        Dim buttonName As String = DirectCast(sender, Telerik.Windows.Controls.RadToggleButton).Name
+        Select Case buttonName
             Case Is = "PxBtn"
                 Add_Px()
             Case Is = "AdrBtn"
@@ -130,9 +130,9 @@ Partial Public Class M
             RefreshWorkingDoctor()
             Me.ApplySettings(CurrentSettings)
             If NeedRestart Then
-                Dim aL As ToolItem.NeedRestartWindow = New ToolItem.NeedRestartWindow
-                aL.LineOrder = 2126
-                Dim a As Boolean? = aL.Ask0010
+                Dim restartWindow As ToolItem.NeedRestartWindow = New ToolItem.NeedRestartWindow
+                restartWindow.LineOrder = 2126
+                Dim a As Boolean? = restartWindow.Ask0010
             End If
         Catch ex As Exception
             WriteToDebug2(2136, ex.ToString, "")

@@ -19,20 +19,20 @@ Partial Public Class M
     ''' those without a top-level window are skipped. If none qualify, an empty message box appears.
     ''' </summary>
     Public Sub GetWindowsOppened()
-        Dim M As Process()
-        Dim A2 As String = ""
-        M = Process.GetProcesses
-        For Each p As Process In M
+        Dim processes As Process()
+        Dim windowList As String = ""
+        processes = Process.GetProcesses
+        For Each p As Process In processes
             If p.MainWindowTitle <> "" Then
                 ' Placeholders are out of order on purpose, so a line reads "notepad : Untitled -
                 ' Notepad isresp: True" (name, title, then responding flag).
-                A2 = A2 & String.Format("{0} : {2} isresp: {1}", p.ProcessName, p.Responding, p.MainWindowTitle) & vbCrLf
+                windowList = windowList & String.Format("{0} : {2} isresp: {1}", p.ProcessName, p.Responding, p.MainWindowTitle) & vbCrLf
             End If
         Next
         Dim msg As MsgBoxResult
         ' The caption is the startup folder, which shows where the running executable was launched
         ' from.
-        msg = MsgBox(A2, , Application.StartupPath)
+        msg = MsgBox(windowList, , Application.StartupPath)
     End Sub
 
     ''' <summary>
@@ -51,16 +51,16 @@ Partial Public Class M
     Private Sub OpenHelpWindow()
         ' A relative path is resolved against the process's current directory, not the executable
         ' folder, so a changed working directory makes the file appear missing.
-        Dim hlppath As String = "Help.xps"
+        Dim helpPath As String = "Help.xps"
         Dim Hosh As Boolean?
         Dim msgg As MessageBoxResult
         ' Exists also returns False for an invalid path or one the process cannot read, so those
         ' cases get the same message.
-        If File.Exists(hlppath) = True Then
-            Dim tw = New HelpViewerWindow
-            tw.LoadFileToDocViewer(hlppath)
+        If File.Exists(helpPath) = True Then
+            Dim helpWindow = New HelpViewerWindow
+            helpWindow.LoadFileToDocViewer(helpPath)
             ' The viewer is modal, so the owner window gets no further F1 presses until it closes.
-            Hosh = tw.ShowDialog
+            Hosh = helpWindow.ShowDialog
         Else
             msgg = MessageBox.Show("Help isn't correctly linked please update")
         End If
