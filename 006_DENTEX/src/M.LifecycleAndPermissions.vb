@@ -161,27 +161,27 @@ Partial Public Class M
 
     Private Sub DisplayPermission()
         ' Or on Booleans evaluates both sides. Either right is enough to show the expense table.
-        Expense_Table.Visibility = CType(UserRights.VisibilityOf(UserRights.Accounting.CanView Or UserRights.Reports.CanView), Visibility)
-        NoTransfer.Visibility = CType(UserRights.VisibilityOf(UserRights.Accounting.CanView), Visibility)
-        ROBOT.Visibility = CType(UserRights.VisibilityOf(UserRights.Reports.CanView), Visibility)
-        NoWorkerBonus.Visibility = CType(UserRights.VisibilityOf(UserRights.Store.CanView Or UserRights.Store.CanView), Visibility)
-        WorkersTab.Visibility = CType(UserRights.VisibilityOf(UserRights.Workers.CanView), Visibility)
-        SickLeave.Visibility = CType(UserRights.VisibilityOf(UserRights.Workers.CanView), Visibility)
+        Expense_Table.Visibility = UserRights.VisibilityOf(UserRights.Accounting.CanView Or UserRights.Reports.CanView)
+        NoTransfer.Visibility = UserRights.VisibilityOf(UserRights.Accounting.CanView)
+        ROBOT.Visibility = UserRights.VisibilityOf(UserRights.Reports.CanView)
+        NoWorkerBonus.Visibility = UserRights.VisibilityOf(UserRights.Store.CanView Or UserRights.Store.CanView)
+        WorkersTab.Visibility = UserRights.VisibilityOf(UserRights.Workers.CanView)
+        SickLeave.Visibility = UserRights.VisibilityOf(UserRights.Workers.CanView)
         AddWorker.IsEnabled = UserRights.Workers.CanAdd
         RemoveWorker.IsEnabled = UserRights.Workers.CanDelete
-        StorePanel.Visibility = CType(UserRights.VisibilityOf(UserRights.Store.CanView), Visibility)
-        ImageTab.Visibility = CType(UserRights.VisibilityOf(UserRights.Images.CanView), Visibility)
-        StatisticsTab.Visibility = CType(UserRights.VisibilityOf(UserRights.Statistics.CanView), Visibility)
-        Tabpanel4.Visibility = CType(UserRights.VisibilityOf(UserRights.Patients.CanView), Visibility)
-        Tabpanel11.Visibility = CType(UserRights.VisibilityOf(UserRights.Assurance.CanView), Visibility)
-        BillsPanel.Visibility = CType(UserRights.VisibilityOf(UserRights.Bills.CanView), Visibility)
-        Tabpanel7.Visibility = CType(UserRights.VisibilityOf(UserRights.Team.CanView), Visibility)
+        StorePanel.Visibility = UserRights.VisibilityOf(UserRights.Store.CanView)
+        ImageTab.Visibility = UserRights.VisibilityOf(UserRights.Images.CanView)
+        StatisticsTab.Visibility = UserRights.VisibilityOf(UserRights.Statistics.CanView)
+        Tabpanel4.Visibility = UserRights.VisibilityOf(UserRights.Patients.CanView)
+        Tabpanel11.Visibility = UserRights.VisibilityOf(UserRights.Assurance.CanView)
+        BillsPanel.Visibility = UserRights.VisibilityOf(UserRights.Bills.CanView)
+        Tabpanel7.Visibility = UserRights.VisibilityOf(UserRights.Team.CanView)
         ' On a standalone licence the user account tabs are always visible, whatever Users.CanView
         ' says.
         Dim usersVisible As Boolean = UserRights.Users.CanView Or ThisLicIsStandalone()
-        Tabpanel9.Visibility = CType(UserRights.VisibilityOf(usersVisible), Visibility)
+        Tabpanel9.Visibility = UserRights.VisibilityOf(usersVisible)
         NoActivationMode.Visibility = CType(UserRights.VisibilityOf(ThisLicIsStandalone()), Visibility)
-        AccountErectorTab.Visibility = CType(UserRights.VisibilityOf(usersVisible), Visibility)
+        AccountErectorTab.Visibility = UserRights.VisibilityOf(usersVisible)
     End Sub
 
 #End Region

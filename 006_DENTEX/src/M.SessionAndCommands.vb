@@ -263,7 +263,7 @@ Partial Public Class M
         Return value Is Nothing OrElse IsDBNull(value)
     End Function
     Private Function Tcl(v As Object) As String
-        Return CStr(v?.ToString())
+        Return v?.ToString()
     End Function
 #End Region
 
