@@ -41,7 +41,7 @@ Public Class Startup
         If Await HandleHotKeys() Then
             SetShutDownLine(98)
         End If
-        If Await ApplicationPreparation() = 3 Then
+        If Await ApplicationPreparation() = StartupMode.Failed Then
             SetShutDownLine(99)
         End If
         If ErrorLine = 0 Then
@@ -188,7 +188,7 @@ Public Class Startup
                 Dim Logged As Boolean = UpdateLog(mRelaise, LoadResString(7750), LoadResString(3436))
             End If
         End Try
-        ' Returned as Integer; Start compares this value with 3.
+        ' Returned as Integer; Start compares this value with StartupMode.Failed.
         Return Mode
     End Function
 
