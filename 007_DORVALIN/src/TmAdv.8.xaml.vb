@@ -1,4 +1,0 @@
-Partial Public Class TmAdv
-    Inherits System.Windows.Controls.UserControl
-
-End Class
