@@ -163,7 +163,7 @@ Public Class GMF
     Private Sub OpenTicket_Click(sender As Object, e As RoutedEventArgs)
         Dim pii1 = CType(sender, ToolItem.SButton).DataContext
         If pii1 IsNot Nothing Then
-            OpenTicket(CType(pii1, Object))
+            OpenTicket(pii1)
         End If
     End Sub
     Private Sub BiasListBox_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs)
@@ -182,7 +182,7 @@ Public Class GMF
         If e IsNot Nothing Then
 
             Dim win = New ToothTicket
-            win.DataContext = CType(e, Object)
+            win.DataContext = e
             ' HasContent is read before the dialog opens, so it reflects the ticket as it was
             ' before this edit.
             HasToothTicket = win.HasContent
@@ -218,7 +218,7 @@ Public Class GMF
     End Sub
 
     Private Sub AddButtonClickedIn_MH(sender As Object, e As EventArgs) Handles GMH.AddButtonClicked
-        GCFH.GMGridSelectedChanged(Me, CType(sender, Object), e)
+        GCFH.GMGridSelectedChanged(Me, sender, e)
     End Sub
     Private Sub RemoveButtonClickedIn_MH(sender As Object, e As EventArgs) Handles GMH.RemoveButtonClicked
     End Sub
@@ -227,7 +227,7 @@ Public Class GMF
     Private Sub DiagToggleBtn_Click(sender As Object, e As RoutedEventArgs) Handles DiagToggleBtn.Click
         If GMH.GData IsNot Nothing Then
             ' The sender is passed only while GMH holds data. Otherwise Nothing is passed.
-            GCFH.GMGridSelectedChanged(Me, CType(sender, Object), idts.rien)
+            GCFH.GMGridSelectedChanged(Me, sender, idts.rien)
         Else
             GCFH.GMGridSelectedChanged(Me, Nothing, idts.rien)
         End If
@@ -241,7 +241,7 @@ Public Class GMF
         Dim RCheck As Boolean = INFCT.RenovSPCBiasInterfection(APD.DB, ActivPxTxOp.PatientChart.Bias, TryCast(CType(sender, ToolItem.SButton).DataContext, DDB.Bias), False)
     End Sub
     Private Sub StatusCombo_Loaded(sender As Object, e As RoutedEventArgs)
-        Dim SCMBO As Object = CType(sender, Object)
+        Dim SCMBO As Object = sender
     End Sub
 
     Private Sub StatusCombo_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs)

@@ -372,7 +372,7 @@ Partial Public Class TM
                 End If
 
                 Dim trtcode As Integer? = e.TRTC
-                Dim treatments As IEnumerable(Of Treatment1) = CType(DataCollections.TreatmentNameView, IEnumerable(Of Treatment1)).Where(Function(d) d.TRTC = trtcode)
+                Dim treatments As IEnumerable(Of Treatment1) = DataCollections.TreatmentNameView.Where(Function(d) d.TRTC = trtcode)
                 ' If no treatment matches the code, FirstOrDefault yields the default value, so
                 ' the per-surface loop below runs instead.
                 If treatments.Select(Function(d) d.FULLTOOTH).FirstOrDefault() Then
