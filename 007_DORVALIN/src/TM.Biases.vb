@@ -72,21 +72,21 @@ Partial Public Class TM
             ' The Uid must be at least five characters long. The first character is the surface,
             ' and characters at index 3 and 4 are the tooth, the position create_new_bias gives a
             ' finding. A shorter Uid throws here and ends in ErrorLog.
-            Dim qr As String = activeTooth.Uid.Substring(0, 1)
+            Dim surface As String = activeTooth.Uid.Substring(0, 1)
             Dim tooth As String = activeTooth.Uid.Substring(3, 2)
             Dim pos As String = Mid(tooth, 1, 2)
 
-            ' tempTxt is a deferred query, so each Count and For Each re-reads BiasCollection. Two
+            ' biasesAtPosition is a deferred query, so each Count and For Each re-reads BiasCollection. Two
             ' or more matches go through the selection dialog, while fewer go through a plain
             ' Yes/No prompt.
-            Dim tempTxt = BiasCollection.Where(Function(i) i.Position = pos)
-            If tempTxt.Count > 1 Then
+            Dim biasesAtPosition = BiasCollection.Where(Function(i) i.Position = pos)
+            If biasesAtPosition.Count > 1 Then
 
                 objSelectBias = New ToolItem.SelectBias
-                objSelectBias.List_Active_Bias = tempTxt
+                objSelectBias.List_Active_Bias = biasesAtPosition
                 objSelectBias.ShowDialog()
                 If objSelectBias.DisActiveAllBias = True Then
-                    For Each bias In tempTxt
+                    For Each bias In biasesAtPosition
                         If bias.Active Then
                             bias.disable_date = Date.Now
                             bias.isDisable = False
@@ -105,7 +105,7 @@ Partial Public Class TM
                 Else
                     ' If the dialog is declined, active matches only get ReturnBias cleared.
                     ' Nothing is saved and the map is not rebuilt.
-                    For Each bias In tempTxt
+                    For Each bias In biasesAtPosition
                         If bias.Active Then
                             bias.ReturnBias = False
                         End If
@@ -114,7 +114,7 @@ Partial Public Class TM
             Else
                 ' The default result is No, so pressing Enter leaves every entry active.
                 If MessageBox.Show(Translate("Remove_Active_Bias"), Translate("Active_Bias_deactivated_from_treatment_1"), MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No) = MessageBoxResult.Yes Then
-                    For Each bias In tempTxt
+                    For Each bias In biasesAtPosition
                         If bias.Active Then
                             bias.disable_date = Date.Now
                             bias.isDisable = False
@@ -148,9 +148,9 @@ Partial Public Class TM
             ' The last Uid character picks the surface: 1 distal, 2 palatal, 3 occlusal, 4 mesial,
             ' 5 mesio-palatal. Val gives 0 for a non-digit, and any value outside 1 to 5 sets no
             ' surface flag.
-            Dim qr As Byte = Val(activeTooth.Uid.Last)
+            Dim surface As Byte = Val(activeTooth.Uid.Last)
             Dim tooth As String = Mid(activeTooth.Uid.Substring(3, 2), 1, 2)
-            Select Case qr
+            Select Case surface
                 Case 1
                     newBias.DH_Distal = True
                 Case 2

@@ -173,9 +173,9 @@ Partial Public Class TM
         Dim myPt As New Point()
         ' These are screen coordinates: the control-relative point plus the screen position of the
         ' control's origin. For example, (30,40) with the origin at (200,100) gives (230,140).
-        Dim Zerto As Point = Me.PointToScreen(myPt)
-        curPosY = pt.Y + Zerto.Y
-        curposX = pt.X + Zerto.X
+        Dim screenOrigin As Point = Me.PointToScreen(myPt)
+        curPosY = pt.Y + screenOrigin.Y
+        curposX = pt.X + screenOrigin.X
     End Sub
 
     Private Sub DiagItemsClick(sender As Object, e As RoutedEventArgs)
@@ -198,11 +198,11 @@ Partial Public Class TM
 
     Private Sub UserControl_DropInfo(sender As Object, e As DragDropEventArgs)
         If TryCast(e.Options.Payload, InfectionItems1) IsNot Nothing Then
-            Dim ThisProtected As Path = TryCast(e.Options.Source, Path)
+            Dim droppedOnPath As Path = TryCast(e.Options.Source, Path)
             ' For diagnosis payloads, BiasPath is replaced even when the source is not a Path,
             ' which leaves it Nothing.
-            BiasPath = ThisProtected
-            If e.Status = DragStatus.DropComplete AndAlso ThisProtected IsNot Nothing Then
+            BiasPath = droppedOnPath
+            If e.Status = DragStatus.DropComplete AndAlso droppedOnPath IsNot Nothing Then
                 If TryCast(e.Options.Source, Path) IsNot Nothing Then
                     If e.Options.Payload IsNot Nothing Then
                         If e.Status = DragStatus.DropComplete Then
@@ -211,7 +211,7 @@ Partial Public Class TM
                             ' 2.
                             ThisDiagnosis.RepeatCount = If(ThisDiagnosis.RepeatCount Is Nothing, 0, ThisDiagnosis.RepeatCount + 1)
                             ' The finding goes on the tooth dropped on, as a click would put it.
-                            activeTooth = ThisProtected
+                            activeTooth = droppedOnPath
                             Dim Liasion = create_new_bias(GetDiagType(ThisDiagnosis.Id), CType(e.Options.DropPoint, Point).X, CType(e.Options.DropPoint, Point).Y, 0)
 
                         End If
@@ -219,23 +219,23 @@ Partial Public Class TM
                 End If
             End If
         ElseIf TryCast(e.Options.Payload, Treatment1) IsNot Nothing Then
-            Dim ThisProtected As Path = TryCast(e.Options.Source, Path)
-            If ThisProtected IsNot Nothing Then
-                BiasPath = ThisProtected
-                If e.Status = DragStatus.DropComplete AndAlso ThisProtected IsNot Nothing Then
+            Dim droppedOnPath As Path = TryCast(e.Options.Source, Path)
+            If droppedOnPath IsNot Nothing Then
+                BiasPath = droppedOnPath
+                If e.Status = DragStatus.DropComplete AndAlso droppedOnPath IsNot Nothing Then
                     If TryCast(e.Options.Source, Path) IsNot Nothing Then
                         If e.Options.Payload IsNot Nothing Then
                             If e.Status = DragStatus.DropComplete Then
                                 Dim ThisTreatment As Treatment1 = TryCast(e.Options.Payload, Treatment1)
                                 ThisTreatment.RepeatCount = If(ThisTreatment.RepeatCount Is Nothing, 0, ThisTreatment.RepeatCount + 1)
-                                activeTooth = ThisProtected
+                                activeTooth = droppedOnPath
                                 ' Here the tooth number comes from the two characters after the "T"
                                 ' of the path name (T11_2 is tooth 11). MissingTooth_Click reads
                                 ' characters 2 and 3 of the same name instead.
-                                Dim diagBIAS = CInt(BiasPath.Name.Substring(1, 2))
+                                Dim toothNumber = CInt(BiasPath.Name.Substring(1, 2))
                                 ' The newest finding of the tooth dropped on takes the treatment;
                                 ' with none, a new finding on that tooth does (as TmAdv's drop).
-                                Dim originalBias = ChartElements.Where(Function(c) c.TOOTHID = diagBIAS).OrderByDescending(Function(p) p.Id).FirstOrDefault()
+                                Dim originalBias = ChartElements.Where(Function(c) c.TOOTHID = toothNumber).OrderByDescending(Function(p) p.Id).FirstOrDefault()
                                 If originalBias Is Nothing Then
                                     LiasonBiasAndTreatment(ThisTreatment, create_new_bias("0", CType(e.Options.DropPoint, Point).X, CType(e.Options.DropPoint, Point).Y, ReturnIndex(ThisTreatment)))
                                 Else

@@ -190,9 +190,9 @@ Partial Public Class TM
         If FTT(tooth_number) <= 32 Then
             ' The label is named "lbl" plus the converted number, so if FTurAsArr yields 20
             ' the label looked up is lbl48.
-            Dim cvt As String = "lbl" & CStr(MT2TH(FTurAsArr(tooth_number)))
-            CType(FindName(cvt), Control).Background = Brushes.Transparent
-            CType(FindName(cvt), Control).Cursor = Cursors.Hand
+            Dim labelName As String = "lbl" & CStr(MT2TH(FTurAsArr(tooth_number)))
+            CType(FindName(labelName), Control).Background = Brushes.Transparent
+            CType(FindName(labelName), Control).Cursor = Cursors.Hand
         End If
 
     End Sub
@@ -319,14 +319,14 @@ Partial Public Class TM
             ' ArrayList.Add returns the new index, so the flags sit at 0 to 6 in this order; index
             ' i pairs with path suffix i + 1, making the root-canal flag suffix 6 and the acr flag
             ' suffix 7.
-            Dim ar As New ArrayList
-            Dim whichhit0 As Integer = ar.Add(e.Hitpath_0)
-            Dim whichhit1 As Integer = ar.Add(e.Hitpath_1)
-            Dim whichhit2 As Integer = ar.Add(e.Hitpath_2)
-            Dim whichhit3 As Integer = ar.Add(e.Hitpath_3)
-            Dim whichhit4 As Integer = ar.Add(e.Hitpath_4)
-            Dim whichhit5 As Integer = ar.Add(e.Hitpath_rct)
-            Dim whichhit6 As Integer = ar.Add(e.Hitpath_acr)
+            Dim surfaceFlags As New ArrayList
+            Dim whichhit0 As Integer = surfaceFlags.Add(e.Hitpath_0)
+            Dim whichhit1 As Integer = surfaceFlags.Add(e.Hitpath_1)
+            Dim whichhit2 As Integer = surfaceFlags.Add(e.Hitpath_2)
+            Dim whichhit3 As Integer = surfaceFlags.Add(e.Hitpath_3)
+            Dim whichhit4 As Integer = surfaceFlags.Add(e.Hitpath_4)
+            Dim whichhit5 As Integer = surfaceFlags.Add(e.Hitpath_rct)
+            Dim whichhit6 As Integer = surfaceFlags.Add(e.Hitpath_acr)
 
             ' Resetting must come before the dimming below, since ToggleSelection sets opacity
             ' back to 1 and would undo it.
@@ -359,8 +359,8 @@ Partial Public Class TM
                 ' exactly True; flags that are Nothing or False are left alone.
                 If Not e.TRTC.HasValue Then
                     For i As Integer = 0 To 6
-                        If ar(i) IsNot Nothing Then
-                            If ar(i) = True Then
+                        If surfaceFlags(i) IsNot Nothing Then
+                            If surfaceFlags(i) = True Then
                                 Dim hit As Path = TryCast(FindName("T" & theTooth & "_" & Trim((i + 1).ToString)), Path)
                                 If hit IsNot Nothing Then
                                     hit.DataContext = e
@@ -390,7 +390,7 @@ Partial Public Class TM
                 ' Here any flag that is not Nothing marks its surface, False included, unlike the
                 ' no-code branch above.
                 For k As Integer = 0 To 6
-                    If ar(k) IsNot Nothing Then
+                    If surfaceFlags(k) IsNot Nothing Then
                         Dim hit As Path = TryCast(FindName("T" & theTooth & "_" & Trim((k + 1).ToString)), Path)
                         If hit IsNot Nothing Then
                             hit.DataContext = e
@@ -407,12 +407,12 @@ Partial Public Class TM
     ''' that key.
     ''' </summary>
     Private Sub TRTItemsClick(ByVal sender As Object, ByVal e As RoutedEventArgs)
-        Dim w As Double = MBI2(CType(e.OriginalSource, MenuItem).Header, 0, 1)
-        Dim trtx As Treatment1 = Generals.dbs.Treatment1.Find(CInt(w))
+        Dim treatmentId As Double = MBI2(CType(e.OriginalSource, MenuItem).Header, 0, 1)
+        Dim treatment As Treatment1 = Generals.dbs.Treatment1.Find(CInt(treatmentId))
 
         ' The extra data is built from the stored original width and height together with the
         ' treatment's SYRTCONTRL value.
-        ReadLoadXtraData(trtx, BuildXtraData(0, orgwidth, orgheight, trtx.SYRTCONTRL))
+        ReadLoadXtraData(treatment, BuildXtraData(0, orgwidth, orgheight, treatment.SYRTCONTRL))
 
     End Sub
 

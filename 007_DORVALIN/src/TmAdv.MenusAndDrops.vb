@@ -208,13 +208,13 @@ Partial Public Class TmAdv
         Dim pos = e.GetPosition(Me)
         Dim DefP As Point
         ClearCrosshair(DefP)
-        Dim vl As Point = PointToScreen(DefP)
-        xOffset = pos.X + vl.X
-        yOffset = pos.Y + vl.Y
+        Dim screenOrigin As Point = PointToScreen(DefP)
+        xOffset = pos.X + screenOrigin.X
+        yOffset = pos.Y + screenOrigin.Y
     End Sub
     Private Sub DiagItemsClick(sender As Object, e As RoutedEventArgs)
-        Dim Repitmid As Integer = CInt(CDbl(TryCast(e.OriginalSource, RadMenuItem).Name.Remove(0, 1)))
-        Dim bias1 = addBias(CStr(Repitmid), yOffset, xOffset, 0, False)
+        Dim diagnosisId As Integer = CInt(CDbl(TryCast(e.OriginalSource, RadMenuItem).Name.Remove(0, 1)))
+        Dim bias1 = addBias(CStr(diagnosisId), yOffset, xOffset, 0, False)
         If bias1 IsNot Nothing Then
             Thread.Sleep(429)
             _mCommandos.Command(Generals.Commando.UpdateBias, 4, bias1.ActionNum, Generals.UpdateType.Add, CStr(bias1.Type), 0)
@@ -243,24 +243,24 @@ Partial Public Class TmAdv
     Private Sub UserControl_DropInfo(sender As Object, e As DragDropEventArgs)
 
         If TryCast(e.Options.Payload, InfectionItems1) IsNot Nothing Then
-            Dim maa As System.Windows.Shapes.Path = TryCast(e.Options.Source, System.Windows.Shapes.Path)
-            _lastDroppedItem = maa
+            Dim droppedOnPath As System.Windows.Shapes.Path = TryCast(e.Options.Source, System.Windows.Shapes.Path)
+            _lastDroppedItem = droppedOnPath
             If e.Options.Status = DragStatus.DropComplete Then
 
-                If maa IsNot Nothing Then
-                    If TryCast(maa, System.Windows.Shapes.Path) IsNot Nothing AndAlso
+                If droppedOnPath IsNot Nothing Then
+                    If TryCast(droppedOnPath, System.Windows.Shapes.Path) IsNot Nothing AndAlso
                     e.Options.Payload IsNot Nothing AndAlso
                             e.Options.Status = DragStatus.DropComplete Then
 
-                        Dim droppedFood As InfectionItems1 = TryCast(e.Options.Payload, InfectionItems1)
+                        Dim droppedDiagnosis As InfectionItems1 = TryCast(e.Options.Payload, InfectionItems1)
                         ' The finding goes on the tooth dropped on, as a click would put it.
-                        clickedpath = maa
-                        If droppedFood.OccurrenceNum Is Nothing Then
-                            droppedFood.OccurrenceNum = 1
+                        clickedpath = droppedOnPath
+                        If droppedDiagnosis.OccurrenceNum Is Nothing Then
+                            droppedDiagnosis.OccurrenceNum = 1
                         Else
-                            droppedFood.OccurrenceNum += 1
+                            droppedDiagnosis.OccurrenceNum += 1
                         End If
-                        Dim nBias As Bias = addBias(CStr(droppedFood.BiasTypeNum), e.Options.CurrentDragPoint.Y, e.Options.CurrentDragPoint.X, 0, CType(droppedFood.IsDh, Boolean))
+                        Dim nBias As Bias = addBias(CStr(droppedDiagnosis.BiasTypeNum), e.Options.CurrentDragPoint.Y, e.Options.CurrentDragPoint.X, 0, CType(droppedDiagnosis.IsDh, Boolean))
                         If nBias IsNot Nothing Then
                             Thread.Sleep(429)
                             _mCommandos.Command(Generals.Commando.UpdateBias, 4, nBias.ActionNum, Generals.UpdateType.Add, CStr(nBias.Type), 0)
@@ -272,27 +272,27 @@ Partial Public Class TmAdv
             End If
 
         ElseIf TryCast(e.Options.Payload, Treatment1) IsNot Nothing Then
-            Dim maa As System.Windows.Shapes.Path = TryCast(e.Options.Source, System.Windows.Shapes.Path)
+            Dim droppedOnPath As System.Windows.Shapes.Path = TryCast(e.Options.Source, System.Windows.Shapes.Path)
 
-            If maa IsNot Nothing Then
-                _lastDroppedItem = maa
+            If droppedOnPath IsNot Nothing Then
+                _lastDroppedItem = droppedOnPath
 
-                If e.Options.Status = DragStatus.DropComplete AndAlso maa IsNot Nothing Then
+                If e.Options.Status = DragStatus.DropComplete AndAlso droppedOnPath IsNot Nothing Then
 
-                    If TryCast(maa, System.Windows.Shapes.Path) IsNot Nothing AndAlso
+                    If TryCast(droppedOnPath, System.Windows.Shapes.Path) IsNot Nothing AndAlso
                         e.Options.Payload IsNot Nothing AndAlso
                                 e.Options.Status = DragStatus.DropComplete Then
-                        Dim droppedFood As Treatment1 = TryCast(e.Options.Payload, Treatment1)
-                        clickedpath = maa
+                        Dim droppedTreatment As Treatment1 = TryCast(e.Options.Payload, Treatment1)
+                        clickedpath = droppedOnPath
                         Dim Cuurtoos = _lastDroppedItem.Name.Remove(0, 1)
-                        Dim ido As Integer = CInt(CDbl(Mid(Cuurtoos, 1, 2)))
+                        Dim toothNumber As Integer = CInt(CDbl(Mid(Cuurtoos, 1, 2)))
                         Dim bia = (From bi In BiasCollection
                                          Where
-                                         CInt(bi.ToothNum) = ido).OrderByDescending(Function(bi) CInt(bi.PicNum)).FirstOrDefault
+                                         CInt(bi.ToothNum) = toothNumber).OrderByDescending(Function(bi) CInt(bi.PicNum)).FirstOrDefault
                         If bia Is Nothing Then
-                            addTreatment(droppedFood, addBias("0", e.Options.CurrentDragPoint.Y, e.Options.CurrentDragPoint.X, droppedFood.DentalItemFlag, droppedFood.ImageAssocFlag))
+                            addTreatment(droppedTreatment, addBias("0", e.Options.CurrentDragPoint.Y, e.Options.CurrentDragPoint.X, droppedTreatment.DentalItemFlag, droppedTreatment.ImageAssocFlag))
                         Else
-                            addTreatment(droppedFood, bia)
+                            addTreatment(droppedTreatment, bia)
                         End If
 
                     End If

@@ -297,9 +297,9 @@ Partial Public Class TmAdv
     Private Sub BiasClicked(sender As Object, e As MouseButtonEventArgs)
         ' The sender must be a Canvas whose Tag, when set, is a single Bias; other types
         ' throw.
-        Dim tple As Object = CType(sender, Canvas).Tag
-        If tple Is Nothing Then Exit Sub
-        Dim unsusedvar As Object = SetBiasSelect(CType(tple, DDB.Bias))
+        Dim clickedBias As Object = CType(sender, Canvas).Tag
+        If clickedBias Is Nothing Then Exit Sub
+        Dim unsusedvar As Object = SetBiasSelect(CType(clickedBias, DDB.Bias))
     End Sub
 
 
