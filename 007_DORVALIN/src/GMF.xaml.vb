@@ -167,12 +167,12 @@ Public Class GMF
         End If
     End Sub
     Private Sub BiasListBox_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs)
-        Dim DPI As Object = CType(sender, RadListBox).SelectedItem
-        If DPI IsNot Nothing Then
-            Dim DPI1 As DDB.Bias = TryCast(DPI, DDB.Bias)
-            If DPI1 IsNot Nothing Then
-                If DPI1 IsNot Nothing Then
-                    OpenTicket(DPI1)
+        Dim selectedItem As Object = CType(sender, RadListBox).SelectedItem
+        If selectedItem IsNot Nothing Then
+            Dim selectedBias As DDB.Bias = TryCast(selectedItem, DDB.Bias)
+            If selectedBias IsNot Nothing Then
+                If selectedBias IsNot Nothing Then
+                    OpenTicket(selectedBias)
                 End If
             End If
         End If

@@ -428,9 +428,9 @@ Partial Public Class PPane
     End Sub
 
     Private Sub FileBumberLabel_TextChanged(sender As Object, e As TextChangedEventArgs) Handles FileBumberLabel.TextChanged
-        Dim asd As String = DirectCast(sender, TextBox).Text
+        Dim fileNumber As String = DirectCast(sender, TextBox).Text
         ' The notification stays visible while the file number is empty.
-        If asd.Length > 0 Then
+        If fileNumber.Length > 0 Then
             NewfilenumberNotification.Visibility = Visibility.Hidden
         Else
             NewfilenumberNotification.Visibility = Visibility.Visible
@@ -444,13 +444,13 @@ Partial Public Class PPane
                 ' Skipped while the age box has focus, so typing an age and picking a date do not
                 ' overwrite each other.
                 If Not AgeTextBox.IsKeyboardFocusWithin Then
-                    Dim ds As RadDatePicker = DirectCast(e.Source, RadDatePicker)
-                    If Not String.IsNullOrEmpty(ds.DateTimeText) Then
-                        Dim dss As Date = ds.DisplayDate
+                    Dim datePicker As RadDatePicker = DirectCast(e.Source, RadDatePicker)
+                    If Not String.IsNullOrEmpty(datePicker.DateTimeText) Then
+                        Dim pickedDate As Date = datePicker.DisplayDate
                         ' DateDiff by year counts year boundaries crossed. Someone born on the
                         ' last day of a year gets age 1 the next day.
-                        Dim ss As Integer = CInt(DateDiff(DateInterval.Year, dss, Date.Now))
-                        pat.Age = CShort(ss)
+                        Dim age As Integer = CInt(DateDiff(DateInterval.Year, pickedDate, Date.Now))
+                        pat.Age = CShort(age)
                     End If
                 End If
             End If
@@ -469,8 +469,8 @@ Partial Public Class PPane
         ' RadDatePicker1_SelectionChanged.
         If Not RadDatePicker1.IsKeyboardFocusWithin Then
             If Px IsNot Nothing Then
-                Dim py As String = DirectCast(sender, TextBox).Text
-                If Not String.IsNullOrEmpty(py) Then
+                Dim ageText As String = DirectCast(sender, TextBox).Text
+                If Not String.IsNullOrEmpty(ageText) Then
                     Dim CURDAY As Integer = AffDay(Date.Now())
                     Dim AffBir As Date
                     ' Assumes Px is a Patiants object; this box is collapsed for everyone else. A
@@ -482,9 +482,9 @@ Partial Public Class PPane
                     If RadDatePicker1.SelectedDate.HasValue Then
                         AffectuateYEARS(AffBir, CURDAY, AffBir.Year, AffBir.Month)
                         ' The typed age is passed to AddTimeSpan negated.
-                        DirectCast(Px, Patiants).BirthDate = AddTimeSpan(AffBir, CInt(-StrToNum(py)))
+                        DirectCast(Px, Patiants).BirthDate = AddTimeSpan(AffBir, CInt(-StrToNum(ageText)))
                     Else
-                        DirectCast(Px, Patiants).BirthDate = AddTimeSpan(Date.Now, CInt(-StrToNum(py)))
+                        DirectCast(Px, Patiants).BirthDate = AddTimeSpan(Date.Now, CInt(-StrToNum(ageText)))
                     End If
                 End If
             End If
