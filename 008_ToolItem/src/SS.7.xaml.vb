@@ -1,4 +1,0 @@
-Partial Public Class SS
-    Inherits System.Windows.Controls.UserControl
-
-End Class
