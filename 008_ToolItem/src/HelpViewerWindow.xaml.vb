@@ -8,7 +8,7 @@ Public Class HelpViewerWindow
     Inherits RadWindow
 
     ' المتغير الذي سيحتفظ بمسار موقع مستندات المساعدة (مثل ... "C:/Program Files/YourApp/Help")
-    Private helpLocation As String = CStr(GetHelpLocation())
+    Private helpLocation As String = GetHelpLocation()
 
     Public Sub New()
         InitializeComponent()

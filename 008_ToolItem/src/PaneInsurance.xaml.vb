@@ -65,7 +65,7 @@ Public Class PaneInsurance
                 Populate_currentContract()
             End If
         Catch ex As Exception
-            Dim errorText As String = CStr(Logging.FormatException(ex, ""))
+            Dim errorText As String = Logging.FormatException(ex, "")
             MessageableException.SendMessage("Populate_CollectionViews failed")
             MessageableException.SendMessage(700, "Populate_CollectionViews " & ex.ToString, "")
 

@@ -147,7 +147,7 @@ Partial Public Class PaymentForWorkerWindow
                                                 ' back from the text box, not the percentage itself.
                                                 currentpaychck.UsedPercentage = CDec(Me.TextBoxPayement.Text)
                                             Else
-                                                Me.txtbxMsg.Text = CStr("אין הפרשה לאחוזה .,.,.")
+                                                Me.txtbxMsg.Text = "אין הפרשה לאחוזה .,.,."
                                             End If
                                         Case 1
                                             ' Pays 1 takes the share of the whole doctor income.
@@ -174,10 +174,10 @@ Partial Public Class PaymentForWorkerWindow
                                 End Try
                                 Mouse.OverrideCursor = Cursors.Arrow
                             Else
-                                Me.txtbxMsg.Text = CStr("יש להזין אחוזה .,.,.")
+                                Me.txtbxMsg.Text = "יש להזין אחוזה .,.,."
                             End If
                         Else
-                            Me.txtbxMsg.Text = CStr("אין אחוזה לעובד .,.,.")
+                            Me.txtbxMsg.Text = "אין אחוזה לעובד .,.,."
                         End If
                     End If
                 End If
