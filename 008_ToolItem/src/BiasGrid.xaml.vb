@@ -73,8 +73,7 @@ Partial Public Class BiasGrid
             Dim FinalFees As Decimal = b.FinalFees.Value
             Dim r As Integer = CInt(FinalFees - b.BiasAmount.Value)
             If FinalFees > 0 Then
-                Dim OH As Integer = CInt(r * difference / 100)
-                Return OH
+                Return CInt(r * difference / 100)
             Else
                 Return 0
             End If
