@@ -233,7 +233,7 @@ Public Class LawBk
             ' this file".
             If lstbxCurrentChanges.SelectedIndex = 0 Then
 
-                Dim mtxt As String = BkFunc.CreateBackup(BkDir2, ExL8(32871))
+                Dim backupFile As String = BkFunc.CreateBackup(BkDir2, ExL8(32871))
                 ' Cleared before reloading because ListSystemBackups only appends.
                 lstbxUserBackup.Items.Clear()
                 ListSystemBackups()
@@ -457,8 +457,8 @@ Public Class LawBk
                 Dim BackupName As String = BkLocal.GetBackupName()
                 ' The backup of the current data is made before ClearAllData, so the cleared data
                 ' can be restored.
-                Dim mtxt As String = BkLocal.CreateBackup(BkDir1, ExL8(32871))
-                If String.IsNullOrEmpty(mtxt) Then Exit Sub
+                Dim backupFile As String = BkLocal.CreateBackup(BkDir1, ExL8(32871))
+                If String.IsNullOrEmpty(backupFile) Then Exit Sub
                 Dim Cleared As Boolean = ClearAllData()
                 ' An empty name skips SaveBackup, but the clear has already happened.
                 If Not String.IsNullOrEmpty(BackupName) Then

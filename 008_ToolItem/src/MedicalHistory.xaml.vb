@@ -128,8 +128,8 @@ Partial Public Class MedicalHistory
         ld.DataContext = HistoryPPItem
         Dim res As Boolean? = ld.Save()
         Inhibit_Data_Refresh = True
-        Dim vres As Boolean? = ld.Visible
-        If vres Then
+        Dim recordVisible As Boolean? = ld.Visible
+        If recordVisible Then
             _PP.Add(HistoryPPItem)
         End If
         Inhibit_Data_Refresh = False

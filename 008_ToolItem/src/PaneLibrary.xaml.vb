@@ -120,7 +120,7 @@ Public Class PaneLibrary
 
     Private Sub radButtonDelDrug_Click(sender As Object, e As RoutedEventArgs) Handles radButtonDelDrug.Click
         Dim drg = DrugGridView.CurrentItem
-        Dim myield As MessageBoxResult
+        Dim answer As MessageBoxResult
         If Not drg Is Nothing Then ' si l'element existe dans la liste
             Generals.dbs.Drugs.Remove(TryCast(drg, Drug1)) 'supprimer
             Generals.dbs.SaveChanges()
@@ -129,7 +129,7 @@ Public Class PaneLibrary
             DrugSearchTextBox.Text = "" 'reinitialiser le champ de Search
             Search()
         Else
-            myield = MessageBox.Show(PLEASECHOICE_IT, "")
+            answer = MessageBox.Show(PLEASECHOICE_IT, "")
         End If
     End Sub
 
@@ -141,7 +141,7 @@ Public Class PaneLibrary
 
             Search()
         Else
-            Dim myield = MessageBox.Show(PLEASECHOICE_IT, "")
+            Dim answer = MessageBox.Show(PLEASECHOICE_IT, "")
         End If
     End Sub
 
@@ -267,8 +267,8 @@ Public Class PaneLibrary
         If (TryCast(e.OriginalSource, CheckBox).DataContext Is Nothing = False) Then
             If CanNavigate(Me) Then
                 If DirectCast(sender, CheckBox).IsChecked Then
-                    Dim ellem As CheckBox = TryCast(e.OriginalSource, CheckBox)
-                    SelectIcdItem(ellem.DataContext)
+                    Dim clickedCheckBox As CheckBox = TryCast(e.OriginalSource, CheckBox)
+                    SelectIcdItem(clickedCheckBox.DataContext)
 
                 End If
             End If
@@ -278,8 +278,8 @@ Public Class PaneLibrary
     Private Sub IcdinfItemUnChecked(sender As Object, e As RoutedEventArgs)
         If (TryCast(e.OriginalSource, CheckBox).DataContext Is Nothing = False) Then 'prendre en consideration que les checkbox cachés
             If Not DirectCast(sender, CheckBox).IsChecked Then
-                Dim ellem As CheckBox = TryCast(e.OriginalSource, CheckBox)
-                UnselectIcdItem(ellem.DataContext)
+                Dim clickedCheckBox As CheckBox = TryCast(e.OriginalSource, CheckBox)
+                UnselectIcdItem(clickedCheckBox.DataContext)
             End If
         End If
     End Sub

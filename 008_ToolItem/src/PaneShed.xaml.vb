@@ -176,8 +176,8 @@ Partial Public Class PaneSched
         Dim grp As New GroupDescriptionCollection
         ' Grouping is replaced as a whole collection. The resource name must match the resource
         ' type name in the appointments source.
-        Dim addrgd As New ResourceGroupDescription With {.ResourceName = DDB.Languages.TranslatedString(74268)}
-        grp.Add(addrgd)
+        Dim groupDescription As New ResourceGroupDescription With {.ResourceName = DDB.Languages.TranslatedString(74268)}
+        grp.Add(groupDescription)
         RadScheduler1.GroupDescriptionsSource = grp
 
     End Sub
@@ -186,8 +186,8 @@ Partial Public Class PaneSched
 
         RadScheduler1.GroupDescriptionsSource = Nothing
         Dim grp As New GroupDescriptionCollection
-        Dim addrgd As New ResourceGroupDescription With {.ResourceName = DDB.Languages.TranslatedString(74277)}
-        grp.Add(addrgd)
+        Dim groupDescription As New ResourceGroupDescription With {.ResourceName = DDB.Languages.TranslatedString(74277)}
+        grp.Add(groupDescription)
         RadScheduler1.GroupDescriptionsSource = grp
 
     End Sub
