@@ -77,7 +77,6 @@ Public Class CustomDragDropBehavior
     End Function
 
     Private Overloads Function CanDrop(ByVal app As IAppointment, ByVal slot As Telerik.Windows.Controls.ScheduleView.Slot) As Boolean
-        Dim result = slot.CanDrop(app) AndAlso HaveSameResources(app.Resources.OfType(Of IResource)(), slot.Resources.OfType(Of IResource)())
-        Return result
+        Return slot.CanDrop(app) AndAlso HaveSameResources(app.Resources.OfType(Of IResource)(), slot.Resources.OfType(Of IResource)())
     End Function
 End Class

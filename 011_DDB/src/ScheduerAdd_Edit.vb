@@ -181,8 +181,7 @@ Public Class ScheduerAdd_Edit
                 Return Generals.XDoc
             Else
                 RoomId = CInt(Room.Replace("6002", String.Empty))
-                Dim DefD = (From DocTor As Worker In Generals.LDOC.Workers Where DocTor.RoomId = RoomId And DocTor.IsDefaultOutsidedayget = 1 Select DocTor.SeqId).FirstOrDefault
-                Return DefD
+                Return (From DocTor As Worker In Generals.LDOC.Workers Where DocTor.RoomId = RoomId And DocTor.IsDefaultOutsidedayget = 1 Select DocTor.SeqId).FirstOrDefault
             End If
         Else : Return 0 : End If
     End Function

@@ -38,7 +38,7 @@ Public Class SyncData
                     Dim byteSend = sDc_Socket.SendTo(TokenByte, broadcast)
                 Next
             Catch ex As Exception
-                WriteToErrorLogFile(68 + filenumber, CStr(ex.Message), "")
+                WriteToErrorLogFile(68 + filenumber, ex.Message, "")
             End Try
         End If
     End Sub
