@@ -71,7 +71,7 @@ Public Class LabsV
     ''' <summary>
     ''' Saves LabOrder adds and removals to dbx and queues each one for sync.
     ''' </summary>
-    Private Sub LO(sender As Object, e As System.Collections.Specialized.NotifyCollectionChangedEventArgs) Handles _LO.CollectionChanged
+    Private Sub LabOrders_CollectionChanged(sender As Object, e As System.Collections.Specialized.NotifyCollectionChangedEventArgs) Handles _LO.CollectionChanged
         If dbx Is Nothing Then
         Else
             Select Case e.Action
@@ -118,7 +118,7 @@ Public Class LabsV
             RaisePropertyChanged("OrderItems")
         End Set
     End Property
-    Private Sub OI(sender As Object, e As System.Collections.Specialized.NotifyCollectionChangedEventArgs) Handles _oi.CollectionChanged
+    Private Sub OrderItems_CollectionChanged(sender As Object, e As System.Collections.Specialized.NotifyCollectionChangedEventArgs) Handles _oi.CollectionChanged
         If dbx Is Nothing Then
         Else
             Select Case e.Action
@@ -158,7 +158,7 @@ Public Class LabsV
             RaisePropertyChanged("LabPayments")
         End Set
     End Property
-    Private Sub lbp(sender As Object, e As System.Collections.Specialized.NotifyCollectionChangedEventArgs) Handles _lbps.CollectionChanged
+    Private Sub LabPayments_CollectionChanged(sender As Object, e As System.Collections.Specialized.NotifyCollectionChangedEventArgs) Handles _lbps.CollectionChanged
         Try
             If dbx Is Nothing Then
             Else
@@ -207,7 +207,7 @@ Public Class LabsV
     ''' <summary>
     ''' Changes are batched, and SaveChanges runs once per event, only when n is set.
     ''' </summary>
-    Private Async Sub MatsX(sender As Object, e As System.Collections.Specialized.NotifyCollectionChangedEventArgs) Handles _mat.CollectionChanged
+    Private Async Sub Mats_CollectionChanged(sender As Object, e As System.Collections.Specialized.NotifyCollectionChangedEventArgs) Handles _mat.CollectionChanged
         If dbx Is Nothing Then
         Else
             Dim n As Boolean = False

@@ -46,12 +46,12 @@ Public Class NetworkChecker
     ''' </summary>
     Public Shared Function GetDefaultGateway() As String
         Try
-            Dim adapars = NetworkInterface.GetAllNetworkInterfaces()
-            For Each na In adapars
+            Dim adapters = NetworkInterface.GetAllNetworkInterfaces()
+            For Each na In adapters
                 If na.OperationalStatus = OperationalStatus.Up Then
-                    Dim gti = na.GetIPProperties().GatewayAddresses.FirstOrDefault()
-                    If gti IsNot Nothing AndAlso gti.Address IsNot Nothing Then
-                        Return gti.Address.ToString()
+                    Dim gateway = na.GetIPProperties().GatewayAddresses.FirstOrDefault()
+                    If gateway IsNot Nothing AndAlso gateway.Address IsNot Nothing Then
+                        Return gateway.Address.ToString()
                     End If
                 End If
             Next

@@ -167,9 +167,9 @@ Partial Public Class PeopleV
                 ' nRow is converted to Boolean?, so any nonzero row id counts as True and zero as
                 ' False. Nothing is forced to True on the next line. That leaves a zero row as the
                 ' only case that skips processing and sets MSGNOSEEN to 2.
-                Dim wow As Boolean? = _value.nRow
-                wow = If(_value.nRow Is Nothing, True, wow)
-                If wow Then
+                Dim shouldProcess As Boolean? = _value.nRow
+                shouldProcess = If(_value.nRow Is Nothing, True, shouldProcess)
+                If shouldProcess Then
                     ' If a notice arrives while another is being processed, it is not queued. It
                     ' is only reported through CheckError.
                     If Not _isSyncProcesses Then

@@ -295,24 +295,24 @@ Public Class PermV
     ''' </summary>
     Private Function createBossProfile() As Integer
         Try
-            Dim mame As String = ""
+            Dim bossName As String = ""
             Dim WrkrLis As ObservableCollection(Of Worker) = DentexYearlyV.WRKR_OBJECTS
             ' "Boss" is tried first, then "Boss2", then "Boss3" and so on, until a name is found
             ' that no existing worker uses.
-            mame = CStr(IIf(IsNothing((From i In WrkrLis Where i.USER_NAME = "Boss" Select i).FirstOrDefault()), "Boss", "Boss2"))
+            bossName = CStr(IIf(IsNothing((From i In WrkrLis Where i.USER_NAME = "Boss" Select i).FirstOrDefault()), "Boss", "Boss2"))
             Dim nameIndex As Integer = 3
-            While (From i In WrkrLis Where i.USER_NAME = mame Select i).Any()
-                mame = "Boss" & nameIndex.ToString()
+            While (From i In WrkrLis Where i.USER_NAME = bossName Select i).Any()
+                bossName = "Boss" & nameIndex.ToString()
                 nameIndex += 1
             End While
             ' Both possible names start with "B", so InitialCode is always 66 here.
-            Dim InitialCode As Integer = Asc(Left(mame, 1))
+            Dim InitialCode As Integer = Asc(Left(bossName, 1))
             ' The "{0}" in the pattern is replaced by the InitialCode digits, for example "66".
-            Dim pass As String = EncodePasswordLocal(mame, Replace("<DEFAULT_PASSWORD_PATTERN>{0}", "{0}", InitialCode.ToString()))
+            Dim pass As String = EncodePasswordLocal(bossName, Replace("<DEFAULT_PASSWORD_PATTERN>{0}", "{0}", InitialCode.ToString()))
             Dim AWorker As New Worker
 
             AWorker.Role = "Programmer"
-            AWorker.USER_NAME = mame
+            AWorker.USER_NAME = bossName
             AWorker.PASSWORD = pass
             AWorker.TemplateID = 3
             AWorker.UserType = 0

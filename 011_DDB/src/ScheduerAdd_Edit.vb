@@ -137,11 +137,11 @@ Public Class ScheduerAdd_Edit
                 ' With exactly one resource, the missing counterpart is added from the value just
                 ' set, so both appear on the appointment.
                 If Appointment.Resources.Count < 2 Then
-                    Dim rxrres = Appointment.Resources.FirstOrDefault
-                    If rxrres IsNot Nothing Then
-                        If rxrres.ResourceType = "Doctor" Then
+                    Dim firstResource = Appointment.Resources.FirstOrDefault
+                    If firstResource IsNot Nothing Then
+                        If firstResource.ResourceType = "Doctor" Then
                             Appointment.Resources.Add(ResourceValue(.RoomId, "Room"))
-                        ElseIf rxrres.ResourceType = "Room" Then
+                        ElseIf firstResource.ResourceType = "Room" Then
                             Appointment.Resources.Add(ResourceValue(.DoctorResourceID, "Doctor"))
                         End If
                     End If
@@ -205,8 +205,8 @@ Public Function SuggestDoctor_basedOnActivity(ByVal RoomId As String, appy As SA
     Dim ActivityAppointment As String = (From appt As DatabaseAppointments In VM.DbAppointments Where appt.RoomId = RoomId And appt.DoctorResourceID <> String.Empty And (appt.StartDateTime > appy.End Or appt.EndDateTime < appy.Start) Select appt.DoctorResourceID).LastOrDefault()
     ' If such an appointment found take the doctor and look for his other appointments
     If ActivityAppointment IsNot String.Empty Then
-       Dim apx = (From fA As DatabaseAppointments In VM.DbAppointments Where fA.DoctorResourceID = ActivityAppointment And (fA.StartDateTime > appy.End Or fA.EndDateTime < appy.Start) Select fA).ToList
-        For Each At In apx
+       Dim doctorAppointments = (From fA As DatabaseAppointments In VM.DbAppointments Where fA.DoctorResourceID = ActivityAppointment And (fA.StartDateTime > appy.End Or fA.EndDateTime < appy.Start) Select fA).ToList
+        For Each At In doctorAppointments
             Return At.DoctorResourceID
         Next
     End If
