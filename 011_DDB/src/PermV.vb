@@ -315,7 +315,7 @@ Public Class PermV
             AWorker.USER_NAME = bossName
             AWorker.PASSWORD = pass
             AWorker.TemplateID = 3
-            AWorker.UserType = 0
+            AWorker.UserType = Generals.UserType.Admin
             DentexYearlyV.WRKR_OBJECTS.Add(AWorker)
 
             ' UsrrId is read right after the worker is added to WRKR_OBJECTS. The permission
