@@ -14,7 +14,7 @@ Public Class rere
         If Not A.CEV.S(bkdir) Then
           Dim dir As IO.DirectoryInfo = A.WEV.S(bkdir)
         End If
-        If A.JEV.S(bkFileName, mData) Then
+        If BackupToFileName(bkFileName, mData) Then
           fileZip = bkFileName
           If Not A.ANI.S(DDB.Generals.BkDir3) And A.CHI.S(DDB.Generals.BkDir3, DDB.Generals.BkDir2, False) <> 0 Then
             If Not A.CEV.S(DDB.Generals.BkDir3) Then
@@ -22,19 +22,19 @@ Public Class rere
                 Dim dir As IO.DirectoryInfo = A.WEV.S(DDB.Generals.BkDir3)
               Catch ex As Exception
                 Dim strError As String = A.QJI.S(A.DVI.S(16879), A.YJI.S(ex))
-                A.KCI.S(ERR_BASE + 40, strError, "")
+                DDB.Generals.SaveToLog(ERR_BASE + 40, strError, "")
                 Dim msgResult As MessageBoxResult = A.EEV.S(A.DVI.S(16890))
               End Try
             End If
           End If
 
-          Dim f As Boolean = A.KEV.S(Me, bkdir)
+          Dim f As Boolean = Me.BackupInvoices(bkdir)
           CopyOnServer(fileZip)
-          Dim f2 As Boolean = A.KEV.S(Me, (DDB.Generals.BkDir3))
+          Dim f2 As Boolean = Me.BackupInvoices((DDB.Generals.BkDir3))
         End If
       Catch ex As Exception
         Dim strError As String = A.QJI.S(A.DVI.S(17060), A.YJI.S(ex))
-        A.KCI.S(ERR_BASE + 34, strError, "")
+        DDB.Generals.SaveToLog(ERR_BASE + 34, strError, "")
       End Try
     End If
     Return fileZip
@@ -57,24 +57,24 @@ Public Class rere
       End If
     Catch ex As Exception
       Dim strError As String = A.QJI.S(A.DVI.S(17089), A.YJI.S(ex))
-      A.KCI.S(ERR_BASE + 70, strError, "")
+      DDB.Generals.SaveToLog(ERR_BASE + 70, strError, "")
     End Try
   End Sub
   Public Shared Function BackupToFileName(ByVal mfile As String, ByVal mData As String) As Boolean
     Dim b As Boolean = False
-    Dim db As DDB.CNT = A.OWV.S()
+    Dim db As DDB.CNT = New DDB.CNT
     If A.XNI.S(A.UEV.S()) <> 214 Then
 
       Dim strSQL As String = A.DVI.S(17098) + mData + A.DVI.S(17211) + mfile + A.DVI.S(17242) + mData + A.DVI.S(17313)
 
-      Dim mConnBKup As SqlClient.SqlConnection = A.AWV.S(A.XWV.S(db, mData))
+      Dim mConnBKup As SqlClient.SqlConnection = A.AWV.S(db.GetConStr(mData))
       Try
         A.YWV.S(mConnBKup)
         A.RWV.S(A.QWV.S(strSQL, mConnBKup))
         b = True
       Catch ex As Exception
         Dim strError As String = A.QJI.S(A.DVI.S(17436), A.YJI.S(ex))
-        A.KCI.S(ERR_BASE + 79, strError, "")
+        DDB.Generals.SaveToLog(ERR_BASE + 79, strError, "")
       Finally
         If mConnBKup IsNot Nothing Then A.QBI.S(mConnBKup)
       End Try
@@ -98,10 +98,10 @@ Public Class rere
       Dim rslt As Boolean? = A.LWV.S(sf)
       If A.ZHI.S(rslt) = True Then
         If Not A.BWV.S(sf) Then Return fileZip
-        fileZip = A.TWV.S(A.JEV.S(A.NWV.S(sf), A.DVI.S(17548)))
+        fileZip = A.TWV.S(BackupToFileName(A.NWV.S(sf), A.DVI.S(17548)))
         If A.HWV.S(fileZip) Then
-          Dim msgResult As MessageBoxResult = A.VWV.S(A.MXV.S(A.DVI.S(17557)), A.MXV.S(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
-          A.KCI.S(ERR_BASE + 107, A.DVI.S(17637), "")
+          Dim msgResult As MessageBoxResult = A.VWV.S(SLanguage(A.DVI.S(17557)), SLanguage(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
+          DDB.Generals.SaveToLog(ERR_BASE + 107, A.DVI.S(17637), "")
           Return A.IWV.S(A.NWV.S(sf))
         Else
           Return ""
@@ -121,13 +121,13 @@ Public Class rere
     If A.XNI.S(A.UEV.S()) <> 214 Then
       Try
         Dim ab As String = DDB.Generals.LocalDir
-        Dim mData As String = A.SCV.S(Me)
+        Dim mData As String = Me.ChooseFolder()
         ' sauvegarde fichier config
 
         If Not A.ANI.S(mData) Then
 
           Dim strDir2 As String
-          If A.WTI.S() = DDB.ClinicTypes.Network Then
+          If DDB.Generals.CurrentUserClinicType = DDB.ClinicTypes.Network Then
             Dim title As String = A.QJI.S(DDB.Generals.AppTitle, A.DVI.S(4998))
             Dim strFileSource As String = A.XRV.S(A.DVI.S(17684), ab, title)
             strDir2 = A.XRV.S(A.DVI.S(17684), mData, title)
@@ -143,8 +143,8 @@ Public Class rere
             Next
           End If
 
-          Dim sdbFile As String = A.UWV.S(Me, (DDB.Generals.BkDir2), A.DVI.S(17548))
-          Dim cfgFile As String = A.UWV.S(Me, (DDB.Generals.BkDir2), A.DVI.S(17699))
+          Dim sdbFile As String = Me.CreateBackup((DDB.Generals.BkDir2), A.DVI.S(17548))
+          Dim cfgFile As String = Me.CreateBackup((DDB.Generals.BkDir2), A.DVI.S(17699))
           Dim strDir As String = A.ZNI.S(A.DVI.S(17706), mData)
 
           Dim bkFileSqlDB As String = A.XRV.S(A.DVI.S(17727), mData, A.SWV.S(sdbFile))
@@ -164,10 +164,10 @@ Public Class rere
           Dim index As Integer
           index = A.IXV.S(ll, A.SWV.S(sdbFile))
 
-          Dim ft As Boolean = A.KEV.S(Me, mData)
+          Dim ft As Boolean = Me.BackupInvoices(mData)
 
           '' avertissement
-          Dim a1 As MessageBoxResult = A.VWV.S(A.MXV.S(A.DVI.S(17756)), A.MXV.S(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
+          Dim a1 As MessageBoxResult = A.VWV.S(SLanguage(A.DVI.S(17756)), SLanguage(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
         End If
       Catch ex As Exception
         A.LXV.S(A.DVI.S(17894))
@@ -188,7 +188,7 @@ Public Class rere
       Next
       b = True
     Catch ex As Exception
-      A.KCI.S(ERR_BASE + 91, A.YJI.S(ex), "")
+      DDB.Generals.SaveToLog(ERR_BASE + 91, A.YJI.S(ex), "")
       b = False
     End Try
     Return b
@@ -207,7 +207,7 @@ Public Class rere
       If A.ZHI.S(ress) = True Then
         Dim backupFileName As String
         backupFileName = A.NWV.S(openFileDialog1)
-        rb = A.RCV.S(Me, backupFileName)
+        rb = Me.RestorBackupFile(backupFileName)
       End If
     End If
     Return rb
@@ -224,14 +224,14 @@ Public Class rere
       config = A.DVI.S(17548)
     End If
     If A.XNI.S(A.UEV.S()) <> 214 Then
-      If A.XCV.S(A.MXV.S(A.QJI.S(A.DVI.S(17975), A.MXV.S(A.DVI.S(18064)))), A.DVI.S(18165), MessageBoxButton.YesNo, MessageBoxImage.Exclamation, MessageBoxResult.No, MessageBoxOptions.DefaultDesktopOnly) = MessageBoxResult.Yes Then
+      If A.XCV.S(SLanguage(A.QJI.S(A.DVI.S(17975), SLanguage(A.DVI.S(18064)))), A.DVI.S(18165), MessageBoxButton.YesNo, MessageBoxImage.Exclamation, MessageBoxResult.No, MessageBoxOptions.DefaultDesktopOnly) = MessageBoxResult.Yes Then
         ' Copie sauvegarde du fichier sdb et cfg
         If A.CHI.S(config, A.DVI.S(17699), False) = 0 Then
-          A.UWV.S(Me, (DDB.Generals.sdbBackup), A.DVI.S(17699))
+          Me.CreateBackup((DDB.Generals.sdbBackup), A.DVI.S(17699))
         End If
-        bb = A.ACV.S(mSUtil, config, backupFileName)
+        bb = mSUtil.RestoreDatabase(config, backupFileName)
         If bb = True Then
-          Dim f As Boolean = A.YCV.S(DDB.Generals.mRelaise, A.DVI.S(18184), A.XMI.S(0))
+          Dim f As Boolean = DDB.Generals.SaveKeyDataBytes(DDB.Generals.mRelaise, A.DVI.S(18184), CStr(0))
 
         End If
       Else
@@ -244,7 +244,7 @@ Public Class rere
     Dim b As Boolean = False
     If A.XNI.S(A.UEV.S()) <> 214 Then
       Try
-        Dim mData As String = A.SCV.S(Me)
+        Dim mData As String = Me.ChooseFolder()
         If Not A.ANI.S(mData) Then
           Dim strDir As String = A.ZNI.S(A.DVI.S(17706), mData)
           Dim listfile As String() = A.FWV.S(strDir)
@@ -257,7 +257,7 @@ Public Class rere
               Dim config As String
               If A.MHV.S(A.DIV.S(n), A.DVI.S(17966)) Or A.MHV.S(A.DIV.S(n), A.DVI.S(17699)) Then
                 config = A.DVI.S(17699)
-                If A.VCV.S(mSUtil, config, ftarget, "") Then
+                If mSUtil.SDBRestore(config, ftarget, "") Then
                   b = True
                 Else
                   b = False
@@ -265,7 +265,7 @@ Public Class rere
                 End If
 
               ElseIf A.MHV.S(A.DIV.S(n), A.DVI.S(18189)) Then
-                If A.ACV.S(mSUtil, A.DVI.S(17548), ftarget) Then
+                If mSUtil.RestoreDatabase(A.DVI.S(17548), ftarget) Then
                   b = True
                 Else
                   b = False
@@ -286,13 +286,13 @@ Public Class rere
             Dim e As Boolean = A.FTI.S(tg)
             If Not e Then A.ZWV.S(fileconfig, tg)
           Next
-          Dim ft As Boolean = A.ICV.S(Me, mData)
-          Dim f1 As Boolean = A.YCV.S(DDB.Generals.mRelaise, A.DVI.S(18184), A.XMI.S(0))
+          Dim ft As Boolean = Me.RestoreInvoices(mData)
+          Dim f1 As Boolean = DDB.Generals.SaveKeyDataBytes(DDB.Generals.mRelaise, A.DVI.S(18184), CStr(0))
         End If
       Catch ex As Exception
-        A.LXV.S(A.MXV.S(A.DVI.S(18196)))
+        A.LXV.S(SLanguage(A.DVI.S(18196)))
         Dim smsg As String = A.VRV.S(A.DVI.S(18261), A.YJI.S(ex), If(A.OCV.S(ex) IsNot Nothing, A.YJI.S(A.OCV.S(ex)), ""))
-        A.KCI.S(ERR_BASE + 194, smsg, "")
+        DDB.Generals.SaveToLog(ERR_BASE + 194, smsg, "")
         b = False
 
       End Try
@@ -316,7 +316,7 @@ Public Class rere
         End If
       End If
     Catch ex As Exception
-      A.KCI.S(ERR_BASE + 337, A.YJI.S(ex), "")
+      DDB.Generals.SaveToLog(ERR_BASE + 337, A.YJI.S(ex), "")
     End Try
     Return b
   End Function
@@ -362,7 +362,7 @@ Public Class rere
     Catch ex As Exception
       Dim msgFile = A.RYV.S(ex, "")
       Dim msg1 As String = A.DHV.S(A.DVI.S(18494), A.IHV.S(ts), A.DVI.S(2154), A.YJI.S(ex))
-      A.KCI.S(ERR_BASE + 261, msg1, "")
+      DDB.Generals.SaveToLog(ERR_BASE + 261, msg1, "")
     End Try
 
   End Sub
@@ -376,16 +376,16 @@ Public Class rere
           fileMatrix = A.DHV.S(DDB.Generals.BkDir1, A.DVI.S(18509), A.MCV.S(A.LYV.S, A.DVI.S(18450)), A.DVI.S(18528))
           mwriter = A.SJV.S(A.FEV.S(A.DXI.S), fileMatrix, True)
           A.FCV.S(mwriter, A.DVI.S(18537))
-          A.UCV.S(Me, A.DVI.S(17548), A.DVI.S(18560))
+          Me.CreateInsertRows(A.DVI.S(17548), A.DVI.S(18560))
           If A.ZCV.S(DDB.Generals.db).Count() > 0 Then
 
-            A.UCV.S(Me, A.DVI.S(17548), A.DVI.S(18565))
-            A.UCV.S(Me, A.DVI.S(17548), A.DVI.S(18598))
+            Me.CreateInsertRows(A.DVI.S(17548), A.DVI.S(18565))
+            Me.CreateInsertRows(A.DVI.S(17548), A.DVI.S(18598))
           End If
-          A.KCI.S(ERR_BASE + 343, A.DVI.S(18633), "")
+          DDB.Generals.SaveToLog(ERR_BASE + 343, A.DVI.S(18633), "")
         End If
       Catch ex As Exception
-        A.KCI.S(ERR_BASE + 347, A.DVI.S(18716), "")
+        DDB.Generals.SaveToLog(ERR_BASE + 347, A.DVI.S(18716), "")
       Finally
         A.GTV.S(mwriter)
       End Try
@@ -399,10 +399,10 @@ Public Class rere
       Dim insertSQL2 As String
       Dim strSQL As String = A.QJI.S(A.DVI.S(18833), tableName)
       Dim reader As SqlClient.SqlDataReader
-      Dim db As DDB.CNT = A.OWV.S
+      Dim db As DDB.CNT = New DDB.CNT
 
 
-      Using mConn As SqlClient.SqlConnection = A.AWV.S(A.XWV.S(db, A.DVI.S(17548)))
+      Using mConn As SqlClient.SqlConnection = A.AWV.S(db.GetConStr(A.DVI.S(17548)))
         Try
           Dim cmd As SqlClient.SqlCommand = A.QWV.S(strSQL, mConn)
           A.YWV.S(mConn)
@@ -420,7 +420,7 @@ Public Class rere
                 Dim columnValue = A.CVI.S(A.VJV.S(reader, columnName))
                 Dim columnType As String = A.OJV.S(A.IJV.S(reader, i))
                 insertSQL = A.DHV.S(insertSQL, A.DVI.S(18921), columnName, A.DVI.S(18924))
-                Dim columnValue2 = A.CVI.S(A.XJV.S(Me, reader, i))
+                Dim columnValue2 = A.CVI.S(Me.getColumnValue(reader, i))
 
                 insertSQL2 = A.AHI.S(A.CTI.S(insertSQL2, columnValue2))
                 If i < A.AJV.S(reader) - 1 Then
@@ -533,8 +533,8 @@ Public Class rere
     Dim rb As Boolean = False
     If A.FTI.S(filedot) Then
       Dim scriptSQL As String = A.MJV.S(A.FEV.S(A.DXI.S), filedot)
-      Dim db As DDB.CNT = A.OWV.S()
-      Dim mConn As SqlClient.SqlConnection = A.AWV.S(A.XWV.S(db, A.DVI.S(17548)))
+      Dim db As DDB.CNT = New DDB.CNT
+      Dim mConn As SqlClient.SqlConnection = A.AWV.S(db.GetConStr(A.DVI.S(17548)))
       Try
         Dim cmd As SqlClient.SqlCommand = A.QWV.S(scriptSQL, mConn)
         A.YWV.S(mConn)
@@ -542,7 +542,7 @@ Public Class rere
         rb = True
       Catch ex As Exception
         Dim strMsg As String = A.QJI.S(A.DVI.S(19199), A.YJI.S(ex))
-        A.KCI.S(ERR_BASE + 424, strMsg, "")
+        DDB.Generals.SaveToLog(ERR_BASE + 424, strMsg, "")
 
       Finally
         If mConn IsNot Nothing Then A.QBI.S(mConn)
