@@ -9,19 +9,19 @@ Public Class rere
     If A.XNI.S(A.UEV.S()) <> 214 Then
       Try
 
-        If Not A.OTI.S(mData) Then A.TDI.S(29)
-        Dim bkFileName As String = A.ZNI.S(A.DVI.S(16864), Me.getFileName(bkdir, mData))
+        If Not String.IsNullOrEmpty(mData) Then System.Threading.Thread.Sleep(29)
+        Dim bkFileName As String = String.Concat(A.DVI.S(16864), Me.getFileName(bkdir, mData))
         If Not A.CEV.S(bkdir) Then
           Dim dir As IO.DirectoryInfo = A.WEV.S(bkdir)
         End If
         If BackupToFileName(bkFileName, mData) Then
           fileZip = bkFileName
-          If Not A.ANI.S(DDB.Generals.BkDir3) And A.CHI.S(DDB.Generals.BkDir3, DDB.Generals.BkDir2, False) <> 0 Then
+          If Not String.IsNullOrEmpty(DDB.Generals.BkDir3) And DDB.Generals.BkDir3 <> DDB.Generals.BkDir2 Then
             If Not A.CEV.S(DDB.Generals.BkDir3) Then
               Try
                 Dim dir As IO.DirectoryInfo = A.WEV.S(DDB.Generals.BkDir3)
               Catch ex As Exception
-                Dim strError As String = A.QJI.S(A.DVI.S(16879), A.YJI.S(ex))
+                Dim strError As String = String.Concat(A.DVI.S(16879), ex.Message)
                 DDB.Generals.SaveToLog(ERR_BASE + 40, strError, "")
                 Dim msgResult As MessageBoxResult = A.EEV.S(A.DVI.S(16890))
               End Try
@@ -33,7 +33,7 @@ Public Class rere
           Dim f2 As Boolean = Me.BackupInvoices((DDB.Generals.BkDir3))
         End If
       Catch ex As Exception
-        Dim strError As String = A.QJI.S(A.DVI.S(17060), A.YJI.S(ex))
+        Dim strError As String = String.Concat(A.DVI.S(17060), ex.Message)
         DDB.Generals.SaveToLog(ERR_BASE + 34, strError, "")
       End Try
     End If
@@ -51,12 +51,12 @@ Public Class rere
         End If
         If fileZip <> "" Then
 
-          f = A.VRV.S(DDB.Generals.BkDir3, A.DVI.S(4995), A.SWV.S(fileZip))
+          f = String.Concat(DDB.Generals.BkDir3, A.DVI.S(4995), A.SWV.S(fileZip))
           A.ZEV.S(A.FEV.S(A.DXI.S), fileZip, f, True)
         End If
       End If
     Catch ex As Exception
-      Dim strError As String = A.QJI.S(A.DVI.S(17089), A.YJI.S(ex))
+      Dim strError As String = String.Concat(A.DVI.S(17089), ex.Message)
       DDB.Generals.SaveToLog(ERR_BASE + 70, strError, "")
     End Try
   End Sub
@@ -73,7 +73,7 @@ Public Class rere
         A.RWV.S(A.QWV.S(strSQL, mConnBKup))
         b = True
       Catch ex As Exception
-        Dim strError As String = A.QJI.S(A.DVI.S(17436), A.YJI.S(ex))
+        Dim strError As String = String.Concat(A.DVI.S(17436), ex.Message)
         DDB.Generals.SaveToLog(ERR_BASE + 79, strError, "")
       Finally
         If mConnBKup IsNot Nothing Then A.QBI.S(mConnBKup)
@@ -96,10 +96,10 @@ Public Class rere
       batchFileName = getFileName(DDB.Generals.BkDir2, A.DVI.S(17548))
       A.MWV.S(sf, batchFileName)
       Dim rslt As Boolean? = A.LWV.S(sf)
-      If A.ZHI.S(rslt) = True Then
+      If rslt.GetValueOrDefault() = True Then
         If Not A.BWV.S(sf) Then Return fileZip
-        fileZip = A.TWV.S(BackupToFileName(A.NWV.S(sf), A.DVI.S(17548)))
-        If A.HWV.S(fileZip) Then
+        fileZip = CStr(BackupToFileName(A.NWV.S(sf), A.DVI.S(17548)))
+        If CBool(fileZip) Then
           Dim msgResult As MessageBoxResult = A.VWV.S(SLanguage(A.DVI.S(17557)), SLanguage(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
           DDB.Generals.SaveToLog(ERR_BASE + 107, A.DVI.S(17637), "")
           Return A.IWV.S(A.NWV.S(sf))
@@ -124,20 +124,20 @@ Public Class rere
         Dim mData As String = Me.ChooseFolder()
         ' sauvegarde fichier config
 
-        If Not A.ANI.S(mData) Then
+        If Not String.IsNullOrEmpty(mData) Then
 
           Dim strDir2 As String
           If DDB.Generals.CurrentUserClinicType = DDB.ClinicTypes.Network Then
-            Dim title As String = A.QJI.S(DDB.Generals.AppTitle, A.DVI.S(4998))
-            Dim strFileSource As String = A.XRV.S(A.DVI.S(17684), ab, title)
-            strDir2 = A.XRV.S(A.DVI.S(17684), mData, title)
+            Dim title As String = String.Concat(DDB.Generals.AppTitle, A.DVI.S(4998))
+            Dim strFileSource As String = String.Format(A.DVI.S(17684), ab, title)
+            strDir2 = String.Format(A.DVI.S(17684), mData, title)
             If Not A.CEV.S(strDir2) Then Dim dirCNF As IO.DirectoryInfo = A.WEV.S(strDir2)
 
 
             Dim listfile1C As String() = A.FWV.S(strFileSource)
             'copier  fichier config de applicatoin
             For Each fileconfig In listfile1C
-              Dim tg As String = A.VRV.S(strDir2, A.DVI.S(4995), A.SWV.S(fileconfig))
+              Dim tg As String = String.Concat(strDir2, A.DVI.S(4995), A.SWV.S(fileconfig))
               Dim b As Boolean = A.FTI.S(tg)
               If Not b Then A.ZWV.S(fileconfig, tg)
             Next
@@ -145,10 +145,10 @@ Public Class rere
 
           Dim sdbFile As String = Me.CreateBackup((DDB.Generals.BkDir2), A.DVI.S(17548))
           Dim cfgFile As String = Me.CreateBackup((DDB.Generals.BkDir2), A.DVI.S(17699))
-          Dim strDir As String = A.ZNI.S(A.DVI.S(17706), mData)
+          Dim strDir As String = String.Concat(A.DVI.S(17706), mData)
 
-          Dim bkFileSqlDB As String = A.XRV.S(A.DVI.S(17727), mData, A.SWV.S(sdbFile))
-          Dim bkFileSqlCFG As String = A.XRV.S(A.DVI.S(17727), mData, A.SWV.S(cfgFile))
+          Dim bkFileSqlDB As String = String.Format(A.DVI.S(17727), mData, A.SWV.S(sdbFile))
+          Dim bkFileSqlCFG As String = String.Format(A.DVI.S(17727), mData, A.SWV.S(cfgFile))
 
           If Not A.CEV.S(strDir) Then
             Dim dir As IO.DirectoryInfo = A.WEV.S(strDir)
@@ -183,12 +183,12 @@ Public Class rere
       If Not A.CEV.S(BakPDFFolder) Then Dim dir As IO.DirectoryInfo = A.WEV.S(BakPDFFolder)
       Dim listfile As String() = A.FWV.S(DDB.Generals.MyDir + A.DVI.S(17947))
       For Each fileconfig In listfile
-        Dim strFileTarget = A.VRV.S(BakPDFFolder, A.DVI.S(4995), A.SWV.S(fileconfig))
+        Dim strFileTarget = String.Concat(BakPDFFolder, A.DVI.S(4995), A.SWV.S(fileconfig))
         If Not A.FTI.S(strFileTarget) Then A.ZWV.S(fileconfig, strFileTarget)
       Next
       b = True
     Catch ex As Exception
-      DDB.Generals.SaveToLog(ERR_BASE + 91, A.YJI.S(ex), "")
+      DDB.Generals.SaveToLog(ERR_BASE + 91, ex.Message, "")
       b = False
     End Try
     Return b
@@ -204,7 +204,7 @@ Public Class rere
       A.DWV.S(openFileDialog1, DDB.Generals.BkDir2)
 
       Dim ress As Boolean? = A.LWV.S(openFileDialog1)
-      If A.ZHI.S(ress) = True Then
+      If ress.GetValueOrDefault() = True Then
         Dim backupFileName As String
         backupFileName = A.NWV.S(openFileDialog1)
         rb = Me.RestorBackupFile(backupFileName)
@@ -218,15 +218,15 @@ Public Class rere
 
     Dim n As String = A.SWV.S(backupFileName)
 
-    If A.MHV.S(A.DIV.S(n), A.DVI.S(17699)) Or A.MHV.S(A.DIV.S(n), A.DVI.S(17966)) Then
+    If n.ToLower().EndsWith(A.DVI.S(17699)) Or n.ToLower().EndsWith(A.DVI.S(17966)) Then
       config = A.DVI.S(17699)
     Else
       config = A.DVI.S(17548)
     End If
     If A.XNI.S(A.UEV.S()) <> 214 Then
-      If A.XCV.S(SLanguage(A.QJI.S(A.DVI.S(17975), SLanguage(A.DVI.S(18064)))), A.DVI.S(18165), MessageBoxButton.YesNo, MessageBoxImage.Exclamation, MessageBoxResult.No, MessageBoxOptions.DefaultDesktopOnly) = MessageBoxResult.Yes Then
+      If A.XCV.S(SLanguage(String.Concat(A.DVI.S(17975), SLanguage(A.DVI.S(18064)))), A.DVI.S(18165), MessageBoxButton.YesNo, MessageBoxImage.Exclamation, MessageBoxResult.No, MessageBoxOptions.DefaultDesktopOnly) = MessageBoxResult.Yes Then
         ' Copie sauvegarde du fichier sdb et cfg
-        If A.CHI.S(config, A.DVI.S(17699), False) = 0 Then
+        If config = A.DVI.S(17699) Then
           Me.CreateBackup((DDB.Generals.sdbBackup), A.DVI.S(17699))
         End If
         bb = mSUtil.RestoreDatabase(config, backupFileName)
@@ -245,17 +245,17 @@ Public Class rere
     If A.XNI.S(A.UEV.S()) <> 214 Then
       Try
         Dim mData As String = Me.ChooseFolder()
-        If Not A.ANI.S(mData) Then
-          Dim strDir As String = A.ZNI.S(A.DVI.S(17706), mData)
+        If Not String.IsNullOrEmpty(mData) Then
+          Dim strDir As String = String.Concat(A.DVI.S(17706), mData)
           Dim listfile As String() = A.FWV.S(strDir)
 
           If listfile.Length > 0 Then
             Dim restoreFailed As Boolean = False
             For Each f In listfile
               Dim n As String = A.SWV.S(f)
-              Dim ftarget As String = A.VRV.S(strDir, A.DVI.S(4995), n)
+              Dim ftarget As String = String.Concat(strDir, A.DVI.S(4995), n)
               Dim config As String
-              If A.MHV.S(A.DIV.S(n), A.DVI.S(17966)) Or A.MHV.S(A.DIV.S(n), A.DVI.S(17699)) Then
+              If n.ToLower().EndsWith(A.DVI.S(17966)) Or n.ToLower().EndsWith(A.DVI.S(17699)) Then
                 config = A.DVI.S(17699)
                 If mSUtil.SDBRestore(config, ftarget, "") Then
                   b = True
@@ -264,7 +264,7 @@ Public Class rere
                   restoreFailed = True
                 End If
 
-              ElseIf A.MHV.S(A.DIV.S(n), A.DVI.S(18189)) Then
+              ElseIf n.ToLower().EndsWith(A.DVI.S(18189)) Then
                 If mSUtil.RestoreDatabase(A.DVI.S(17548), ftarget) Then
                   b = True
                 Else
@@ -275,14 +275,14 @@ Public Class rere
             Next
             If restoreFailed Then b = False
           End If
-          Dim title As String = A.QJI.S(DDB.Generals.AppTitle, A.DVI.S(4998))
-          Dim strFileSource As String = A.XRV.S(A.DVI.S(17684), mData, title)
+          Dim title As String = String.Concat(DDB.Generals.AppTitle, A.DVI.S(4998))
+          Dim strFileSource As String = String.Format(A.DVI.S(17684), mData, title)
           Dim strDir2 As String
-          strDir2 = A.XRV.S(A.DVI.S(17684), DDB.Generals.LocalDir, title)
+          strDir2 = String.Format(A.DVI.S(17684), DDB.Generals.LocalDir, title)
           If Not A.CEV.S(strDir2) Then Dim dirCNF As IO.DirectoryInfo = A.WEV.S(strDir2)
           Dim listfile1C As String() = A.FWV.S(strFileSource)
           For Each fileconfig In listfile1C
-            Dim tg As String = A.VRV.S(A.XRV.S(A.DVI.S(17684), DDB.Generals.LocalDir, title), A.DVI.S(4995), A.SWV.S(fileconfig))
+            Dim tg As String = String.Concat(String.Format(A.DVI.S(17684), DDB.Generals.LocalDir, title), A.DVI.S(4995), A.SWV.S(fileconfig))
             Dim e As Boolean = A.FTI.S(tg)
             If Not e Then A.ZWV.S(fileconfig, tg)
           Next
@@ -291,7 +291,7 @@ Public Class rere
         End If
       Catch ex As Exception
         A.LXV.S(SLanguage(A.DVI.S(18196)))
-        Dim smsg As String = A.VRV.S(A.DVI.S(18261), A.YJI.S(ex), If(A.OCV.S(ex) IsNot Nothing, A.YJI.S(A.OCV.S(ex)), ""))
+        Dim smsg As String = String.Concat(A.DVI.S(18261), ex.Message, If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""))
         DDB.Generals.SaveToLog(ERR_BASE + 194, smsg, "")
         b = False
 
@@ -309,14 +309,14 @@ Public Class rere
         If A.CEV.S(fpdf) Then
           Dim listfile As String() = A.FWV.S(fpdf)
           For Each fileconfig In listfile
-            Dim fileCible = A.VRV.S(FolderPDFFolder, A.DVI.S(4995), A.SWV.S(fileconfig))
+            Dim fileCible = String.Concat(FolderPDFFolder, A.DVI.S(4995), A.SWV.S(fileconfig))
             If Not A.FTI.S(fileCible) Then A.ZWV.S(fileconfig, fileCible)
           Next
           b = True
         End If
       End If
     Catch ex As Exception
-      DDB.Generals.SaveToLog(ERR_BASE + 337, A.YJI.S(ex), "")
+      DDB.Generals.SaveToLog(ERR_BASE + 337, ex.Message, "")
     End Try
     Return b
   End Function
@@ -334,12 +334,12 @@ Public Class rere
   Private Function getFileName(ByVal dir As String, Optional ByVal ext As String = Nothing) As String
     If ext Is Nothing Then ext = A.DVI.S(17548)
     Dim preFix As String = ""
-    If A.CHI.S(A.DIV.S(ext), A.DVI.S(17548), False) = 0 Then
+    If ext.ToLower() = A.DVI.S(17548) Then
       preFix = A.DVI.S(18411)
-    ElseIf A.CHI.S(A.DIV.S(ext), A.DVI.S(17699), False) = 0 Then
+    ElseIf ext.ToLower() = A.DVI.S(17699) Then
       preFix = A.DVI.S(18420)
     End If
-    Return A.LCV.S(A.DVI.S(18431), dir, preFix, A.MCV.S(A.LYV.S, A.DVI.S(18450)))
+    Return String.Format(A.DVI.S(18431), dir, preFix, Date.Now.ToString(A.DVI.S(18450)))
   End Function
 
   Public Sub DeleteOldFiles()
@@ -354,14 +354,14 @@ Public Class rere
         ts = files.Count
         For Each file In files
           Dim created As DateTime = file.CreationTime
-          If A.TNI.S(A.HYV.S(created, 10), A.BMI.S) >= 0 OrElse ts <= 10 Then Exit For
+          If Date.Compare(created.AddDays(10), Date.Now) >= 0 OrElse ts <= 10 Then Exit For
           A.EWV.S(A.DCV.S(file))
           ts = ts - 1
         Next
       End If
     Catch ex As Exception
-      Dim msgFile = A.RYV.S(ex, "")
-      Dim msg1 As String = A.DHV.S(A.DVI.S(18494), A.IHV.S(ts), A.DVI.S(2154), A.YJI.S(ex))
+      Dim msgFile = ex.ToString() & ""
+      Dim msg1 As String = String.Concat(A.DVI.S(18494), CStr(ts), A.DVI.S(2154), ex.Message)
       DDB.Generals.SaveToLog(ERR_BASE + 261, msg1, "")
     End Try
 
@@ -373,7 +373,7 @@ Public Class rere
       Try
         If A.RJV.S(DDB.Generals.db).Count() > 0 Then
 
-          fileMatrix = A.DHV.S(DDB.Generals.BkDir1, A.DVI.S(18509), A.MCV.S(A.LYV.S, A.DVI.S(18450)), A.DVI.S(18528))
+          fileMatrix = String.Concat(DDB.Generals.BkDir1, A.DVI.S(18509), Date.Now.ToString(A.DVI.S(18450)), A.DVI.S(18528))
           mwriter = A.SJV.S(A.FEV.S(A.DXI.S), fileMatrix, True)
           A.FCV.S(mwriter, A.DVI.S(18537))
           Me.CreateInsertRows(A.DVI.S(17548), A.DVI.S(18560))
@@ -393,11 +393,11 @@ Public Class rere
     Return fileMatrix
   End Function
   Public Sub CreateInsertRows(ByVal databaseName As String, ByVal tableName As String)
-    A.FCV.S(mwriter, A.VRV.S(A.DVI.S(18767), tableName, A.DVI.S(18822)))
+    A.FCV.S(mwriter, String.Concat(A.DVI.S(18767), tableName, A.DVI.S(18822)))
     Try
       Dim insertSQL As String
       Dim insertSQL2 As String
-      Dim strSQL As String = A.QJI.S(A.DVI.S(18833), tableName)
+      Dim strSQL As String = String.Concat(A.DVI.S(18833), tableName)
       Dim reader As SqlClient.SqlDataReader
       Dim db As DDB.CNT = New DDB.CNT
 
@@ -410,116 +410,116 @@ Public Class rere
 
           If A.TJV.S(reader) Then
             Do While A.YJV.S(reader)
-              insertSQL = A.VRV.S(A.DVI.S(18866), tableName, A.DVI.S(18895))
+              insertSQL = String.Concat(A.DVI.S(18866), tableName, A.DVI.S(18895))
               insertSQL2 = A.DVI.S(18902)
               Dim i As Integer = 0
 
               Do While i < A.AJV.S(reader)
 
                 Dim columnName As String = A.HJV.S(reader, i)
-                Dim columnValue = A.CVI.S(A.VJV.S(reader, columnName))
+                Dim columnValue = A.VJV.S(reader, columnName)
                 Dim columnType As String = A.OJV.S(A.IJV.S(reader, i))
-                insertSQL = A.DHV.S(insertSQL, A.DVI.S(18921), columnName, A.DVI.S(18924))
-                Dim columnValue2 = A.CVI.S(Me.getColumnValue(reader, i))
+                insertSQL = String.Concat(insertSQL, A.DVI.S(18921), columnName, A.DVI.S(18924))
+                Dim columnValue2 = Me.getColumnValue(reader, i)
 
-                insertSQL2 = A.AHI.S(A.CTI.S(insertSQL2, columnValue2))
+                insertSQL2 = CStr(insertSQL2 & columnValue2)
                 If i < A.AJV.S(reader) - 1 Then
-                  insertSQL = A.QJI.S(insertSQL, A.DVI.S(18927))
-                  insertSQL2 = A.QJI.S(insertSQL2, A.DVI.S(18927))
+                  insertSQL = String.Concat(insertSQL, A.DVI.S(18927))
+                  insertSQL2 = String.Concat(insertSQL2, A.DVI.S(18927))
                 End If
                 i += 1
               Loop
-              insertSQL = A.QJI.S(insertSQL, A.DVI.S(18932))
-              insertSQL2 = A.QJI.S(insertSQL2, A.DVI.S(18932))
-              Dim insert = A.VRV.S(insertSQL, A.DVI.S(2154), insertSQL2)
+              insertSQL = String.Concat(insertSQL, A.DVI.S(18932))
+              insertSQL2 = String.Concat(insertSQL2, A.DVI.S(18932))
+              Dim insert = String.Concat(insertSQL, A.DVI.S(2154), insertSQL2)
               A.FCV.S(mwriter, insert)
             Loop
-            A.FCV.S(mwriter, A.VRV.S(A.DVI.S(18767), tableName, A.DVI.S(18935)))
+            A.FCV.S(mwriter, String.Concat(A.DVI.S(18767), tableName, A.DVI.S(18935)))
 
           End If
         Catch ex As Exception
-          Dim answer As MsgBoxResult = A.QJV.S(A.YJI.S(ex), MsgBoxStyle.OkOnly, A.OTH.asj)
+          Dim answer As MsgBoxResult = A.QJV.S(ex.Message, MsgBoxStyle.OkOnly, A.OTH.asj)
         End Try
       End Using
     Catch ex As Exception
-      Dim answer As MsgBoxResult = A.QJV.S(A.YJI.S(ex), MsgBoxStyle.OkOnly, A.OTH.asj)
+      Dim answer As MsgBoxResult = A.QJV.S(ex.Message, MsgBoxStyle.OkOnly, A.OTH.asj)
     End Try
 
 
   End Sub
   Public Function getColumnValue(ByVal reader As SqlClient.SqlDataReader, ByVal ndx As Integer) As Object
-    Dim v = A.CVI.S(A.LJV.S(reader, ndx))
+    Dim v = A.LJV.S(reader, ndx)
     Dim columnValue As Object
     Dim columnType As String = A.OJV.S(A.IJV.S(reader, ndx))
 
     columnValue = A.OTH.asj
     Select Case columnType
       Case A.DVI.S(18946)
-        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+        If v.ToString() = String.Empty Then
           columnValue = A.DVI.S(19078)
         Else
-          columnValue = A.CVI.S(v)
+          columnValue = v
         End If
       Case A.DVI.S(18957)
-        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+        If v.ToString() = String.Empty Then
           columnValue = A.DVI.S(19078)
         Else
 
-          columnValue = A.CVI.S(v)
+          columnValue = v
         End If
       Case A.DVI.S(18968)
-        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+        If v.ToString() = String.Empty Then
           columnValue = A.DVI.S(19078)
         Else
-          columnValue = A.CVI.S(v)
+          columnValue = v
         End If
       Case A.DVI.S(18979)
-        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+        If v.ToString() = String.Empty Then
           columnValue = A.DVI.S(19078)
         Else
-          columnValue = A.CVI.S(v)
+          columnValue = v
         End If
       Case A.DVI.S(18988)
-        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+        If v.ToString() = String.Empty Then
           columnValue = A.DVI.S(19078)
         Else
-          columnValue = A.CVI.S(v)
+          columnValue = v
         End If
       Case A.DVI.S(19003)
-        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+        If v.ToString() = String.Empty Then
           columnValue = A.DVI.S(19078)
         Else
           Dim d As String
-          d = A.MCV.S(A.BJV.S(v), A.DVI.S(19087))
-          columnValue = (A.VRV.S(A.DVI.S(19126), d, A.DVI.S(19141)))
+          d = CDate(v).ToString(A.DVI.S(19087))
+          columnValue = (String.Concat(A.DVI.S(19126), d, A.DVI.S(19141)))
 
         End If
 
 
       Case A.DVI.S(19020)
-        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+        If v.ToString() = String.Empty Then
           columnValue = A.DVI.S(19078)
         Else
-        columnValue = A.VRV.S(A.DVI.S(19126), A.UYV.S(v), A.DVI.S(19170))
+        columnValue = String.Concat(A.DVI.S(19126), v.ToString(), A.DVI.S(19170))
 
         End If
       Case A.DVI.S(19037)
-        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+        If v.ToString() = String.Empty Then
           columnValue = A.DVI.S(19078)
         Else
-          columnValue = A.CVI.S(v)
+          columnValue = v
         End If
       Case A.DVI.S(19050)
-        If A.CHI.S(A.UYV.S(v), String.Empty, False) = 0 Then
+        If v.ToString() = String.Empty Then
           columnValue = A.DVI.S(19078)
         Else
-          columnValue = A.CTI.S(A.CTI.S(A.DVI.S(19191), v), A.DVI.S(19196))
+          columnValue = A.DVI.S(19191) & v & A.DVI.S(19196)
         End If
       Case A.DVI.S(19063)
-        If A.CHI.S(A.UYV.S(v), "", False) = 0 OrElse v Is Nothing Then
+        If v.ToString() = "" OrElse v Is Nothing Then
           columnValue = A.DVI.S(19078)
         Else
-          If A.EHI.S(v, True, False) Then
+          If v = True Then
             columnValue = 1
           Else
             columnValue = 0
@@ -541,7 +541,7 @@ Public Class rere
         Dim reader As SqlClient.SqlDataReader = A.NJV.S(cmd)
         rb = True
       Catch ex As Exception
-        Dim strMsg As String = A.QJI.S(A.DVI.S(19199), A.YJI.S(ex))
+        Dim strMsg As String = String.Concat(A.DVI.S(19199), ex.Message)
         DDB.Generals.SaveToLog(ERR_BASE + 424, strMsg, "")
 
       Finally
