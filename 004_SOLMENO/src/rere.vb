@@ -11,15 +11,15 @@ Public Class rere
 
         If Not String.IsNullOrEmpty(mData) Then System.Threading.Thread.Sleep(29)
         Dim bkFileName As String = String.Concat(A.DVI.S(16864), Me.getFileName(bkdir, mData))
-        If Not A.CEV.S(bkdir) Then
-          Dim dir As IO.DirectoryInfo = A.WEV.S(bkdir)
+        If Not IO.Directory.Exists(bkdir) Then
+          Dim dir As IO.DirectoryInfo = IO.Directory.CreateDirectory(bkdir)
         End If
         If BackupToFileName(bkFileName, mData) Then
           fileZip = bkFileName
           If Not String.IsNullOrEmpty(DDB.Generals.BkDir3) And DDB.Generals.BkDir3 <> DDB.Generals.BkDir2 Then
-            If Not A.CEV.S(DDB.Generals.BkDir3) Then
+            If Not IO.Directory.Exists(DDB.Generals.BkDir3) Then
               Try
-                Dim dir As IO.DirectoryInfo = A.WEV.S(DDB.Generals.BkDir3)
+                Dim dir As IO.DirectoryInfo = IO.Directory.CreateDirectory(DDB.Generals.BkDir3)
               Catch ex As Exception
                 Dim strError As String = String.Concat(A.DVI.S(16879), ex.Message)
                 DDB.Generals.SaveToLog(ERR_BASE + 40, strError, "")
@@ -46,13 +46,13 @@ Public Class rere
     Try
       If (DDB.Generals.BkDir3 <> "") Then
 
-        If Not A.CEV.S(DDB.Generals.BkDir3) Then
-          Dim dir As IO.DirectoryInfo = A.WEV.S(DDB.Generals.BkDir3)
+        If Not IO.Directory.Exists(DDB.Generals.BkDir3) Then
+          Dim dir As IO.DirectoryInfo = IO.Directory.CreateDirectory(DDB.Generals.BkDir3)
         End If
         If fileZip <> "" Then
 
-          f = String.Concat(DDB.Generals.BkDir3, A.DVI.S(4995), A.SWV.S(fileZip))
-          A.ZEV.S(A.FEV.S(A.DXI.S), fileZip, f, True)
+          f = String.Concat(DDB.Generals.BkDir3, A.DVI.S(4995), IO.Path.GetFileName(fileZip))
+          IO.File.Copy(fileZip, f, True)
         End If
       End If
     Catch ex As Exception
@@ -87,7 +87,7 @@ Public Class rere
     Dim fileZip As String = ""
     If A.XNI.S(A.UEV.S()) <> 214 Then
 
-      If Not A.CEV.S(DDB.Generals.BkDir2) Then Dim dirB2 As IO.DirectoryInfo = A.WEV.S(DDB.Generals.BkDir2)
+      If Not IO.Directory.Exists(DDB.Generals.BkDir2) Then Dim dirB2 As IO.DirectoryInfo = IO.Directory.CreateDirectory(DDB.Generals.BkDir2)
 
       Dim sf As Microsoft.Win32.SaveFileDialog = A.PWV.S
       A.GWV.S(sf, A.DVI.S(17471))
@@ -102,7 +102,7 @@ Public Class rere
         If CBool(fileZip) Then
           Dim msgResult As MessageBoxResult = A.VWV.S(SLanguage(A.DVI.S(17557)), SLanguage(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
           DDB.Generals.SaveToLog(ERR_BASE + 107, A.DVI.S(17637), "")
-          Return A.IWV.S(A.NWV.S(sf))
+          Return IO.Path.GetFileName(A.NWV.S(sf))
         Else
           Return ""
         End If
@@ -116,7 +116,7 @@ Public Class rere
 
   End Function
   Public Function BackupAllFile() As ArrayList
-    Dim ll As ArrayList = A.BXV.S
+    Dim ll As ArrayList = New ArrayList
 
     If A.XNI.S(A.UEV.S()) <> 214 Then
       Try
@@ -131,15 +131,15 @@ Public Class rere
             Dim title As String = String.Concat(DDB.Generals.AppTitle, A.DVI.S(4998))
             Dim strFileSource As String = String.Format(A.DVI.S(17684), ab, title)
             strDir2 = String.Format(A.DVI.S(17684), mData, title)
-            If Not A.CEV.S(strDir2) Then Dim dirCNF As IO.DirectoryInfo = A.WEV.S(strDir2)
+            If Not IO.Directory.Exists(strDir2) Then Dim dirCNF As IO.DirectoryInfo = IO.Directory.CreateDirectory(strDir2)
 
 
-            Dim listfile1C As String() = A.FWV.S(strFileSource)
+            Dim listfile1C As String() = IO.Directory.GetFiles(strFileSource)
             'copier  fichier config de applicatoin
             For Each fileconfig In listfile1C
-              Dim tg As String = String.Concat(strDir2, A.DVI.S(4995), A.SWV.S(fileconfig))
-              Dim b As Boolean = A.FTI.S(tg)
-              If Not b Then A.ZWV.S(fileconfig, tg)
+              Dim tg As String = String.Concat(strDir2, A.DVI.S(4995), IO.Path.GetFileName(fileconfig))
+              Dim b As Boolean = IO.File.Exists(tg)
+              If Not b Then IO.File.Copy(fileconfig, tg)
             Next
           End If
 
@@ -147,22 +147,22 @@ Public Class rere
           Dim cfgFile As String = Me.CreateBackup((DDB.Generals.BkDir2), A.DVI.S(17699))
           Dim strDir As String = String.Concat(A.DVI.S(17706), mData)
 
-          Dim bkFileSqlDB As String = String.Format(A.DVI.S(17727), mData, A.SWV.S(sdbFile))
-          Dim bkFileSqlCFG As String = String.Format(A.DVI.S(17727), mData, A.SWV.S(cfgFile))
+          Dim bkFileSqlDB As String = String.Format(A.DVI.S(17727), mData, IO.Path.GetFileName(sdbFile))
+          Dim bkFileSqlCFG As String = String.Format(A.DVI.S(17727), mData, IO.Path.GetFileName(cfgFile))
 
-          If Not A.CEV.S(strDir) Then
-            Dim dir As IO.DirectoryInfo = A.WEV.S(strDir)
+          If Not IO.Directory.Exists(strDir) Then
+            Dim dir As IO.DirectoryInfo = IO.Directory.CreateDirectory(strDir)
           End If
-          For Each item As String In A.JWV.S(A.FEV.S(A.DXI.S), strDir)
-            A.EWV.S(item)
+          For Each item As String In IO.Directory.GetFiles(strDir)
+            IO.File.Delete(item)
           Next
 
-          A.KWV.S(sdbFile, bkFileSqlDB, True)
+          IO.File.Copy(sdbFile, bkFileSqlDB, True)
 
-          A.KWV.S(cfgFile, bkFileSqlCFG, True)
+          IO.File.Copy(cfgFile, bkFileSqlCFG, True)
 
           Dim index As Integer
-          index = A.IXV.S(ll, A.SWV.S(sdbFile))
+          index = ll.Add(IO.Path.GetFileName(sdbFile))
 
           Dim ft As Boolean = Me.BackupInvoices(mData)
 
@@ -180,11 +180,11 @@ Public Class rere
     Dim b As Boolean = False
     Try
       BakPDFFolder = BakPDFFolder + A.DVI.S(17947)
-      If Not A.CEV.S(BakPDFFolder) Then Dim dir As IO.DirectoryInfo = A.WEV.S(BakPDFFolder)
-      Dim listfile As String() = A.FWV.S(DDB.Generals.MyDir + A.DVI.S(17947))
+      If Not IO.Directory.Exists(BakPDFFolder) Then Dim dir As IO.DirectoryInfo = IO.Directory.CreateDirectory(BakPDFFolder)
+      Dim listfile As String() = IO.Directory.GetFiles(DDB.Generals.MyDir + A.DVI.S(17947))
       For Each fileconfig In listfile
-        Dim strFileTarget = String.Concat(BakPDFFolder, A.DVI.S(4995), A.SWV.S(fileconfig))
-        If Not A.FTI.S(strFileTarget) Then A.ZWV.S(fileconfig, strFileTarget)
+        Dim strFileTarget = String.Concat(BakPDFFolder, A.DVI.S(4995), IO.Path.GetFileName(fileconfig))
+        If Not IO.File.Exists(strFileTarget) Then IO.File.Copy(fileconfig, strFileTarget)
       Next
       b = True
     Catch ex As Exception
@@ -198,7 +198,7 @@ Public Class rere
     If A.XNI.S(A.UEV.S()) <> 214 Then
       Dim openFileDialog1 As Microsoft.Win32.OpenFileDialog = A.QCV.S
 
-      If Not A.CEV.S(DDB.Generals.BkDir2) Then Dim dirB2 As IO.DirectoryInfo = A.WEV.S(DDB.Generals.BkDir2)
+      If Not IO.Directory.Exists(DDB.Generals.BkDir2) Then Dim dirB2 As IO.DirectoryInfo = IO.Directory.CreateDirectory(DDB.Generals.BkDir2)
       A.GWV.S(openFileDialog1, A.DVI.S(17471))
 
       A.DWV.S(openFileDialog1, DDB.Generals.BkDir2)
@@ -216,7 +216,7 @@ Public Class rere
     Dim bb As Boolean = False
     Dim config As String
 
-    Dim n As String = A.SWV.S(backupFileName)
+    Dim n As String = IO.Path.GetFileName(backupFileName)
 
     If n.ToLower().EndsWith(A.DVI.S(17699)) Or n.ToLower().EndsWith(A.DVI.S(17966)) Then
       config = A.DVI.S(17699)
@@ -247,12 +247,12 @@ Public Class rere
         Dim mData As String = Me.ChooseFolder()
         If Not String.IsNullOrEmpty(mData) Then
           Dim strDir As String = String.Concat(A.DVI.S(17706), mData)
-          Dim listfile As String() = A.FWV.S(strDir)
+          Dim listfile As String() = IO.Directory.GetFiles(strDir)
 
           If listfile.Length > 0 Then
             Dim restoreFailed As Boolean = False
             For Each f In listfile
-              Dim n As String = A.SWV.S(f)
+              Dim n As String = IO.Path.GetFileName(f)
               Dim ftarget As String = String.Concat(strDir, A.DVI.S(4995), n)
               Dim config As String
               If n.ToLower().EndsWith(A.DVI.S(17966)) Or n.ToLower().EndsWith(A.DVI.S(17699)) Then
@@ -279,12 +279,12 @@ Public Class rere
           Dim strFileSource As String = String.Format(A.DVI.S(17684), mData, title)
           Dim strDir2 As String
           strDir2 = String.Format(A.DVI.S(17684), DDB.Generals.LocalDir, title)
-          If Not A.CEV.S(strDir2) Then Dim dirCNF As IO.DirectoryInfo = A.WEV.S(strDir2)
-          Dim listfile1C As String() = A.FWV.S(strFileSource)
+          If Not IO.Directory.Exists(strDir2) Then Dim dirCNF As IO.DirectoryInfo = IO.Directory.CreateDirectory(strDir2)
+          Dim listfile1C As String() = IO.Directory.GetFiles(strFileSource)
           For Each fileconfig In listfile1C
-            Dim tg As String = String.Concat(String.Format(A.DVI.S(17684), DDB.Generals.LocalDir, title), A.DVI.S(4995), A.SWV.S(fileconfig))
-            Dim e As Boolean = A.FTI.S(tg)
-            If Not e Then A.ZWV.S(fileconfig, tg)
+            Dim tg As String = String.Concat(String.Format(A.DVI.S(17684), DDB.Generals.LocalDir, title), A.DVI.S(4995), IO.Path.GetFileName(fileconfig))
+            Dim e As Boolean = IO.File.Exists(tg)
+            If Not e Then IO.File.Copy(fileconfig, tg)
           Next
           Dim ft As Boolean = Me.RestoreInvoices(mData)
           Dim f1 As Boolean = DDB.Generals.SaveKeyDataBytes(DDB.Generals.mRelaise, A.DVI.S(18184), CStr(0))
@@ -303,14 +303,14 @@ Public Class rere
     Dim b As Boolean = False
     Try
 
-      If A.CEV.S(BakPDFFolder) Then
+      If IO.Directory.Exists(BakPDFFolder) Then
         Dim FolderPDFFolder As String = DDB.Generals.MyDir + A.DVI.S(17947)
         Dim fpdf As String = BakPDFFolder + A.DVI.S(17947)
-        If A.CEV.S(fpdf) Then
-          Dim listfile As String() = A.FWV.S(fpdf)
+        If IO.Directory.Exists(fpdf) Then
+          Dim listfile As String() = IO.Directory.GetFiles(fpdf)
           For Each fileconfig In listfile
-            Dim fileCible = String.Concat(FolderPDFFolder, A.DVI.S(4995), A.SWV.S(fileconfig))
-            If Not A.FTI.S(fileCible) Then A.ZWV.S(fileconfig, fileCible)
+            Dim fileCible = String.Concat(FolderPDFFolder, A.DVI.S(4995), IO.Path.GetFileName(fileconfig))
+            If Not IO.File.Exists(fileCible) Then IO.File.Copy(fileconfig, fileCible)
           Next
           b = True
         End If
@@ -347,15 +347,15 @@ Public Class rere
     Dim ts As Integer = 0
     Try
 
-      If A.CEV.S(DDB.Generals.BkDir1) Then
-        Dim fileList As List(Of IO.FileInfo) = A.JCV.S()
-        A.ECV.S(fileList, A.WCV.S(A.CCV.S(DDB.Generals.BkDir1), A.DVI.S(18483)))
+      If IO.Directory.Exists(DDB.Generals.BkDir1) Then
+        Dim fileList As List(Of IO.FileInfo) = New List(Of IO.FileInfo)
+        fileList.AddRange(New IO.DirectoryInfo(DDB.Generals.BkDir1).GetFiles(A.DVI.S(18483)))
         Dim files = (From file In fileList Order By file.CreationTime Ascending)
         ts = files.Count
         For Each file In files
           Dim created As DateTime = file.CreationTime
           If Date.Compare(created.AddDays(10), Date.Now) >= 0 OrElse ts <= 10 Then Exit For
-          A.EWV.S(A.DCV.S(file))
+          IO.File.Delete(file.FullName)
           ts = ts - 1
         Next
       End If
@@ -374,8 +374,8 @@ Public Class rere
         If A.RJV.S(DDB.Generals.db).Count() > 0 Then
 
           fileMatrix = String.Concat(DDB.Generals.BkDir1, A.DVI.S(18509), Date.Now.ToString(A.DVI.S(18450)), A.DVI.S(18528))
-          mwriter = A.SJV.S(A.FEV.S(A.DXI.S), fileMatrix, True)
-          A.FCV.S(mwriter, A.DVI.S(18537))
+          mwriter = New IO.StreamWriter(fileMatrix, True)
+          mwriter.WriteLine(A.DVI.S(18537))
           Me.CreateInsertRows(A.DVI.S(17548), A.DVI.S(18560))
           If A.ZCV.S(DDB.Generals.db).Count() > 0 Then
 
@@ -387,13 +387,13 @@ Public Class rere
       Catch ex As Exception
         DDB.Generals.SaveToLog(ERR_BASE + 347, A.DVI.S(18716), "")
       Finally
-        A.GTV.S(mwriter)
+        mwriter.Close()
       End Try
     End If
     Return fileMatrix
   End Function
   Public Sub CreateInsertRows(ByVal databaseName As String, ByVal tableName As String)
-    A.FCV.S(mwriter, String.Concat(A.DVI.S(18767), tableName, A.DVI.S(18822)))
+    mwriter.WriteLine(String.Concat(A.DVI.S(18767), tableName, A.DVI.S(18822)))
     Try
       Dim insertSQL As String
       Dim insertSQL2 As String
@@ -432,9 +432,9 @@ Public Class rere
               insertSQL = String.Concat(insertSQL, A.DVI.S(18932))
               insertSQL2 = String.Concat(insertSQL2, A.DVI.S(18932))
               Dim insert = String.Concat(insertSQL, A.DVI.S(2154), insertSQL2)
-              A.FCV.S(mwriter, insert)
+              mwriter.WriteLine(insert)
             Loop
-            A.FCV.S(mwriter, String.Concat(A.DVI.S(18767), tableName, A.DVI.S(18935)))
+            mwriter.WriteLine(String.Concat(A.DVI.S(18767), tableName, A.DVI.S(18935)))
 
           End If
         Catch ex As Exception
@@ -531,8 +531,8 @@ Public Class rere
   End Function
   Public Function RestoreBakupDotMatrixPrinter(ByVal filedot As String) As Object
     Dim rb As Boolean = False
-    If A.FTI.S(filedot) Then
-      Dim scriptSQL As String = A.MJV.S(A.FEV.S(A.DXI.S), filedot)
+    If IO.File.Exists(filedot) Then
+      Dim scriptSQL As String = IO.File.ReadAllText(filedot)
       Dim db As DDB.CNT = New DDB.CNT
       Dim mConn As SqlClient.SqlConnection = A.AWV.S(db.GetConStr(A.DVI.S(17548)))
       Try
