@@ -67,16 +67,16 @@ Public Class rere
 
       Dim strSQL As String = A.DVI.S(17098) + mData + A.DVI.S(17211) + mfile + A.DVI.S(17242) + mData + A.DVI.S(17313)
 
-      Dim mConnBKup As SqlClient.SqlConnection = A.AWV.S(db.GetConStr(mData))
+      Dim mConnBKup As SqlClient.SqlConnection = New SqlClient.SqlConnection(db.GetConStr(mData))
       Try
-        A.YWV.S(mConnBKup)
-        A.RWV.S(A.QWV.S(strSQL, mConnBKup))
+        mConnBKup.Open()
+        Call New SqlClient.SqlCommand(strSQL, mConnBKup).ExecuteNonQuery()
         b = True
       Catch ex As Exception
         Dim strError As String = String.Concat(A.DVI.S(17436), ex.Message)
         DDB.Generals.SaveToLog(ERR_BASE + 79, strError, "")
       Finally
-        If mConnBKup IsNot Nothing Then A.QBI.S(mConnBKup)
+        If mConnBKup IsNot Nothing Then mConnBKup.Close()
       End Try
     End If
 
@@ -368,16 +368,16 @@ Public Class rere
   End Sub
   Public Function BakupDotMatrixPrinter() As String
     Dim fileMatrix As String = ""
-    If A.ZCV.S(DDB.Generals.db).Count() > 0 Then
+    If DDB.Generals.db.InvoiceDesigns.Count() > 0 Then
 
       Try
-        If A.RJV.S(DDB.Generals.db).Count() > 0 Then
+        If DDB.Generals.db.InvoiceElements.Count() > 0 Then
 
           fileMatrix = String.Concat(DDB.Generals.BkDir1, A.DVI.S(18509), Date.Now.ToString(A.DVI.S(18450)), A.DVI.S(18528))
           mwriter = New IO.StreamWriter(fileMatrix, True)
           mwriter.WriteLine(A.DVI.S(18537))
           Me.CreateInsertRows(A.DVI.S(17548), A.DVI.S(18560))
-          If A.ZCV.S(DDB.Generals.db).Count() > 0 Then
+          If DDB.Generals.db.InvoiceDesigns.Count() > 0 Then
 
             Me.CreateInsertRows(A.DVI.S(17548), A.DVI.S(18565))
             Me.CreateInsertRows(A.DVI.S(17548), A.DVI.S(18598))
@@ -402,28 +402,28 @@ Public Class rere
       Dim db As DDB.CNT = New DDB.CNT
 
 
-      Using mConn As SqlClient.SqlConnection = A.AWV.S(db.GetConStr(A.DVI.S(17548)))
+      Using mConn As SqlClient.SqlConnection = New SqlClient.SqlConnection(db.GetConStr(A.DVI.S(17548)))
         Try
-          Dim cmd As SqlClient.SqlCommand = A.QWV.S(strSQL, mConn)
-          A.YWV.S(mConn)
-          reader = A.NJV.S(cmd)
+          Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQL, mConn)
+          mConn.Open()
+          reader = cmd.ExecuteReader()
 
-          If A.TJV.S(reader) Then
-            Do While A.YJV.S(reader)
+          If reader.HasRows Then
+            Do While reader.Read()
               insertSQL = String.Concat(A.DVI.S(18866), tableName, A.DVI.S(18895))
               insertSQL2 = A.DVI.S(18902)
               Dim i As Integer = 0
 
-              Do While i < A.AJV.S(reader)
+              Do While i < reader.FieldCount
 
-                Dim columnName As String = A.HJV.S(reader, i)
-                Dim columnValue = A.VJV.S(reader, columnName)
-                Dim columnType As String = A.OJV.S(A.IJV.S(reader, i))
+                Dim columnName As String = reader.GetName(i)
+                Dim columnValue = reader(columnName)
+                Dim columnType As String = reader.GetFieldType(i).Name
                 insertSQL = String.Concat(insertSQL, A.DVI.S(18921), columnName, A.DVI.S(18924))
                 Dim columnValue2 = Me.getColumnValue(reader, i)
 
                 insertSQL2 = CStr(insertSQL2 & columnValue2)
-                If i < A.AJV.S(reader) - 1 Then
+                If i < reader.FieldCount - 1 Then
                   insertSQL = String.Concat(insertSQL, A.DVI.S(18927))
                   insertSQL2 = String.Concat(insertSQL2, A.DVI.S(18927))
                 End If
@@ -448,9 +448,9 @@ Public Class rere
 
   End Sub
   Public Function getColumnValue(ByVal reader As SqlClient.SqlDataReader, ByVal ndx As Integer) As Object
-    Dim v = A.LJV.S(reader, ndx)
+    Dim v = reader.GetValue(ndx)
     Dim columnValue As Object
-    Dim columnType As String = A.OJV.S(A.IJV.S(reader, ndx))
+    Dim columnType As String = reader.GetFieldType(ndx).Name
 
     columnValue = A.OTH.asj
     Select Case columnType
@@ -534,18 +534,18 @@ Public Class rere
     If IO.File.Exists(filedot) Then
       Dim scriptSQL As String = IO.File.ReadAllText(filedot)
       Dim db As DDB.CNT = New DDB.CNT
-      Dim mConn As SqlClient.SqlConnection = A.AWV.S(db.GetConStr(A.DVI.S(17548)))
+      Dim mConn As SqlClient.SqlConnection = New SqlClient.SqlConnection(db.GetConStr(A.DVI.S(17548)))
       Try
-        Dim cmd As SqlClient.SqlCommand = A.QWV.S(scriptSQL, mConn)
-        A.YWV.S(mConn)
-        Dim reader As SqlClient.SqlDataReader = A.NJV.S(cmd)
+        Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand(scriptSQL, mConn)
+        mConn.Open()
+        Dim reader As SqlClient.SqlDataReader = cmd.ExecuteReader()
         rb = True
       Catch ex As Exception
         Dim strMsg As String = String.Concat(A.DVI.S(19199), ex.Message)
         DDB.Generals.SaveToLog(ERR_BASE + 424, strMsg, "")
 
       Finally
-        If mConn IsNot Nothing Then A.QBI.S(mConn)
+        If mConn IsNot Nothing Then mConn.Close()
       End Try
 
     End If
