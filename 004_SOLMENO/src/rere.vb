@@ -23,7 +23,7 @@ Public Class rere
               Catch ex As Exception
                 Dim strError As String = String.Concat(A.DVI.S(16879), ex.Message)
                 DDB.Generals.SaveToLog(ERR_BASE + 40, strError, "")
-                Dim msgResult As MessageBoxResult = A.EEV.S(A.DVI.S(16890))
+                Dim msgResult As MessageBoxResult = MessageBox.Show(A.DVI.S(16890))
               End Try
             End If
           End If
@@ -89,20 +89,20 @@ Public Class rere
 
       If Not IO.Directory.Exists(DDB.Generals.BkDir2) Then Dim dirB2 As IO.DirectoryInfo = IO.Directory.CreateDirectory(DDB.Generals.BkDir2)
 
-      Dim sf As Microsoft.Win32.SaveFileDialog = A.PWV.S
-      A.GWV.S(sf, A.DVI.S(17471))
+      Dim sf As Microsoft.Win32.SaveFileDialog = New Microsoft.Win32.SaveFileDialog
+      sf.Filter = A.DVI.S(17471)
 
-      A.DWV.S(sf, DDB.Generals.BkDir2)
+      sf.InitialDirectory = DDB.Generals.BkDir2
       batchFileName = getFileName(DDB.Generals.BkDir2, A.DVI.S(17548))
-      A.MWV.S(sf, batchFileName)
-      Dim rslt As Boolean? = A.LWV.S(sf)
+      sf.FileName = batchFileName
+      Dim rslt As Boolean? = sf.ShowDialog()
       If rslt.GetValueOrDefault() = True Then
-        If Not A.BWV.S(sf) Then Return fileZip
-        fileZip = CStr(BackupToFileName(A.NWV.S(sf), A.DVI.S(17548)))
+        If Not sf.FileName <> "" Then Return fileZip
+        fileZip = CStr(BackupToFileName(sf.FileName, A.DVI.S(17548)))
         If CBool(fileZip) Then
-          Dim msgResult As MessageBoxResult = A.VWV.S(SLanguage(A.DVI.S(17557)), SLanguage(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
+          Dim msgResult As MessageBoxResult = MessageBox.Show(SLanguage(A.DVI.S(17557)), SLanguage(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
           DDB.Generals.SaveToLog(ERR_BASE + 107, A.DVI.S(17637), "")
-          Return IO.Path.GetFileName(A.NWV.S(sf))
+          Return IO.Path.GetFileName(sf.FileName)
         Else
           Return ""
         End If
@@ -167,10 +167,10 @@ Public Class rere
           Dim ft As Boolean = Me.BackupInvoices(mData)
 
           '' avertissement
-          Dim a1 As MessageBoxResult = A.VWV.S(SLanguage(A.DVI.S(17756)), SLanguage(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
+          Dim a1 As MessageBoxResult = MessageBox.Show(SLanguage(A.DVI.S(17756)), SLanguage(A.DVI.S(17622)), MessageBoxButton.OK, MessageBoxImage.Asterisk)
         End If
       Catch ex As Exception
-        A.LXV.S(A.DVI.S(17894))
+        MessageBox.Show(A.DVI.S(17894))
       End Try
     End If
 
@@ -196,17 +196,17 @@ Public Class rere
   Public Function RestorBackupSP() As Boolean
     Dim rb As Boolean = False
     If A.XNI.S(A.UEV.S()) <> 214 Then
-      Dim openFileDialog1 As Microsoft.Win32.OpenFileDialog = A.QCV.S
+      Dim openFileDialog1 As Microsoft.Win32.OpenFileDialog = New Microsoft.Win32.OpenFileDialog
 
       If Not IO.Directory.Exists(DDB.Generals.BkDir2) Then Dim dirB2 As IO.DirectoryInfo = IO.Directory.CreateDirectory(DDB.Generals.BkDir2)
-      A.GWV.S(openFileDialog1, A.DVI.S(17471))
+      openFileDialog1.Filter = A.DVI.S(17471)
 
-      A.DWV.S(openFileDialog1, DDB.Generals.BkDir2)
+      openFileDialog1.InitialDirectory = DDB.Generals.BkDir2
 
-      Dim ress As Boolean? = A.LWV.S(openFileDialog1)
+      Dim ress As Boolean? = openFileDialog1.ShowDialog()
       If ress.GetValueOrDefault() = True Then
         Dim backupFileName As String
-        backupFileName = A.NWV.S(openFileDialog1)
+        backupFileName = openFileDialog1.FileName
         rb = Me.RestorBackupFile(backupFileName)
       End If
     End If
@@ -224,7 +224,7 @@ Public Class rere
       config = A.DVI.S(17548)
     End If
     If A.XNI.S(A.UEV.S()) <> 214 Then
-      If A.XCV.S(SLanguage(String.Concat(A.DVI.S(17975), SLanguage(A.DVI.S(18064)))), A.DVI.S(18165), MessageBoxButton.YesNo, MessageBoxImage.Exclamation, MessageBoxResult.No, MessageBoxOptions.DefaultDesktopOnly) = MessageBoxResult.Yes Then
+      If MessageBox.Show(SLanguage(String.Concat(A.DVI.S(17975), SLanguage(A.DVI.S(18064)))), A.DVI.S(18165), MessageBoxButton.YesNo, MessageBoxImage.Exclamation, MessageBoxResult.No, MessageBoxOptions.DefaultDesktopOnly) = MessageBoxResult.Yes Then
         ' Copie sauvegarde du fichier sdb et cfg
         If config = A.DVI.S(17699) Then
           Me.CreateBackup((DDB.Generals.sdbBackup), A.DVI.S(17699))
@@ -290,7 +290,7 @@ Public Class rere
           Dim f1 As Boolean = DDB.Generals.SaveKeyDataBytes(DDB.Generals.mRelaise, A.DVI.S(18184), CStr(0))
         End If
       Catch ex As Exception
-        A.LXV.S(SLanguage(A.DVI.S(18196)))
+        MessageBox.Show(SLanguage(A.DVI.S(18196)))
         Dim smsg As String = String.Concat(A.DVI.S(18261), ex.Message, If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""))
         DDB.Generals.SaveToLog(ERR_BASE + 194, smsg, "")
         b = False
@@ -324,10 +324,10 @@ Public Class rere
   Public Function ChooseFolder() As String
     Dim defaultpath As String = ""
     If mFolderBrowserDialog Is Nothing Then mFolderBrowserDialog = New Forms.FolderBrowserDialog
-    A.BCV.S(mFolderBrowserDialog, True)
-    A.NCV.S(mFolderBrowserDialog, A.DVI.S(18296))
-    If A.TCV.S(mFolderBrowserDialog) = Forms.DialogResult.OK Then
-      defaultpath = A.HCV.S(mFolderBrowserDialog)
+    mFolderBrowserDialog.ShowNewFolderButton = True
+    mFolderBrowserDialog.Description = A.DVI.S(18296)
+    If mFolderBrowserDialog.ShowDialog() = Forms.DialogResult.OK Then
+      defaultpath = mFolderBrowserDialog.SelectedPath
     End If
     Return defaultpath
   End Function
@@ -438,11 +438,11 @@ Public Class rere
 
           End If
         Catch ex As Exception
-          Dim answer As MsgBoxResult = A.QJV.S(ex.Message, MsgBoxStyle.OkOnly, A.OTH.asj)
+          Dim answer As MsgBoxResult = MsgBox(ex.Message, MsgBoxStyle.OkOnly, A.OTH.asj)
         End Try
       End Using
     Catch ex As Exception
-      Dim answer As MsgBoxResult = A.QJV.S(ex.Message, MsgBoxStyle.OkOnly, A.OTH.asj)
+      Dim answer As MsgBoxResult = MsgBox(ex.Message, MsgBoxStyle.OkOnly, A.OTH.asj)
     End Try
 
 
