@@ -438,11 +438,11 @@ Public Class rere
 
           End If
         Catch ex As Exception
-          Dim answer As MsgBoxResult = MsgBox(ex.Message, MsgBoxStyle.OkOnly, A.OTH.asj)
+          Dim answer As MsgBoxResult = MsgBox(ex.Message, MsgBoxStyle.OkOnly, Nothing)
         End Try
       End Using
     Catch ex As Exception
-      Dim answer As MsgBoxResult = MsgBox(ex.Message, MsgBoxStyle.OkOnly, A.OTH.asj)
+      Dim answer As MsgBoxResult = MsgBox(ex.Message, MsgBoxStyle.OkOnly, Nothing)
     End Try
 
 
@@ -452,7 +452,7 @@ Public Class rere
     Dim columnValue As Object
     Dim columnType As String = reader.GetFieldType(ndx).Name
 
-    columnValue = A.OTH.asj
+    columnValue = Nothing
     Select Case columnType
       Case A.DVI.S(18946)
         If v.ToString() = String.Empty Then
