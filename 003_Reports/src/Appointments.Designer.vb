@@ -45,8 +45,6 @@ Partial Class Appointments
 
     End Sub
 
-    Private Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
-
     Private Sub InitializeComponent()
 
         Dim tableGroup1 As Telerik.Reporting.TableGroup = New Telerik.Reporting.TableGroup()

@@ -112,10 +112,6 @@ Partial Public Class DoctorTreatShare
     Public Period As String = ""
     Dim patint As Decimal
 
-    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
-    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
-    End Function
-
     Public Sub New()
         InitializeComponent()
         Dim oldCulture As CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture

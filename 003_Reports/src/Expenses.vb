@@ -56,10 +56,6 @@ Public Class Expenses
     ''' </summary>
     Public period As String = ""
 
-    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
-    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
-    End Function
-
     Public Sub New()
         InitializeComponent()
         Dim ci As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture

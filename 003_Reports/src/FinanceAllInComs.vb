@@ -65,10 +65,6 @@ Partial Public Class FinanceAllInComs
         TextBoxperiod.Value = period
     End Sub
 
-    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
-    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
-    End Function
-
     Public Sub New()
         MyBase.New()
         InitializeComponent()

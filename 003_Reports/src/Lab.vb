@@ -4,8 +4,6 @@ Partial Class Lab
     Public period As String = ""
     Public docname As String = ""
 
-    Private Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
-
     Public Sub New()
         InitializeComponent()
         Dim oldCulture As Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture

@@ -54,10 +54,6 @@ Partial Public Class PrescriptionReport
         End Try
     End Sub
 
-    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
-    Private Shared Function DeleteObject(hObject As IntPtr) As Boolean
-    End Function
-
     Public Shared oldtouth As New ArrayList
     ''' <summary>
     ''' Returns the package name, or a language-dependent placeholder when no drug has this Id or

@@ -14,7 +14,6 @@ Partial Public Class PxPayements
     Public rPatient As String = ""
     Public cost As Decimal
     Public Paid As Decimal
-    Private Declare Function DeleteObject Lib "gdi32" (ByVal hObject As IntPtr) As Boolean
     Public Sub New()
         ' Assigning Nothing to a Decimal gives 0, so both totals start at zero.
         cost = Nothing

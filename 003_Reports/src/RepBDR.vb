@@ -10,9 +10,6 @@ Imports Prilefen.Dentex.Managment
 Partial Public Class SickLivesReport
     Public unm As String = ""
     Public sickid As Integer = 0
-    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
-    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
-    End Function
     Public pid As Integer = 0
     Public Shared Function UserName(ByVal value As Integer)
         Dim uname As String = ""

@@ -11,6 +11,11 @@ Friend Module ReportMessages
     Public Sub WriteLog(code As Integer, text As String, extra As String)
         Generals.SaveToLog(code, text, extra)
     End Sub
+
+    ''' <summary>Frees the GDI bitmap handle that a report's logo took from GetHbitmap.</summary>
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
+    Public Function DeleteObject(hObject As IntPtr) As Boolean
+    End Function
 End Module
 
 ''' <summary>How a report's period is filled (007 Pxfinan: by month).</summary>

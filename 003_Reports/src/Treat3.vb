@@ -9,10 +9,6 @@ Partial Public Class Treat3
     ''' IfSingleDoctore returns for all of them.
     ''' </summary>
     Public Shared rs As Boolean = True
-    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
-    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
-    End Function
-
     Public Sub New()
         MyBase.New()
 

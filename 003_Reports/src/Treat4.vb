@@ -68,10 +68,6 @@ Partial Public Class Treat4
     Friend WithEvents TextBox24 As Telerik.Reporting.TextBox
     Friend WithEvents SqlDataSource1 As Telerik.Reporting.SqlDataSource
     Public Shared rs As Boolean = True
-
-    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
-    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
-    End Function
     ''' <summary>
     ''' Builds the report and sets everything at construction: culture, time format, period text,
     ''' data and logo.

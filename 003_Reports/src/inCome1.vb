@@ -42,10 +42,6 @@ Partial Public Class inCome1
         Public Shared ReadOnly ENcul As String = StringTable.Lookup("ENcul")
         Public Shared ReadOnly SPcul As String = StringTable.Lookup("SPcul")
     End Class
-    <System.Runtime.InteropServices.DllImport("gdi32.dll")>
-    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
-    End Function
-
     Public Sub New()
         InitializeComponent()
         Dim culture1 As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture

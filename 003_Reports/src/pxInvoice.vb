@@ -84,8 +84,6 @@ Public Class pxInvoice
 
     Public piee As String = ""
 
-    Private Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
-
     Public mDiscount As Integer = 0
 
     ''' <summary>

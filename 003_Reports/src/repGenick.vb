@@ -46,10 +46,6 @@ Partial Public Class repGenick
 
     End Sub
 
-    <System.Runtime.InteropServices.DllImport("gdi32.dll")> _
-    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
-    End Function
-
     Public Shared Function UserName(ByVal value As Integer)
         Dim uname = ""
         ' Codes of zero or below return an empty string without a query.
