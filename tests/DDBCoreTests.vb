@@ -14,6 +14,7 @@ Public Class DDBCoreTests
         Assert.DoesNotContain("#", main)
         Assert.Equal("server=localhost;Uid=;Pwd=;port=3306;database=prilefen;Connect Timeout=50", c.FullString)
         Assert.Equal(1, c.Count)
+        Assert.True(New System.Data.SqlClient.SqlConnectionStringBuilder(c.GetConStr("prilefen")).Encrypt)
     End Sub
 
     <Fact>

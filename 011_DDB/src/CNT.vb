@@ -27,7 +27,7 @@ Partial Public Class CNT
 
             .PersistSecurityInfo = True
             .MultipleActiveResultSets = True
-            .Encrypt = False
+            .Encrypt = True
             .TrustServerCertificate = True
             .Pooling = True
             .MinPoolSize = 3
