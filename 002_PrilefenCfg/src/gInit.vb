@@ -141,11 +141,11 @@ Public Class gInit
     Public Shared Function readklmSubKey(ByVal mrelaise As String, ByVal rKey As String) As String
         Dim ResultStr As String = ""
         Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey(mrelaise, False)
-        ' An absent key yields an empty string and no exception.
+        ' An absent key or value yields an empty string and no exception.
         If regKey IsNot Nothing Then
             Dim objValue As Object = regKey.GetValue(rKey)
             regKey.Close()
-            ResultStr = CStr(objValue.Split(""""c)(1))
+            If objValue IsNot Nothing Then ResultStr = CStr(objValue.Split(""""c)(1))
         End If
         Return ResultStr
     End Function
