@@ -59,8 +59,8 @@ Partial Public Class Application
         AddHandler AppDomain.CurrentDomain.FirstChanceException, AddressOf FirstChanceHandler
 
         Dim langu As CultureInfo = CultureInfo.CurrentCulture
-        ' Only the assembly file name is kept here, not its directory.
-        OBRAREL.Generals.MainDirectory = IO.Path.GetFileName(DAL.DLC.ResourceAssembly.Location)
+        ' The folder the assembly was loaded from.
+        OBRAREL.Generals.MainDirectory = IO.Path.GetDirectoryName(DAL.DLC.ResourceAssembly.Location)
         Thread.CurrentThread.CurrentCulture = New CultureInfo(langu.Name)
         Thread.CurrentThread.CurrentUICulture = New CultureInfo(langu.Name)
 
