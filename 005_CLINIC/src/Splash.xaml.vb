@@ -207,36 +207,36 @@ Partial Public Class Splash
 
         End If
 
-        ' Maps the stored setting n from 0 to 7 onto 10 + 2n, so "3" gives 16; any other text
-        ' leaves RadStyleSwitch unchanged.
+        ' Maps the stored setting n from 0 to 7 onto the theme case n, so "3" gives 3; any other
+        ' text leaves RadStyleSwitch unchanged.
         Select Case mStr
             Case CStr(0)
-                RadStyleSwitch = 10
+                RadStyleSwitch = 0
             Case CStr(1)
 
-                RadStyleSwitch = 12
+                RadStyleSwitch = 1
             Case CStr(2)
 
-                RadStyleSwitch = 14
+                RadStyleSwitch = 2
             Case CStr(3)
 
-                RadStyleSwitch = 16
+                RadStyleSwitch = 3
             Case CStr(4)
 
 
-                RadStyleSwitch = 18
+                RadStyleSwitch = 4
             Case CStr(5)
 
-                RadStyleSwitch = 20
+                RadStyleSwitch = 5
             Case CStr(6)
 
 
-                RadStyleSwitch = 22
+                RadStyleSwitch = 6
 
             Case CStr(7)
 
 
-                RadStyleSwitch = 24
+                RadStyleSwitch = 7
 
         End Select
 
