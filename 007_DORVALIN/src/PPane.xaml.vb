@@ -724,10 +724,13 @@ Partial Public Class PPane
     End Sub
 
     ''' <summary>
-    ''' Items must be empty before ItemsSource is set, or WPF throws InvalidOperationException.
+    ''' Items must be empty before ItemsSource is set, or WPF throws InvalidOperationException. Items
+    ''' is cleared only the first time: while an ItemsSource is in use, Items.Clear throws the same.
     ''' </summary>
     Friend Sub PopulatePatientStatus(list As List(Of String))
-        RadComboBoxTitle.Items.Clear()
+        If RadComboBoxTitle.ItemsSource Is Nothing Then
+            RadComboBoxTitle.Items.Clear()
+        End If
         Dim newcoll As CompositeCollection = New CompositeCollection
 
         Dim u As CollectionContainer = New CollectionContainer()
