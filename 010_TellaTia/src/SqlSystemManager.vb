@@ -42,7 +42,7 @@ Public Class SqlSystemManager
                 ' בדיקה אם SqlPort קיים
                 Dim SqlExe As String = GetSQLPortsExe(CInt(sqlPort))
                 If Not String.IsNullOrEmpty(SqlExe) Then
-                    If Not SqlExe.ToUpper().Contains("MSSQL13.MSSQLSERVER") Then
+                    If Not SqlExe.ToUpper().Contains("SQLSERVR") Then
                         WriteToFile($"Port {sqlPort} is used by other instance than SQL2010: {SqlExe} Looking for other ports")
                         SendninjaEvent(45, $"Port {sqlPort} is used by other instance than SQL2010: {SqlExe} - Looking for other free port", "")
                         ' SqlPort -1 → חיפוש חופשי
@@ -367,7 +367,7 @@ Public Class SqlSystemManager
         Dim portIssues As New List(Of String)()
         ' 5i. SQL Port Conflicts
         If Not String.IsNullOrEmpty(GetSQLPortsExe(CInt(sqlPort))) Then
-            If Not GetSQLPortsExe(CInt(sqlPort)).ToUpper().Contains("MSSQL13.MSSQLSERVER") Then
+            If Not GetSQLPortsExe(CInt(sqlPort)).ToUpper().Contains("SQLSERVR") Then
                 portIssues.Add($"SQL Port: {sqlPort}")
                 SendninjaEvent(251, $"SQL Port Conflict: Port {sqlPort} is used by other instance than SQL2010: {GetSQLPortsExe(CInt(sqlPort))} ", "")
             End If
