@@ -91,7 +91,7 @@ Partial Public Class UpdateSoftware
                                                                Dim request As FtpWebRequest = CType(WebRequest.Create(New Uri(UpdateServer & fileName)), FtpWebRequest)
                                                                request.Method = WebRequestMethods.Ftp.DownloadFile
                                                                request.UseBinary = True
-                                                               request.Credentials = New NetworkCredential("FTP_USER", "FTP_PASSWORD")
+                                                               request.Credentials = New NetworkCredential(My.Settings.UpdateUser, My.Settings.UpdatePassword)
                                                                request.UsePassive = True
                                                                request.Timeout = 30000
                                                                Try

@@ -221,6 +221,30 @@ Namespace My
                 Me("UpdateServer") = value
             End Set
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("FTP_USER")>  _
+        Public Property UpdateUser() As String
+            Get
+                Return CType(Me("UpdateUser"),String)
+            End Get
+            Set
+                Me("UpdateUser") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("FTP_PASSWORD")>  _
+        Public Property UpdatePassword() As String
+            Get
+                Return CType(Me("UpdatePassword"),String)
+            End Get
+            Set
+                Me("UpdatePassword") = value
+            End Set
+        End Property
     End Class
 End Namespace
 
