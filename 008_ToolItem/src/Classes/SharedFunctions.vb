@@ -114,23 +114,27 @@ Partial Public Class SharedFunctions
 
                         Return True
                     Else
-                        ' Only rows with a stored id (greater than 0) are reset; entries created
-                        ' in the dialog keep their state.
+                        ' Rows with a stored id (greater than 0) are reset; entries created in
+                        ' the dialog are detached, so none of them is written.
                         vm.dbx.Entry(currOrder).State = EntityState.Unchanged
                         For Each item As OrderItem In UOW.OrderItemsList
                             If item.Id > 0 Then
                                 vm.dbx.Entry(item).State = EntityState.Unchanged
+                            Else
+                                vm.dbx.Entry(item).State = EntityState.Detached
                             End If
                         Next
                         For Each pay As LabPayment In UOW.labPaymentsList
                             If pay.PXpayId > 0 Then
                                 vm.dbx.Entry(pay).State = EntityState.Unchanged
+                            Else
+                                vm.dbx.Entry(pay).State = EntityState.Detached
                             End If
                         Next
-                        ' Even on cancel the count is refreshed and SaveChanges runs. The existing
-                        ' items and payments reset above are not written, but new ones keep
-                        ' whatever state they had.
-                        currOrder.Lcount = UOW.OrderItemsList.Count
+                        ' Even on cancel the count is refreshed and SaveChanges runs. It counts
+                        ' only the stored items; the items and payments reset or detached above
+                        ' are not written.
+                        currOrder.Lcount = UOW.OrderItemsList.Where(Function(i) i.Id > 0).Count()
                         Dim s = vm.dbx.SaveChanges()
                         Return False
                     End If
