@@ -115,11 +115,11 @@ Partial Public Class Invoice
     End Sub
 
     ''' <summary>
-    ''' The element list is re-read from the design source's default view each time the current
-    ''' design changes.
+    ''' The element list is re-read from the current design's elements each time the current
+    ''' design changes; with no current design there is none.
     ''' </summary>
     Private Sub DesignView_CurrentChanged(sender As Object, e As EventArgs) Handles DesignView.CurrentChanged
-        TempInvoiceElements = CType(CollectionViewSource.GetDefaultView(InvoiceDesignsCollection.Source), ListCollectionView)
+        TempInvoiceElements = If(DesignView.CurrentItem Is Nothing, Nothing, CType(CollectionViewSource.GetDefaultView(CType(DesignView.CurrentItem, InvoiceDesign).InvoiceElement), ListCollectionView))
 
     End Sub
 
