@@ -248,7 +248,8 @@ Partial Public Class PaymentForWorkerWindow
 
     Private Sub Workercombo_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles Workercombo.SelectionChanged
         Try
-            Dim tmpstr = sender.SelectedValue
+            ' The cases are the selected worker's ShareType: 1 salary, 2 share.
+            Dim tmpstr = CType(sender.SelectedValue, Worker)?.ShareType
             Select Case tmpstr
                 Case 1
                     Dim selectedWorker As Worker
