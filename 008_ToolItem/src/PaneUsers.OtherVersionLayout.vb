@@ -393,6 +393,33 @@ Partial Public Class PaneUsers
         ChooseUserPnUsers1Email.Content = DDB.Generals._Tr(80113)
         ConstrainedAutoLabel1Email.Text = DDB.Generals._Tr(23720)
         ConstrainedAutoMaximum1Email.Text = DDB.Generals._Tr(23731)
+        ConstrainedSmallestColumn1Email.Text = DDB.Generals._Tr(23744)
+        ConstrainedSmallestValue1Email.Text = DDB.Generals._Tr(18987)
+        ConstrainedSmallestLabel1Email.Text = DDB.Generals._Tr(23744)
+        ConstrainedSmallestValueLabel1Email.Text = DDB.Generals._Tr(18987)
+
+        ' No English key is known for the Firstname and Lastname group headers
+        ' (ComboUsers1Firstname, ComboUsers1Lastname), so they keep their markup text.
+        ChooseUserPnUsers1Firstname.Content = DDB.Generals._Tr(80113)
+        ConstrainedAutoLabel1Firstname.Text = DDB.Generals._Tr(23720)
+        ConstrainedAutoMaximum1Firstname.Text = DDB.Generals._Tr(23731)
+        ConstrainedSmallestColumn1Firstname.Text = DDB.Generals._Tr(23744)
+        ConstrainedSmallestValue1Firstname.Text = DDB.Generals._Tr(18987)
+        ConstrainedSmallestLabel1Firstname.Text = DDB.Generals._Tr(23744)
+        ConstrainedSmallestValueLabel1Firstname.Text = DDB.Generals._Tr(18987)
+
+        ChooseUserPnUsers1Lastname.Content = DDB.Generals._Tr(80113)
+        ConstrainedAutoLabel1Lastname.Text = DDB.Generals._Tr(23720)
+        ConstrainedAutoMaximum1Lastname.Text = DDB.Generals._Tr(23731)
+        ConstrainedSmallestColumn1Lastname.Text = DDB.Generals._Tr(23744)
+        ConstrainedSmallestValue1Lastname.Text = DDB.Generals._Tr(18987)
+        ConstrainedSmallestLabel1Lastname.Text = DDB.Generals._Tr(23744)
+        ConstrainedSmallestValueLabel1Lastname.Text = DDB.Generals._Tr(18987)
+
+        DGridHome_PnHome.FlowDirection = FlowDirection.LeftToRight
+        stackpnHome.FlowDirection = FlowDirection.LeftToRight
+        HomeToolBar1.FlowDirection = FlowDirection.LeftToRight
+        Grid1757.FlowDirection = FlowDirection.LeftToRight
     End Sub
 
 End Class
