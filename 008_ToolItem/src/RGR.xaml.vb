@@ -116,15 +116,15 @@ Public Class RGR
 
 
     ''' <summary>
-    ''' The stored language is written only when none is stored yet, or when the selection equals
-    ''' the stored value. Picking a different entry leaves the settings file unchanged. Setting
-    ''' SelectedValue in RGR_Loaded raises this handler, which rewrites the same value.
+    ''' The stored language is written when none is stored yet, or when the selection differs from
+    ''' the stored value. Setting SelectedValue in RGR_Loaded raises this handler, which then finds
+    ''' the same value and writes nothing.
     ''' </summary>
     Private Sub SpecialityComboSelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs)
         Dim Spec As String = LoadValueFromAPPINI(Generals.mRelaise, TablesNames.ProgramLanguage)
         If Spec IsNot Nothing AndAlso Spec IsNot String.Empty Then
             ' sender is late-bound here, so this compiles only with Option Strict Off.
-            If sender.SelectedValue = Spec.ToString Then
+            If sender.SelectedValue <> Spec.ToString Then
                 SaveValueInAPPINI(Generals.mRelaise, TablesNames.ProgramLanguage, CStr(sender.SelectedValue))
             End If
         Else
