@@ -209,7 +209,7 @@ Partial Public Class lOrder
             If theCurrentOrder.PaymentStatus = 2 And mater.CheckedOut Is Nothing Then
                 If mater.Quantity IsNot Nothing Then
                     If mater.Quantity > 0 Then
-                        Dim stockQty As Integer = CInt(_VM.MATs.Where(Function(m) m.ID = mater.MatID).Select(Function(m) m.CurrentQ).FirstOrDefault())
+                        Dim stockQty As Integer = CInt(_VM.MATs.Where(Function(m) m.ID = mater.MatID).Select(Function(m) m.CurrentQ).FirstOrDefault().GetValueOrDefault())
                         If stockQty > 0 Then
                             If mater.Quantity > stockQty Then
                                 mater.Quantity = stockQty
