@@ -730,7 +730,7 @@ Partial Public Class lOrder
             PaidLabel.Content = 0
 
             For Each lpay As LabPayment In LabpaymentsGridView.Items
-                lpayments = lpayments + CDec(lpay.Famount)
+                lpayments = lpayments + lpay.Famount.GetValueOrDefault()
 
             Next
             PaidLabel.Content = lpayments
