@@ -248,8 +248,8 @@ Partial Public Class PaymentForWorkerWindow
 
     Private Sub Workercombo_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles Workercombo.SelectionChanged
         Try
-            ' The cases are the selected worker's ShareType: 1 salary, 2 share.
-            Dim tmpstr = CType(sender.SelectedValue, Worker)?.ShareType
+            ' The cases are the chosen pay type, as in RadComboBoxPayType_SelectionChanged: 1 salary, 2 share.
+            Dim tmpstr = RadComboBoxPayType.SelectedIndex
             Select Case tmpstr
                 Case 1
                     Dim selectedWorker As Worker
