@@ -125,6 +125,23 @@ Public Class SolmenoTests
     End Sub
 
     <Fact>
+    Public Sub WorkerWagePriceIsTheirSharePercentOfThePaidAmount()
+        Dim saved As DDB1Entities = Generals.db
+        Generals.db = New WorkersDb()
+        Generals.db.Workers.Add(New Worker With {.PersonId = 40, .SharePerc = 10})
+        Dim whole As New TrtTransaction With {.ToPay = 200D, .TrtID = 1, .TrtSpcl = 0D, .PrinmoPat = 0D, .DID = 40}
+        Dim part As New TrtTransaction With {.ToPay = 500D, .TrtID = 2, .TrtSpcl = 0D, .PrinmoPat = 0D, .DID = 40}
+        Try
+            Dim paid = New SOLMENO.AccountingPayment().DistributePayment(300D, New List(Of Bias), {whole, part}, New TreatPayment With {.buulshitID = 9}).Result
+
+            Assert.Equal(20D, whole.wPrice)
+            Assert.Equal(10D, part.wPrice)
+        Finally
+            Generals.db = saved
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub NewMessageRowReadsAsNotDone()
         Assert.False(New SOLMENO.SmilList().mDone)
     End Sub

@@ -20,10 +20,9 @@ Public Class AccountingPayment
                                 For Each trtItem As DDB.TrtTransaction In selectedBiasTransactions.Where(Function(t) t.ToPay.HasValue).OrderBy(Function(t) t.ToPay)
 
                                     Dim toPayMo As Decimal = trtItem.ToPay.Value
-                                    ' The query selects the worker's PersonId itself, so this holds the
-                                    ' matching worker's ID, or 0 when no worker has PersonId
-                                    ' equal to DID.
-                                    Dim tempWorkerCode As Integer = DDB.Generals.db.Workers.Where(Function(w) w.PersonId = trtItem.DID).Select(Function(w) w.PersonId).FirstOrDefault
+                                    ' The matching worker's share percentage (SharePerc), or 0 when
+                                    ' no worker has PersonId equal to DID or the share is not set.
+                                    Dim tempWorkerCode As Integer = DDB.Generals.db.Workers.Where(Function(w) w.PersonId = trtItem.DID).Select(Function(w) w.SharePerc).FirstOrDefault.GetValueOrDefault()
 
                                     'Supose that selectedBiasTransaction has only 1 record for each trt
                                     If trtItem.TrtID IsNot Nothing Then
@@ -47,7 +46,7 @@ Public Class AccountingPayment
                                             trtItem.TrtCost = toPayMo - trtItem.PrinmoPat
 
                                             If tempWorkerCode > 0 Then
-                                                ' For example, PayMol 200 and tempWorkerCode 10 give
+                                                ' For example, PayMol 200 and a share of 10 percent give
                                                 ' wPrice 20.
                                                 trtItem.wPrice = (trtItem.PayMol * tempWorkerCode) / 100
                                             End If
