@@ -666,7 +666,7 @@ Public Class PXVM
             End If
 
             If Not IsBusy Then
-                IsBusy = True
+                ' ProcessRefresh marks itself busy through the field while it runs.
                 ProcessRefresh(sender, e)
                 _returnCounter = 0
                 IsBusy = False
