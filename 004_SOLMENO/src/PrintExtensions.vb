@@ -129,9 +129,9 @@ Public NotInheritable Class PrintExtensions
                 .Stretch = Stretch.UniformToFill
                 .AlignmentX = CType(textAlign, AlignmentX)
                 .AlignmentY = AlignmentY.Top
-                .ViewportUnits = BrushMappingMode.Absolute
+                .ViewboxUnits = BrushMappingMode.Absolute
                 .TileMode = TileMode.None
-                .Viewport = New Rect(0, offset, printerPageSize.Width, printerPageSize.Height)
+                .Viewbox = New Rect(0, offset, printerPageSize.Width, printerPageSize.Height)
             End With
 
             Dim content = New PageContent()
@@ -259,9 +259,9 @@ Public NotInheritable Class PrintExtensions
                 .Stretch = Stretch.UniformToFill
                 .AlignmentX = CType(textAlign, AlignmentX)
                 .AlignmentY = AlignmentY.Top
-                .ViewportUnits = BrushMappingMode.Absolute
+                .ViewboxUnits = BrushMappingMode.Absolute
                 .TileMode = TileMode.None
-                .Viewport = New Rect(0, offset, printerPageSize.Width, printerPageSize.Height)
+                .Viewbox = New Rect(0, offset, printerPageSize.Width, printerPageSize.Height)
             End With
 
             Dim content = New PageContent()
