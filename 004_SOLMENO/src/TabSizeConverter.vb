@@ -17,9 +17,12 @@ Public Class TabSizeConverter
     ''' <param name="culture">The culture to use in the converter.</param>
     ''' <returns>The size of the Tab items.</returns>
     Public Function Convert(values() As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IMultiValueConverter.Convert
-        ' Only values(0) is read. If it is not a RadTabControl, TryCast gives Nothing and the next
-        ' line throws.
+        ' Only values(0) is read. While it is not a RadTabControl (unset during layout, or the
+        ' ancestor not found yet) UnsetValue is returned, so the binding uses its fallback value.
         Dim referencedTabControl = TryCast(values(0), Telerik.Windows.Controls.RadTabControl)
+        If referencedTabControl Is Nothing Then
+            Return DependencyProperty.UnsetValue
+        End If
 
         If referencedTabControl.Orientation = Orientation.Vertical Then
             ' Each tab gets an equal share less 1. For example, a 300-high control with 4 items
