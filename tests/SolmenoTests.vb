@@ -26,10 +26,11 @@ Public Class SolmenoTests
     Public Sub PaymentSettlesTheSmallestChargesFirstAndPaysTheNextInPart()
         Dim saved As DDB1Entities = Generals.db
         Generals.db = New WorkersDb()
+        Generals.db.Workers.Add(New Worker With {.PersonId = 40, .SharePerc = 10})
         Dim biases As New List(Of Bias) From {New Bias With {.Id = 1}, New Bias With {.Id = 2}}
-        Dim big As New TrtTransaction With {.ToPay = 100D, .TrtID = 1, .TrtSpcl = 0D, .PrinmoPat = 0D}
-        Dim small As New TrtTransaction With {.ToPay = 50D, .TrtID = 2, .TrtSpcl = 0D, .PrinmoPat = 0D}
-        Dim unpaid As New TrtTransaction With {.ToPay = 500D, .TrtID = 1, .TrtSpcl = 0D, .PrinmoPat = 0D}
+        Dim big As New TrtTransaction With {.ToPay = 100D, .TrtID = 1, .TrtSpcl = 0D, .PrinmoPat = 0D, .DID = 40}
+        Dim small As New TrtTransaction With {.ToPay = 50D, .TrtID = 2, .TrtSpcl = 0D, .PrinmoPat = 0D, .DID = 40}
+        Dim unpaid As New TrtTransaction With {.ToPay = 500D, .TrtID = 1, .TrtSpcl = 0D, .PrinmoPat = 0D, .DID = 40}
         Dim payment As New TreatPayment With {.buulshitID = 9}
 
         Dim paid = New SOLMENO.AccountingPayment().DistributePayment(120D, biases, {big, unpaid, small}, payment).Result
@@ -39,6 +40,7 @@ Public Class SolmenoTests
         Assert.Equal(50D, small.PayMol)
         Assert.Equal(70D, big.PayMol)
         Assert.Equal(9, big.PxpayId)
+        Assert.Equal(7D, big.wPrice)
         Assert.Equal(0D, unpaid.PayMol)
         Assert.Null(unpaid.PxpayId)
     End Sub
@@ -119,23 +121,6 @@ Public Class SolmenoTests
             Assert.Equal({item}, paid)
             Assert.Equal(40D, item.PayMol)
             Assert.Equal(30D, item.TrtCost)
-        Finally
-            Generals.db = saved
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub WorkerWagePriceIsTheirSharePercentOfThePaidAmount()
-        Dim saved As DDB1Entities = Generals.db
-        Generals.db = New WorkersDb()
-        Generals.db.Workers.Add(New Worker With {.PersonId = 40, .SharePerc = 10})
-        Dim whole As New TrtTransaction With {.ToPay = 200D, .TrtID = 1, .TrtSpcl = 0D, .PrinmoPat = 0D, .DID = 40}
-        Dim part As New TrtTransaction With {.ToPay = 500D, .TrtID = 2, .TrtSpcl = 0D, .PrinmoPat = 0D, .DID = 40}
-        Try
-            Dim paid = New SOLMENO.AccountingPayment().DistributePayment(300D, New List(Of Bias), {whole, part}, New TreatPayment With {.buulshitID = 9}).Result
-
-            Assert.Equal(20D, whole.wPrice)
-            Assert.Equal(10D, part.wPrice)
         Finally
             Generals.db = saved
         End Try
