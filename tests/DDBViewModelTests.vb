@@ -91,4 +91,23 @@ Public Class DDBViewModelTests
         item.oCost = Nothing
         Assert.Null(item.oCost)
     End Sub
+
+    <Fact>
+    Public Async Function MonthTotalsCountEveryPaymentOfTheMonth() As Task
+        ' The finance view model's constructor opens the SQL Server connection: it is made without it, with its lists.
+        Dim vm = CType(Runtime.CompilerServices.RuntimeHelpers.GetUninitializedObject(GetType(FinanceV)), FinanceV)
+        vm.TreatPayments = New ObjectModel.ObservableCollection(Of TreatPayment) From {
+            New TreatPayment With {.Fdate = New Date(2024, 3, 5), .Amount = 200D, .CHECK_STATUS = 2, .usd_value = 0D, .Collected = 0D, .TrdRET = 0D},
+            New TreatPayment With {.Fdate = New Date(2024, 3, 9), .Amount = 100D, .CHECK_STATUS = 1, .usd_value = 0D, .Collected = 0D, .TrdRET = 0D}}
+        vm.TrtTransaction = New ObjectModel.ObservableCollection(Of TrtTransaction)
+        vm.FiscalHeaders = New ObjectModel.ObservableCollection(Of FiscalHeader) From {New FiscalHeader With {.FH_YEAR = "2024", .FH_MONTH = "0"}, New FiscalHeader With {.FH_YEAR = "2024", .FH_MONTH = "3"}}
+        vm.PayChecksOfTheMonths = New ObjectModel.ObservableCollection(Of PaymentsMonthSummary) From {New PaymentsMonthSummary With {.PayYear = 2024, .PayMonth = 3}}
+        vm.BiasAttached = New ObjectModel.ObservableCollection(Of BiasOfMonth)
+        vm.LabTRTPayments = New ObjectModel.ObservableCollection(Of LabPaymentsMonth)
+        Await New Accounting().FH_ClacAllPXStats(vm, 2024, 3)
+        ' 200 counts in full and 100 at half: 250 counted, and the 50 not counted is owed.
+        Dim month = vm.PayChecksOfTheMonths.First()
+        Assert.Equal(250D, month.Sumtotal)
+        Assert.Equal(50D, month.sumDeptors)
+    End Function
 End Class

@@ -381,7 +381,7 @@ Partial Public Class Accounting
                                                                       rtrTD = vv.TrdRET
 
                                                                       ttlCollected += ttl
-                                                                      ttlDebtor += vv.Amount - ttlCollected
+                                                                      ttlDebtor += vv.Amount - ttl
                                                                       Kashfe54 += rtrTR
                                                                       usd += rsta
                                                                   Next
@@ -448,20 +448,20 @@ Partial Public Class Accounting
 
                                                               Select Case xs
                                                                   Case PxFinancial_Status.Collected
-                                                                      CurrentMonthSummatize.SumStS += ttl
-                                                                      CurrentMonthSummatize.SumCollect += ttl
+                                                                      CurrentMonthSummatize.SumStS += ttlCollected
+                                                                      CurrentMonthSummatize.SumCollect += ttlCollected
                                                                   Case PxFinancial_Status.ERROR_DETECTED
-                                                                      CurrentMonthSummatize.SumStStErr += ttl
-                                                                      CurrentMonthSummatize.Sumerr += ttl
+                                                                      CurrentMonthSummatize.SumStStErr += ttlCollected
+                                                                      CurrentMonthSummatize.Sumerr += ttlCollected
                                                                   Case PxFinancial_Status.Debtor
-                                                                      CurrentMonthSummatize.SumStSDept += ttl
-                                                                      CurrentMonthSummatize.SumDebtor += ttl
+                                                                      CurrentMonthSummatize.SumStSDept += ttlCollected
+                                                                      CurrentMonthSummatize.SumDebtor += ttlCollected
                                                                   Case PxFinancial_Status.creditor
-                                                                      CurrentMonthSummatize.SumStScrd += ttl
-                                                                      CurrentMonthSummatize.SumCreditor += ttl
+                                                                      CurrentMonthSummatize.SumStScrd += ttlCollected
+                                                                      CurrentMonthSummatize.SumCreditor += ttlCollected
                                                               End Select
 
-                                                              CurrentMonthSummatize.Sumtotal += ttl
+                                                              CurrentMonthSummatize.Sumtotal += ttlCollected
 
                                                               CurrentMonthSummatize.SumKSH54 += Kashfe54
                                                               CurrentMonthSummatize.TotalUSD += usd
