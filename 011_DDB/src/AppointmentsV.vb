@@ -1644,8 +1644,9 @@ Partial Public Class AppointmentsV
     Private Sub Process_Refresh2(sender As Object, e As EventArgs) Handles _myApps.CollectionChanged
         Dim ic As IC
         Dim datbap As DatabaseAppointments
-        If sender IsNot Nothing Then
-            ic = CType(sender, IC)
+        ' The list's own changes come with the list as sender and carry no IC: they are passed over.
+        ic = TryCast(sender, IC)
+        If ic IsNot Nothing Then
             ' Inhibit_Data_Refresh suppresses both reactions below.
             If Not Generals.Inhibit_Data_Refresh Then
                 datbap = DataBaseAppointment(CStr(ic.FK_Appointment_ID))
