@@ -104,4 +104,16 @@ Public Class DDBCoreTests
             Generals.LocalDir = savedDir
         End Try
     End Sub
+
+    <Fact>
+    Public Sub InstalledVersionIsNoneWithoutAVersionFile()
+        Dim saved = IO.Directory.GetCurrentDirectory(), empty = IO.Directory.CreateTempSubdirectory().FullName
+        Try
+            IO.Directory.SetCurrentDirectory(empty)
+            Assert.Equal(New Version(0, 0, 0, 0), New UpdateSoftware().getCurVersion())
+        Finally
+            IO.Directory.SetCurrentDirectory(saved)
+            IO.Directory.Delete(empty)
+        End Try
+    End Sub
 End Class

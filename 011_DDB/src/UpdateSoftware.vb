@@ -408,7 +408,9 @@ CheckEnd:
     End Sub
 
     Public Function getCurVersion() As System.Version
-        Dim appVersion As FileVersionInfo = FileVersionInfo.GetVersionInfo(CurDir() & "\" & Generals.AppTitle & "_Version")
+        Dim versionFile As String = CurDir() & "\" & Generals.AppTitle & "_Version"
+        If Not File.Exists(versionFile) Then Return VersionType
+        Dim appVersion As FileVersionInfo = FileVersionInfo.GetVersionInfo(versionFile)
         If Not appVersion Is Nothing Then
             If Not appVersion.FileVersion Is Nothing Then
                 Return GetVersion(appVersion.FileVersion)
@@ -417,7 +419,9 @@ CheckEnd:
         Return VersionType
     End Function
     Public Function getPreviouseVerTypesion() As System.Version
-        Dim appVersion As FileVersionInfo = FileVersionInfo.GetVersionInfo(PreviousVersionDir & "\" & Generals.AppTitle & "_Version")
+        Dim versionFile As String = PreviousVersionDir & "\" & Generals.AppTitle & "_Version"
+        If Not File.Exists(versionFile) Then Return VersionType
+        Dim appVersion As FileVersionInfo = FileVersionInfo.GetVersionInfo(versionFile)
         If Not appVersion Is Nothing Then
             If Not appVersion.FileVersion Is Nothing Then
                 Return GetVersion(appVersion.FileVersion)
