@@ -110,4 +110,28 @@ Public Class DDBViewModelTests
         Assert.Equal(250D, month.Sumtotal)
         Assert.Equal(50D, month.sumDeptors)
     End Function
+
+    <Fact>
+    Public Sub ARoomChosenWithoutADoctorGetsTheDoctorOfTheRoom()
+        Dim savedType = Generals.CurrentUserType, savedId = Generals.CurrentUserId
+        Try
+            ' A doctor booking a room alone gets the appointment as the room's default doctor.
+            Generals.CurrentUserType = Generals.UserType.Doctor
+            Generals.CurrentUserId = 7
+            Dim appt As New SAppointment With {.Start = New Date(2030, 5, 6, 10, 15, 0), .[End] = New Date(2030, 5, 6, 10, 45, 0)}
+            appt.Resources.Add(New Telerik.Windows.Controls.Resource("60021", "Room"))
+            Dim row As New DatabaseAppointments
+            Call New ScheduerAdd_Edit().BindResources(appt, row, Nothing)
+            Assert.Equal("7", row.DoctorResourceID)
+            ' Otherwise the doctor suggested is the one whose appointment in the room overlaps the new one.
+            Dim vm = CType(Runtime.CompilerServices.RuntimeHelpers.GetUninitializedObject(GetType(AppointmentsV)), AppointmentsV)
+            vm.DbAppointments = New ObjectModel.ObservableCollection(Of DatabaseAppointments) From {
+                New DatabaseAppointments With {.roomID = "60021", .doctorID = "5", .Start = New Date(2030, 5, 6, 10, 0, 0), .[End] = New Date(2030, 5, 6, 11, 0, 0)},
+                New DatabaseAppointments With {.roomID = "60021", .doctorID = "8", .Start = New Date(2030, 5, 6, 14, 0, 0), .[End] = New Date(2030, 5, 6, 15, 0, 0)}}
+            Assert.Equal("5", New ScheduerAdd_Edit().SuggestDoctor_basedOnActivity("60021", appt, vm))
+        Finally
+            Generals.CurrentUserType = savedType
+            Generals.CurrentUserId = savedId
+        End Try
+    End Sub
 End Class

@@ -109,7 +109,7 @@ Public Class ScheduerAdd_Edit
                 'CASE ONE: Select Room :: if no doctor is given then suggest one, else book the doctor
                 If theRoomRes.ResourceType = "Room" Then
                     .RoomId = theRoomRes.Name
-                    If theDocRes.Name Is String.Empty Or theDocRes.Name = "not assigned" Then
+                    If String.IsNullOrEmpty(theDocRes.Name) Or theDocRes.Name = "not assigned" Then
                         Dim SugDocId = GetDoctorBy_DefRoom(.RoomId)
                         If SugDocId > 0 Then
                             .DoctorResourceID = SugDocId
@@ -123,7 +123,7 @@ Public Class ScheduerAdd_Edit
                 'CASE TWO: Select DOC :: if no room is given then suggest one, else book the room
                 If theDocRes.ResourceType = "Doctor" Then
                     .DoctorResourceID = theDocRes.Name
-                    If theRoomRes.Name Is String.Empty Then
+                    If String.IsNullOrEmpty(theRoomRes.Name) Then
                         Dim SugRoomName = GivemeDoctorRoom(CInt(.DoctorResourceID))
                         If SugRoomName IsNot String.Empty Then
                             .RoomId = SugRoomName
@@ -202,10 +202,10 @@ Public Class ScheduerAdd_Edit
 ' This function takes roomId and Appointrment and returns a doctor currently handling patient in "RoomId".
 Public Function SuggestDoctor_basedOnActivity(ByVal RoomId As String, appy As SAppointment, VM As AppointmentsV) As String
     ' Find the appointment that overlaps with the selected appointment times and roomId
-    Dim ActivityAppointment As String = (From appt As DatabaseAppointments In VM.DbAppointments Where appt.RoomId = RoomId And appt.DoctorResourceID <> String.Empty And (appt.StartDateTime > appy.End Or appt.EndDateTime < appy.Start) Select appt.DoctorResourceID).LastOrDefault()
-    ' If such an appointment found take the doctor and look for his other appointments
-    If ActivityAppointment IsNot String.Empty Then
-       Dim doctorAppointments = (From fA As DatabaseAppointments In VM.DbAppointments Where fA.DoctorResourceID = ActivityAppointment And (fA.StartDateTime > appy.End Or fA.EndDateTime < appy.Start) Select fA).ToList
+    Dim ActivityAppointment As String = (From appt As DatabaseAppointments In VM.DbAppointments Where appt.RoomId = RoomId And appt.DoctorResourceID <> String.Empty And (appt.StartDateTime < appy.End And appt.EndDateTime > appy.Start) Select appt.DoctorResourceID).LastOrDefault()
+    ' If such an appointment found take the doctor and look for his appointments at that time
+    If Not String.IsNullOrEmpty(ActivityAppointment) Then
+       Dim doctorAppointments = (From fA As DatabaseAppointments In VM.DbAppointments Where fA.DoctorResourceID = ActivityAppointment And (fA.StartDateTime < appy.End And fA.EndDateTime > appy.Start) Select fA).ToList
         For Each At In doctorAppointments
             Return At.DoctorResourceID
         Next
