@@ -41,9 +41,8 @@ Partial Public Class NotificationModel
                 ValidEmail = IsValidEmail(AccName)
             End If
 
-            If AutoUpdate Then
-                RelayTimer.Start()
-            End If
+            ' AutoUpdate is read from the settings in the first tick, which runs the check only when it is set.
+            RelayTimer.Start()
 
             ' The stored number is shown at start, and RegisterEmail writes it back only when it
             ' is not blank.
@@ -55,7 +54,7 @@ Partial Public Class NotificationModel
 
     Public Sub RelayTimer_Tick(sender As Object, e As EventArgs) Handles RelayTimer.Tick
         ' Ticks repeat every 15 seconds until the database is available. Only then is the timer
-        ' stopped and the check run.
+        ' stopped and the check run, when AutoUpdate is set.
         If Not IsNothing(Generals.db) Then
             RelayTimer.Stop()
             If CurrentSettings IsNot Nothing Then
@@ -70,7 +69,7 @@ Partial Public Class NotificationModel
                 End If
                 NotifyUpdate = CurrentSettings.NotifyUpdate.Value
             End If
-            CheckAndDownloadUpdate()
+            If AutoUpdate Then CheckAndDownloadUpdate()
         End If
     End Sub
 
