@@ -36,6 +36,7 @@ Public Class MyNetworkHelper
                                   End SyncLock
                                   If acquired Then
                                       Dim oTimer As New Stopwatch
+                                      Dim reached As Boolean = False
                                       Try
                                           If NetworkInterface.GetIsNetworkAvailable() Then
                                               Using ping As Ping = New Ping()
@@ -50,9 +51,9 @@ Public Class MyNetworkHelper
                                               For timeout = 1000 To 3000 Step 1000
                                                   Dim reply As PingReply = ping.Send(host, timeout, buffer, pingOptions)
                                                   If reply.Status = IPStatus.Success Then
-                                                      ' Only success writes MyNetwork. When every ping
-                                                      ' fails or no network is available, the previous
-                                                      ' value stays and is returned.
+                                                      ' When every ping fails or no network is available,
+                                                      ' the Finally block below sets Disconnected.
+                                                      reached = True
                                                       MyNetwork = Generals.NetworkStatus.InternetAvailable
                                                       If Generals.spMain IsNot Nothing Then
                                                           Generals.spMain.UpdateNetworkStatusForAllControls(Generals.NetworkStatus.InternetAvailable)
@@ -66,6 +67,7 @@ Public Class MyNetworkHelper
                                       Catch ex As Exception
                                       Finally
                                           Dim elapsedMs As Integer = CInt(oTimer.ElapsedMilliseconds)
+                                          If Not reached Then MyNetwork = Generals.NetworkStatus.Disconnected
                                           blockTask = False
                                       End Try
                                   End If
