@@ -661,7 +661,8 @@ Public Class PXVM
 
             ' A context connection still in the Connecting state counts as busy, so the
             ' notification is queued for the timer.
-            If CType(Dbx, IObjectContextAdapter).ObjectContext.Connection.State = System.Data.ConnectionState.Connecting Then
+            Dim connecting As Boolean = Not IsBusy AndAlso CType(Dbx, IObjectContextAdapter).ObjectContext.Connection.State = System.Data.ConnectionState.Connecting
+            If connecting Then
                 IsBusy = True
             End If
 
@@ -671,12 +672,12 @@ Public Class PXVM
                 _returnCounter = 0
                 IsBusy = False
             Else
-                ' Queued entries are retried by the one-second timer. IsBusy is cleared right
-                ' after queuing, so the next tick normally drains the queue.
+                ' Queued entries are retried by the one-second timer. Only the busy flag set above
+                ' for a connecting context is cleared here; a running load keeps its own until it ends.
                 _refreshQueue.Add(ic)
                 _proccesRefreshRelayTimer.Start()
                 _returnCounter += 1
-                IsBusy = False
+                If connecting Then IsBusy = False
             End If
         End If
     End Sub
