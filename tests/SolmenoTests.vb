@@ -138,4 +138,37 @@ Public Class SolmenoTests
         Assert.Contains("<a href=""http://clinic.example/map"">http://clinic.example/map</a>", html)
         Assert.EndsWith("</a> now</p>", html)
     End Sub
+
+    <Fact>
+    Public Sub PeriodRemindersGoToTheAppointmentsThatManyHoursDaysOrMonthsAhead()
+        Dim port As Integer
+        Using probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+            probe.Start()
+            port = CType(probe.LocalEndpoint, IPEndPoint).Port
+        End Using
+        Using gateway As New SmsGateway.Gateway("http://localhost:" & port & "/", 10)
+            Dim saved As S1 = Generals.Settings
+            Dim stations As List(Of String) = Generals.IPMask
+            Generals.IPMask = New List(Of String)
+            Generals.Settings = New S1 With {.SMSInterop = True, .smsUrl = "http://localhost:" & port, .misc1 = "jameelonweb", .smsUsername = "clinic"}
+            Dim at = Function(id As Integer, start As Date) New DatabaseAppointments With {.Id = id, .Start = start, .End = start.AddMinutes(30), .Deleted = False, .Patiant = New Patiants With {.cell1 = "0501234567"}}
+            Dim sameHour = at(1, Now), dayAhead = at(2, Now.AddDays(2)), monthAhead = at(3, Today.AddMonths(1).AddHours(9)), hoursAhead = at(4, Now.AddHours(15))
+            Dim schedule = CType(Runtime.CompilerServices.RuntimeHelpers.GetUninitializedObject(GetType(AppointmentsV)), AppointmentsV)
+            schedule.DbAppointments = New ObjectModel.ObservableCollection(Of DatabaseAppointments) From {sameHour, dayAhead, monthAhead, hoursAhead}
+            schedule.IsLoaded = True
+            Dim sms As New SOLMENO.sSMS()
+            GetType(SOLMENO.sSMS).GetField("_dbl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(sms, schedule)
+            Try
+                sms.Init_ListSmsReminderWithPeriod(2, 0, "يوم")
+                sms.Init_ListSmsReminderWithPeriod(1, 0, "شهر")
+                sms.Init_ListSmsReminderWithPeriod(15, 0, "ساعة")
+
+                Assert.Equal({True, True, True}, {dayAhead, monthAhead, hoursAhead}.Select(Function(a) a.A_pvt_SMS.GetValueOrDefault()))
+                Assert.Null(sameHour.A_pvt_SMS)
+            Finally
+                Generals.Settings = saved
+                Generals.IPMask = stations
+            End Try
+        End Using
+    End Sub
 End Class

@@ -667,14 +667,14 @@ Partial Public Class sSMS
         Try
 
             If (Unit = "ساعة") Then
-                Dim da As Integer = Now.AddHours(period).Hour
-                CurrAppointments = DBL.CVV.Where(Function(ww) ww.App_DateTime.Year = Date.Today.Year AndAlso ww.App_DateTime.Month = Date.Today.Month AndAlso ww.App_DateTime.Day = Date.Today.Day AndAlso ww.App_DateTime.Hour = da).Select(Function(ww) ww).ToList
+                Dim da As Date = Now.AddHours(period)
+                CurrAppointments = DBL.CVV.Where(Function(ww) ww.App_DateTime.Year = da.Year AndAlso ww.App_DateTime.Month = da.Month AndAlso ww.App_DateTime.Day = da.Day AndAlso ww.App_DateTime.Hour = da.Hour).Select(Function(ww) ww).ToList
             ElseIf (Unit = "يوم") Then
-                Dim da As Integer = Now.AddDays(period).Hour
-                CurrAppointments = DBL.CVV.Where(Function(ww) ww.App_DateTime.Year = Date.Today.Year AndAlso ww.App_DateTime.Month = Date.Today.Month AndAlso ww.App_DateTime.Day = Date.Today.Day AndAlso ww.App_DateTime.Hour = da).Select(Function(ww) ww).ToList
+                Dim da As Date = Now.AddDays(period)
+                CurrAppointments = DBL.CVV.Where(Function(ww) ww.App_DateTime.Year = da.Year AndAlso ww.App_DateTime.Month = da.Month AndAlso ww.App_DateTime.Day = da.Day AndAlso ww.App_DateTime.Hour = da.Hour).Select(Function(ww) ww).ToList
             ElseIf (Unit = "شهر") Then
-                Dim da As Integer = Today.AddMonths(period).Day
-                CurrAppointments = DBL.CVV.Where(Function(ww) ww.App_DateTime.Year = Date.Today.Year AndAlso ww.App_DateTime.Month = Date.Today.Month AndAlso ww.App_DateTime.Day = da).Select(Function(ww) ww).ToList
+                Dim da As Date = Today.AddMonths(period)
+                CurrAppointments = DBL.CVV.Where(Function(ww) ww.App_DateTime.Year = da.Year AndAlso ww.App_DateTime.Month = da.Month AndAlso ww.App_DateTime.Day = da.Day).Select(Function(ww) ww).ToList
             End If
 
             If Not IsNothing(CurrAppointments) Then
