@@ -819,7 +819,7 @@ Partial Public Class PPane
         Get
             Dim mxlpatfnum As Integer = 1
             Try
-                Dim maxPatFilenumb As String = (From f In Generals.db.People Where f.Deleted <> True OrElse f.Deleted = False AndAlso f.Ptype = 1 Order By f.PersonId Descending Select f.Abu).FirstOrDefault
+                Dim maxPatFilenumb As String = (From f In Generals.db.People Where (f.Deleted <> True OrElse f.Deleted = False) AndAlso f.Ptype = 1 Order By f.PersonId Descending Select f.Abu).FirstOrDefault
                 If maxPatFilenumb IsNot Nothing Then
                     If IsNumeric(maxPatFilenumb) Then
                         mxlpatfnum = CInt(maxPatFilenumb) + 1
