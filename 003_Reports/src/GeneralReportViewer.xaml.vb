@@ -59,7 +59,8 @@ Public Class GeneralReportViewer
             until = New Date(Now.Year, 12, 31)
         End If
         Dim periodStart As String = from.Value.ToShortDateString()
-        Dim periodend As String = until.Value.AddHours(23).ToShortDateString()
+        ' The day after until, used with LessThan, so the whole until day is in.
+        Dim periodend As String = until.Value.AddDays(1).ToShortDateString()
         Dim PxName As String = String.Empty
         If Not px Is Nothing Then
             PxName = px.FullName
