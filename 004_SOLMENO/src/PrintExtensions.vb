@@ -31,7 +31,7 @@ Public NotInheritable Class PrintExtensions
             grid.AllowDrop = False
             grid.FlowDirection = Globals.AppFlowDirection
             grid.Name = Trim(sourceGrid.Name)
-            grid.Visibility = Visibility.Collapsed
+            grid.Visibility = Visibility.Visible
             grid.AutoExpandGroups = False
             grid.ShowColumnFooters = False
             grid.ShowGroupFooters = False
@@ -45,7 +45,7 @@ Public NotInheritable Class PrintExtensions
             grid.MaxColumnWidth = sourceGrid.MaxColumnWidth
             grid.RowHeight = sourceGrid.RowHeight
             grid.ShowColumnHeaders = sourceGrid.ShowColumnHeaders
-            grid.Items.Clear()
+            grid.ItemsSource = sourceGrid.ItemsSource
             For Each col In sourceGrid.Columns.OfType(Of Telerik.Windows.Controls.XamlOnly.GridViewColumn)()
                 ' Columns whose header is "NoPrint" stay on screen but are left out of the
                 ' printout.
