@@ -408,14 +408,14 @@ Public Class FindMateName
     End Function
 End Class
 ''' <summary>
-''' Only day-of-year numbers are compared. For example, a first visit on day 10 viewed on day 40
-''' gives 10 - 40 = -30, so dates in the past come out negative.
+''' The days from today to the first visit. For example, a first visit 30 days ago gives -30, also
+''' across a new year, so dates in the past come out negative.
 ''' </summary>
 Public Class FirstVisitToSince
     Implements IValueConverter
 
     Public Function Convert(ByVal value As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As CultureInfo) As Object Implements IValueConverter.Convert
-        value = CDate(value).Date.DayOfYear - Now.Date.DayOfYear
+        value = (CDate(value).Date - Now.Date).Days
         Return value
     End Function
 
