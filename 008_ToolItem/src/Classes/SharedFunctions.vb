@@ -189,7 +189,8 @@ Partial Public Class SharedFunctions
                         trans_item.Tdate = GeneralPayment.Fdate
                         trans_item.ToString()
                         'This action links all transactions with the Treatment Payment (pxOp payment). Not only the ones created in the current session.
-                        trtTransactions.Add(trans_item)
+                        ' Those already in the collection are linked but not added again.
+                        If Not trtTransactions.Contains(trans_item) Then trtTransactions.Add(trans_item)
                     Next
                 End If
             End If
