@@ -118,9 +118,10 @@ Partial Public Class InvoiceDesigner
                             If ItmSource IsNot Nothing Then
 
 
-                                ' Only labels are copied into a new control. The label shown on
-                                ' the canvas ends with the source label's Tag as its content, and
-                                ' it is disabled so it cannot be edited there.
+                                ' Each kind is copied into a new control, as the list keeps its
+                                ' own. The label shown on the canvas ends with the source label's
+                                ' Tag as its content, and each copy is disabled so it cannot be
+                                ' edited there.
                                 If TypeOf ItmSource Is Label Then
                                     Dim txt1 As New Label With {.Content = CallByName(ItmSource, "", CallType.Get), .IsEnabled = False}
                                     txt1.Content = CType(ItmSource, Label).Content
@@ -129,17 +130,17 @@ Partial Public Class InvoiceDesigner
                                     ssd.Content = txt1
                                 ElseIf TypeOf ItmSource Is RadGridView Then
                                     Dim txt As RadGridView = New RadGridView()
-                                    txt = CType(ItmSource, RadGridView)
+                                    txt.ItemsSource = CType(ItmSource, RadGridView).ItemsSource
                                     txt.IsEnabled = False
                                     ssd.Content = txt
                                 ElseIf TypeOf ItmSource Is TextBlock Then
                                     Dim txt As TextBlock = New TextBlock()
-                                    txt = CType(ItmSource, TextBlock)
+                                    txt.Text = CType(ItmSource, TextBlock).Text
                                     txt.IsEnabled = False
                                     ssd.Content = txt
                                 ElseIf TypeOf ItmSource Is RadBarcode Then
                                     Dim rdb As RadBarcode = New RadBarcode()
-                                    rdb = CType(ItmSource, RadBarcode)
+                                    rdb.Text = CType(ItmSource, RadBarcode).Text
                                     rdb.IsEnabled = False
                                     ssd.Content = rdb
                                 End If
