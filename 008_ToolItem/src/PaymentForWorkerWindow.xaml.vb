@@ -59,11 +59,9 @@ Partial Public Class PaymentForWorkerWindow
     End Sub
 
     Private Sub OnKeyDownHandler(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        ' Enter accepts the dialog without the positive-amount condition that the OK button
-        ' applies.
+        ' Enter accepts the dialog through the OK button's positive-amount condition.
         If e.Key = Key.Enter Then
-            Me.DialogResult = True
-            CloseMyWindow(Me)
+            RadButtonOK_Click(sender, e)
         ElseIf e.Key = Key.Escape Then
             Me.DialogResult = False
             CloseMyWindow(Me)
@@ -399,8 +397,8 @@ Partial Public Class PaymentForWorkerWindow
         Dim selectedWorker As Worker = CType(Workercombo.SelectedValue, Worker)
         Dim paytype As Integer = RadComboBoxPayType.SelectedIndex
         ' The payor comes from the second worker list, which is independent of the worker being
-        ' paid.
-        Dim payor As String = CType(RadComboBox3.SelectedValue, Worker).Name
+        ' paid; with none chosen it is left empty.
+        Dim payor As String = CType(RadComboBox3.SelectedValue, Worker)?.Name
         Dim paychck As Paycheck = currentpaychck
         If Not selectedWorker Is Nothing Then
             ' The report receives the income texts as displayed and the pay type as a combo index,
