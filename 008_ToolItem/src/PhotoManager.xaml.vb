@@ -308,8 +308,8 @@ Public Class PhotoManager
                     End If
                 Next
 
-                ' All scanned images are saved in a single call after the loop.
-                Call New SOLMENO.FilesHelper().SaveImage(Pic, pics, 0, 0)
+                ' All scanned images are saved in a single call after the loop, for this person.
+                Call New SOLMENO.FilesHelper().SaveImage(Pic, pics, Me.PersonIdyy, 0)
                 For Each f In Files
                     FilesHelper.DeleteFiles(f)
                 Next
