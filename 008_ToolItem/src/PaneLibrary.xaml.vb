@@ -233,7 +233,12 @@ Public Class PaneLibrary
     End Sub
     Private Sub searchWorker_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles searchWorker.RunWorkerCompleted
         ICDGridView.DataContext = Nothing
-        ICDGridView.DataContext = e.Result
+        ' A failed search is reported and leaves the grid empty.
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(Messages(1886), "")
+        Else
+            ICDGridView.DataContext = e.Result
+        End If
     End Sub
 
     Private Sub Searchtimer_Tick(sender As Object, e As EventArgs) Handles Searchtimer.Tick
