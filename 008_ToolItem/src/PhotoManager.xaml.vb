@@ -291,16 +291,16 @@ Public Class PhotoManager
                         If GImg Then
                             ' Overwrite is on, so a same-named file already in the target folder
                             ' is replaced.
-                            My.Computer.FileSystem.MoveFile(IO.Path.Combine(DDB.Generals.ScaningDir, filename), IO.Path.Combine(DDB.Generals.dgPics, filename), True)
+                            My.Computer.FileSystem.MoveFile(IO.Path.Combine(DDB.Generals.ScaningDir, filename), IO.Path.Combine(DDB.Generals.dgPics, NewFileName & ext), True)
 
                             ' Path_ex is stored relative to MyDir, e.g. MyDir "D:\App" and dgPics
-                            ' "D:\App\Pics" store "\Pics\scan.jpg", which is why the print path
+                            ' "D:\App\Pics" store "\Pics\scan8.jpg", which is why the print path
                             ' simply appends it to MyDir.
-                            p_Img.PPath = String.Format("{0}\{1}", DDB.Generals.dgPics.Replace(DDB.Generals.MyDir, ""), filename)
+                            p_Img.PPath = String.Format("{0}\{1}", DDB.Generals.dgPics.Replace(DDB.Generals.MyDir, ""), NewFileName & ext)
                         Else
-                            My.Computer.FileSystem.MoveFile(IO.Path.Combine(DDB.Generals.ScaningDir, filename), IO.Path.Combine(DDB.Generals.dcPics, filename), True)
+                            My.Computer.FileSystem.MoveFile(IO.Path.Combine(DDB.Generals.ScaningDir, filename), IO.Path.Combine(DDB.Generals.dcPics, NewFileName & ext), True)
 
-                            p_Img.PPath = String.Format("{0}\{1}", DDB.Generals.dcPics.Replace(DDB.Generals.MyDir, ""), filename)
+                            p_Img.PPath = String.Format("{0}\{1}", DDB.Generals.dcPics.Replace(DDB.Generals.MyDir, ""), NewFileName & ext)
 
                         End If
                         pics.Add(p_Img)
