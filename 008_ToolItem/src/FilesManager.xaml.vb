@@ -362,8 +362,8 @@ Public Class FilesManager
 
                         Else
                             ts = 4
-                            File.Copy(Path.Combine(DDB.Generals.ScaningDir, mFileName), Path.Combine(DDB.Generals.dcPics, mFileName), True)
-                            dbPic.PicPath = DDB.Generals.dcPics.Replace(DDB.Generals.MyDir, "") & mFileName
+                            File.Copy(Path.Combine(DDB.Generals.ScaningDir, mFileName), Path.Combine(DDB.Generals.dcPics, dbPicName & mFileExt), True)
+                            dbPic.PicPath = DDB.Generals.dcPics.Replace(DDB.Generals.MyDir, "") & dbPicName & mFileExt
                         End If
 
 
