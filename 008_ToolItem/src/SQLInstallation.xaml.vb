@@ -105,7 +105,7 @@ Partial Public Class SQLInstallation
         ElseIf e.Cancelled Then
             Generals.CFLOG_EVENTS_DB(DotnetInstallerBase + 72, MyTxt(52215), "")
         ElseIf e.Result IsNot Nothing Then
-            If e.Result = True Then
+            If e.Result = CStr(0) Then
                 Generals.CFLOG_EVENTS_DB(DotnetInstallerBase + 666, MyTxt(52268) & e.Result & MyTxt(52361) & watch.Elapsed.ToString & MyTxt(52380), "")
                 myint = 1
             Else
@@ -404,9 +404,9 @@ Partial Public Class SQLInstallation
         Dim p As Process
         Try
             ' The worker thread blocks until the process exits, and the process is stopped if the
-            ' worker is cancelled. Only exit code 0 gives True.
+            ' worker is cancelled. The exit code is returned as text, "0" for success.
             ' If the start fails, or Process.Start returns Nothing and WaitForExit throws, the
-            ' exception is caught, logged with code 52 and returns False.
+            ' exception is caught, logged with code 52 and returns Nothing.
             p = Process.Start(filename, arguments)
             Using p
                 Do Until p.WaitForExit(1000)
@@ -414,11 +414,11 @@ Partial Public Class SQLInstallation
                         p.Kill()
                     End If
                 Loop
-                Return p.ExitCode = 0
+                Return CStr(p.ExitCode)
             End Using
         Catch ex As Exception
             Generals.CFLOG_EVENTS_DB(52, filename & MyTxt(30447) & ex.ToString, "")
-            Return False
+            Return Nothing
         End Try
     End Function
 
