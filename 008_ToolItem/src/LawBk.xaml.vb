@@ -76,7 +76,7 @@ Public Class LawBk
 
         For Each f As FileInfo In orderedFileList
             ' The displayed name has the ExL8(38780) text removed. Paths rebuilt from list items
-            ' use this shortened name.
+            ' find the file again through ListedFileName.
             Dim bGG As Integer = lstbxCurrentChanges.Items.Add(Replace(Trim(f.Name.ToString()), ExL8(38780), ""))
         Next
         Dim moved As Boolean = lstbxCurrentChanges.Items.MoveCurrentToFirst()
@@ -121,6 +121,16 @@ Public Class LawBk
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' The name of the file in dir that a list item stands for. The lists show names with the
+    ''' ExL8(38780) text removed, so names are compared shortened alike; with no such file the
+    ''' item itself is returned.
+    ''' </summary>
+    Private Function ListedFileName(dir As String, shown As Object) As String
+        Dim listed As FileInfo = New DirectoryInfo(dir).GetFiles(ExL8(38711)).FirstOrDefault(Function(f) Replace(Trim(f.Name), ExL8(38780), "") = Replace(Trim(CStr(shown)), ExL8(38780), ""))
+        Return If(listed Is Nothing, CStr(shown), listed.Name)
+    End Function
 
     Private Sub btnMakeBackup_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles btnMakeBackup.Click
 
@@ -242,8 +252,9 @@ Public Class LawBk
 
                 ' Both lists change only after File.Move succeeds. If the move throws, the lists
                 ' stay as they were and alert 14147 is shown.
-                Dim oldPath As String = ExL8(38966) & BkDir1 & nameToSave
-                Dim NewPath As String = ExL8(38966) & BkDir2 & nameToSave
+                Dim fileName As String = ListedFileName(BkDir1, nameToSave)
+                Dim oldPath As String = ExL8(38966) & BkDir1 & fileName
+                Dim NewPath As String = ExL8(38966) & BkDir2 & fileName
 
                 IO.File.Move(oldPath, NewPath)
 
@@ -263,7 +274,7 @@ Public Class LawBk
 
             Dim nameToSave As Object = lstbxUserBackup.SelectedItem
 
-            Dim sourcePath As String = ExL8(38966) & BkDir2 & nameToSave
+            Dim sourcePath As String = ExL8(38966) & BkDir2 & ListedFileName(BkDir2, nameToSave)
 
             ' The file is checked before the remote confirmation, so a missing file never triggers
             ' ExitAndUpdateNow.
@@ -377,9 +388,9 @@ Public Class LawBk
                         ' No is the default, so pressing Enter does not delete.
                         result = MessageBox.Show(Msg_1st, Msg_2nd, MessageBoxButton.YesNo, MessageBoxImage.Exclamation, MessageBoxResult.No)
                         If result = MessageBoxResult.Yes Then
-                            Dim FullPath As String = ExL8(38966) & BkDir2 & CStr(lstbxUserBackup.SelectedItem)
+                            Dim FullPath As String = ExL8(38966) & BkDir2 & ListedFileName(BkDir2, lstbxUserBackup.SelectedItem)
                             ' The item leaves the list before the file is removed. The path is
-                            ' built from the displayed name.
+                            ' built from the file that the displayed name stands for.
                             lstbxUserBackup.Items.Remove(lstbxUserBackup.SelectedItem)
 
                             RemoveFil1e(FullPath)
