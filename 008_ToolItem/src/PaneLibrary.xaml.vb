@@ -48,28 +48,31 @@ Public Class PaneLibrary
     ''' Builds the ICD root query and makes sure drugs are loaded once; runs off the UI thread.
     ''' </summary>
     Private Sub DrugWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles DrugWorker.DoWork
-        ' chosir la Requette la plus rapide
-        Dim en As ParallelQuery(Of ICD_Dictionary1)
-        If DicValue <> 0 Then    'Afficher seulement WHO ICD-10 si c'est ce qui choisi
-            ' The chosen index is matched against the IcdType of MainICD rows. If no row matches,
-            ' en stays Nothing and the tree keeps its previous contents.
-            Dim maicd = Generals.dbs.MainICD.FirstOrDefault(Function(i) CDbl(i.IcdType) = DicValue)
-            If maicd IsNot Nothing Then
-                ' The parallel query is deferred, so the rows are fetched when the tree enumerates
-                ' its DataContext, not inside this worker.
+        ' Both workers use Generals.dbs, which is not thread-safe, so they take turns on it.
+        SyncLock Generals.dbs
+            ' chosir la Requette la plus rapide
+            Dim en As ParallelQuery(Of ICD_Dictionary1)
+            If DicValue <> 0 Then    'Afficher seulement WHO ICD-10 si c'est ce qui choisi
+                ' The chosen index is matched against the IcdType of MainICD rows. If no row matches,
+                ' en stays Nothing and the tree keeps its previous contents.
+                Dim maicd = Generals.dbs.MainICD.FirstOrDefault(Function(i) CDbl(i.IcdType) = DicValue)
+                If maicd IsNot Nothing Then
+                    ' The parallel query is deferred, so the rows are fetched when the tree enumerates
+                    ' its DataContext, not inside this worker.
+                    en = (From c In Generals.dbs.ICD_Dictionary1
+                           Where c.MainICDId = maicd.ID
+                           Select c).AsParallel
+                End If
+            Else
                 en = (From c In Generals.dbs.ICD_Dictionary1
-                       Where c.MainICDId = maicd.ID
-                       Select c).AsParallel
+                    Select c).AsParallel
             End If
-        Else
-            en = (From c In Generals.dbs.ICD_Dictionary1
-                Select c).AsParallel
-        End If
-        ' Loads the drug set only when the table holds no rows.
-        If Generals.dbs.Drugs.Count = 0 Then
-            Generals.dbs.Drugs.Load()
-        End If
-        e.Result = en
+            ' Loads the drug set only when the table holds no rows.
+            If Generals.dbs.Drugs.Count = 0 Then
+                Generals.dbs.Drugs.Load()
+            End If
+            e.Result = en
+        End SyncLock
     End Sub
     Private Sub DrugWorker_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles DrugWorker.RunWorkerCompleted
         ' On failure the tree keeps whatever it showed before.
@@ -227,7 +230,9 @@ Public Class PaneLibrary
 
         ' Case-insensitive match on the name anywhere or on misc as a prefix, capped at 20 rows;
         ' rows with no name are skipped. Example: "cari" finds "Dental caries".
-        e.Result = Generals.dbs.InfectionItems1.Where(Function(i) i.InfectionName = Nothing = False AndAlso ((i.InfectionName.ToLower.Contains(Me.searchterm)) OrElse (i.misc = Nothing = False AndAlso i.misc.ToLower.StartsWith(Me.searchterm)))).Take(20).ToList
+        SyncLock Generals.dbs
+            e.Result = Generals.dbs.InfectionItems1.Where(Function(i) i.InfectionName = Nothing = False AndAlso ((i.InfectionName.ToLower.Contains(Me.searchterm)) OrElse (i.misc = Nothing = False AndAlso i.misc.ToLower.StartsWith(Me.searchterm)))).Take(20).ToList
+        End SyncLock
 
 
     End Sub
