@@ -102,13 +102,18 @@ Public Class DDBViewModelTests
         vm.TrtTransaction = New ObjectModel.ObservableCollection(Of TrtTransaction)
         vm.FiscalHeaders = New ObjectModel.ObservableCollection(Of FiscalHeader) From {New FiscalHeader With {.FH_YEAR = "2024", .FH_MONTH = "0"}, New FiscalHeader With {.FH_YEAR = "2024", .FH_MONTH = "3"}}
         vm.PayChecksOfTheMonths = New ObjectModel.ObservableCollection(Of PaymentsMonthSummary) From {New PaymentsMonthSummary With {.PayYear = 2024, .PayMonth = 3}}
-        vm.BiasAttached = New ObjectModel.ObservableCollection(Of BiasOfMonth)
+        vm.BiasAttached = New ObjectModel.ObservableCollection(Of BiasOfMonth) From {
+            New BiasOfMonth With {.TimeYear = 2024, .TimeMonth = 3, .Status = 1, .PAY_BY_PATIENT = 100D},
+            New BiasOfMonth With {.TimeYear = 2024, .TimeMonth = 3, .Status = 1}}
+        vm.BiasPaysSummary = New ObjectModel.ObservableCollection(Of BiasMonthSummary) From {New BiasMonthSummary With {.Year = 2024, .Month = 3}}
         vm.LabTRTPayments = New ObjectModel.ObservableCollection(Of LabPaymentsMonth)
         Await New Accounting().FH_ClacAllPXStats(vm, 2024, 3)
         ' 200 counts in full and 100 at half: 250 counted, and the 50 not counted is owed.
-        Dim month = vm.PayChecksOfTheMonths.First()
+        Dim month = Assert.Single(vm.PayChecksOfTheMonths)
         Assert.Equal(250D, month.Sumtotal)
         Assert.Equal(50D, month.sumDeptors)
+        ' A bias without an amount adds nothing to what the patients owe.
+        Assert.Equal(100D, vm.BiasPaysSummary.First().YearSumBiasDpt)
     End Function
 
     <Fact>

@@ -468,7 +468,7 @@ Partial Public Class Accounting
                                                               CurrentMonthSummatize.sumDeptors += (ttlDebtor)
 
                                                               'Saving ALL
-                                                              vm.PayChecksOfTheMonths.Add(CurrentMonthSummatize)
+                                                              If Not vm.PayChecksOfTheMonths.Contains(CurrentMonthSummatize) Then vm.PayChecksOfTheMonths.Add(CurrentMonthSummatize)
 
 
                                                           End If
@@ -511,6 +511,7 @@ Partial Public Class Accounting
                                                                       ' 6 read RETEN_GAIN, and 4 and 7 read Fee_value.
                                                                       ' Only positive amounts are counted.
                                                                       For Each vor In CurrentMonthBiases
+                                                                          ValueI = 0
                                                                           If vor.Status = 1 Then
                                                                               ValueZNull = vor.PAY_BY_PATIENT
                                                                               If ValueZNull IsNot Nothing Then
