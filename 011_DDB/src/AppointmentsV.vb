@@ -770,8 +770,9 @@ Partial Public Class AppointmentsV
                         dbApp.Deleted = True
                         dbApp.DeletedAt = Now
                         ' Removing raises DbAppointments_CollectionChanged, which saves and
-                        ' broadcasts the delete only when IsSynced is set.
-                        Dim removed As Boolean = DbAppointments.Remove(dbApp)
+                        ' broadcasts the delete only when IsSynced is set. A saved row is found
+                        ' through Dbx, so the list's own instance with its Id is removed.
+                        Dim removed As Boolean = DbAppointments.Remove(If(DbAppointments.FirstOrDefault(Function(a) a.Id > 0 AndAlso a.Id = dbApp.Id), dbApp))
                         param.Cancel = True
                     Else
                         Process_Messages(4130, "The appointment could not be found", "")
