@@ -64,4 +64,10 @@ Public Class ReportsTests
             DDB.Generals.LogoPath = savedLogo
         End Try
     End Sub
+    <Fact>
+    Public Sub LabConvertsLatinAToLeading()
+        ' Lab is Friend, so its converter is reached through the assembly.
+        Dim convert = GetType(Reports.Appointments).Assembly.GetType("Reports.Lab").GetMethod("convertthis")
+        Assert.Equal("Leading", CStr(convert.Invoke(Nothing, {"A"})))
+    End Sub
 End Class

@@ -86,7 +86,7 @@ Partial Class Lab
         ' The match is exact and case-sensitive. Any other value, including Nothing, is
         ' returned unchanged.
         Select Case x
-            Case "Α"
+            Case "A"
                 Return "Leading"
             Case "B"
                 Return "Follower"
