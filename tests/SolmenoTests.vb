@@ -171,4 +171,16 @@ Public Class SolmenoTests
             End Try
         End Using
     End Sub
+    <Fact>
+    Public Sub PrescriptionItemAddedWithoutAContextIsOnlyKept()
+        Dim saved As DDB1Entities = Generals.db
+        Generals.db = New WorkersDb()
+        Try
+            Dim pers As New SOLMENO.PX_Prescriptions
+            pers.PresItems.Add(New Pers_Item)
+            Assert.Single(pers.PresItems)
+        Finally
+            Generals.db = saved
+        End Try
+    End Sub
 End Class

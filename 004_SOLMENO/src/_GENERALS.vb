@@ -138,7 +138,7 @@ Public Class PX_Prescriptions
         End Select
     End Sub
     Private Sub PresItems_Changed(ByVal sender As Object, ByVal e As System.Collections.Specialized.NotifyCollectionChangedEventArgs) Handles _PresItems.CollectionChanged
-        If DDB.Generals.db Is Nothing Then Exit Sub
+        If Me.Context Is Nothing Then Exit Sub
 
         Select Case e.Action
             Case NotifyCollectionChangedAction.Add
