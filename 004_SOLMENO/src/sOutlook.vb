@@ -264,10 +264,10 @@ Partial Public Class sOutlook
                         Appointment.MeetingStatus = OlMeetingStatus.olMeeting
                         With Appointment
                             .Subject = loc & "_" & [CONST]._AP_APPOINTMENT
-                            ' The date and time are joined with a dash and parsed by CDate under
+                            ' The date and time are joined with a space and parsed by CDate under
                             ' the current culture.
-                            .Start = CDate(CDate(meetingDate).ToShortDateString & "-" & startTime)
-                            .End = CDate(CDate(meetingDate).ToShortDateString & "-" & endTime)
+                            .Start = CDate(CDate(meetingDate).ToShortDateString & " " & startTime)
+                            .End = CDate(CDate(meetingDate).ToShortDateString & " " & endTime)
                             .Location = loc
                         End With
                         CType(Appointment, Outlook._AppointmentItem).Send()
