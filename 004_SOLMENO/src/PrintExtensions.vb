@@ -64,7 +64,9 @@ Public NotInheritable Class PrintExtensions
 
         Dim headerPanel = New StackPanel With {.Orientation = Orientation.Horizontal, .FlowDirection = FlowDirection.RightToLeft, .HorizontalAlignment = HorizontalAlignment.Center}
         For Each sourcePanel In element.ChildrenOfType(Of StackPanel)()
-            For Each sourceText In sourcePanel.ChildrenOfType(Of TextBlock)()
+            ' A panel takes only its own TextBlocks, not those of the panels inside it, so a nested
+            ' header is copied once.
+            For Each sourceText In sourcePanel.ChildrenOfType(Of TextBlock)().Except(sourcePanel.ChildrenOfType(Of StackPanel)().SelectMany(Function(inner) inner.ChildrenOfType(Of TextBlock)()))
                 ' Only TextBlocks tagged "PrintHeader" are copied into the centred right-to-left
                 ' header row.
                 If sourceText.Tag = "PrintHeader" Then
