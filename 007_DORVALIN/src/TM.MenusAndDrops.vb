@@ -199,9 +199,8 @@ Partial Public Class TM
     Private Sub UserControl_DropInfo(sender As Object, e As DragDropEventArgs)
         If TryCast(e.Options.Payload, InfectionItems1) IsNot Nothing Then
             Dim droppedOnPath As Path = TryCast(e.Options.Source, Path)
-            ' For diagnosis payloads, BiasPath is replaced even when the source is not a Path,
-            ' which leaves it Nothing.
-            BiasPath = droppedOnPath
+            ' As for treatments, BiasPath is replaced only when the source is a Path.
+            If droppedOnPath IsNot Nothing Then BiasPath = droppedOnPath
             If e.Status = DragStatus.DropComplete AndAlso droppedOnPath IsNot Nothing Then
                 If TryCast(e.Options.Source, Path) IsNot Nothing Then
                     If e.Options.Payload IsNot Nothing Then
