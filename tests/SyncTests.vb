@@ -85,7 +85,7 @@ Public Class SyncTests
             Generals.Settings = New S1 With {.SMSInterop = True, .smsUrl = "http://localhost:" & port, .misc1 = "jameelonweb", .smsUsername = "clinic", .smsPassword = stored}
             Try
                 Assert.True(SOLMENO.sSMS.GetInstance().Send("see you", "0501234567"))
-                Assert.Equal("01234567", gateway.Messages.Single().Numbers)
+                Assert.Equal("00966501234567", gateway.Messages.Single().Numbers)
                 Assert.Equal("see you", gateway.Messages.Single().Text)
                 Assert.NotEqual("s3cret!", stored)
                 Assert.Equal("s3cret!", gateway.Messages.Single().Password)

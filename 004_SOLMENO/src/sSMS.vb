@@ -147,9 +147,9 @@ Partial Public Class sSMS
         ElseIf str.StartsWith("9") Then
             textMobile = str.Substring(1)
         ElseIf str.Substring(0, 2) = "05" Then
-            textMobile = str.Substring(2)
-        ElseIf str.StartsWith("05") Then
             textMobile = "00966" & str.Substring(1)
+        ElseIf str.StartsWith("05") Then
+            textMobile = str.Substring(2)
         Else
             textMobile = str
         End If
