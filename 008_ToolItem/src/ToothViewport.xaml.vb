@@ -235,8 +235,8 @@ Public Class ToothViewport
     End Sub
     ''' <summary>
     ''' Unlike LoadTooth, there is no clinic-type check here. The canvas is also looked up and added
-    ''' before the full-mouth and tooth-number checks, outside the Try, so lookup errors are not
-    ''' caught here.
+    ''' before the full-mouth and tooth-number checks, outside the Try; a key with no canvas (a
+    ''' record without a tooth number gives "Teeth") draws nothing.
     ''' </summary>
     Public Sub loadToothold()
         If Not (Bias Is Nothing) Then
@@ -247,7 +247,8 @@ Public Class ToothViewport
                 path = "0" & path
             End If
             Dim resourceKey As String = "Teeth" & path
-            mainSVG = CType(CType(Me, ToothViewport).FindResource(resourceKey), Canvas)
+            mainSVG = CType(CType(Me, ToothViewport).TryFindResource(resourceKey), Canvas)
+            If mainSVG Is Nothing Then Exit Sub
 
             mainSVG.Margin = New Thickness(0)
 
@@ -351,7 +352,8 @@ Public Class ToothViewport
             pntsPath = TryCast(e.OriginalSource, Shapes.Path)
 
 
-            ' The body runs at most once: it toggles the clicked surface, rescales, and exits.
+            ' The body runs at most once: it toggles the clicked surface, redraws the tooth, and
+            ' exits.
             For Each pnts As Shapes.Path In CType(pntsPath.Parent, Canvas).Children
                 Dim match As Byte = CByte(Val(pntsPath.Name.Last()))
                 Select Case match
@@ -388,7 +390,7 @@ Public Class ToothViewport
                             Bias.TreatmentTypeNumberCode = Nothing
                         End If
                 End Select
-                Call ScaleImage()
+                Call LoadTooth()
                 Exit Sub
             Next
         End If
