@@ -187,14 +187,19 @@ Partial Public Class ZSickLeave
         radWatermarkTextBox_Remarks.WatermarkContent = "ملاحظات :"
     End Sub
     ''' <summary>
-    ''' Selected = 1 derives the period count from the two dates. Any other value derives DueTo
-    ''' from the period count and the period type. From 3rd 08:00 to 5th 23:59:59 gives (2 days
-    ''' 15:59).Days + 1 = 3, so both end days are counted.
+    ''' Selected = 1 derives the period count from the two dates, in the period type's unit. Any
+    ''' other value derives DueTo from the period count and the period type. In days, from 3rd
+    ''' 08:00 to 5th 23:59:59 gives (2 days 15:59).Days + 1 = 3, so both end days are counted; in
+    ''' hours, 09:00 to 14:00 gives 5.
     ''' </summary>
     Private Sub DueSelectionChanged(Optional ByVal Selected As Integer = 0)
         If Selected = 1 Then
             If Not SickLeave.DueFrom.HasValue OrElse Not SickLeave.DueTo.HasValue Then Return
-            radWatermarkTextBox_PeriodNumber.Text = (SickLeave.DueTo.Value - SickLeave.DueFrom.Value).Days + 1
+            If Combo_PeriodType.SelectedIndex = 0 Then
+                radWatermarkTextBox_PeriodNumber.Text = Fix((SickLeave.DueTo.Value - SickLeave.DueFrom.Value).TotalHours)
+            Else
+                radWatermarkTextBox_PeriodNumber.Text = (SickLeave.DueTo.Value - SickLeave.DueFrom.Value).Days + 1
+            End If
             Return
         End If
         ' Only a positive whole count recalculates; empty, zero, negative or non-numeric text
