@@ -175,9 +175,9 @@ Partial Public Class lOrder
 
     ''' <summary>
     ''' Walks the grid rows rather than OrderItemsList. A missing Price becomes 0 first. Total is
-    ''' Price times Quantity rounded to Integer, and Price is then re-derived from it. Example:
-    ''' Price 7, Quantity 1.5 gives 10.5, which rounds to even as 10; Price becomes 10 / 1.5 = 6.67,
-    ''' which rounds back to 7.
+    ''' Price times Quantity rounded to Integer; Price is re-derived from it only when it is 0, so
+    ''' a price the user gave stays. Example: Price 3, Quantity 0.5 gives 1.5, which rounds to even
+    ''' as 2, and Price stays 3.
     ''' </summary>
     Private Sub calulateTotal()
         If IsNothing(theCurrentOrder) Then
@@ -195,7 +195,7 @@ Partial Public Class lOrder
                     mater.SubTotal = CType(mater.UnitPrice * mater.Quantity, Integer?)
                     calculateOrderTotal()
 
-                    If mater.Quantity <> 0 Then
+                    If mater.Quantity <> 0 AndAlso mater.UnitPrice = 0 Then
                         mater.UnitPrice = CType(mater.SubTotal / mater.Quantity, Integer?)
                     End If
                     calculateOrderTotal()
@@ -229,7 +229,7 @@ Partial Public Class lOrder
             End If
 
             If mater.Quantity IsNot Nothing And mater.SubTotal IsNot Nothing Then
-                If mater.Quantity <> 0 Then
+                If mater.Quantity <> 0 AndAlso mater.UnitPrice = 0 Then
                     mater.UnitPrice = CType(mater.SubTotal / mater.Quantity, Integer?)
                 End If
                 calculateOrderTotal()
@@ -746,13 +746,13 @@ Partial Public Class lOrder
 
     End Sub
     ''' <summary>
-    ''' Sums Total over every item in OrderItemsList, including those flagged Deleted; Nothing
-    ''' totals add nothing. Unlike calulateTotal this has no check for theCurrentOrder being
-    ''' Nothing.
+    ''' Sums Total over the items in OrderItemsList not flagged Deleted, so an item being deleted
+    ''' (still in the list during Deleting) adds nothing; Nothing totals add nothing. Unlike
+    ''' calulateTotal this has no check for theCurrentOrder being Nothing.
     ''' </summary>
     Private Sub calculateOrderTotal()
 
-        Dim tot As Int32 = OrderItemsList.Select(Function(c) c.SubTotal).Sum
+        Dim tot As Int32 = OrderItemsList.Where(Function(c) Not c.Deleted.GetValueOrDefault()).Select(Function(c) c.SubTotal).Sum
 
         theCurrentOrder.OrderTotal = tot
         LabsCombo.UpdateLayout()
