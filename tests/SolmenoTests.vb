@@ -83,31 +83,38 @@ Public Class SolmenoTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub AppointmentReminderSendsTheDateTextAndMarksTheAppointment()
+    ''' <summary>Runs body with the SMS settings pointed at a gateway on this machine that holds credit messages, and no stations to tell.</summary>
+    Private Shared Sub WithSmsGateway(credit As Integer, body As Action(Of SmsGateway.Gateway))
         Dim port As Integer
         Using probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
             probe.Start()
             port = CType(probe.LocalEndpoint, IPEndPoint).Port
         End Using
-        Using gateway As New SmsGateway.Gateway("http://localhost:" & port & "/", 1)
+        Using gateway As New SmsGateway.Gateway("http://localhost:" & port & "/", credit)
             Dim saved As S1 = Generals.Settings
             Dim stations As List(Of String) = Generals.IPMask
             Generals.IPMask = New List(Of String)
             Generals.Settings = New S1 With {.SMSInterop = True, .smsUrl = "http://localhost:" & port, .misc1 = "jameelonweb", .smsUsername = "clinic"}
             Try
-                Dim start As New Date(2026, 3, 2, 9, 30, 0)
-                Dim ap As New DatabaseAppointments With {.Id = 5, .Start = start, .End = start.AddMinutes(30), .Patiant = New Patiants With {.cell1 = "0501234567"}}
-                Dim row As New SOLMENO.ReminderAppointment(ap)
-
-                Assert.True(New SOLMENO.sSMS().Init_SMS_Message(row, 0))
-                Assert.Contains(row.App_Date & "," & start.ToString("dddd"), gateway.Messages.Single().Text)
-                Assert.Equal(True, ap.A_pvt_SMS)
+                body(gateway)
             Finally
                 Generals.Settings = saved
                 Generals.IPMask = stations
             End Try
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AppointmentReminderSendsTheDateTextAndMarksTheAppointment()
+        WithSmsGateway(1, Sub(gateway)
+            Dim start As New Date(2026, 3, 2, 9, 30, 0)
+            Dim ap As New DatabaseAppointments With {.Id = 5, .Start = start, .End = start.AddMinutes(30), .Patiant = New Patiants With {.cell1 = "0501234567"}}
+            Dim row As New SOLMENO.ReminderAppointment(ap)
+
+            Assert.True(New SOLMENO.sSMS().Init_SMS_Message(row, 0))
+            Assert.Contains(row.App_Date & "," & start.ToString("dddd"), gateway.Messages.Single().Text)
+            Assert.Equal(True, ap.A_pvt_SMS)
+        End Sub)
     End Sub
 
     <Fact>
@@ -141,16 +148,7 @@ Public Class SolmenoTests
 
     <Fact>
     Public Sub PeriodRemindersGoToTheAppointmentsThatManyHoursDaysOrMonthsAhead()
-        Dim port As Integer
-        Using probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
-            probe.Start()
-            port = CType(probe.LocalEndpoint, IPEndPoint).Port
-        End Using
-        Using gateway As New SmsGateway.Gateway("http://localhost:" & port & "/", 10)
-            Dim saved As S1 = Generals.Settings
-            Dim stations As List(Of String) = Generals.IPMask
-            Generals.IPMask = New List(Of String)
-            Generals.Settings = New S1 With {.SMSInterop = True, .smsUrl = "http://localhost:" & port, .misc1 = "jameelonweb", .smsUsername = "clinic"}
+        WithSmsGateway(10, Sub(gateway)
             Dim at = Function(id As Integer, start As Date) New DatabaseAppointments With {.Id = id, .Start = start, .End = start.AddMinutes(30), .Deleted = False, .Patiant = New Patiants With {.cell1 = "0501234567"}}
             Dim sameHour = at(1, Now), dayAhead = at(2, Now.AddDays(2)), monthAhead = at(3, Today.AddMonths(1).AddHours(9)), hoursAhead = at(4, Now.AddHours(15))
             Dim schedule = CType(Runtime.CompilerServices.RuntimeHelpers.GetUninitializedObject(GetType(AppointmentsV)), AppointmentsV)
@@ -158,18 +156,13 @@ Public Class SolmenoTests
             schedule.IsLoaded = True
             Dim sms As New SOLMENO.sSMS()
             GetType(SOLMENO.sSMS).GetField("_dbl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(sms, schedule)
-            Try
-                sms.Init_ListSmsReminderWithPeriod(2, 0, "يوم")
-                sms.Init_ListSmsReminderWithPeriod(1, 0, "شهر")
-                sms.Init_ListSmsReminderWithPeriod(15, 0, "ساعة")
+            sms.Init_ListSmsReminderWithPeriod(2, 0, "يوم")
+            sms.Init_ListSmsReminderWithPeriod(1, 0, "شهر")
+            sms.Init_ListSmsReminderWithPeriod(15, 0, "ساعة")
 
-                Assert.Equal({True, True, True}, {dayAhead, monthAhead, hoursAhead}.Select(Function(a) a.A_pvt_SMS.GetValueOrDefault()))
-                Assert.Null(sameHour.A_pvt_SMS)
-            Finally
-                Generals.Settings = saved
-                Generals.IPMask = stations
-            End Try
-        End Using
+            Assert.Equal({True, True, True}, {dayAhead, monthAhead, hoursAhead}.Select(Function(a) a.A_pvt_SMS.GetValueOrDefault()))
+            Assert.Null(sameHour.A_pvt_SMS)
+        End Sub)
     End Sub
     <Fact>
     Public Sub PrescriptionItemAddedWithoutAContextIsOnlyKept()
