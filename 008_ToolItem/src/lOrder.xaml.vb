@@ -175,9 +175,9 @@ Partial Public Class lOrder
 
     ''' <summary>
     ''' Walks the grid rows rather than OrderItemsList. A missing Price becomes 0 first. Total is
-    ''' Price times Quantity rounded to Integer; Price is re-derived from it only when it is 0, so
-    ''' a price the user gave stays. Example: Price 3, Quantity 0.5 gives 1.5, which rounds to even
-    ''' as 2, and Price stays 3.
+    ''' Price times Quantity rounded to Integer. Price is kept as given: it is re-derived from the
+    ''' total only when it is 0, and a total of 0 gives 0 again. Example: Price 3, Quantity 0.5
+    ''' gives 1.5, which rounds to even as 2, and Price stays 3.
     ''' </summary>
     Private Sub calulateTotal()
         If IsNothing(theCurrentOrder) Then
