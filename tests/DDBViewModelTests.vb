@@ -105,7 +105,7 @@ Public Class DDBViewModelTests
         vm.BiasAttached = New ObjectModel.ObservableCollection(Of BiasOfMonth) From {
             New BiasOfMonth With {.TimeYear = 2024, .TimeMonth = 3, .Status = 1, .PAY_BY_PATIENT = 100D},
             New BiasOfMonth With {.TimeYear = 2024, .TimeMonth = 3, .Status = 1}}
-        vm.BiasPaysSummary = New ObjectModel.ObservableCollection(Of BiasMonthSummary) From {New BiasMonthSummary With {.Year = 2024, .Month = 3}}
+        vm.BiasPaysSummary = New ObjectModel.ObservableCollection(Of BiasMonthSummary)
         vm.LabTRTPayments = New ObjectModel.ObservableCollection(Of LabPaymentsMonth)
         Await New Accounting().FH_ClacAllPXStats(vm, 2024, 3)
         ' 200 counts in full and 100 at half: 250 counted, and the 50 not counted is owed.
@@ -113,7 +113,10 @@ Public Class DDBViewModelTests
         Assert.Equal(250D, month.Sumtotal)
         Assert.Equal(50D, month.sumDeptors)
         ' A bias without an amount adds nothing to what the patients owe.
-        Assert.Equal(100D, vm.BiasPaysSummary.First().YearSumBiasDpt)
+        ' The month's bias row is made when there is none, and keeps its sums.
+        Dim biasMonth = Assert.Single(vm.BiasPaysSummary)
+        Assert.Equal({2024, 3}, {biasMonth.Year, biasMonth.Month})
+        Assert.Equal(100D, biasMonth.YearSumBiasDpt)
     End Function
 
     <Fact>

@@ -488,7 +488,8 @@ Partial Public Class Accounting
                                                                   Dim CurrentMonthBiases = vm.BiasAttached.Where(Function(x) x.TimeYear = fsY And x.TimeMonth = xMonth)
                                                                   Dim curSum = vm.BiasPaysSummary.Where(Function(xyz) xyz.Year = fsY And xyz.Month = xMonth).FirstOrDefault
                                                                   If curSum Is Nothing Then
-                                                                      curSum = New BiasMonthSummary
+                                                                      curSum = New BiasMonthSummary With {.Year = fsY, .Month = xMonth}
+                                                                      vm.BiasPaysSummary.Add(curSum)
                                                                   End If
                                                                   'Now we will initialize The sum by zero
                                                                   curSum.YearSumBiasTotal = 0
