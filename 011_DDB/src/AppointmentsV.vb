@@ -374,7 +374,7 @@ Partial Public Class AppointmentsV
         If Task.Run(Of Boolean)(
             Function()
                 For Each app As DatabaseAppointments In MyApps
-                    Dbx.Entry(app).State = EntityState.Detached
+                    Dbx.Entry(app).State = EntityState.Unchanged
                     app.Seen = True
                 Next
                 Dim saved As Integer = Dbx.SaveChanges()
@@ -582,19 +582,20 @@ Partial Public Class AppointmentsV
         End If
         Dim pending As List(Of IC)
         If Not busy And Not editMode And Not IsBusy Then
-            ' A copy is iterated because Process_Refresh can add to _resendList again while
-            ' the loop runs, and changing a List inside For Each throws.
+            ' The queue is emptied before the replay, because Process_Refresh queues an
+            ' update again when a reload made the view model busy meanwhile; such an update
+            ' stays queued and the timer goes on.
             pending = _resendList.ToList()
+            _resendList.Clear()
             If pending.Count > 0 Then
                 For Each item As IC In pending
                     Process_Refresh(item, New EventArgs())
-                    item.ProcessResult = 0
+                    If Not _resendList.Contains(item) Then item.ProcessResult = 0
                 Next
             End If
-            _resendList.Clear()
             IsLoaded = True
             ActiveSelected = False
-            _relayTimer.Stop()
+            If _resendList.Count = 0 Then _relayTimer.Stop()
             Return
         End If
         _relayCount += 1
