@@ -748,15 +748,17 @@ Public Class PXVM
                                 _treatmentPlan.Items.Remove(one)
                             End If
                         ElseIf ic.nFile = 4 Then
-                            Dim one As DDB.Bias = (From x In Bias.Items Where x.Id = id).FirstOrDefault()
+                            Dim one As DDB.Bias = (From x In Bias.Items.Concat(DenHistory.Items).Concat(Services.Items) Where x.Id = id).FirstOrDefault()
                             If ic.The_CRUD_Method = 1 Then
                                 Dim loaded As DDB.Bias = Dbx.Bias.AsNoTracking().Where(Function(x) x.Id = id).FirstOrDefault()
                                 If loaded IsNot Nothing Then
                                     Dbx.Bias.Attach(loaded)
-                                    ' Bias_Type 101 entries go to DenHistory, matching the split made
-                                    ' at load time.
+                                    ' Bias_Type 101 entries go to DenHistory and 999 to Services,
+                                    ' matching the split made at load time.
                                     If loaded.Bias_Type = 101 Then
                                         _denHistory.Items.Add(loaded)
+                                    ElseIf loaded.Bias_Type = 999 Then
+                                        _otheritem.Items.Add(loaded)
                                     Else
                                         _bias.Items.Add(loaded)
                                     End If
@@ -767,6 +769,8 @@ Public Class PXVM
                                 End If
                             ElseIf ic.The_CRUD_Method = 3 AndAlso one IsNot Nothing Then
                                 _bias.Items.Remove(one)
+                                _denHistory.Items.Remove(one)
+                                _otheritem.Items.Remove(one)
                             End If
 
                             ' This is raised after every account-entry notification, whatever the
