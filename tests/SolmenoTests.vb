@@ -110,9 +110,13 @@ Public Class SolmenoTests
             Dim start As New Date(2026, 3, 2, 9, 30, 0)
             Dim ap As New DatabaseAppointments With {.Id = 5, .Start = start, .End = start.AddMinutes(30), .Patiant = New Patiants With {.cell1 = "0501234567"}}
             Dim row As New SOLMENO.ReminderAppointment(ap)
+            Generals.Settings.clinicn = "Smile"
 
             Assert.True(New SOLMENO.sSMS().Init_SMS_Message(row, 0))
-            Assert.Contains(row.App_Date & "," & start.ToString("dddd"), gateway.Messages.Single().Text)
+            ' The clinic is named before the date, and the date ends with the time.
+            Dim text As String = gateway.Messages.Single().Text
+            Assert.InRange(text.IndexOf("Smile"), 0, text.IndexOf(row.App_Date))
+            Assert.EndsWith(row.App_Date & " " & row.App_Time, text)
             Assert.Equal(True, ap.A_pvt_SMS)
         End Sub)
     End Sub

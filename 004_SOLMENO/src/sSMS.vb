@@ -83,6 +83,8 @@ Partial Public Class sSMS
                 ElseIf strResult = "Exit" Then
                     Connection.SystemMessage.AddError(errorLocation + 71, "جاري الخروج من إدارة المستخدمين لتبديل مزود خدمة الرسائل القصيرة", "")
                     result = 0
+                ElseIf Not IsNumeric(strResult) Then
+                    result = 0
                 ElseIf CInt(strResult) >= 5 Then
                     result = strResult
                 ElseIf CInt(strResult) = -1 Then
@@ -743,7 +745,7 @@ Partial Public Class sSMS
                     If MOB <> String.Empty Then
                         Dim Message As String
 
-                        Message = Connection.LanguageSys.GetMessage("عزيزنا ") & str & "," & DateText1 & " لديك موعد لدى عيادة الدكتور " & Connection.LanguageSys.GetMessage(" الاستشارية لطب وجراحة الفم والأسنان بتاريخ ") & txtSenderName
+                        Message = Connection.LanguageSys.GetMessage("عزيزنا ") & " لديك موعد لدى عيادة الدكتور " & txtSenderName & Connection.LanguageSys.GetMessage(" الاستشارية لطب وجراحة الفم والأسنان بتاريخ ") & str & " " & str1
 
                         If SendMessage(Message, MOB) Then
                             CurrAppointment.SMS_Status = True
