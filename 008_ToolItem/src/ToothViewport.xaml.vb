@@ -135,13 +135,14 @@ Public Class ToothViewport
                             Dim ttm = MyToothStringList.Add(Bias.TopTooth)
                             Dim trtm = MyToothStringList.Add(Bias.TreatmentTypeNumberCode)
 
-                            ' Resets every surface so that marks from an earlier load do not
-                            ' remain.
+                            ' Resets every surface, and the dimming of a full tooth, so that
+                            ' marks from an earlier load do not remain.
                             For Each pnts As Shapes.Path In mainSVG.Children
 
                                 pnts.DataContext = Nothing
 
                             Next
+                            mainSVG.Opacity = 1
 
                             ' A full tooth is dimmed as a whole to opacity 0.1 and no single
                             ' surface is marked.
@@ -255,7 +256,7 @@ Public Class ToothViewport
             Dim childIndex As Integer = ContentGrid.Children.Add(mainSVG)
 
 
-            If Not (Bias.Isfullmouth = True) Then
+            If Not Bias.Isfullmouth.GetValueOrDefault() Then
                 If Not (Bias.ToothNumber Is Nothing) Then
                     Try
                         If Len(path) = 1 Then
@@ -275,6 +276,7 @@ Public Class ToothViewport
                             pnts.DataContext = Nothing
 
                         Next
+                        mainSVG.Opacity = 1
 
                         If Bias.FullTooth Then
                             Dim tsto As Canvas = CType(CType(Me, ToothViewport).TryFindResource("Teeth" & path), Canvas)
