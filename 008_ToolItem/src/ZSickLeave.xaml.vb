@@ -103,7 +103,7 @@ Partial Public Class ZSickLeave
         End Select
     End Sub
     Friend Sub SetPageLangGer()
-        Me.FlowDirection = FlowDirection.RightToLeft
+        Me.FlowDirection = FlowDirection.LeftToRight
         RadButton3.Content = ""
         RadButton1.Content = ""
         RadButton2.Content = ""
@@ -111,7 +111,7 @@ Partial Public Class ZSickLeave
     Friend Sub SetPageLangAra()
         SickLeaveDetailsGoupBox.Header = ""
         SickLeaveCeritficateGoupBox.Header = ""
-        Me.FlowDirection = FlowDirection.LeftToRight
+        Me.FlowDirection = FlowDirection.RightToLeft
         RadButton3.Content = "حفظ الرخصة المرضية"
         RadButton1.Content = "إنهاء اليوميات"
         RadButton2.Content = "الحساب :"
@@ -138,53 +138,53 @@ Partial Public Class ZSickLeave
         SickLeaveDetailsGoupBox.Header = ""
         SickLeaveCeritficateGoupBox.Header = ""
         Me.FlowDirection = FlowDirection.LeftToRight
-        RadButton3.Content = "حفظ الرخصة المرضية"
-        RadButton1.Content = "إنهاء اليوميات"
-        RadButton2.Content = "الحساب :"
+        RadButton3.Content = "پاشەکەوتکردنی مۆڵەتی نەخۆشی"
+        RadButton1.Content = "تەواوکردنی ڕۆژانە"
+        RadButton2.Content = "ژمێریاری :"
         Combo_PeriodType.Items.Item(0).Content = "19"
-        Combo_PeriodType.Items.Item(1).Content = "يوم"
-        radWatermarkTextBox_PersFileNumb.WatermarkContent = "إختيار رقم الملف الشخصي :"
-        radWatermarkTextBox_Patiant.WatermarkContent = "إختيار المريض :"
-        radWatermarkTextBox_HawehNumb.WatermarkContent = "إختيار رقم هوية المريض :"
-        radWatermarkTextBox_TimeFrom.WatermarkContent = "من الساعة :"
-        radWatermarkTextBox_TimeTo.WatermarkContent = "الى الساعة :"
+        Combo_PeriodType.Items.Item(1).Content = "ڕۆژ"
+        radWatermarkTextBox_PersFileNumb.WatermarkContent = "هەڵبژاردنی ژمارەی فایلی کەسی :"
+        radWatermarkTextBox_Patiant.WatermarkContent = "هەڵبژاردنی نەخۆش :"
+        radWatermarkTextBox_HawehNumb.WatermarkContent = "هەڵبژاردنی ژمارەی ناسنامەی نەخۆش :"
+        radWatermarkTextBox_TimeFrom.WatermarkContent = "لە کاتژمێر :"
+        radWatermarkTextBox_TimeTo.WatermarkContent = "بۆ کاتژمێر :"
 
-        radWatermarkTextBox_DateFrom.WatermarkContent = "التاريخ من :"
-        radWatermarkTextBox_DateTo.WatermarkContent = "التاريخ الى :"
+        radWatermarkTextBox_DateFrom.WatermarkContent = "بەروار لە :"
+        radWatermarkTextBox_DateTo.WatermarkContent = "بەروار بۆ :"
 
 
-        radWatermarkTextBox_PeriodNumber.WatermarkContent = "عدد الأيام :"
+        radWatermarkTextBox_PeriodNumber.WatermarkContent = "ژمارەی ڕۆژەکان :"
 
-        radWatermarkTextBox_WorkFor.WatermarkContent = "عمل لدى :"
-        radWatermarkTextBox_Designation.WatermarkContent = "المشخص :"
-        radWatermarkTextBox_Diagnosises.WatermarkContent = "التشخيص :"
-        radWatermarkTextBox_Remarks.WatermarkContent = "ملاحظات :"
+        radWatermarkTextBox_WorkFor.WatermarkContent = "کار دەکات لە :"
+        radWatermarkTextBox_Designation.WatermarkContent = "دەستنیشانکەر :"
+        radWatermarkTextBox_Diagnosises.WatermarkContent = "دەستنیشانکردن :"
+        radWatermarkTextBox_Remarks.WatermarkContent = "تێبینییەکان :"
     End Sub
     Friend Sub SetPageLangEng()
         SickLeaveDetailsGoupBox.Header = ""
         SickLeaveCeritficateGoupBox.Header = ""
         Me.FlowDirection = FlowDirection.LeftToRight
-        RadButton3.Content = "حفظ الرخصة المرضية"
-        RadButton1.Content = "إنهاء اليوميات"
-        RadButton2.Content = "الحساب :"
+        RadButton3.Content = "Save the sick leave"
+        RadButton1.Content = "Finish the daily entries"
+        RadButton2.Content = "Calculation :"
         Combo_PeriodType.Items.Item(0).Content = "19"
-        Combo_PeriodType.Items.Item(1).Content = "يوم"
-        radWatermarkTextBox_PersFileNumb.WatermarkContent = "إختيار رقم الملف الشخصي :"
-        radWatermarkTextBox_Patiant.WatermarkContent = "إختيار المريض :"
-        radWatermarkTextBox_HawehNumb.WatermarkContent = "إختيار رقم هوية المريض :"
-        radWatermarkTextBox_TimeFrom.WatermarkContent = "من الساعة :"
-        radWatermarkTextBox_TimeTo.WatermarkContent = "الى الساعة :"
+        Combo_PeriodType.Items.Item(1).Content = "Day"
+        radWatermarkTextBox_PersFileNumb.WatermarkContent = "Choose the personal file number :"
+        radWatermarkTextBox_Patiant.WatermarkContent = "Choose the patient :"
+        radWatermarkTextBox_HawehNumb.WatermarkContent = "Choose the patient's ID number :"
+        radWatermarkTextBox_TimeFrom.WatermarkContent = "From hour :"
+        radWatermarkTextBox_TimeTo.WatermarkContent = "To hour :"
 
-        radWatermarkTextBox_DateFrom.WatermarkContent = "التاريخ من :"
-        radWatermarkTextBox_DateTo.WatermarkContent = "التاريخ الى :"
+        radWatermarkTextBox_DateFrom.WatermarkContent = "Date from :"
+        radWatermarkTextBox_DateTo.WatermarkContent = "Date to :"
 
 
-        radWatermarkTextBox_PeriodNumber.WatermarkContent = "عدد الأيام :"
+        radWatermarkTextBox_PeriodNumber.WatermarkContent = "Number of days :"
 
-        radWatermarkTextBox_WorkFor.WatermarkContent = "عمل لدى :"
-        radWatermarkTextBox_Designation.WatermarkContent = "المشخص :"
-        radWatermarkTextBox_Diagnosises.WatermarkContent = "التشخيص :"
-        radWatermarkTextBox_Remarks.WatermarkContent = "ملاحظات :"
+        radWatermarkTextBox_WorkFor.WatermarkContent = "Works for :"
+        radWatermarkTextBox_Designation.WatermarkContent = "Diagnosed by :"
+        radWatermarkTextBox_Diagnosises.WatermarkContent = "Diagnosis :"
+        radWatermarkTextBox_Remarks.WatermarkContent = "Remarks :"
     End Sub
     ''' <summary>
     ''' Selected = 1 derives the period count from the two dates, in the period type's unit. Any
