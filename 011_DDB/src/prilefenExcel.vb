@@ -130,8 +130,8 @@ Public Class prilefenExcel
             Dim obb As Object = excelCelRange.EntireColumn.AutoFit
             excelWorkSheet = Nothing
             excelCelRange = Nothing
-            ' Saved with exclusive access in the xlWorkbookNormal format.
-            excelWorkBook.SaveAs(excelFilePath, Excel.XlFileFormat.xlWorkbookNormal, _
+            ' Saved with exclusive access in the xlsx format that the save dialog offers.
+            excelWorkBook.SaveAs(excelFilePath, Excel.XlFileFormat.xlOpenXMLWorkbook, _
                  System.Reflection.Missing.Value, System.Reflection.Missing.Value, System.Reflection.Missing.Value, System.Reflection.Missing.Value, Excel.XlSaveAsAccessMode.xlExclusive, _
                        System.Reflection.Missing.Value, System.Reflection.Missing.Value, System.Reflection.Missing.Value, System.Reflection.Missing.Value, System.Reflection.Missing.Value)
             excelWorkBook.Close(System.Reflection.Missing.Value, System.Reflection.Missing.Value, System.Reflection.Missing.Value)

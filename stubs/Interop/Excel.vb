@@ -4,6 +4,7 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Enum XlFileFormat
         xlWorkbookNormal = -4143
+        xlOpenXMLWorkbook = 51
     End Enum
 
     Public Enum XlSaveAsAccessMode
