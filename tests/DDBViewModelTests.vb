@@ -112,8 +112,8 @@ Public Class DDBViewModelTests
         Dim month = Assert.Single(vm.PayChecksOfTheMonths)
         Assert.Equal(250D, month.Sumtotal)
         Assert.Equal(50D, month.sumDeptors)
-        ' A bias without an amount adds nothing to what the patients owe.
-        ' The month's bias row is made when there is none, and keeps its sums.
+        ' The month's bias row is made when there is none, and keeps its sums: a bias without an
+        ' amount adds nothing to what the patients owe.
         Dim biasMonth = Assert.Single(vm.BiasPaysSummary)
         Assert.Equal({2024, 3}, {biasMonth.Year, biasMonth.Month})
         Assert.Equal(100D, biasMonth.YearSumBiasDpt)

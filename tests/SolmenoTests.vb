@@ -22,19 +22,29 @@ Public Class SolmenoTests
         End Property
     End Class
 
+    ''' <summary>Runs body with db as the program's main context, and puts the one before back after it.</summary>
+    Private Shared Sub WithDb(db As DDB1Entities, body As Action)
+        Dim saved As DDB1Entities = Generals.db
+        Generals.db = db
+        Try
+            body()
+        Finally
+            Generals.db = saved
+        End Try
+    End Sub
+
     <Fact>
     Public Sub PaymentSettlesTheSmallestChargesFirstAndPaysTheNextInPart()
-        Dim saved As DDB1Entities = Generals.db
-        Generals.db = New WorkersDb()
-        Generals.db.Workers.Add(New Worker With {.PersonId = 40, .SharePerc = 10})
+        Dim db As New WorkersDb()
+        db.Workers.Add(New Worker With {.PersonId = 40, .SharePerc = 10})
         Dim biases As New List(Of Bias) From {New Bias With {.Id = 1}, New Bias With {.Id = 2}}
         Dim big As New TrtTransaction With {.ToPay = 100D, .TrtID = 1, .TrtSpcl = 0D, .PrinmoPat = 0D, .DID = 40}
         Dim small As New TrtTransaction With {.ToPay = 50D, .TrtID = 2, .TrtSpcl = 0D, .PrinmoPat = 0D, .DID = 40}
         Dim unpaid As New TrtTransaction With {.ToPay = 500D, .TrtID = 1, .TrtSpcl = 0D, .PrinmoPat = 0D, .DID = 40}
         Dim payment As New TreatPayment With {.buulshitID = 9}
 
-        Dim paid = New SOLMENO.AccountingPayment().DistributePayment(120D, biases, {big, unpaid, small}, payment).Result
-        Generals.db = saved
+        Dim paid As List(Of TrtTransaction) = Nothing
+        WithDb(db, Sub() paid = New SOLMENO.AccountingPayment().DistributePayment(120D, biases, {big, unpaid, small}, payment).Result)
 
         Assert.Equal({small, big}, paid)
         Assert.Equal(50D, small.PayMol)
@@ -69,18 +79,13 @@ Public Class SolmenoTests
 
     <Fact>
     Public Sub RemindersReadTheStoredAppointmentsBeforeTheSchedulerLoads()
-        Dim saved As DDB1Entities = Generals.db
         Dim kept As New DatabaseAppointments With {.Id = 1}, gone As New DatabaseAppointments With {.Id = 2, .Deleted = True}
-        Generals.db = New WorkersDb() With {.DatabaseAppointments = New ListSet(Of DatabaseAppointments)(New List(Of DatabaseAppointments) From {kept, gone})}
+        Dim db As New WorkersDb() With {.DatabaseAppointments = New ListSet(Of DatabaseAppointments)(New List(Of DatabaseAppointments) From {kept, gone})}
         ' The view model's constructor wires WPF, which the tests cannot load: it is made without it, holding
         ' the empty list that the constructor gives it and that only the scheduler's load fills.
         Dim schedule = CType(Runtime.CompilerServices.RuntimeHelpers.GetUninitializedObject(GetType(AppointmentsV)), AppointmentsV)
         schedule.DbAppointments = New ObjectModel.ObservableCollection(Of DatabaseAppointments)
-        Try
-            Assert.Equal({kept}, SOLMENO.ListAppointments(schedule))
-        Finally
-            Generals.db = saved
-        End Try
+        WithDb(db, Sub() Assert.Equal({kept}, SOLMENO.ListAppointments(schedule)))
     End Sub
 
     ''' <summary>Runs body with the SMS settings pointed at a gateway on this machine that holds credit messages, and no stations to tell.</summary>
@@ -123,18 +128,14 @@ Public Class SolmenoTests
 
     <Fact>
     Public Sub PartPaymentCostsThePaidAmountEvenWithoutAMatchingBias()
-        Dim saved As DDB1Entities = Generals.db
-        Generals.db = New WorkersDb()
         Dim item As New TrtTransaction With {.ToPay = 100D, .TrtID = 3, .TrtSpcl = 0D, .PrinmoPat = 10D, .TrtCost = 90D}
-        Try
+        WithDb(New WorkersDb(), Sub()
             Dim paid = New SOLMENO.AccountingPayment().DistributePayment(40D, New List(Of Bias), {item}, New TreatPayment With {.buulshitID = 9}).Result
 
             Assert.Equal({item}, paid)
             Assert.Equal(40D, item.PayMol)
             Assert.Equal(30D, item.TrtCost)
-        Finally
-            Generals.db = saved
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
@@ -170,14 +171,10 @@ Public Class SolmenoTests
     End Sub
     <Fact>
     Public Sub PrescriptionItemAddedWithoutAContextIsOnlyKept()
-        Dim saved As DDB1Entities = Generals.db
-        Generals.db = New WorkersDb()
-        Try
+        WithDb(New WorkersDb(), Sub()
             Dim pers As New SOLMENO.PX_Prescriptions
             pers.PresItems.Add(New Pers_Item)
             Assert.Single(pers.PresItems)
-        Finally
-            Generals.db = saved
-        End Try
+        End Sub)
     End Sub
 End Class
